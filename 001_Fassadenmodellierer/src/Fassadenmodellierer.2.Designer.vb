@@ -1,0 +1,55 @@
+Partial Public Class Fassadenmodellierer
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents PanelGroesseH As System.Windows.Forms.Panel
+    Friend WithEvents PanelGroesseV As System.Windows.Forms.Panel
+    Friend WithEvents RadioButtonHTeilungAE As System.Windows.Forms.RadioButton
+    Friend WithEvents CheckBoxEqualH As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxEqualV As System.Windows.Forms.CheckBox
+    Private WithEvents MenuItemDatei As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItemHilfe As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItemVersion As System.Windows.Forms.MenuItem
+    Private WithEvents MenuItemNeu As System.Windows.Forms.MenuItem
+    Private WithEvents MenuItemOpen As System.Windows.Forms.MenuItem
+    Private WithEvents MenuItemSave As System.Windows.Forms.MenuItem
+    Private WithEvents MenuItemClose As System.Windows.Forms.MenuItem
+    Friend WithEvents GroupBoxHElemente As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBoxVElemente As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBoxFElemente As System.Windows.Forms.GroupBox
+    Friend WithEvents TextBoxEFL As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxEFR As System.Windows.Forms.TextBox
+    Friend WithEvents CheckBoxEFL As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxEFR As System.Windows.Forms.CheckBox
+    Friend WithEvents RichTextBoxListe As System.Windows.Forms.RichTextBox
+    Friend WithEvents RadioButtonETypGL As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonETypFR As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonETypFL As System.Windows.Forms.RadioButton
+    Friend WithEvents CheckBoxZS As System.Windows.Forms.CheckBox
+    Friend WithEvents RadioButtonFTypVopt As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonFTypH As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonFTypHopt As System.Windows.Forms.RadioButton
+    Friend WithEvents LabelProgress As System.Windows.Forms.Label
+    Friend WithEvents LabelAusgabeDatei As System.Windows.Forms.Label
+    Private WithEvents SaveFileDialogPicture As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents MenuItemSavePicture As System.Windows.Forms.MenuItem
+    Private WithEvents OpenFileDialogXML As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents SaveFileDialogXML As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents ButtonApply As System.Windows.Forms.Button
+    Friend WithEvents RadioButtonETypTR As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonETypFK As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonETypTL As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonETypT2 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonFTypVH As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButtonETypX As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBoxVHElemente As System.Windows.Forms.GroupBox
+    Friend WithEvents CheckBoxEL As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxER As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxEU As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxEO As System.Windows.Forms.CheckBox
+    Private WithEvents PanelSeite As System.Windows.Forms.Panel
+    Friend WithEvents RadioButtonRaster As System.Windows.Forms.RadioButton
+    Friend WithEvents ButtonShowCritical As System.Windows.Forms.Button
+    Friend WithEvents Labelmin As System.Windows.Forms.Label
+    Friend WithEvents Labelmax As System.Windows.Forms.Label
+    Friend WithEvents TextBoxHPRmin As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,15 @@
+using System.ComponentModel;
+
+namespace Dormebex.Elsatra_AktiveGrafik.View
+{
+    /// <summary>
+    /// Hidden from property browsers such as the designer's property grid.
+    /// </summary>
+    [Browsable(false)]
+    public enum SymbolType
+    {
+        Triangle,
+        Rectangle,
+        Circle
+    }
+}

@@ -1,0 +1,23 @@
+using System.Drawing.Design;
+using System.Windows.Forms;
+using Dormebex.UINameSpace;
+
+namespace Dormebex.UITypeEditors
+{
+	/// <summary>
+	/// Zusammenfassung für __CheckBoxEditor.
+	/// </summary>
+	public class __CheckBoxEditor : UITypeEditor
+	{
+
+		/// <summary>
+		/// It adds no overrides, so the base UITypeEditor behaviour applies unchanged.
+		/// </summary>
+		public __CheckBoxEditor()
+		{
+		}
+
+	}
+
+
+}
