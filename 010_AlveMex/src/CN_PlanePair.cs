@@ -93,12 +93,12 @@ namespace AlveMex
         /// </summary>
         public CN_Plane Contains(Guid ObjectGuid)
         {
-            Guid mObjectGuid = this.m_BottomPlane.m_ObjectGuid;
+            Guid mObjectGuid = this.m_BottomPlane.ObjectGuid;
             if (mObjectGuid.Equals(ObjectGuid))
             {
                 return this.m_BottomPlane;
             }
-            mObjectGuid = this.m_TopPlane.m_ObjectGuid;
+            mObjectGuid = this.m_TopPlane.ObjectGuid;
             if (mObjectGuid.Equals(ObjectGuid))
             {
                 return this.m_TopPlane;
