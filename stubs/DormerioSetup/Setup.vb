@@ -29,6 +29,8 @@ Public Module Setup
             Using k As RegistryKey = hive.CreateSubKey(RootKey & "\InstallRoot")
                 k.SetValue("DataDrive", "")
                 k.SetValue("DataPath", dataRoot.TrimEnd("/"c, "\"c))
+                k.SetValue("NetDrive", "")
+                k.SetValue("NetPath", dataRoot.TrimEnd("/"c, "\"c))
             End Using
             Using k As RegistryKey = hive.CreateSubKey(RootKey & "\Settings")
                 k.SetValue("Language", language)
