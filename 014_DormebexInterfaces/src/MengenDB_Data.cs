@@ -53,6 +53,38 @@ namespace Dormebex.Interfaces
     /// Tabelle für Stahlstützen Modify
     /// </summary>
         StellProfileModi_Dlg = 11,
+        // Names used by the dialog parts (019, 040) whose host values are not known here; they follow the values above.
+        ADDITIONALREINF = 12,
+        ANCHOR = 13,
+        ANCHORFLOORANCHOR = 14,
+        DT_EBT_PARAM = 15,
+        DT_OTHER_SHELL_TYPES = 16,
+        DT_Steelprofile = 17,
+        DT_Steelprofile_OnCreate = 18,
+        Dlg_EBT_Wallcalcrules = 19,
+        Dlg_Floor_AddBaseReinf_CalcRules = 20,
+        Dlg_Floor_An2Other_CalcRules = 21,
+        Dlg_Floor_SteelProfile = 22,
+        Dlg_Manu_SteelprofileAttributes = 23,
+        Dlg_Modi_SteelprofileAttributes_ = 24,
+        Dlg_SteelProfile_WallAnchors = 25,
+        Dlg_SteelProfile_WallStiffening = 26,
+        Dlg_Steelprofile_CalcRules = 27,
+        Dlg_Trimmer_CalcRules = 28,
+        Dlg_Wall_SteelProfile = 29,
+        Dlg_Wall_WallLayerAttributes = 30,
+        FLOOR = 31,
+        Fert_Anschlagschiene = 32,
+        LAYERATTR = 33,
+        MAIN_DIALOG = 34,
+        NMGraFormEin = 35,
+        OPENING = 36,
+        PROFILE = 37,
+        REGISTER = 38,
+        REINFORCEMENT = 39,
+        Steelprofile_Modify = 40,
+        Undefiniert = 41,
+        WALL = 42,
     };
 
     /// <summary>
@@ -72,6 +104,16 @@ namespace Dormebex.Interfaces
     /// Elementtype Typologisch 14030
     /// </summary>
         MT_BftWand = 14030,
+        // Names used by the dialog parts (019, 040, 042) whose host values are not known here; they follow the values above.
+        BEARBPALETTE_WallPanelElement = 14031,
+        ELSATRA_FT_WALLPLATE = 14032,
+        ET_FLOOR = 14033,
+        ET_WALL = 14034,
+        FT_Floor = 14035,
+        FT_Wall = 14036,
+        NotDefined = 14037,
+        PRE_PLANT_SLAB = 14038,
+        PRE_PLANT_WALL = 14039,
     };
 
     /// <summary>
@@ -143,5 +185,20 @@ namespace Dormebex.Interfaces
     /// Fertigteiltype Typologisch 14098
     /// </summary>
         MT_Wandtafel = 14098,
+        // Names used by the dialog parts (013, 019, 040, 042) whose host values are not known here; they follow the values above.
+        ELEMENT_F_OEFF = 14099,
+        ELEMENT_F_OENB = 14100,
+        ELEMENT_W_OEFF = 14101,
+        ELEMENT_W_OENB = 14102,
+        FT_DECKENELEMENT = 14103,
+        FertigteilTyp_Stahlbeton = 14104,
+        NmFtNichts = 14105,
+        ProfilholzFT = 14106,
+        WallPanelCP = 14107,
+        WandFT = 14108,
+        ft_Flaeche = 14109,
+        ft_GebaeudeTrennwand = 14110,
+        ft_Liftschacht = 14111,
+        ft_Traeger = 14112,
     };
 }

@@ -27,5 +27,14 @@ namespace Dormebex.Interfaces
 				return 0;
 			}
 		}
+
+		/// <summary>
+		/// Name of a trade (Gewerk) by its number. Without the host's trade catalogue the name is
+		/// "Gewerk" and the number.
+		/// </summary>
+		public string TradingName(int gewerk)
+		{
+			return "Gewerk " + gewerk;
+		}
 	}
 }

@@ -20,7 +20,11 @@ namespace Dormebex.Interfaces
             eNavigationKeyEnterNone,    // 0
             eNavigationKeyEnterLeft,    // 1
             eNavigationKeyEnterDown,    // 2
-            eNavigationLast             // 3 Enum Test, immer am Schluss
+            eNavigationLast,             // 3 Enum Test, immer am Schluss
+            // What Enter does, as NemPG_PropertyGrid names it: keep the row (None), go on to the next row (Down), or put the focus into the row's text box (Left).
+            Property = eNavigationKeyEnterNone,
+            PropertyAndData = eNavigationKeyEnterDown,
+            PropertyAndTextBox = eNavigationKeyEnterLeft,
         };
 
 		private const string NemAll_PropertyPalette_DLL = "NemAll_PropertyPalette10.dll";

@@ -181,5 +181,21 @@ namespace Dormebex.Interfaces
 
 			return LanCode;
 		}
+
+		/// <summary>
+		/// Die Währung der Preise (Euro).
+		/// </summary>
+		public string getCurrency()
+		{
+			return "EUR";
+		}
+
+		/// <summary>
+		/// Ein Betrag mit zwei Nachkommastellen und der Währung, z.B. "1.234,50 EUR".
+		/// </summary>
+		public string getCurrency(double betrag)
+		{
+			return betrag.ToString("N2") + " " + getCurrency();
+		}
 	}
 }

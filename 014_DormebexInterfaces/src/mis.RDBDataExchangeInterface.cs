@@ -29,7 +29,11 @@ namespace Dormebex.Interfaces
         /// Must stay last: its value equals the count of real conditions, so new members go above
         /// it or arrays sized from it come up short.
         /// </summary>
-        RNC_LastNotUsed//To get a number for the array size.
+        RNC_LastNotUsed,//To get a number for the array size.
+        // Names used by 029 that the host list above lacks; they follow RNC_LastNotUsed, so no array sized by it reaches them.
+        BiegeRollAlsFaktor = 20,
+        BiegeRollGiltFuerHaken = 21,
+        STIRRUP_IS_ANCHORED_BY_HOOK = 22,
     }
 
     public enum NA_BitmapSize
@@ -99,7 +103,17 @@ namespace Dormebex.Interfaces
         BF_5,
         BF_6,
         BF_7,
-        BF_8
+        BF_8,
+        // The same shapes under the names the bending dialog (017) uses, in its order.
+        Line = BF_0,
+        VerticalAngle = BF_1,
+        SlopingAngle = BF_2,
+        Stirrup = BF_3,
+        Opened = BF_4,
+        JShape = BF_5,
+        UShape = BF_6,
+        S_Bend = BF_7,
+        Sine = BF_8,
     }
 
     public enum VaTyp
@@ -156,6 +170,30 @@ namespace Dormebex.Interfaces
         /// Used for walls that are not split into elements, although it is not a precast kind.
         /// </summary>
         NmFtElementType_keineElementierung = 99, // Ortbeton-Element (noch benötigt für die Berechnung von FT-Wanden, die nicht elementiert sind)
+        // Names used by the dialog parts (013, 042) whose host values are not known here; they follow the values above.
+        ELSATRA_FT_ELETYPE_ANGWA_STANDARD = 100,
+        ELSATRA_FT_ELETYPE_DEFAULT = 101,
+        ELSATRA_FT_ELETYPE_DRIWA_STANDARD = 102,
+        ELSATRA_FT_ELETYPE_WATA_STANDARD = 103,
+        NmFtProfilholzDeckenelement = 104,
+        NmFtProfilholzRandelement = 105,
+        NmFtSchale = 106,
+        NmFtWandScheibe = 107,
+        NmGT_SANDWICH_WALL_ELEMENT = 108,
+        NmGT_SOLID_WALL_ELEMENT = 109,
+        SOCKEL = 110,
+        WallPanelMassiv = 111,
+        WallPanelSandwich = 112,
+        WallPanelSockel = 113,
+        WallPanelVorsatz = 114,
+        eftp_TypSockelelement = 115,
+        eftp_TypVorsatzelement = 116,
+        eftp_TypWAMassiv = 117,
+        eftp_TypWASandwich = 118,
+        ftBaseElem = 119,
+        ftCurtainEle = 120,
+        ftStanchion = 121,
+        ftWdormeRiok = 122,
     }
 
     public enum WallPanelDialogType
@@ -165,7 +203,15 @@ namespace Dormebex.Interfaces
         /// </summary>
         WallDesignAttributes = 0,
         ElementParameter = 1,
-        WallAbsturzHuelsen = 2
+        WallAbsturzHuelsen = 2,
+        // Names used by 042 whose host values are not known here; they follow the values above.
+        DlgType_Abstuerzung = 3,
+        DlgType_Element = 4,
+        DlgType_Teilung = 5,
+        NmFT_DIALOG_WALLPANEL_STD = 6,
+        WallAbHuelsenDlg = 7,
+        WallDesignDlg = 8,
+        WallParamDlg = 9,
     }
 
     /// <summary>

@@ -29,7 +29,7 @@ namespace Dormebex.UITypeEditors
             imgTable = new Hashtable();
 
             IntPtr image = IntPtr.Zero;
-            image = ElsatraAll_GrResources.getGDIBitmap(GrResourcesType.Bitmap, SystemColors.Window);
+            image = NemAll_GrResources.getGDIBitmap(GrResourcesType.Bitmap, SystemColors.Window);
 
             // Image.FromHbitmap makes its own copy, so the GDI handle is deleted straight
             // afterwards.
@@ -44,7 +44,7 @@ namespace Dormebex.UITypeEditors
             if (!imgTable.ContainsKey(typ))
                 {
                 IntPtr image = IntPtr.Zero;
-                image = ElsatraAll_GrResources.getGDIBitmap(typ, SystemColors.Window);
+                image = NemAll_GrResources.getGDIBitmap(typ, SystemColors.Window);
 
                 if (image != IntPtr.Zero)
                     {

@@ -60,7 +60,7 @@ namespace Dormebex.UITypeEditors
 		/// One table shared by all instances, built once from the executing assembly under the name
 		/// StringTable.
 		/// </summary>
-		private static Dormebex.Resource.ElsatraStringTable	m_strTable	= new Dormebex.Resource.ElsatraStringTable (System.Reflection.Assembly.GetExecutingAssembly(), "StringTable");
+		private static Dormebex.Resource.NemStringTable	m_strTable	= new Dormebex.Resource.NemStringTable (System.Reflection.Assembly.GetExecutingAssembly(), "StringTable");
 
 	}
 }

@@ -1,6 +1,5 @@
 using System.Drawing.Design;
 using System.Windows.Forms;
-using Dormebex.UINameSpace;
 
 namespace Dormebex.UITypeEditors
 {

@@ -38,7 +38,7 @@ namespace Dormebex.BeltaNo.NEigenschaftenBase
 		
 		private PropertyDescriptorCollection propertyCollectionAkt;
 		private int maxLength;
-		private static ElsatraStringTable m_strTable = new ElsatraStringTable("StringTable");
+		private static NemStringTable m_strTable = new NemStringTable("StringTable");
 
 		#region Public Methoden
 
@@ -2788,8 +2788,8 @@ namespace Dormebex.BeltaNo.NEigenschaftenBase
 										((ListViewMenu_Editor)zTypEditor2).InitListViewMenu(aeoei.EOlvmenu);
 									}
 									aeoei.EOSchnelleing=1;
-									DynamicProperty dyn1=NeueDPFuerSchnelleingabe(dyL,aeoei,zTypConv2,zTypEditor2);
-									pbz1.Add(dyn1);
+									DynamicProperty dyn2=NeueDPFuerSchnelleingabe(dyL,aeoei,zTypConv2,zTypEditor2);
+									pbz1.Add(dyn2);
 									dyL.ConvTAktuell=null;
 									return;
 								}

@@ -16,7 +16,7 @@ namespace Dormebex.BeltaNo.NEigenschaftenBase
 
         private XmlNodeList xmlSectionList;
         private XmlDocument xmlDoc;
-        private ElsatraStringTable strTable_PG;
+        private NemStringTable strTable_PG;
         private DatenListBG datenlist;
         private int eingabeTyp;
 
@@ -47,7 +47,7 @@ namespace Dormebex.BeltaNo.NEigenschaftenBase
         }
 
 
-        public ElsatraStringTable StrTable_PG
+        public NemStringTable StrTable_PG
         {
             get
             {
@@ -100,7 +100,7 @@ namespace Dormebex.BeltaNo.NEigenschaftenBase
         /// <summary>
         /// Stores the given references as they are. Null arguments are accepted and kept.
         /// </summary>
-        public ParameterTableIOVariable(XmlNodeList xmlsl, XmlDocument xmld, ElsatraStringTable strt, DatenListBG datenl, int etyp)
+        public ParameterTableIOVariable(XmlNodeList xmlsl, XmlDocument xmld, NemStringTable strt, DatenListBG datenl, int etyp)
         {
             xmlSectionList = xmlsl;
             xmlDoc = xmld;

@@ -58,7 +58,7 @@ namespace Dormebex.BeltaNo.NTreeView
 		// create  from pdBaustein tree in treeview
 		public void ErzeugenTreeView(ref TreeView treev, PropertyDescriptorCollection props, int aktEing, int eingTyp)
 		{
-			ElsatraStringTable nstb = new ElsatraStringTable("StringTable");
+			NemStringTable nstb = new NemStringTable("StringTable");
 			treev.BeginUpdate();
 			treev.SelectedNode = null;
 			treev.Nodes.Clear();

@@ -6,7 +6,7 @@ using System.Windows.Forms;
 using System.ComponentModel;
 using System.Reflection;
 using Dormebex.Interfaces;
-using Dormebex.ElsatraPropertyPages;
+using ElsatraPG_Config = Dormebex.UserControl.NemPropertyPage.NemPG_Config;
 using Dormebex.Delegates;
 #endregion
 
@@ -492,7 +492,7 @@ namespace Dormebex.UserControl.ElsatraPropertyPage
 			IntPtr h = IntPtr.Zero;
 			if (Image4==null) 
 			{
-				h = ElsatraAll_GrResources.getGDIBitmap((GrResourcesType)13911,ElsatraPG_Config.Config.ActiveCaption);
+				h = NemAll_GrResources.getGDIBitmap((GrResourcesType)13911,ElsatraPG_Config.Config.ActiveCaption);
 				if (h!=IntPtr.Zero) 
 				{
 					Image4=System.Drawing.Image.FromHbitmap(h);
@@ -503,7 +503,7 @@ namespace Dormebex.UserControl.ElsatraPropertyPage
 			if (Image5==null) 
 			{
 				h = IntPtr.Zero;
-				h = ElsatraAll_GrResources.getGDIBitmap((GrResourcesType)13913,ElsatraPG_Config.Config.ActiveCaption);
+				h = NemAll_GrResources.getGDIBitmap((GrResourcesType)13913,ElsatraPG_Config.Config.ActiveCaption);
 				if (h!=IntPtr.Zero) 
 				{
 					Image5=System.Drawing.Image.FromHbitmap(h);

@@ -77,7 +77,7 @@ namespace Dormebex.UserControl.NemPropertyPage
         {
             m_bSpliterUpdate = false;
 
-            if (NemAll_Main.IsDormerioStartDone())
+            if (mallpl.IsDormerioStartDone())
             {
                 NemAll_UtilityLanguage.SetLanguageForThread();
             }
@@ -90,6 +90,11 @@ namespace Dormebex.UserControl.NemPropertyPage
             Type pgType = typeof( System.Windows.Forms.PropertyGrid );
 
             FieldInfo fi = pgType.GetField("gridView", BindingFlags.Instance | BindingFlags.NonPublic);
+            // Mono's PropertyGrid holds no grid view of that name: there its own view stays as it is.
+            if (fi == null)
+            {
+                return;
+            }
             object gridView = fi.GetValue(this);
 
             // This replaces the grid view's own service provider with the proxy, so every service

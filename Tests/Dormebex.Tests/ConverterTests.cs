@@ -1,0 +1,75 @@
+using System;
+using System.ComponentModel;
+using System.ComponentModel.Design;
+using Dormebex.PropertyGrid.Attribut;
+using Dormebex.PropertyGrid.Descriptor;
+using Dormebex.TypeConverters;
+using Xunit;
+
+namespace Dormebex.Tests
+{
+    public class Bar : DynamicTypeDescriptor
+    {
+        [PropertyDecPlaces(DecimalPlaces = 2)]
+        public double Winkel { get; set; }
+    }
+
+    /// <summary>
+    /// The grid's context for one property of one object.
+    /// </summary>
+    class GridContext : ITypeDescriptorContext
+    {
+        public GridContext(object instance, PropertyDescriptor pd) { Instance = instance; PropertyDescriptor = pd; }
+        public IContainer Container { get { return null; } }
+        public object Instance { get; private set; }
+        public PropertyDescriptor PropertyDescriptor { get; private set; }
+        public void OnComponentChanged() { }
+        public bool OnComponentChanging() { return true; }
+        public object GetService(Type serviceType) { return null; }
+    }
+
+    public class ConverterTests
+    {
+        public ConverterTests() { HostOff.Init(); }
+
+        static GridContext WinkelContext()
+        {
+            Bar bar = new Bar();
+            return new GridContext(bar, bar.GetProperties(new Attribute[0])["Winkel"]);
+        }
+
+        [Fact]
+        public void AngleIsShownInGonAndTypedGonIsStoredInDegrees()
+        {
+            Converter_Angle gon = new Converter_Angle(3);
+            GridContext ctx = WinkelContext();
+
+            Assert.Equal("100.00", gon.ConvertTo(ctx, null, 90.0, typeof(string)));
+            Assert.Equal(45.0, (double)gon.ConvertFrom(ctx, null, "50"), 9);
+            // A unit typed after the number is cut off, a decimal comma is read.
+            Assert.Equal(22.5, (double)gon.ConvertFrom(ctx, null, "25,0 gon"), 9);
+        }
+
+        [Fact]
+        public void AngleUnitOfTheHostIsDegreesWithoutHost()
+        {
+            Converter_Angle host = new Converter_Angle();
+            Assert.Equal("90.00", host.ConvertTo(WinkelContext(), null, 90.0, typeof(string)));
+        }
+
+        [Fact]
+        public void RadianRoundTrip()
+        {
+            Converter_Angle rad = new Converter_Angle(2);
+            GridContext ctx = WinkelContext();
+            Assert.Equal("3.14", rad.ConvertTo(ctx, null, 180.0, typeof(string)));
+            Assert.Equal(90.0, (double)rad.ConvertFrom(ctx, null, (Math.PI / 2).ToString("R")), 9);
+        }
+
+        [Fact]
+        public void TextThatIsNoNumberIsRejected()
+        {
+            Assert.Throws<FormatException>(() => new Converter_Angle(1).ConvertFrom(WinkelContext(), null, "abc"));
+        }
+    }
+}
