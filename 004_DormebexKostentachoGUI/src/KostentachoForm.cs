@@ -10,6 +10,7 @@ using System.Data;
 using System.Resources;
 using System.Windows.Forms;
 using SysaVo.ChartFX;
+using Dormebex.Interfaces;
 
 #endregion
 
@@ -30,8 +31,8 @@ namespace Dormebex.KostentachoGUI
 		SysaVo.ChartFX.Chart chart1;
 		private System.Windows.Forms.StatusBar statusBar1;
 
-		ObvoNia_DataGeneral ObvoNiaData;
-		ObvoNia_UtilityLanguage ObvoNiaLang;
+		NemAll_DataGeneral ObvoNiaData;
+		NemAll_UtilityLanguage ObvoNiaLang;
 		MassenDisplay colorTable;
 		System.Resources.ResourceManager res;
 
@@ -53,8 +54,8 @@ namespace Dormebex.KostentachoGUI
 			// Required for Windows Form Designer support
 			//
 		
-			ObvoNiaData = new ObvoNia_DataGeneral();
-			ObvoNiaLang = new ObvoNia_UtilityLanguage();
+			ObvoNiaData = new NemAll_DataGeneral();
+			ObvoNiaLang = new NemAll_UtilityLanguage();
 			colorTable = new MassenDisplay();
 			String ln="YOUR_CHARTFX_LICENSE_STRING";
 			SysaVo.ChartFX.ChartWinForms.SetLicenseString(ln);
@@ -836,6 +837,7 @@ namespace Dormebex.KostentachoGUI
 			this.Controls.Add(this.chart1);
 			this.Name = "KostentachoForm";
 			this.Closing += new System.ComponentModel.CancelEventHandler(this.KostentachoForm_Closing);
+			this.Load += new System.EventHandler(this.KostentachoForm_Load);
 			((System.ComponentModel.ISupportInitialize)(this.kostentachometer1)).EndInit();
 			this.ResumeLayout(false);
 
@@ -850,7 +852,7 @@ namespace Dormebex.KostentachoGUI
 			chart1.PersonalizedName = "KT.Chart1";
 			
 			// Read and set the data from the previous run.
-			string fullname = ObvoNia_FileAccess.GetUSRPath()
+			string fullname = NemAll_FileAccess.GetUSRPath()
 				+ "KTacho.resources";
 
 			if (File.Exists(fullname))
@@ -992,7 +994,7 @@ namespace Dormebex.KostentachoGUI
 			string productName = System.Windows.Forms.Application.ProductName;
 
 			string fullname =
-				ObvoNia_FileAccess.GetUSRPath()
+				NemAll_FileAccess.GetUSRPath()
 				+ "KTacho.resources";
 
 			// The file is rewritten on every close, so keys not written now are absent at the next
