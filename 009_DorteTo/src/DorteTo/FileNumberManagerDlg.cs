@@ -15,8 +15,8 @@ namespace DorteTo
 		private System.Windows.Forms.SplitContainer splitContainer1;
 		private System.Windows.Forms.CheckBox checkBoxCutsAdd;
 		private System.Windows.Forms.CheckBox checkBoxViewsAdd;
-		private CMElsatraNumericUpDown numericUpDownCutsCount;
-		private CMElsatraNumericUpDown numericUpDownViewsCount;
+		private CMNemNumericUpDown numericUpDownCutsCount;
+		private CMNemNumericUpDown numericUpDownViewsCount;
 		private System.Windows.Forms.Button buttonOK;
 		private System.Windows.Forms.Button buttonCancel;
 		private System.Windows.Forms.Button buttonMoveDown;
@@ -31,12 +31,12 @@ namespace DorteTo
 		private FileNumberManagerStructureListControl listViewPlanes;
 		private System.Windows.Forms.Label labelViewsCutsDefaaultFilesCount;
 		private System.Windows.Forms.Label labelViewsCutStartingFileNumber;
-		private CMElsatraNumericUpDown numericUpDownViewsCutsDefaaultFilesCount;
-		private CMElsatraNumericUpDown numericUpDownViewsCutStartingFileNumber;
+		private CMNemNumericUpDown numericUpDownViewsCutsDefaaultFilesCount;
+		private CMNemNumericUpDown numericUpDownViewsCutStartingFileNumber;
 		private System.Windows.Forms.Label labelPlanesStartingFileNumber;
-		private CMElsatraNumericUpDown numericUpDownPlanesStartingFileNumber;
+		private CMNemNumericUpDown numericUpDownPlanesStartingFileNumber;
 		private System.Windows.Forms.Label labelPlanesDefaaultFilesCount;
-		private CMElsatraNumericUpDown numericUpDownPlanesDefaaultFilesCount;
+		private CMNemNumericUpDown numericUpDownPlanesDefaaultFilesCount;
 		private FileNumberManagerViewCutsListControl listViewViewsCuts;
 
 		public static int ViewsCutsDefaaultStartinfFileNumberRoundUp = 1000;
@@ -92,7 +92,7 @@ namespace DorteTo
 
 		private void InitializeComponent()
 		{
-			this.numericUpDownPlanesDefaaultFilesCount = new CMElsatraNumericUpDown();
+			this.numericUpDownPlanesDefaaultFilesCount = new CMNemNumericUpDown();
 			this.checkBoxFilesAssign = new System.Windows.Forms.CheckBox();
 			this.splitContainer1 = new System.Windows.Forms.SplitContainer();
 			this.labelNBS = new System.Windows.Forms.Label();
@@ -102,17 +102,17 @@ namespace DorteTo
 			this.buttonMoveTop = new System.Windows.Forms.Button();
 			this.listViewPlanes = new FileNumberManagerStructureListControl();
 			this.labelPlanesStartingFileNumber = new System.Windows.Forms.Label();
-			this.numericUpDownPlanesStartingFileNumber = new CMElsatraNumericUpDown();
+			this.numericUpDownPlanesStartingFileNumber = new CMNemNumericUpDown();
 			this.labelPlanesDefaaultFilesCount = new System.Windows.Forms.Label();
 			this.labelLineNBS = new System.Windows.Forms.Label();
 			this.labelNSU = new System.Windows.Forms.Label();
-			this.numericUpDownViewsCutsDefaaultFilesCount = new CMElsatraNumericUpDown();
-			this.numericUpDownViewsCutStartingFileNumber = new CMElsatraNumericUpDown();
+			this.numericUpDownViewsCutsDefaaultFilesCount = new CMNemNumericUpDown();
+			this.numericUpDownViewsCutStartingFileNumber = new CMNemNumericUpDown();
 			this.labelViewsCutsDefaaultFilesCount = new System.Windows.Forms.Label();
 			this.labelViewsCutStartingFileNumber = new System.Windows.Forms.Label();
 			this.listViewViewsCuts = new FileNumberManagerViewCutsListControl();
-			this.numericUpDownCutsCount = new CMElsatraNumericUpDown();
-			this.numericUpDownViewsCount = new CMElsatraNumericUpDown();
+			this.numericUpDownCutsCount = new CMNemNumericUpDown();
+			this.numericUpDownViewsCount = new CMNemNumericUpDown();
 			this.checkBoxCutsAdd = new System.Windows.Forms.CheckBox();
 			this.checkBoxViewsAdd = new System.Windows.Forms.CheckBox();
 			this.labelLineNSU = new System.Windows.Forms.Label();
@@ -695,12 +695,13 @@ namespace DorteTo
 			{
 				FileNumberManagerListControl.FileNumberManagerListViewItem item = e.ListItem;
 				FileNumberManagerListControl.FileNumberManagerListViewItem item2 = e.ListItem;
+				e.Valid = true;
 			}
 		}
 		
 		unsafe private  void FileNumberManagerDlg_HelpRequested( object sender,  System.Windows.Forms.HelpEventArgs hlpevent)
 		{
-			Module1.ShowHelpTopic(Module1.GetHelpContext(), 3766, 0);
+			Module1.ShowHelp(Module1.GetHelp(), 3766, null);
 			hlpevent.Handled = true;
 		}
 		
@@ -812,7 +813,7 @@ namespace DorteTo
 							NbsSite *site = null;
 							try
 							{
-								site = siteMemory != null ? Module1.ConstructSite(siteMemory, name) : null;
+								site = siteMemory != null ? Module1.ConstructSiteNode(siteMemory, name) : null;
 							}
 							catch
 							{
@@ -832,7 +833,7 @@ namespace DorteTo
 							NbsConstruction *construction = null;
 							try
 							{
-								construction = constructionMemory != null ? Module1.ConstructConstruction(constructionMemory, name) : null;
+								construction = constructionMemory != null ? Module1.ConstructConstructionNode(constructionMemory, name) : null;
 							}
 							catch
 							{
@@ -849,7 +850,7 @@ namespace DorteTo
 							NbsBuilding *building = null;
 							try
 							{
-								building = buildingMemory != null ? Module1.ConstructBuilding(buildingMemory, name) : null;
+								building = buildingMemory != null ? Module1.ConstructBuildingNode(buildingMemory, name) : null;
 							}
 							catch
 							{
@@ -871,7 +872,7 @@ namespace DorteTo
 						}
 						else
 						{
-							Module1.AddNode(Module1.GetRootNodes(_nbsBuildingStructure), node);
+							Module1.AddNode(Module1.GetStructureNodes(_nbsBuildingStructure), node);
 						}
 						// The next system node and all floors are attached below this node.
 						parentNode = node;
@@ -892,7 +893,7 @@ namespace DorteTo
 					NbsStorey *storey = null;
 					try
 					{
-						storey = storeyMemory != null ? Module1.ConstructStorey(storeyMemory, name2) : null;
+						storey = storeyMemory != null ? Module1.ConstructStoreyNode(storeyMemory, name2) : null;
 					}
 					catch
 					{
@@ -908,7 +909,7 @@ namespace DorteTo
 					}
 					else
 					{
-						Module1.AddNode(Module1.GetRootNodes(_nbsBuildingStructure), pStorey);
+						Module1.AddNode(Module1.GetStructureNodes(_nbsBuildingStructure), pStorey);
 					}
 					sbyte *lstName = name2;
 					Module1.delete(lstName);
@@ -922,7 +923,7 @@ namespace DorteTo
 				}
 			}
 			
-			return Module1.WriteBuildingStructure(_nbsBuildingStructure);
+			return Module1.SaveBuildingStructure(_nbsBuildingStructure);
 		}
 		
 		protected  void SetNewViewsCount( int newViewsCount)

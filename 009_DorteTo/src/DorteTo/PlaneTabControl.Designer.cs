@@ -38,12 +38,12 @@ namespace DorteTo
 		[DllImport("gdi32.dll")]
 		private static extern bool DeleteObject(IntPtr hObject);
 
-		private void PlaneTabControl_Load(object sender, EventArgs e)
+		private unsafe void PlaneTabControl_Load(object sender, EventArgs e)
 		{
 			if(!DesignMode)
 			{
 				m_ImageList = new ImageList();
-				NA_BitmapContainer container = NativeBitmaps.GetBitmapContainer();
+				NA_BitmapContainer* container = NativeBitmaps.GetBitmapContainer();
 				uint backColor = (uint)ColorTranslator.ToWin32(SystemColors.Window);
 				IntPtr bm = NativeBitmaps.GetBitmap(container, 0x3E0D, NA_BitmapSize.NA_BmpSize_18, backColor, 0x1);
 				if(bm != IntPtr.Zero)

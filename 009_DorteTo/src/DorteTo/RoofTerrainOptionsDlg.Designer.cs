@@ -165,7 +165,7 @@ namespace DorteTo {
 			else if (radioButtonSetBottom != null && radioButtonSetBottom.Checked)
 				State = AlveMex.RoofTerrainState.SetBottom;
 			else if (radioButtonMove != null && radioButtonMove.Checked)
-				State = AlveMex.RoofTerrainState.LiftAll;
+				State = AlveMex.RoofTerrainState.Move;
 		}
 
 		/// <summary>
