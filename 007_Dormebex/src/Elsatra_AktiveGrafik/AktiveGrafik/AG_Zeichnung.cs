@@ -2,7 +2,7 @@ using System.Collections;
 using Dormebex.NBase.Objects;
 using Dormebex.NBase.Resources;
 
-namespace Dormebex.Elsatra_AktiveGrafik.AktiveGrafik
+namespace Dormebex.Nem_AktiveGrafik.AktiveGrafik
 {
     /// <summary>
     /// One drawing: its identifiers, file name, group, background picture and context menu text,

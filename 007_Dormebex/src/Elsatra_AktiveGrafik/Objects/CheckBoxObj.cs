@@ -9,11 +9,11 @@ using Dormebex.NBase.Objects;
 using Dormebex.NBase.Geometry2D;
 using Dormebex.NBase.Constants;
 
-using Dormebex.Elsatra_AktiveGrafik;
-using Dormebex.Elsatra_AktiveGrafik.View;
-using Dormebex.Elsatra_AktiveGrafik.Constants;
+using Dormebex.Nem_AktiveGrafik;
+using Dormebex.Nem_AktiveGrafik.View;
+using Dormebex.Nem_AktiveGrafik.Constants;
 
-namespace Dormebex.Elsatra_AktiveGrafik.Objects
+namespace Dormebex.Nem_AktiveGrafik.Objects
   {
   public class CheckBoxObj : CBase
 

@@ -5,7 +5,7 @@ using System.Drawing.Drawing2D;
 
 using Dormebex.NBase.Objects;
  
-namespace Dormebex.Elsatra_AktiveGrafik.Objects
+namespace Dormebex.Nem_AktiveGrafik.Objects
 {
     /// <summary>
 	/// Summary description for Circle.

@@ -5,7 +5,7 @@ using System.Windows.Forms;
 
 using Dormebex.NBase.Objects;
 
-namespace Dormebex.Elsatra_AktiveGrafik.Objects
+namespace Dormebex.Nem_AktiveGrafik.Objects
 {
     /// <summary>
 	/// Group Object class

@@ -6,7 +6,7 @@ using System.Drawing.Text;
 using Dormebex.NBase.Geometry2D;
 using Dormebex.NBase.Objects;
 
-namespace Dormebex.Elsatra_AktiveGrafik.Objects
+namespace Dormebex.Nem_AktiveGrafik.Objects
 {
     /// <summary>
      /// Summary description for Text.
@@ -33,7 +33,7 @@ namespace Dormebex.Elsatra_AktiveGrafik.Objects
             get { return m_Koor; }
             set { m_Koor = value; }
         }
-        public Dormebex.Elsatra_AktiveGrafik.View.AktG_View Dwiew
+        public Dormebex.Nem_AktiveGrafik.View.AktG_View Dwiew
         {
             get { return dwiew; }
             set { dwiew = value; }
@@ -65,7 +65,7 @@ namespace Dormebex.Elsatra_AktiveGrafik.Objects
         public int Align { get { return m_lage; } }
         #endregion
 
-        private Dormebex.Elsatra_AktiveGrafik.View.AktG_View dwiew;
+        private Dormebex.Nem_AktiveGrafik.View.AktG_View dwiew;
 
         private double[] m_Points = new double[10];
         private float m_Abst = 1.0f;
@@ -157,7 +157,11 @@ namespace Dormebex.Elsatra_AktiveGrafik.Objects
             // Flipping Y turns the view's upward-pointing coordinates into screen coordinates; the
             // anchor point goes through the same flip so it matches the flipped transform.
             Matrix kartInv = new Matrix(1.0f, 0, 0, -1.0f, 0, 0);
-            Graphics.MultiplyTransform(kartInv);
+            // Set, not MultiplyTransform: under Mono (libgdiplus) multiplying in this flip on a window's
+            // Graphics also flips its clip region away, and nothing is drawn.
+            Matrix kartTransform = Graphics.Transform;
+            kartTransform.Multiply(kartInv);
+            Graphics.Transform = kartTransform;
             Point[] points = new Point[1];
             points[0] = point;
             kartInv.TransformPoints(points);

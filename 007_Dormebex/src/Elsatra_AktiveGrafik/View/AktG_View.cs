@@ -9,12 +9,12 @@ using Dormebex.NBase.View;
 using Dormebex.NBase.Win32;
 using Dormebex.NBase.Objects;
 using Dormebex.NBase.Enum;
-using Dormebex.Elsatra_AktiveGrafik.Document;
-using Dormebex.Elsatra_AktiveGrafik.Objects;
-using Dormebex.Elsatra_AktiveGrafik.AktiveGrafik;
+using Dormebex.Nem_AktiveGrafik.Document;
+using Dormebex.Nem_AktiveGrafik.Objects;
+using Dormebex.Nem_AktiveGrafik.AktiveGrafik;
 
 
-namespace Dormebex.Elsatra_AktiveGrafik.View 
+namespace Dormebex.Nem_AktiveGrafik.View 
 {
 	/// <summary>
 	/// Summary description for AktG_View.
@@ -155,7 +155,7 @@ namespace Dormebex.Elsatra_AktiveGrafik.View
                 ptCenterPt[1] = new Point(r.X + r.Width, r.Y + r.Height);
 
                 // Uebergang von Model- zu DrawingCoordiante
-                g.TransformPoints(CoordinateSpace.Device, CoordinateSpace.World, ptCenterPt);
+                WorldTransform.TransformPoints(g, CoordinateSpace.Device, CoordinateSpace.World, ptCenterPt);
 
                 // Centre in device coordinates. Example: corners (100,50) and (300,150) give
                 // (200,100).
@@ -175,7 +175,7 @@ namespace Dormebex.Elsatra_AktiveGrafik.View
                         ((GroupObject)Document.GetBaseArray()[k]).EditBoxLocationIsDefined(ref pt[0], ref nPointLoc))
                     {
                         PointZoomIn(ref pt[0], m_fZoom * m_fInitZoom);
-                        g.TransformPoints(CoordinateSpace.Device, CoordinateSpace.World, pt);
+                        WorldTransform.TransformPoints(g, CoordinateSpace.Device, CoordinateSpace.World, pt);
                         nCenterPt_X = pt[0].X;
                         nCenterPt_Y = pt[0].Y;
                     }
@@ -202,7 +202,7 @@ namespace Dormebex.Elsatra_AktiveGrafik.View
 			p[0].Y = r.Y;
 			p[1].X = r.X + r.Width;
 			p[1].Y = r.Y + r.Height;
-			g.TransformPoints(CoordinateSpace.Device, CoordinateSpace.World, p);
+			WorldTransform.TransformPoints(g, CoordinateSpace.Device, CoordinateSpace.World, p);
 			r.X      = p[0].X;
 			// Top is taken from the second point and height is p[0].Y - p[1].Y, so this expects
 			// the world transform to flip the Y axis.
@@ -287,7 +287,7 @@ namespace Dormebex.Elsatra_AktiveGrafik.View
 				Point[] p = new Point[1];
 				p[0] = new Point(e.X, e.Y);
 				// Uebertragen in die Modelcordinaten
-				g.TransformPoints(CoordinateSpace.World, CoordinateSpace.Device, p);
+				WorldTransform.TransformPoints(g, CoordinateSpace.World, CoordinateSpace.Device, p);
 				// Berücksichtung Zoomen
 				PointZoomOut(ref p[0], m_fZoom*m_fInitZoom);
 				// -----------------------------------------------------------
@@ -346,7 +346,7 @@ namespace Dormebex.Elsatra_AktiveGrafik.View
                                 ptCenterPt[1] = new Point(r.X + r.Width, r.Y + r.Height);
 
                                 // Uebergang von Model- zu DrawingCoordiante
-                                g.TransformPoints(CoordinateSpace.Device, CoordinateSpace.World, ptCenterPt);
+                                WorldTransform.TransformPoints(g, CoordinateSpace.Device, CoordinateSpace.World, ptCenterPt);
 
                                 int nCenterPt_X = (ptCenterPt[0].X + ptCenterPt[1].X) / 2;
                                 int nCenterPt_Y = (ptCenterPt[0].Y + ptCenterPt[1].Y) / 2;
@@ -385,7 +385,7 @@ namespace Dormebex.Elsatra_AktiveGrafik.View
                                             ((GroupObject)Document.GetBaseArray()[k]).EditBoxLocationIsDefined(ref pt[0], ref nPointLoc))
                                         {
                                             PointZoomIn(ref pt[0], m_fZoom * m_fInitZoom);
-                                            g.TransformPoints(CoordinateSpace.Device, CoordinateSpace.World, pt);
+                                            WorldTransform.TransformPoints(g, CoordinateSpace.Device, CoordinateSpace.World, pt);
                                             nCenterPt_X = pt[0].X;
                                             nCenterPt_Y = pt[0].Y;
                                         }
@@ -460,7 +460,7 @@ namespace Dormebex.Elsatra_AktiveGrafik.View
 				Point[] p = new Point[1];
 				p[0] = new Point(e.X, e.Y);
 				// Uebergang in die Modelcordinaten
-				g.TransformPoints(CoordinateSpace.World, CoordinateSpace.Device, p);
+				WorldTransform.TransformPoints(g, CoordinateSpace.World, CoordinateSpace.Device, p);
 				// Berücksichtung Zoomen
 				PointZoomOut(ref p[0], m_fZoom*m_fInitZoom);
 				//--------------------------------------------
@@ -525,7 +525,7 @@ namespace Dormebex.Elsatra_AktiveGrafik.View
 				PrepareWindow(ref g);
                 Point[] p = new Point[2];
                 p[0] = m_point; p[1] = m_point2;
-                g.TransformPoints(CoordinateSpace.World, CoordinateSpace.Device, p);
+                WorldTransform.TransformPoints(g, CoordinateSpace.World, CoordinateSpace.Device, p);
                 PointZoomOut(ref p[0], m_fZoom*m_fInitZoom);
                 PointZoomOut(ref p[1], m_fZoom*m_fInitZoom);
                 Rectangle rs = new Rectangle();
@@ -577,7 +577,7 @@ namespace Dormebex.Elsatra_AktiveGrafik.View
                                     ptCenterPt[1] = new Point(r1.X + r1.Width, r1.Y + r1.Height);
 
                                     // Uebergang von Model- zu DrawingCoordiante
-                                    g.TransformPoints(CoordinateSpace.Device, CoordinateSpace.World, ptCenterPt);
+                                    WorldTransform.TransformPoints(g, CoordinateSpace.Device, CoordinateSpace.World, ptCenterPt);
 
                                     int nCenterPt_X = (ptCenterPt[0].X + ptCenterPt[1].X) / 2;
                                     int nCenterPt_Y = (ptCenterPt[0].Y + ptCenterPt[1].Y) / 2;
@@ -601,7 +601,7 @@ namespace Dormebex.Elsatra_AktiveGrafik.View
                                                 ((GroupObject)Document.GetBaseArray()[k]).EditBoxLocationIsDefined(ref pt[0], ref nPointLoc))
                                             {
                                                 PointZoomIn(ref pt[0], m_fZoom * m_fInitZoom);
-                                                g.TransformPoints(CoordinateSpace.Device, CoordinateSpace.World, pt);
+                                                WorldTransform.TransformPoints(g, CoordinateSpace.Device, CoordinateSpace.World, pt);
                                                 nCenterPt_X = pt[0].X;
                                                 nCenterPt_Y = pt[0].Y;
                                             }

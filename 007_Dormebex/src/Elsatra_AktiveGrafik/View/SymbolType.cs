@@ -1,6 +1,6 @@
 using System.ComponentModel;
 
-namespace Dormebex.Elsatra_AktiveGrafik.View
+namespace Dormebex.Nem_AktiveGrafik.View
 {
     /// <summary>
     /// Hidden from property browsers such as the designer's property grid.

@@ -7,13 +7,14 @@ using System.Xml;
 
 using Dormebex.NBase.View;
 using Dormebex.NBase.Objects;
-using Dormebex.ValleLia.Document;
-using Dormebex.ValleLia.View;
-using Dormebex.ValleLia.SvgElemente;
-using Dormebex.ValleLia.Objects;
+using Dormebex.Nem_AktiveGrafik.Document;
+using Dormebex.Nem_AktiveGrafik.View;
+using Dormebex.Nem_AktiveGrafik.SvgElemente;
+using Dormebex.Nem_AktiveGrafik.Objects;
+using Dormebex.Nem_AktiveGrafik.Constants;
 using Dormebex.Resource;
 
-namespace Dormebex.ValleLia.AktiveGrafik
+namespace Dormebex.Nem_AktiveGrafik.AktiveGrafik
 {
 	/// <summary>
 	/// Zusammenfassung für AktiveGrafik_UC.
@@ -121,7 +122,7 @@ namespace Dormebex.ValleLia.AktiveGrafik
 		private System.Windows.Forms.ContextMenu contextMenu1;
 
 		
-		private Dormebex.ValleLia.View.AktG_View panelhg;
+		private Dormebex.Nem_AktiveGrafik.View.AktG_View panelhg;
 		private System.Windows.Forms.TextBox editbox_aktiv;
 		private System.Windows.Forms.CheckBox checkBox_aktiv;
 		private System.Windows.Forms.ComboBox comboBox_aktiv;
@@ -172,7 +173,7 @@ namespace Dormebex.ValleLia.AktiveGrafik
 		/// </summary>
 		private void InitializeComponent()
 		{
-			this.panelhg = new Dormebex.ValleLia.View.AktG_View();
+			this.panelhg = new Dormebex.Nem_AktiveGrafik.View.AktG_View();
 			this.comboBox_aktiv = new System.Windows.Forms.ComboBox();
 			this.checkBox_aktiv = new System.Windows.Forms.CheckBox();
 			this.editbox_aktiv = new System.Windows.Forms.TextBox();

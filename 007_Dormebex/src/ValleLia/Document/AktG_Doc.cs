@@ -1,6 +1,6 @@
-using Dormebex.ValleLia.AktiveGrafik;
-using Dormebex.ValleLia.Objects;
-using Dormebex.ValleLia.View;
+using Dormebex.Nem_AktiveGrafik.AktiveGrafik;
+using Dormebex.Nem_AktiveGrafik.Objects;
+using Dormebex.Nem_AktiveGrafik.View;
 using Dormebex.NBase.Document;
 using Dormebex.NBase.Objects;
 using Dormebex.NBase.Language;
@@ -10,7 +10,7 @@ using System.Drawing;
 using System.Drawing.Drawing2D;
 using Dormebex.NBase.Win32;
 
-namespace Dormebex.ValleLia.Document {
+namespace Dormebex.Nem_AktiveGrafik.Document {
     public class AktG_Doc : BaseDoc{
     
 		public const float DEFAULT_TEXTFONT_SIZE = 20;
