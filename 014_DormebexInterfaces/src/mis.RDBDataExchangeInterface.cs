@@ -52,7 +52,9 @@ namespace Dormebex.Interfaces
         /// Count of real sizes, not a size itself; keep it last so it stays equal to the number of
         /// entries.
         /// </summary>
-        eLastSize_Bitmap
+        eLastSize_Bitmap,
+        // Name used by 005 for the 16x16 size; it follows eLastSize_Bitmap so the count stays as it is.
+        BITMAP_16x16 = eSmallSize_Bitmap
     };
 
     /// <summary>

@@ -242,7 +242,17 @@ namespace Dormebex.Interfaces
           logFont = new SafeNativeMethods.LOGFONT();
           // The class is passed with [In, Out], so the marshaller copies the native result back
           // into logFont. Its size goes in uiParam.
-          if (UnsafeNativeMethods.SystemParametersInfo(SPI_GETICONTITLELOGFONT, Marshal.SizeOf(logFont), logFont, 0)) 
+          bool found;
+          try
+          {
+            found = UnsafeNativeMethods.SystemParametersInfo(SPI_GETICONTITLELOGFONT, Marshal.SizeOf(logFont), logFont, 0);
+          }
+          catch (EntryPointNotFoundException)
+          {
+            // Mono's user32 has no SystemParametersInfo: the system call fails, the font stays null.
+            found = false;
+          }
+          if (found) 
           {
             if (logFont != null) 
             {

@@ -14,6 +14,11 @@ namespace Dormebex.SyvoLix
         /// Werk
         /// </summary>
         Werk
+,
+        /// <summary>
+        /// Biegestahl (028, 029)
+        /// </summary>
+        BST
     }
 
     /// <summary>
@@ -30,6 +35,11 @@ namespace Dormebex.SyvoLix
         /// Werk
         /// </summary>
         Werk
+,
+        /// <summary>
+        /// Biegestahl (029)
+        /// </summary>
+        BST
     }
 
     /// <summary>
@@ -45,6 +55,11 @@ namespace Dormebex.SyvoLix
         /// Spezialbewehrung
         /// </summary>
         Spezialbewehrung
+,
+        /// <summary>
+        /// nicht angegeben (029)
+        /// </summary>
+        NA
     }
 
     /// <summary>
@@ -80,6 +95,24 @@ namespace Dormebex.SyvoLix
         /// Ansicht
         /// </summary>
         Ansicht
+,
+        // Views and planes of the bending-shape palette (028, 029); appended so the values above stay.
+        Front,
+        Right,
+        Left,
+        Rear,
+        Top,
+        Bottom,
+        XY,
+        XZ,
+        YX,
+        YZ,
+        ZX,
+        ZY,
+        /// <summary>
+        /// Darunter
+        /// </summary>
+        Darunter
     }
 
     /// <summary>
@@ -99,6 +132,12 @@ namespace Dormebex.SyvoLix
         /// Verankerungshaken
         /// </summary>
         Verankerungshaken
+,
+        // Hook kinds of the bending-shape palette (029).
+        Standard,
+        hook,
+        angular,
+        rectangular
 
     }
 
@@ -246,7 +285,13 @@ namespace Dormebex.SyvoLix
         /// <summary>
         /// Tangentiallänge
         /// </summary>
-        LU 
+        LU
+,
+
+        /// <summary>
+        /// Übergreifungslänge
+        /// </summary>
+        UEBERGREIFUNG 
 
     }
     /// <summary>
@@ -266,6 +311,17 @@ namespace Dormebex.SyvoLix
         /// am Ende
         /// </summary>
         Ende
+,
+        // Anchorage positions of the bending-shape palette (029).
+        Aussen,
+        Oben,
+        Unten,
+        VerankerungsLage_Keine,
+        VerankerungsLage_Linksverankerung,
+        VerankerungsLage_Rechtsverankerung,
+        verankert,
+        verankert1,
+        verankert2
 
     }
 

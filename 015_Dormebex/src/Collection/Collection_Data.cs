@@ -25,10 +25,10 @@ namespace Dormebex.Collection
 		[XmlIgnore()] public string svgFileName;
 		[XmlIgnore()] public string regEndPartPath;
 		[XmlIgnore()] public string titleName;
-		[XmlIgnore()] public ElsatraStringTable stringTable;
+		[XmlIgnore()] public NemStringTable stringTable;
 		[XmlIgnore()] public bool firstItem;
 		
-		public Collection_Data(Type typ, string endPartPath, string fileName, string regPath, string title, ElsatraStringTable strTable, bool first)
+		public Collection_Data(Type typ, string endPartPath, string fileName, string regPath, string title, NemStringTable strTable, bool first)
 		{
 			collection = new System.Collections.ArrayList();
 			type = typ;
@@ -40,7 +40,7 @@ namespace Dormebex.Collection
 			firstItem = first;
 		}
 		
-		public Collection_Data(Type typ, string endPartPath, string fileName, string regPath, string title, ElsatraStringTable strTable): this(typ, endPartPath, fileName, regPath, title, strTable, false)
+		public Collection_Data(Type typ, string endPartPath, string fileName, string regPath, string title, NemStringTable strTable): this(typ, endPartPath, fileName, regPath, title, strTable, false)
 		{
 		}
 		

@@ -111,7 +111,8 @@ namespace Dormebex.TypeConverters
 		/// <returns>Wert ohne Nachsatz</returns>
 		private string OhneEingDim(string source) 
 		{
-			int pos = source.IndexOf( m_eingabeDimension );
+			// Without a unit text (no host to name it) there is nothing to cut off.
+			int pos = m_eingabeDimension.Length == 0 ? -1 : source.IndexOf( m_eingabeDimension );
 			if ( pos == -1 )
 			{
 				return source;

@@ -99,7 +99,8 @@ namespace Dormebex.TypeConverters
             // The unit suffix is cut off together with the character before it. This assumes a
             // space separates the number from the unit, as in "90 deg", which gives "90". With a
             // unit at index 0, index-1 is -1 and Substring throws.
-            int index = source.IndexOf(m_eingabeDimension);
+            // Without a unit text (no host to name it) there is nothing to cut off.
+            int index = m_eingabeDimension.Length == 0 ? -1 : source.IndexOf(m_eingabeDimension);
 
             if (index == -1)
             {

@@ -78,7 +78,8 @@ namespace Dormebex.TypeConverters
 		{
 			// The unit is cut along with the one character before it, so "12cm2" reads as 1; unit
 			// text at position 0 throws.
-			int pos = source.IndexOf( m_eingabeDimension );
+			// Without a unit text (no host to name it) there is nothing to cut off.
+			int pos = m_eingabeDimension.Length == 0 ? -1 : source.IndexOf( m_eingabeDimension );
 			if ( pos == -1 )
 			{
 				return source;

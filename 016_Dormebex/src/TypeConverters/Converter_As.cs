@@ -90,7 +90,8 @@ namespace Dormebex.TypeConverters
 		{
 			// The cut drops the character before the unit, assumed to be a space; "5cm2/m" loses
 			// its last digit, and text that starts with the unit throws.
-			int pos = source.IndexOf( m_eingabeDimension );
+			// Without a unit text (no host to name it) there is nothing to cut off.
+			int pos = m_eingabeDimension.Length == 0 ? -1 : source.IndexOf( m_eingabeDimension );
 			if ( pos == -1 )
 			{
 				return source;

@@ -23,6 +23,16 @@ namespace Dormebex.SyvoLix.Converters
         Oberkante5,
 
         Oberkante6
+,
+
+        // Height references of the modeller palettes (038).
+        Eingabe,
+
+        Geschossoberkante,
+
+        OberBauteil,
+
+        UnterBauteil
 
     }
 
@@ -47,6 +57,16 @@ namespace Dormebex.SyvoLix.Converters
         Unterkante5,
 
         Unterkante6
+,
+
+        // Height references of the modeller palettes (038).
+        Eingabe,
+
+        Geschossunterkante,
+
+        OberBauteil,
+
+        UnterBauteil
 
     }
 

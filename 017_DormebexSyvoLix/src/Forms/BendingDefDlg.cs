@@ -19,7 +19,7 @@ namespace Dormebex.SyvoLix.Forms
 		private System.Windows.Forms.Splitter splitter2;
 		private System.Windows.Forms.Panel panelAktGrf;
 		private System.Windows.Forms.Panel panelAktGrf_In;
-		private Dormebex.Elsatra_AktiveGrafik.AktiveGrafik.AktiveGrafik_UC aktiveGrafik_UC1;
+		private Dormebex.Nem_AktiveGrafik.AktiveGrafik.AktiveGrafik_UC aktiveGrafik_UC1;
 		private string m_regPath;
 
 		private System.ComponentModel.IContainer components;
@@ -56,7 +56,7 @@ namespace Dormebex.SyvoLix.Forms
 			m_AktGrfArray[9] = "BF_HA";
 			m_AktItem = string.Empty;
 
-			string path = ElsatraAll_Reg.NSYST_GetResRegBaseStr();
+			string path = NemAll_Reg.NSYST_GetResRegBaseStr();
 			m_regPath = path + @"\IxsaVex\BendingDef";
 
 			pg_Bending_Data = new PG_Bending_Data();
@@ -66,7 +66,7 @@ namespace Dormebex.SyvoLix.Forms
 		{
 			if(pg_Bending_Data != null)
 			{
-				BendingPG_Ctrl.PropGrid.ElsatraPG_SelectedObject = pg_Bending_Data;
+				BendingPG_Ctrl.PropGrid.NemPG_SelectedObject = pg_Bending_Data;
 			}
 
 			bendingTypeListCtrl.Selected_Item = (int)pg_Bending_Data.Typ;
@@ -107,7 +107,7 @@ namespace Dormebex.SyvoLix.Forms
 			this.btnCancel = new System.Windows.Forms.Button();
 			this.btnOK = new System.Windows.Forms.Button();
 			this.panelAktGrf_In = new System.Windows.Forms.Panel();
-			this.aktiveGrafik_UC1 = new Dormebex.Elsatra_AktiveGrafik.AktiveGrafik.AktiveGrafik_UC();
+			this.aktiveGrafik_UC1 = new Dormebex.Nem_AktiveGrafik.AktiveGrafik.AktiveGrafik_UC();
 			this.imageList1 = new System.Windows.Forms.ImageList(this.components);
 			this.splitter1 = new System.Windows.Forms.Splitter();
 			this.panelListView.SuspendLayout();
@@ -411,8 +411,8 @@ namespace Dormebex.SyvoLix.Forms
 			this.aktiveGrafik_UC1.Size = ((System.Drawing.Size)(resources.GetObject("aktiveGrafik_UC1.Size")));
 			this.aktiveGrafik_UC1.TabIndex = ((int)(resources.GetObject("aktiveGrafik_UC1.TabIndex")));
 			this.aktiveGrafik_UC1.Visible = ((bool)(resources.GetObject("aktiveGrafik_UC1.Visible")));
-			this.aktiveGrafik_UC1.GroupObjectEditBoxSchliesen += new Dormebex.Elsatra_AktiveGrafik.AktiveGrafik.AktiveGrafik_UC.WindowStateDelegate(this.aktiveGrafik_UC1_GOEditBoxSchliesen);
-			this.aktiveGrafik_UC1.WertFuerGroupObject += new Dormebex.Elsatra_AktiveGrafik.AktiveGrafik.AktiveGrafik_UC.WindowStateDelegateString(this.aktiveGrafik_UC1_WertFuerAktiveGO);
+			this.aktiveGrafik_UC1.GroupObjectEditBoxSchliesen += new Dormebex.Nem_AktiveGrafik.AktiveGrafik.AktiveGrafik_UC.WindowStateDelegate(this.aktiveGrafik_UC1_GOEditBoxSchliesen);
+			this.aktiveGrafik_UC1.WertFuerGroupObject += new Dormebex.Nem_AktiveGrafik.AktiveGrafik.AktiveGrafik_UC.WindowStateDelegateString(this.aktiveGrafik_UC1_WertFuerAktiveGO);
 			// 
 			// imageList1
 			// 
@@ -533,7 +533,7 @@ namespace Dormebex.SyvoLix.Forms
 			#endregion
 			#region init active graphik
 			string path;
-			path = ElsatraAll_FileAccess.GetETCPath();
+			path = NemAll_FileAccess.GetETCPath();
 			//letzes Verzeichnis abschneiden
 			int i = path.LastIndexOf('\\');
 			if(i != -1)

@@ -24,6 +24,9 @@ namespace Dormebex.SyvoLix.PG_Data
         RefPointType_RightBottom = 7,
         RefPointType_RightMiddle = 8,
         RefPointType_RightTop = 9
+,
+        // Name used by 034 for the left top point.
+        TOP_LINKS = RefPointType_LeftTop
     }
 
 }

@@ -1,5 +1,4 @@
 using System;
-using Dormebex.Interfaces.user32;
 using System.ComponentModel;
 using System.Drawing;
 using System.Data;
@@ -379,13 +378,13 @@ namespace Dormebex.DordaVik.UserControls
 					baseObj.OnExpandGridItem				+= new PG_BaseClass.OnExpandGridItemDelegate(pgData_OnExpandGridItemDelegate);
 					baseObj.OnPropertyGridViewRefresh		+= new PG_BaseClass.OnPropertyGridViewRefreshDelegate(pgData_OnPropertyGridViewRefresh);
 				}
-				pgNeu.PropGrid.ElsatraPG_SelectedObjects = (Object[])pgDataObject;
+				pgNeu.PropGrid.NemPG_SelectedObjects = (Object[])pgDataObject;
 			}
 			else
 			{
 				((PG_BaseClass)pgDataObject).OnExpandGridItem				+= new PG_BaseClass.OnExpandGridItemDelegate(pgData_OnExpandGridItemDelegate);
 				((PG_BaseClass)pgDataObject).OnPropertyGridViewRefresh		+= new PG_BaseClass.OnPropertyGridViewRefreshDelegate(pgData_OnPropertyGridViewRefresh);
-				pgNeu.PropGrid.ElsatraPG_SelectedObject = pgDataObject;
+				pgNeu.PropGrid.NemPG_SelectedObject = pgDataObject;
 			}
 			pgNeu.PGHelpVisibilityChanged           += new BasePG_Ctrl.PGHelpVisibilityChangedDelegate(newPG_PGHelpVisibilityChanged);
 			pgNeu.PGActGraphicVisibilityChange            += new BasePG_Ctrl.PGActGraphicVisibilityChangeDelegate(newPG_PGActGraphicVisibilityChange);
@@ -398,7 +397,7 @@ namespace Dormebex.DordaVik.UserControls
 			{
 				if (panel1.Controls.Count ==1 && panel1.Controls[0].GetType() == typeof(BasePG_Ctrl))
 				{
-					((BasePG_Ctrl)panel1.Controls[0]).PropGrid.ElsatraPG_SelectedObject = null;
+					((BasePG_Ctrl)panel1.Controls[0]).PropGrid.NemPG_SelectedObject = null;
 					panel1.Controls.Clear();
 				}
 				
@@ -588,7 +587,7 @@ namespace Dormebex.DordaVik.UserControls
 					{
 						if (tab_PGControl.TabPages[i].Controls[0].GetType() == typeof(BasePG_Ctrl))
 						{
-							((BasePG_Ctrl)(tab_PGControl.TabPages[i].Controls[0])).PropGrid.ElsatraPG_SelectedObject = null;
+							((BasePG_Ctrl)(tab_PGControl.TabPages[i].Controls[0])).PropGrid.NemPG_SelectedObject = null;
 						}
 					}
 				}
@@ -610,7 +609,7 @@ namespace Dormebex.DordaVik.UserControls
 				{
 					if (panel1.Controls[0].GetType() == typeof(BasePG_Ctrl))
 					{
-						((BasePG_Ctrl)(panel1.Controls[0])).PropGrid.ElsatraPG_SelectedObject = null;
+						((BasePG_Ctrl)(panel1.Controls[0])).PropGrid.NemPG_SelectedObject = null;
 					}
 				}
 			}
@@ -791,7 +790,7 @@ namespace Dormebex.DordaVik.UserControls
 				string selSvgid = string.Empty;
 				bool alladd = false;
 			
-				foreach(System.Attribute atb in TypeDescriptor.GetAttributes(pgCtrl.PropGrid.ElsatraPG_SelectedObject))
+				foreach(System.Attribute atb in TypeDescriptor.GetAttributes(pgCtrl.PropGrid.NemPG_SelectedObject))
 				{
 					System.Type atbType = atb.GetType();
 					if (atbType.Equals(typeof(Dormebex.PropertyGrid.Attribut.GlobalizedTypeAttribute)))
@@ -801,7 +800,7 @@ namespace Dormebex.DordaVik.UserControls
 					}
 				}
 
-				foreach(System.Attribute atb in TypeDescriptor.GetAttributes(pgCtrl.PropGrid.ElsatraPG_SelectedObject))
+				foreach(System.Attribute atb in TypeDescriptor.GetAttributes(pgCtrl.PropGrid.NemPG_SelectedObject))
 				{
 				
 					System.Type atbType = atb.GetType();

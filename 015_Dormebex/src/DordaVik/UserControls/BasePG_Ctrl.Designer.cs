@@ -64,6 +64,7 @@ namespace Dormebex.DordaVik.UserControls
             this.propertyGrid1.NemPG_Refresh += new Dormebex.UserControl.NemPropertyPage.NemPG_PropertyGrid.NemPG_RefreshDelegate(this.propertyGrid1_NemPG_Refresh);
             this.propertyGrid1.PrevRegisterPage += new Dormebex.Delegates.BooleanEventHandler(this.propertyGrid1_PrevRegisterPage);
             this.propertyGrid1.SelectedGridItemChanged += new System.Windows.Forms.SelectedGridItemChangedEventHandler(this.propertyGrid1_SelectedGridItemChanged);
+            this.propertyGrid1.SelectedObjectsChanged += new System.EventHandler(this.propertyGrid1_SelectedObjectsChanged);
             // 
             // tableLayoutPanel1
             // 

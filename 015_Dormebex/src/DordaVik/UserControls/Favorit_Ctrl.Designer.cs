@@ -168,14 +168,14 @@ namespace Dormebex.DordaVik.UserControls {
 		private void InitElsatraControl() {
 			IntPtr hBitmap = IntPtr.Zero;
 
-			hBitmap = ElsatraAll_GrResources.getGDIBitmap(GrResourcesType.ICO_OLDFAVORIT_OPEN, System.Drawing.SystemColors.Control);
+			hBitmap = NemAll_GrResources.getGDIBitmap(GrResourcesType.ICO_OLDFAVORIT_OPEN, System.Drawing.SystemColors.Control);
 			if (hBitmap != IntPtr.Zero) {
 				btnReadFavorit.Image = System.Drawing.Image.FromHbitmap(hBitmap);
 				gdi32.DeleteObject(hBitmap);
 			}
 
 			hBitmap = IntPtr.Zero;
-			hBitmap = ElsatraAll_GrResources.getGDIBitmap(GrResourcesType.ICO_OLDFAVORIT_STORE, System.Drawing.SystemColors.Control);
+			hBitmap = NemAll_GrResources.getGDIBitmap(GrResourcesType.ICO_OLDFAVORIT_STORE, System.Drawing.SystemColors.Control);
 			if (hBitmap != IntPtr.Zero) {
 				btnStoreFavorit.Image = System.Drawing.Image.FromHbitmap(hBitmap);
 				gdi32.DeleteObject(hBitmap);

@@ -38,7 +38,7 @@ namespace Dormebex.DordaVik.UserControls
 
     // Required designer variable
     private System.ComponentModel.IContainer components;
-    private ElsatraStringTable m_strLocalTable;
+    private NemStringTable m_strLocalTable;
     #endregion
 
     #region Events and Event Handles
@@ -69,7 +69,7 @@ namespace Dormebex.DordaVik.UserControls
 
       m_Text = "TabButton";
 
-      m_strLocalTable = new ElsatraStringTable(Assembly.GetExecutingAssembly(), "DordaVik_StrTable");
+      m_strLocalTable = new NemStringTable(Assembly.GetExecutingAssembly(), "DordaVik_StrTable");
       InitializeComponent();
     }
     #endregion Constructors

@@ -53,9 +53,9 @@ namespace Dormebex.DordaVik.UserControls
 				{
 					for(int i=0; i < this.Controls.Count; i++)
 					{
-						if (this.Controls[i] is Dormebex.DordaVik.PaletteTabButton)
+						if (this.Controls[i] is PaletteTabButton)
 						{
-							((Dormebex.DordaVik.PaletteTabButton)this.Controls[i]).Button_side = m_Button_side;
+							((PaletteTabButton)this.Controls[i]).Button_side = m_Button_side;
 						}
 					}
 				}
@@ -130,15 +130,15 @@ namespace Dormebex.DordaVik.UserControls
 				{
 					for(int i=0; i < this.Controls.Count; i++)
 					{
-						if (this.Controls[i] is Dormebex.DordaVik.PaletteTabButton)
+						if (this.Controls[i] is PaletteTabButton)
 						{
-							if (((Dormebex.DordaVik.PaletteTabButton)this.Controls[i]).Index == index)
+							if (((PaletteTabButton)this.Controls[i]).Index == index)
 							{
-								((Dormebex.DordaVik.PaletteTabButton)this.Controls[i]).Button_Selected = true;
+								((PaletteTabButton)this.Controls[i]).Button_Selected = true;
 							}
 							else
 							{
-								((Dormebex.DordaVik.PaletteTabButton)this.Controls[i]).Button_Selected = false;
+								((PaletteTabButton)this.Controls[i]).Button_Selected = false;
 							}
 						}
 					}
@@ -177,7 +177,7 @@ namespace Dormebex.DordaVik.UserControls
 		{
 			for(int i=0; i < this.Controls.Count; i++)
 			{
-				if (this.Controls[i] is Dormebex.DordaVik.PaletteTabButton)
+				if (this.Controls[i] is PaletteTabButton)
 				{
 					// Removing an item shifts the later controls down by one, so i is stepped back
 					// to avoid skipping the next control.
@@ -261,16 +261,16 @@ namespace Dormebex.DordaVik.UserControls
 				int heightshort = (int) (heightstresstobutton + 1);
 				for(int i=0; i < this.Controls.Count; i++)
 				{
-					if (this.Controls[i] is Dormebex.DordaVik.PaletteTabButton)
+					if (this.Controls[i] is PaletteTabButton)
 					{
 						// A button is only shrunk when the result stays strictly above
 						// MinimalHeight and strictly below MaximalHeight. Otherwise it keeps its
 						// height and ButtonsHeight is left unchanged for it.
-						if (((Dormebex.DordaVik.PaletteTabButton)this.Controls[i]).Height - heightshort > ((Dormebex.DordaVik.PaletteTabButton)this.Controls[i]).MinimalHeight)
+						if (((PaletteTabButton)this.Controls[i]).Height - heightshort > ((PaletteTabButton)this.Controls[i]).MinimalHeight)
 						{
-							if (((Dormebex.DordaVik.PaletteTabButton)this.Controls[i]).Height - heightshort < ((Dormebex.DordaVik.PaletteTabButton)this.Controls[i]).MaximalHeight)
+							if (((PaletteTabButton)this.Controls[i]).Height - heightshort < ((PaletteTabButton)this.Controls[i]).MaximalHeight)
 							{
-								((Dormebex.DordaVik.PaletteTabButton)this.Controls[i]).Height = ((Dormebex.DordaVik.PaletteTabButton)this.Controls[i]).Height - heightshort;
+								((PaletteTabButton)this.Controls[i]).Height = ((PaletteTabButton)this.Controls[i]).Height - heightshort;
 								ButtonsHeight = ButtonsHeight - heightshort;
 							}
 						}

@@ -685,7 +685,7 @@ namespace Dormebex.DordaVik.UserControls
          this.tbOptions = new System.Windows.Forms.ToolBar();
          this.tbbOptions = new System.Windows.Forms.ToolBarButton();
          this.ilFavoritsToolBar = new System.Windows.Forms.ImageList(this.components);
-         this.Palette_Ctrl = new Dormebex.DordaVik.PG_PropertyGridEx.UserControls.BaseDLG_Ctrl();
+         this.Palette_Ctrl = new Dormebex.DordaVik.UserControls.BaseDLG_Ctrl();
          this.ttFavorites = new System.Windows.Forms.ToolTip(this.components);
          this.palettePanel.SuspendLayout();
          this.SuspendLayout();
@@ -819,8 +819,8 @@ namespace Dormebex.DordaVik.UserControls
                | System.Windows.Forms.AnchorStyles.Left)
                | System.Windows.Forms.AnchorStyles.Right)));
          this.Palette_Ctrl.CancelButtonVisible = false;
-         this.Palette_Ctrl.DesignOfTopSelection = Dormebex.DordaVik.PG_PropertyGridEx.DesignOfSelection.TabButtons;
-         this.Palette_Ctrl.DesignOfTreeItems = Dormebex.DordaVik.PG_PropertyGridEx.DesignOfTree.Tree_One_Level;
+         this.Palette_Ctrl.DesignOfTopSelection = Dormebex.DordaVik.UserControls.DesignOfSelection.TabButtons;
+         this.Palette_Ctrl.DesignOfTreeItems = Dormebex.DordaVik.UserControls.DesignOfTree.Tree_One_Level;
          this.Palette_Ctrl.FavoritVisible = false;
          this.Palette_Ctrl.GrafikVisible = true;
          this.Palette_Ctrl.LabelVisible = true;
@@ -830,7 +830,7 @@ namespace Dormebex.DordaVik.UserControls
          this.Palette_Ctrl.SelectedItemTreeCtrl = 0;
          this.Palette_Ctrl.SelectedTabItemIndex = 0;
          this.Palette_Ctrl.Size = new System.Drawing.Size(400, 534);
-         this.Palette_Ctrl.TabButtons_Side = Dormebex.DordaVik.PG_PropertyGridEx.ButtonSide.Left;
+         this.Palette_Ctrl.TabButtons_Side = Dormebex.DordaVik.UserControls.ButtonSide.Left;
          this.Palette_Ctrl.TabIndex = 3;
          this.Palette_Ctrl.TreeMinCountOfItems = 3;
          this.Palette_Ctrl.TreeVisible = true;
@@ -1156,6 +1156,7 @@ namespace Dormebex.DordaVik.UserControls
             if( this.SetIniFilesPath() != String.Empty)
             {
                selectionUC = new TreeListCtrl();
+               selectionUC.CloseUC_and_StartNext += new TreeListCtrl.OnlstViewItems_DoubleClick(selectionUC_DoubleClick_event);
 
                selectionUC.ComboBoxItemsInit( this.SetIniFilesPath(), ref cmbSelection);
 
