@@ -90,9 +90,14 @@ namespace Dormebex.UserControl.NemPropertyPage
             Type pgType = typeof( System.Windows.Forms.PropertyGrid );
 
             FieldInfo fi = pgType.GetField("gridView", BindingFlags.Instance | BindingFlags.NonPublic);
-            // Mono's PropertyGrid holds no grid view of that name: there its own view stays as it is.
+            // Mono's PropertyGrid names its grid view property_grid_view and the view's edit box
+            // grid_textbox; the rest of .NET's grid view (buttons, service provider) it lacks.
             if (fi == null)
             {
+                propertyGridView = (System.Windows.Forms.Control)pgType.GetField("property_grid_view", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(this);
+                gridViewEdit = (System.Windows.Forms.Control)propertyGridView.GetType().GetField("grid_textbox", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(propertyGridView);
+                gridViewEdit.Enter += new EventHandler(OnGridItemTextEnter);
+                gridViewEdit.TextChanged += new EventHandler(OnGridItemTextChanged);
                 return;
             }
             object gridView = fi.GetValue(this);
