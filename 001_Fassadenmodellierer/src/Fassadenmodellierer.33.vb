@@ -269,7 +269,7 @@ Partial Public Class Fassadenmodellierer
             LabelFTPPreview.Text = ""
 
             ' The Bitmap keeps the png file open for as long as the image exists.
-            Dim bmFTPPrev As New Bitmap(DateiPfad)
+            Dim bmFTPPrev As New Bitmap(DateiPfad.Replace("\"c, IO.Path.DirectorySeparatorChar))
             LabelFTPPreview.Image = bmFTPPrev
         End If
     End Sub

@@ -732,7 +732,7 @@ Partial Public Class Fassadenmodellierer
         Dim CommandString As String
         Dim service As New AllplService
         Dim vorlage As String = VorlageName & ".xml"
-        Dim tmpFolder As String = TMPFolder & "xml\"
+        Dim tmpFolder As String = Me.TMPFolder & "xml\"
         service.Name = "IFW_InvokeLibrary"
 
         parArray(0) = "34000"
@@ -757,7 +757,7 @@ Partial Public Class Fassadenmodellierer
         Dim CommandString As String
         Dim service As New AllplService
         Dim vorlage As String = VorlageName & ".xml"
-        Dim tmpFolder As String = TMPFolder & "xml\"
+        Dim tmpFolder As String = Me.TMPFolder & "xml\"
         service.Name = "IFW_InvokeLibrary"
 
         parArray(0) = "34000"

@@ -2,6 +2,7 @@ using System.Xml.Serialization;
 using System.Windows.Forms;
 using System.ComponentModel;
 using Dormebex.BeltaNo;
+using Dormebex.BeltaNo.KonverterBase;
 using Dormebex.TypeConverters;
 using Dormebex.UITypeEditors;
 using Dormebex.DordaVik;

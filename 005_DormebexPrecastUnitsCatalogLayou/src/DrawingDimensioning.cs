@@ -3,6 +3,7 @@ namespace Dormebex.PrecastUnits.Catalog.Layout
 	using System.ComponentModel;
 	using System.Drawing.Design;
 	using Dormebex.BeltaNo;
+	using KonverterBase = Dormebex.BeltaNo.KonverterBase;
 	using Dormebex.PropertyGrid.Attribut;
 	using Dormebex.PropertyGrid.Commands;
 	using Dormebex.TypeConverters;

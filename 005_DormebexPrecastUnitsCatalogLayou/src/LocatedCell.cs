@@ -23,7 +23,8 @@ namespace Dormebex.PrecastUnits.Catalog.Layout
         public enum Representation
         {
             wire,
-            hidden
+            hidden,
+            exact
         }
 
         class Converter_Representation : Converter_EnumString
@@ -36,6 +37,7 @@ namespace Dormebex.PrecastUnits.Catalog.Layout
                 int nCatalogNr = 9701457;
                 addPair(LocatedCell.Representation.wire, Resources.getStringCatalog(nCatalogNr, "Draht", 1));
                 addPair(LocatedCell.Representation.hidden, Resources.getStringCatalog(nCatalogNr, "Hidden", 2));
+                addPair(LocatedCell.Representation.exact, Resources.getStringCatalog(nCatalogNr, "exakt", 3));
             }
         }
         #endregion

@@ -617,7 +617,7 @@ namespace Dormebex.PrecastUnits.Catalog.Layout
                 this.baseDLG_Ctrl1.recordMode(view);
             }
 
-            PropertyGrid.DormerioResources.Clean();
+            PropertyGrid.DormerioResources.DORMERIO_RES.Clean();
         }
         
         protected void RecordLayout(object sender,

@@ -57,10 +57,10 @@ namespace Dormebex.Interfaces
         ADDITIONALREINF = 12,
         ANCHOR = 13,
         ANCHORFLOORANCHOR = 14,
-        DT_EBT_PARAM = 15,
-        DT_OTHER_SHELL_TYPES = 16,
-        DT_Steelprofile = 17,
-        DT_Steelprofile_OnCreate = 18,
+        DT_EBT_PARAM = REGISTER, // 040's tree names the dialog's pages by these four
+        DT_OTHER_SHELL_TYPES = LAYERATTR,
+        DT_Steelprofile = WALL,
+        DT_Steelprofile_OnCreate = FLOOR,
         Dlg_EBT_Wallcalcrules = 19,
         Dlg_Floor_AddBaseReinf_CalcRules = 20,
         Dlg_Floor_An2Other_CalcRules = 21,
@@ -107,8 +107,8 @@ namespace Dormebex.Interfaces
         // Names used by the dialog parts (019, 040, 042) whose host values are not known here; they follow the values above.
         BEARBPALETTE_WallPanelElement = 14031,
         ELSATRA_FT_WALLPLATE = 14032,
-        ET_FLOOR = 14033,
-        ET_WALL = 14034,
+        ET_FLOOR = PRE_PLANT_SLAB, // 040's tree names the dialog's element types by these two
+        ET_WALL = PRE_PLANT_WALL,
         FT_Floor = 14035,
         FT_Wall = 14036,
         NotDefined = 14037,

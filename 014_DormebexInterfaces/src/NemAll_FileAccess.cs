@@ -82,7 +82,7 @@ namespace Dormebex.Interfaces
 		/// <returns>USR-Pfad</returns>
 		public static string GetUSRPath()
 		{
-			// All public getters return an empty string when the host is not running.
+			// Outside the host all public getters answer from the installation's registry (see GetPath).
 			return GetPath(NemAll_FileAccess.System_Pfade_in_FILIB.USR_PATH_NR);
 		}
 
@@ -164,7 +164,17 @@ namespace Dormebex.Interfaces
 				return pfad;
 			}
 
-			return "";
+			// Outside the host the folders of its installation are taken from the registry that its
+			// installer writes (DataDrive, DataPath), e.g. <DataPath>\USR\; without it they are "".
+			using (Microsoft.Win32.RegistryKey installRoot = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\\Dormebex\\Dormerio\\2008.0\\InstallRoot"))
+			{
+				if (installRoot == null)
+				{
+					return "";
+				}
+				string name = pathnr.ToString();
+				return installRoot.GetValue("DataDrive", "") + "" + installRoot.GetValue("DataPath", "") + "\\" + name.Substring(0, name.IndexOf("_PATH_NR")) + "\\";
+			}
 		}
 		#endregion
 	}

@@ -33,7 +33,7 @@ namespace StatusLockhandlingExports
             }
         }
     }
-	class StatusLockhandling_Work
+	partial class StatusLockhandling_Work
     {
 		/// <summary>
 		/// Copies status and locking values between native memory and pDlg.pg_ChangeData: iken 0

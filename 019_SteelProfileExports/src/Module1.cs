@@ -10,6 +10,7 @@ using Dormebex.Interfaces;
 
 internal partial class Module1
 {
+#if HOST_CRT_STARTUP // the host's C runtime, MFC and ATL start-up and helpers: left out (README)
     /// <summary>
     /// The fields below are pinned per process by FixedAddressValueType, so native code and every
     /// app domain see one copy. They track how far module startup and shutdown have progressed.
@@ -1457,6 +1458,7 @@ internal partial class Module1
             ThrowHResult(-2147024882);
         }
     }
+#endif
 
     /// <summary>
     /// Every Call*Dlg method follows one pattern: it copies the caller's parameter block into a
@@ -2121,6 +2123,7 @@ internal partial class Module1
         return SteelProfileExports.SteelProfile_Work.m_ReturnValue;
     }
 
+#if HOST_CRT_STARTUP // the host's C runtime, MFC and ATL start-up and helpers: left out (README)
     /// <summary>
     /// Creating a font first checks that GDI+ text setup works with the current floating-point
     /// control word. If it throws ArithmeticException, FP exceptions are masked through _controlfp
@@ -2322,4 +2325,5 @@ internal partial class Module1
     {
         return @new(nSize);
     }
+#endif
 }

@@ -13,7 +13,7 @@ namespace WallPanelExports {
     /// access is by raw byte, Int32 or Double offsets, so each offset must match the native layout
     /// exactly.
     /// </summary>
-    unsafe class WallPanel_Work
+    unsafe partial class WallPanel_Work
         {
         // Global Data 
         public static AutoResetEvent m_autoEvent = null;

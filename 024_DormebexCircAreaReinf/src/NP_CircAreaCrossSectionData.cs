@@ -32,7 +32,6 @@ namespace Dormebex.CircAreaReinf
 		/// The flag says whether listeners must rebuild the geometry (true) or only take the new
 		/// value (false).
 		/// </summary>
-		public delegate void NotificationHandler( Boolean RecalcGeo );
 		public event NotificationHandler NotificationEvent;
 
 		void SendNotification( Boolean RecalcGeo )

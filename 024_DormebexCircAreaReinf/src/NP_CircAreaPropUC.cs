@@ -340,7 +340,7 @@ namespace Dormebex.CircAreaReinf
 
             // Showwindow Update
             #region extra code for preview view
-            int itemSubIndex = (this.Palette_Ctrl).ItemSubindex;
+            int itemSubIndex = (this.Palette_Ctrl).SelectedTabItemIndex;
             string activeSVGIDValue = String.Empty;
 			string activeSVGFile = String.Empty;
 

@@ -14,8 +14,6 @@ namespace Dormebex.CircAreaReinf
     /// <summary>
     /// A subscriber gets true when the geometry has to be recalculated.
     /// </summary>
-    public delegate void ValueChangedEventHandler(object sender, ValueChangedEventArgs vcArgs);
-    public delegate void GetStartMarkNumberHandler(object sender, EventArgs e);
     public delegate void NotificationHandler(bool RecalcGeo);
 
     /// <summary>

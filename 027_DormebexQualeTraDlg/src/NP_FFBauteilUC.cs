@@ -164,7 +164,34 @@ namespace Dormebex.QualeTraDlg
         private void InitializeNewToolBarButtons()
         {
             SuspendLayout();
+            button_GlobalSetzen = new ToolBarButton();
+            button_GlobalSetzen.ToolTipText = "Globales Setzen";
+            button_GlobalErsetzen = new ToolBarButton();
+            button_GlobalErsetzen.ToolTipText = "Globales Ersetzen";
+            AddToolBarButton(0, button_GlobalSetzen, Dormebex.Interfaces.GrResourcesType.ID_BMP_GLOBAL_MOD);
+            AddToolBarButton(1, button_GlobalErsetzen, Dormebex.Interfaces.GrResourcesType.ID_BMP_GLOBAL_MOD);
             ResumeLayout();
+        }
+
+        private ToolBarButton button_GlobalSetzen;
+        private ToolBarButton button_GlobalErsetzen;
+
+        /// <summary>
+        /// The global set and replace buttons run their dialogs; every other button goes to the base.
+        /// </summary>
+        protected override void tbFunctions_ButtonClick(object sender, ToolBarButtonClickEventArgs e)
+        {
+            if (e.Button == button_GlobalSetzen)
+            {
+                RunGlobalSetzenDlg();
+                return;
+            }
+            if (e.Button == button_GlobalErsetzen)
+            {
+                RunGlobalErsetzenDlg();
+                return;
+            }
+            base.tbFunctions_ButtonClick(sender, e);
         }
 
         /// <summary>

@@ -330,7 +330,7 @@ namespace Dormebex.PrefabConnection.PG_Data
         case "CanalDistanceToBeamEdge1":
           // Single-canal edge distances are checked only for one canal; for two canals any value
           // passes.
-          if (_dataclass.CountOfCanals == Dormebex.PrefabConnection.eCountOfCanals.one)
+          if (_dataclass.CountOfCanals == Dormebex.PrefabConnection.PG_Data.eCountOfCanals.one)
           {
             if ((double)value < -_eps)
             {
@@ -359,7 +359,7 @@ namespace Dormebex.PrefabConnection.PG_Data
 
 
         case "CanalDistanceToBeamEdge2":
-          if (_dataclass.CountOfCanals == Dormebex.PrefabConnection.eCountOfCanals.one)
+          if (_dataclass.CountOfCanals == Dormebex.PrefabConnection.PG_Data.eCountOfCanals.one)
           {
             // Unlike edge 1, a negative value here is not followed by else, so the width checks
             // still run and may overwrite the message.
@@ -386,7 +386,7 @@ namespace Dormebex.PrefabConnection.PG_Data
           break;
 
         case "CanalDistanceToBeamEdge3":
-          if (_dataclass.CountOfCanals == Dormebex.PrefabConnection.eCountOfCanals.two)
+          if (_dataclass.CountOfCanals == Dormebex.PrefabConnection.PG_Data.eCountOfCanals.two)
           {
             if ((double)value < -_eps)
             {
@@ -413,7 +413,7 @@ namespace Dormebex.PrefabConnection.PG_Data
           break;
 
         case "CanalAxisDistance":
-          if (_dataclass.CountOfCanals == Dormebex.PrefabConnection.eCountOfCanals.two)
+          if (_dataclass.CountOfCanals == Dormebex.PrefabConnection.PG_Data.eCountOfCanals.two)
           {
             if ((double)value < -_eps)
             {
@@ -438,7 +438,7 @@ namespace Dormebex.PrefabConnection.PG_Data
 
 
         case "CanalDistanceToBeamEdge4":
-          if (_dataclass.CountOfCanals == Dormebex.PrefabConnection.eCountOfCanals.two)
+          if (_dataclass.CountOfCanals == Dormebex.PrefabConnection.PG_Data.eCountOfCanals.two)
           {
             if ((double)value < -_eps)
             {

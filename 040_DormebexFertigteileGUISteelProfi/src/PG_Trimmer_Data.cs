@@ -618,7 +618,7 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
                 // element type is a wall element of kind ELEMENT_W_OENB, not for slab elements
                 // with the same trimmer type. That static value is read here, so it must be set
                 // before this grid is built or edited.
-                if (SteelProfileDlg.elementtype == FertigteilType.ELEMENT_W_OENB)
+                if (SteelProfileDlg.fertigteiltype == FertigteilType.ELEMENT_W_OENB)
                 {
                     command = (PropertyCommand)PropertyCommands["TrimmerAddCrossDirection"];
                     command.Visible = true;

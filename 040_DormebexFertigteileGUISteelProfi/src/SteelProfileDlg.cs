@@ -60,7 +60,7 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
         private System.Windows.Forms.Splitter splitter2;
         private System.Windows.Forms.Panel panelPic;
 
-        private Dormebex.UserControl.NemPropertyPage.NemPG_Title_UC lbl_pgName;
+        private Dormebex.UserControl.ElsatraPropertyPage.ElsatraPG_Title_UC lbl_pgName;
         private Dormebex.DordaVik.UserControls.BasePG_Ctrl SteelProfilePGCtrl;
         private SteelProfileTree_Ctrl SteelProfTreeCtrl;
         private string m_regPath;
@@ -296,7 +296,7 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
             this.panelGrid = new System.Windows.Forms.Panel();
             this.panelPropGrid_In = new System.Windows.Forms.Panel();
             this.SteelProfilePGCtrl = new Dormebex.DordaVik.UserControls.BasePG_Ctrl();
-            this.lbl_pgName = new Dormebex.UserControl.NemPropertyPage.NemPG_Title_UC();
+            this.lbl_pgName = new Dormebex.UserControl.ElsatraPropertyPage.ElsatraPG_Title_UC();
             this.splitter2 = new System.Windows.Forms.Splitter();
             this.panelPic = new System.Windows.Forms.Panel();
             this.btnCancel = new System.Windows.Forms.Button();

@@ -206,7 +206,7 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
               {
                 Point min1 = new Point(min.X + k * distance_bow * 2,min.Y);
                 Point max1 = new Point(min1.X + distance_bow,min.Y);
-                Dormebex.Nem_AktiveGrafik.Objects.Line line2 = new Dormebex.Nem_AktiveGrafik.Objects.Line(min1,max1);
+                Dormebex.NBase.Objects.Line line2 = new Dormebex.NBase.Objects.Line(min1,max1);
                 m_BaseArray.Add(line2);
               }
 
@@ -217,7 +217,7 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
               {
                 Point min1 = new Point(min.X + k * distance_bow * 2,min.Y);
                 Point max1 = new Point(min1.X + distance_bow,min.Y);
-                Dormebex.Nem_AktiveGrafik.Objects.Line line2 = new Dormebex.Nem_AktiveGrafik.Objects.Line(min1,max1);
+                Dormebex.NBase.Objects.Line line2 = new Dormebex.NBase.Objects.Line(min1,max1);
                 m_BaseArray.Add(line2);
               }
             }
@@ -232,7 +232,7 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
               {
                 Point min1 = new Point(min.X + k * distance_bow * 2,min.Y);
                 Point max1 = new Point(min1.X + distance_bow,min.Y);
-                Dormebex.Nem_AktiveGrafik.Objects.Line line = new Dormebex.Nem_AktiveGrafik.Objects.Line(min1,max1);
+                Dormebex.NBase.Objects.Line line = new Dormebex.NBase.Objects.Line(min1,max1);
                 m_BaseArray.Add(line);
               }
 
@@ -243,7 +243,7 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
               {
                 Point min1 = new Point(min.X + k * distance_bow * 2,min.Y);
                 Point max1 = new Point(min1.X + distance_bow,min.Y);
-                Dormebex.Nem_AktiveGrafik.Objects.Line line = new Dormebex.Nem_AktiveGrafik.Objects.Line(min1,max1);
+                Dormebex.NBase.Objects.Line line = new Dormebex.NBase.Objects.Line(min1,max1);
                 m_BaseArray.Add(line);
               }
             }
@@ -320,7 +320,7 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
           min.X = min.X - Math.Max(width / 2, 50);
           max.X = min.X;
           
-          Dormebex.Nem_AktiveGrafik.Objects.Line line = new Dormebex.Nem_AktiveGrafik.Objects.Line(min,max,0,Color.Black,Color.Black);
+          Dormebex.NBase.Objects.Line line = new Dormebex.NBase.Objects.Line(min,max,0,Color.Black,Color.Black);
           groupObject.AddLine(line);
 
           // Text size scales with the shape, with a floor of 8 units, so small profiles stay
@@ -335,13 +335,13 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
           Point min1 = new Point(min.X - text_height / 2, min.Y);
           Point max1 = new Point(min.X + text_height, min.Y);
 
-          line = new Dormebex.Nem_AktiveGrafik.Objects.Line(min1,max1,0,Color.Black,Color.Black);
+          line = new Dormebex.NBase.Objects.Line(min1,max1,0,Color.Black,Color.Black);
           groupObject.AddLine(line);
 
           min1 = new Point(min.X - text_height / 2, max.Y);
           max1 = new Point(min.X + text_height, max.Y);
 
-          line = new Dormebex.Nem_AktiveGrafik.Objects.Line(min1,max1,0,Color.Black,Color.Black);
+          line = new Dormebex.NBase.Objects.Line(min1,max1,0,Color.Black,Color.Black);
           groupObject.AddLine(line);
 
           Dormebex.Nem_AktiveGrafik.Objects.Circle circle = new Dormebex.Nem_AktiveGrafik.Objects.Circle(min,text_height / 4,0,Color.Black,Color.Black,Color.Black,Color.Black,false,"");
@@ -369,7 +369,7 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
 		        min.Y = min.Y - Math.Max(height / 2, 50);
 	          max.Y = min.Y;
           
-          Dormebex.Nem_AktiveGrafik.Objects.Line line = new Dormebex.Nem_AktiveGrafik.Objects.Line(min,max,0,Color.Black,Color.Black);
+          Dormebex.NBase.Objects.Line line = new Dormebex.NBase.Objects.Line(min,max,0,Color.Black,Color.Black);
           groupObject.AddLine(line);
 
           int text_height = Math.Max(width / 20, 8);
@@ -381,13 +381,13 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
           Point min1 = new Point(min.X, min.Y - text_height / 2);
           Point max1 = new Point(min.X, min.Y + text_height);
 
-          line = new Dormebex.Nem_AktiveGrafik.Objects.Line(min1,max1,0,Color.Black,Color.Black);
+          line = new Dormebex.NBase.Objects.Line(min1,max1,0,Color.Black,Color.Black);
           groupObject.AddLine(line);
 
           min1 = new Point(max.X, max.Y - text_height / 2);
           max1 = new Point(max.X, max.Y + text_height);
 
-          line = new Dormebex.Nem_AktiveGrafik.Objects.Line(min1,max1,0,Color.Black,Color.Black);
+          line = new Dormebex.NBase.Objects.Line(min1,max1,0,Color.Black,Color.Black);
           groupObject.AddLine(line);
 		      int radius = 0;
 		      if(SteelprofileParamDlg.DlgType == DialogType.Fert_Anschlagschiene) 

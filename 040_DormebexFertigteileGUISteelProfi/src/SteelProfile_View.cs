@@ -6,7 +6,7 @@ using Dormebex.NBase.View;
 
 namespace Dormebex.FertigteileGUI.SteelProfileGUI
 {
-	public class SteelProfile_View	: BaseView
+	public partial class SteelProfile_View	: BaseView
 	{
 		
 		[DefaultValue(null)]

@@ -47,7 +47,7 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
 
     #endregion
 
-    private NemPG_Title_UC lbl_pgName;
+    private Dormebex.UserControl.ElsatraPropertyPage.ElsatraPG_Title_UC lbl_pgName;
     private Dormebex.DordaVik.UserControls.BasePG_Ctrl steelProfilePG_Ctrl1;
 
     private System.ComponentModel.Container components = null;
@@ -113,7 +113,7 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
       this.panel_Grid = new System.Windows.Forms.Panel();
       this.panel_Grid_In = new System.Windows.Forms.Panel();
       this.steelProfilePG_Ctrl1 = new Dormebex.DordaVik.UserControls.BasePG_Ctrl();
-      this.lbl_pgName = new Dormebex.UserControl.NemPropertyPage.NemPG_Title_UC();
+      this.lbl_pgName = new Dormebex.UserControl.ElsatraPropertyPage.ElsatraPG_Title_UC();
       this.splitter1 = new System.Windows.Forms.Splitter();
       this.panel_Pic = new System.Windows.Forms.Panel();
       this.panel_Pic_In = new Dormebex.FertigteileGUI.SteelProfileGUI.SteelProfile_View();

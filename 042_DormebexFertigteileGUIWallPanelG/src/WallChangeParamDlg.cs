@@ -71,8 +71,8 @@ namespace Dormebex.FertigteileGUI.WallPanelGUI
 		/// </summary>
 		protected override void SetLanguage()
 		{
-			ElsatraAll_UtilityLanguage.SetLanguageForThread();
-			this.m_StrTable = new ElsatraStringTable(Assembly.GetExecutingAssembly(), "WallPanelGUIStringTable");
+			NemAll_UtilityLanguage.SetLanguageForThread();
+			this.m_StrTable = new NemStringTable(Assembly.GetExecutingAssembly(), "WallPanelGUIStringTable");
 		}
 
 		/// <summary>

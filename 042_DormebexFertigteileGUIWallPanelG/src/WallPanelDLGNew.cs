@@ -36,7 +36,7 @@ namespace Dormebex.FertigteileGUI.WallPanelGUI
         
         public static System.Drawing.Rectangle dormerioRect = new System.Drawing.Rectangle(0, 0, 0, 0);
         private string m_regPath;
-        public static Dormebex.Resource.ElsatraStringTable STR_TABLE;
+        public static Dormebex.Resource.NemStringTable STR_TABLE;
         public WallDesignDlg_Data m_wallDesignDlg_Data;
         public WandAbsturzHuelsen_Data m_wallAbHuelsenDlg_Data;
         public WallParamDlg_Data m_wallParamDlg_Data;
@@ -55,7 +55,7 @@ namespace Dormebex.FertigteileGUI.WallPanelGUI
             //
             SetLanguage();
             InitializeComponent();
-            string regbase = ElsatraAll_Reg.NSYST_GetResRegBaseStr();
+            string regbase = NemAll_Reg.NSYST_GetResRegBaseStr();
 
             // The static element type is copied to the catalog converter before any data object is
             // created.
@@ -98,8 +98,8 @@ namespace Dormebex.FertigteileGUI.WallPanelGUI
         //-------------------------------------------------------------
         private void SetLanguage()
         {
-            ElsatraAll_UtilityLanguage.SetLanguageForThread();
-            STR_TABLE = new Dormebex.Resource.ElsatraStringTable(Assembly.GetExecutingAssembly(), "WallPanelGUIStringTable");
+            NemAll_UtilityLanguage.SetLanguageForThread();
+            STR_TABLE = new Dormebex.Resource.NemStringTable(Assembly.GetExecutingAssembly(), "WallPanelGUIStringTable");
         }
         #endregion
         #region load from reg. & close
@@ -148,8 +148,8 @@ namespace Dormebex.FertigteileGUI.WallPanelGUI
             baseDLG_Ctrl1.SuspendLayout();
             this.SuspendLayout();
 
-            string regBase = ElsatraAll_Reg.NSYST_GetResRegBaseStr();
-            string etcPath = ElsatraAll_FileAccess.GetETCPath();
+            string regBase = NemAll_Reg.NSYST_GetResRegBaseStr();
+            string etcPath = NemAll_FileAccess.GetETCPath();
 
             string grafikConfigPath = etcPath + "Config.Net\\WallPanelGUI";
             string grafikConfigFile = grafikConfigPath + "\\" + "GUI_Svg_Config.xml";

@@ -72,7 +72,7 @@ namespace Dormebex.FertigteileGUI.WallPanelGUI
 		public PG_WandTafelEBT_Data				pg_WandTafelEBT_Data;
 		public PG_WandAbsturzHuelsen_Data		pg_WandAbsturzHuelsen_Data;
 
-		private Dormebex.UserControl.NemPropertyPage.NemPG_Title_UC lbl_pgName;
+		private Dormebex.UserControl.ElsatraPropertyPage.ElsatraPG_Title_UC lbl_pgName;
 		private Dormebex.DordaVik.UserControls.BasePG_Ctrl WallPanelPGCtrl;
 		private WallPanelTree_Ctrl WallPanelTreeCtrl;
 
@@ -223,7 +223,7 @@ namespace Dormebex.FertigteileGUI.WallPanelGUI
 			this.panelGrid = new System.Windows.Forms.Panel();
 			this.panelPropGrid_In = new System.Windows.Forms.Panel();
 			this.WallPanelPGCtrl = new Dormebex.DordaVik.UserControls.BasePG_Ctrl();
-			this.lbl_pgName = new Dormebex.UserControl.NemPropertyPage.NemPG_Title_UC();
+			this.lbl_pgName = new Dormebex.UserControl.ElsatraPropertyPage.ElsatraPG_Title_UC();
 			this.splitter2 = new System.Windows.Forms.Splitter();
 			this.panelPic = new System.Windows.Forms.Panel();
 			this.btnCancel = new System.Windows.Forms.Button();
@@ -613,7 +613,7 @@ namespace Dormebex.FertigteileGUI.WallPanelGUI
 
 			// die HelpVisible-Eigenschaft hinterlegen
 			if (WallPanelPGCtrl.PropGrid != null)
-				key.SetValue ( "HelpVisible", ((PropertyGrid)WallPanelPGCtrl.PropGrid).HelpVisible ? 1 : 0);
+				key.SetValue ( "HelpVisible", ((System.Windows.Forms.PropertyGrid)WallPanelPGCtrl.PropGrid).HelpVisible ? 1 : 0);
 
 		}
 
@@ -643,7 +643,7 @@ namespace Dormebex.FertigteileGUI.WallPanelGUI
 
 				// die HelpVisible-Eigenschaft aktualisieren
 				if (WallPanelPGCtrl.PropGrid != null)
-					((PropertyGrid)WallPanelPGCtrl.PropGrid).HelpVisible = ( (int) key.GetValue ("HelpVisible", 1) == 0 ? false : true );
+					((System.Windows.Forms.PropertyGrid)WallPanelPGCtrl.PropGrid).HelpVisible = ( (int) key.GetValue ("HelpVisible", 1) == 0 ? false : true );
 
 			}
 			else

@@ -30,7 +30,7 @@ namespace Dormebex.FertigteileGUI.WallPanelGUI
 
       public Temp_SockelLayerParamsDlg_Data()
       {
-         FavoritFileExtension = WALLSOKELDATA_EXT;
+         FavoritFileExtension = AllDataBaseClass.WALLSOKELDATA_EXT;
          orig_data = new SockelLayerparamsDlg_Data();
          global_WandTafelEBT_Data = new PG_WandTafelEBT_Data();
       }
@@ -90,7 +90,7 @@ namespace Dormebex.FertigteileGUI.WallPanelGUI
 
       public SockelLayerparamsDlg_Data()
       {
-         FavoritFileExtension = WALLSOKELDATA_EXT;
+         FavoritFileExtension = AllDataBaseClass.WALLSOKELDATA_EXT;
 
          pg_LayerAttrib_Data_sockel = new Dormebex.FertigteileGUI.IxsaVex.PG_LayerAttrib_Data(NmFtElementType.SOCKEL);
          // Copies the panel type that is current when the object is built, so the wall dialog has

@@ -10,20 +10,29 @@ using SysaVo.ChartFX.Base;
 using SysaVo.ChartFX.Data;
 using Xunit;
 
-// The form keeps KTacho.resources in the working folder outside the host: one test at a time.
+// The form keeps KTacho.resources in the host's USR folder, which the installation's registry
+// names outside the host: the tests point it at a folder of their own, one test at a time.
 [assembly: CollectionBehavior(DisableTestParallelization = true)]
 
 public class KostentachoTests : IDisposable
 {
-	readonly string dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "ktacho-" + Guid.NewGuid().ToString("N"))).FullName;
+	const string InstallRoot = "Software\\Dormebex\\Dormerio\\2008.0\\InstallRoot";
+	readonly string dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "ktacho-" + Guid.NewGuid().ToString("N"), "USR")).FullName;
 	readonly string oldDir = Environment.CurrentDirectory;
+	readonly object oldDataPath = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(InstallRoot).GetValue("DataPath");
 
-	public KostentachoTests() { Environment.CurrentDirectory = dir; }
+	public KostentachoTests()
+	{
+		Microsoft.Win32.Registry.LocalMachine.CreateSubKey(InstallRoot).SetValue("DataPath", Path.GetDirectoryName(dir));
+		Environment.CurrentDirectory = dir;
+	}
 
 	public void Dispose()
 	{
+		Microsoft.Win32.RegistryKey key = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(InstallRoot);
+		if (oldDataPath == null) key.DeleteValue("DataPath", false); else key.SetValue("DataPath", oldDataPath);
 		Environment.CurrentDirectory = oldDir;
-		Directory.Delete(dir, true);
+		Directory.Delete(Path.GetDirectoryName(dir), true);
 	}
 
 	static string E(string id, int gewerk, double menge, string einheit, double preis, string material)

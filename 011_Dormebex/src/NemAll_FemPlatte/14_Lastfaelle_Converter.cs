@@ -231,7 +231,7 @@ namespace Dormebex.NemAll_FemPlatte
 			for(int i = 0; i < CommonData.Material_Collection.collection.Count; i++)
 			{
 				isEntered = false;
-				Material_Allgemein materialData = (Material_Allgemein)(CommonData.Material_Collection).collection[i];
+				Console materialData = (Console)(CommonData.Material_Collection).collection[i];
 				// Slabs accept only Stahlbeton materials.
 				if(context.Instance is Platte_Allgemein[] || context.Instance is Platte_Allgemein)
 				{

@@ -684,8 +684,8 @@ namespace Dormebex.NemAll_FemPlatte
                         // same count of entries.
                         for (int i = 0; i < m_allgemein.m_mats.Collection.Count; i++)
                         {
-                            CommonData.Material_Collection.collection[i].MatID = m_allgemein.m_mats.Collection[i].MatID;
-                            CommonData.Material_Collection.collection[i].MaterialUsed = m_allgemein.m_mats.Collection[i].MaterialUsed;
+                            ((Console)CommonData.Material_Collection.collection[i]).MatID = ((Console)m_allgemein.m_mats.Collection[i]).MatID;
+                            ((Console)CommonData.Material_Collection.collection[i]).MaterialUsed = ((Console)m_allgemein.m_mats.Collection[i]).MaterialUsed;
                         }
                     }
 
@@ -710,8 +710,8 @@ namespace Dormebex.NemAll_FemPlatte
             // same number of entries as CommonData.Material_Collection.
             for (int i = 0; i < m_allgemein.m_mats.Collection.Count; i++)
             {
-                m_allgemein.m_mats.Collection[i].MatID = CommonData.Material_Collection.collection[i].MatID;
-                m_allgemein.m_mats.Collection[i].MaterialUsed = CommonData.Material_Collection.collection[i].MaterialUsed;
+                ((Console)m_allgemein.m_mats.Collection[i]).MatID = ((Console)CommonData.Material_Collection.collection[i]).MatID;
+                ((Console)m_allgemein.m_mats.Collection[i]).MaterialUsed = ((Console)CommonData.Material_Collection.collection[i]).MaterialUsed;
             }
             m_allgemein.selected_lastfall = Lastfalls.Lastfall_Selected;
             m_allgemein.material_lastid = CommonData.Material_LastID;
@@ -1184,14 +1184,14 @@ namespace Dormebex.NemAll_FemPlatte
             // used instead. This needs MatID to be present in the material collection.
             if (Emodul < 0.001)
             {
-                Emodul      = CommonData.Material_Collection.Collection[CommonData.Material_Collection.GetMaterialIndexFromID(MatID)].Emodul1;
+                Emodul      = ((Console)CommonData.Material_Collection.Collection[CommonData.Material_Collection.GetMaterialIndexFromID(MatID)]).Emodul1;
             }
             strWand         = m_wand.Allgemein[ielem].strWand;
             strMat          = m_wand.Allgemein[ielem].Mat_Type;
             // An empty material type is replaced by the localized name of the material type,
             // looked up by MatID.
             if (strMat == string.Empty)
-                strMat      = CommonDataStrTable.GetString(CommonData.Material_Collection.Collection[CommonData.Material_Collection.GetMaterialIndexFromID(MatID)].MaterialType.ToString());
+                strMat      = CommonDataStrTable.GetString(((Console)CommonData.Material_Collection.Collection[CommonData.Material_Collection.GetMaterialIndexFromID(MatID)]).MaterialType.ToString());
 
             return 0;
         }
@@ -1266,12 +1266,12 @@ namespace Dormebex.NemAll_FemPlatte
             // material.
             if (Emodul < 0.001)
             {
-                Emodul      = CommonData.Material_Collection.Collection[CommonData.Material_Collection.GetMaterialIndexFromID(MatID)].Emodul1;
+                Emodul      = ((Console)CommonData.Material_Collection.Collection[CommonData.Material_Collection.GetMaterialIndexFromID(MatID)]).Emodul1;
             }
             strStuetze          = m_stuetze.Abmessungen[ielem].strStuetze;
             strMat              = m_stuetze.Abmessungen[ielem].Mat_Type;
             if (strMat == string.Empty)
-                strMat              = CommonDataStrTable.GetString(CommonData.Material_Collection.Collection[CommonData.Material_Collection.GetMaterialIndexFromID(MatID)].MaterialType.ToString());
+                strMat              = CommonDataStrTable.GetString(((Console)CommonData.Material_Collection.Collection[CommonData.Material_Collection.GetMaterialIndexFromID(MatID)]).MaterialType.ToString());
 
             return 0;
         }
@@ -2506,7 +2506,7 @@ namespace Dormebex.NemAll_FemPlatte
             // Returns -1 for an index out of range and leaves the outputs unchanged.
             if (index >= 0 && index < CommonData.Material_Collection.collection.Count)
             {
-                Material mats = CommonData.Material_Collection.Collection[index];
+                Console mats = (Console)CommonData.Material_Collection.Collection[index];
                 mat_id = mats.MatID;
                 name = mats.Name;
                 material_type = (int)mats.MaterialType;
@@ -2587,7 +2587,7 @@ namespace Dormebex.NemAll_FemPlatte
                                          double richtwinkel,
                                          double gam)
         {
-            Material mats = new Material();
+            Console mats = new Console();
 
             mats.MatID = mat_id;
             mats.Name = name;
@@ -2669,7 +2669,7 @@ namespace Dormebex.NemAll_FemPlatte
         {
             for (int i = 0; i < CommonData.Material_Collection.Collection.Count; i+=1)
 		    {
-			    CommonData.Material_Collection.Collection[i].MaterialUsed = false;
+			    ((Console)CommonData.Material_Collection.Collection[i]).MaterialUsed = false;
 		    }
             return 0;
         }
@@ -2681,7 +2681,7 @@ namespace Dormebex.NemAll_FemPlatte
         {
             if (CommonData.Material_Collection.GetMaterialIndexFromID(mat_id) >= 0)
             {
-                CommonData.Material_Collection.Collection[(CommonData.Material_Collection.GetMaterialIndexFromID(mat_id))].MaterialUsed = used;
+                ((Console)CommonData.Material_Collection.Collection[(CommonData.Material_Collection.GetMaterialIndexFromID(mat_id))]).MaterialUsed = used;
                 return 1;
             }
             else

@@ -78,6 +78,7 @@ namespace Dormebex.NemAll_FemPlatte
 		}
     }
 
+#if PL_DATA_PUNKTLAST_ALLGEMEIN // second copy of Punktlast_Allgemein: TorriLia/Punktlast_Allgemein.cs is the fuller one and is built
     /// <summary>General data of a point load.</summary>
     [GlobalizedTypeAttribute(BaseName = "FemPlatte_Punktlast")]
 	public class Punktlast_Allgemein : PG_BaseClass
@@ -325,4 +326,5 @@ namespace Dormebex.NemAll_FemPlatte
         #endregion
         #endregion
     }
+#endif
 }

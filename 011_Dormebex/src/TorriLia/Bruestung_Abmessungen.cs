@@ -14,7 +14,7 @@ using Dormebex.PropertyGrid.Attribut ;
 using Dormebex.DordaVik.PG_Data;
 using Dormebex.Delegates;
 
-namespace Dormebex.TorriLia
+namespace Dormebex.NemAll_FemPlatte
 {
 	public delegate void PGDataChangedDelegate ();
 [GlobalizedType (BaseName = "FemPlatte_Brustung")]
@@ -216,7 +216,7 @@ public class Bruestung_Abmessungen : PG_BaseClass
       {
         // This indexes the collection with the stored index; when Actual_Material has set it to -1
         // the lookup does not return a null entry.
-        var material = ((Material_Data)CommonData.Material_Collection).collection[m_actual_material];
+        var material = (Console)((Material_Data)CommonData.Material_Collection).collection[m_actual_material];
 
         return material != null ? material.Name : String.Empty;
       }

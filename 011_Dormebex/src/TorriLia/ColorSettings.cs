@@ -2,7 +2,7 @@ using System.ComponentModel;
 using Dormebex.PropertyGrid;
 using Dormebex.PropertyGrid.Commands;
 using Dormebex.PropertyGrid.Attribut;
-namespace Dormebex.TorriLia
+namespace Dormebex.NemAll_FemPlatte
 {
 	/// <summary>
 	/// Zusammenfassung für Colors.

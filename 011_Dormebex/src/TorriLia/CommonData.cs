@@ -5,7 +5,7 @@ using Dormebex.Collection;
 // Resourcen
 using Dormebex.Resource;
 
-namespace Dormebex.TorriLia
+namespace Dormebex.NemAll_FemPlatte
 {
 
 /// <summary>
@@ -183,7 +183,7 @@ public class CommonData
    /// <summary>
    /// Getter/Setter für m_materialcol
    /// </summary>
-   public static Dormebex.Collection.Collection_Data Material_Collection {
+   public static Material_Data Material_Collection {
       // Returned typed as the base Collection_Data. Callers such as SetNewIDsForMaterials cast it
       // back to Material_Data, which the setter guarantees.
       get { return m_materialcol; }

@@ -7,7 +7,7 @@ using System.Resources;
 // ObvoNia-Module
 using Dormebex.Resource;
 
-namespace Dormebex.TorriLia
+namespace Dormebex.NemAll_FemPlatte
 {
 
 /// <summary>

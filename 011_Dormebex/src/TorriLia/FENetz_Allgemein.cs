@@ -4,7 +4,7 @@ using Dormebex.PropertyGrid.Commands;
 using Dormebex.Collection;
 using Dormebex.PropertyGrid.Attribut;
 
-namespace Dormebex.TorriLia
+namespace Dormebex.NemAll_FemPlatte
 {
 	/// <summary>
 	/// FE-Netzeinstellungen für die Eigenschaftensteuerung
@@ -38,7 +38,7 @@ namespace Dormebex.TorriLia
 		/// Eventhandler, welcher registriert wird wenn sich geänder Daten gibt. 
 		/// Dieses CommonData-Objekt an die ParameterUnterfläche und an den Dialog.
 		/// </summary>
-		public event Dormebex.PropertyGrid.PGDataChangedDelegate PGDataChangedEvent;
+		public event PGDataChangedDelegate PGDataChangedEvent;
 		#endregion
 
 		#endregion

@@ -12,7 +12,7 @@ using Dormebex.PropertyGrid;
 using Dormebex.PropertyGrid.Attribut;
 using Dormebex.PropertyGrid.Converter;
 
-namespace Dormebex.TorriLia
+namespace Dormebex.NemAll_FemPlatte
 {
     #region Class Flaechenlast_Data
     public class Flaechenlast_Data : Dormebex.DordaVik.PG_Data.AllDataBaseClass
@@ -118,7 +118,7 @@ namespace Dormebex.TorriLia
 
         private GeometryPoint m_geometry_point;
 
-        public event Dormebex.Delegates.PGDataChangedDelegate PGDataChangedEvent;
+        public event PGDataChangedDelegate PGDataChangedEvent;
         public event Dormebex.Delegates.GeometryPointIndexChanged PointIndexChangedEvent;
         public event Dormebex.Delegates.HighlightPointsChangedDelegate HighlightPointsChangedEvent;
         public event Dormebex.Delegates.TakeOverDelegate TakeOverEvent;
@@ -134,7 +134,7 @@ namespace Dormebex.TorriLia
         public Flaechenlast_Allgemien()
         {
             //Eigenschaften-initialisieren-----
-            Dormebex.CadFrmwrkTypes.Lastfall lastfall = Dormebex.TorriLia.Lastfalls.GetAt(Dormebex.TorriLia.Lastfalls.Lastfall_Selected);
+            Lastfall lastfall = Lastfalls.GetAt(Lastfalls.Lastfall_Selected);
             // A new load takes the name of the currently selected load case, or an empty name if
             // none is selected.
             if (lastfall != null)
@@ -149,7 +149,7 @@ namespace Dormebex.TorriLia
             m_qz2 = 0;
             m_geometry_point = new GeometryPoint();
             // Changes to the points are passed on through this object's own PGDataChangedEvent.
-            m_geometry_point.PGDataChangedEvent += new Dormebex.Delegates.PGDataChangedDelegate(this.PGDataChange);
+            m_geometry_point.PGDataChangedEvent += new PGDataChangedDelegate(this.PGDataChange);
             // Point stepping is on by default. EnableGeometryEditing switches it for all loads
             // together.
             EditGeometry = true;
@@ -174,7 +174,7 @@ namespace Dormebex.TorriLia
         /// </summary>
         private void StartLastfallTable(object sender, EventArgs e)
         {
-            TorriLia_Last_Form last_form = new TorriLia_Last_Form();
+            NemAll_FemPlatte_Last_Form last_form = new NemAll_FemPlatte_Last_Form();
             
             //Nur bei Tabelle andern
             if(Modify)
@@ -182,10 +182,10 @@ namespace Dormebex.TorriLia
 
             // The selected load case and the CommonDataChanged flag are saved before the dialog,
             // so a cancelled dialog can restore both.
-            int index_save = Dormebex.TorriLia.Lastfalls.Lastfall_Selected;
+            int index_save = Lastfalls.Lastfall_Selected;
             bool COMMON_DATA_ORGANIZED = CommonData.CommonDataChanged;
             if (HelpIDUpdateEvent != null)
-                HelpIDUpdateEvent(this, new Dormebex.Delegates.HelpIDEventArgs(7090, false));
+                HelpIDUpdateEvent(this, new HelpIDEventArgs(7090, false));
             else
             {
                 CommonData.ActualHelpID = 7090;
@@ -194,7 +194,7 @@ namespace Dormebex.TorriLia
 
             DialogResult result = last_form.ShowDialog();
             if (HelpIDUpdateEvent != null)
-                HelpIDUpdateEvent(this, new Dormebex.Delegates.HelpIDEventArgs(0, true));
+                HelpIDUpdateEvent(this, new HelpIDEventArgs(0, true));
             else
                 StartInputFunction(906); //normale Funktion mit Showdialog starten
 
@@ -202,13 +202,13 @@ namespace Dormebex.TorriLia
             // flag hides any change made while the dialog was open.
             if (result != DialogResult.OK)
             {
-                NameList = Dormebex.TorriLia.Lastfalls.GetAt(index_save).Name;
+                NameList = Lastfalls.GetAt(index_save).Name;
                 CommonData.CommonDataChanged = COMMON_DATA_ORGANIZED;
             }
             else
             {
                 // On OK, the name of whatever load case the dialog left selected is taken over.
-                NameList = Dormebex.TorriLia.Lastfalls.GetAt(Dormebex.TorriLia.Lastfalls.Lastfall_Selected).Name;
+                NameList = Lastfalls.GetAt(Lastfalls.Lastfall_Selected).Name;
             }
         }
 
@@ -382,16 +382,16 @@ namespace Dormebex.TorriLia
                 Int32 f2;
                 // This checks the load case that is selected before the change, because the new
                 // selection is only set below.
-                if (!Dormebex.TorriLia.Lastfalls.GetAt(Dormebex.TorriLia.Lastfalls.Lastfall_Selected).Sichtbar)
+                if (!Lastfalls.GetAt(Lastfalls.Lastfall_Selected).Sichtbar)
                 {
                     f2 = 1924; //GetLastfall (wenn Lastfall im Modell nach Undo gelöscht wurde
                     Dormebex.Interfaces.Allg2000FC.SendFunctionMessage(f1, f2);
                 }
                 // GetLastfallIndex may return -1 for an unknown name. The selection then falls
                 // back to the first load case, but m_name still keeps the given name.
-                Dormebex.TorriLia.Lastfalls.Lastfall_Selected = Dormebex.TorriLia.Lastfalls.GetLastfallIndex(value);
+                Lastfalls.Lastfall_Selected = Lastfalls.GetLastfallIndex(value);
                 m_name = value;
-                if (Dormebex.TorriLia.Lastfalls.Lastfall_Selected == -1) Dormebex.TorriLia.Lastfalls.Lastfall_Selected = 0;
+                if (Lastfalls.Lastfall_Selected == -1) Lastfalls.Lastfall_Selected = 0;
 
                 f2 = 1925; //aktueller Lastfall in FC Tabelle
                 Dormebex.Interfaces.Allg2000FC.SendFunctionMessage(f1, f2);
@@ -524,14 +524,14 @@ namespace Dormebex.TorriLia
         public Int32 LastfallID
         {
             // Returns -1 when NameList matches no load case.
-            get { if (Dormebex.TorriLia.Lastfalls.GetAt(Dormebex.TorriLia.Lastfalls.GetLastfallIndex(NameList)) != null)
-                    return Dormebex.TorriLia.Lastfalls.GetAt(Dormebex.TorriLia.Lastfalls.GetLastfallIndex(NameList)).ID;
+            get { if (Lastfalls.GetAt(Lastfalls.GetLastfallIndex(NameList)) != null)
+                    return Lastfalls.GetAt(Lastfalls.GetLastfallIndex(NameList)).ID;
                   else return -1;
             }
             // An unknown ID clears the name. This goes through the NameList setter, so it also
             // changes the selected load case and sends the messages.
-            set { if (Dormebex.TorriLia.Lastfalls.GetLastfall(value) != null)
-                        NameList = Dormebex.TorriLia.Lastfalls.GetLastfall(value).Name;
+            set { if (Lastfalls.GetLastfall(value) != null)
+                        NameList = Lastfalls.GetLastfall(value).Name;
                   else NameList = string.Empty;
             }
         }
@@ -553,7 +553,7 @@ namespace Dormebex.TorriLia
         }
         public Material_Data(Dormebex.Collection.Collection_Data data) : base(data) { }
       
-        [System.Xml.Serialization.XmlElement("Consoles",typeof(Material.Console))]
+        [System.Xml.Serialization.XmlElement("Consoles",typeof(Console))]
         public System.Collections.ArrayList Collection
         {
             get { return collection; }
@@ -569,7 +569,7 @@ namespace Dormebex.TorriLia
             {
                 // Returns the first match by name, or -1 if none is found. Duplicate names resolve
                 // to the lowest index.
-                if (((Material.Console)Collection[i]).Name == name)
+                if (((Console)Collection[i]).Name == name)
                     return i;
             }
             return -1;
@@ -582,7 +582,7 @@ namespace Dormebex.TorriLia
             // All existing materials are dropped, and the list then holds exactly one default
             // material.
             Collection.Clear();
-            Dormebex.TorriLia.Material.Console mat = new Dormebex.TorriLia.Material.Console();
+            Console mat = new Console();
             // The global counter is incremented first, so a new material never reuses an ID handed
             // out before.
             mat.MatID = ++CommonData.Material_LastID;
@@ -597,9 +597,9 @@ namespace Dormebex.TorriLia
             // An empty list counts as incorrect. One reinforced concrete entry is enough for true.
             if (Collection.Count > 0)
             {
-                foreach (Material.Console console in Collection)
+                foreach (Console console in Collection)
                 {
-                    if (console.MaterialType == Dormebex.TorriLia_Controls.NA_FP_Material_Type_Enum.Stahlbeton)
+                    if (console.MaterialType == NA_FP_Material_Type_Enum.Stahlbeton)
                         return true;
                 }
             }
@@ -613,7 +613,7 @@ namespace Dormebex.TorriLia
             for (int i = 0; i < Collection.Count; i++)
             {
                 // Returns the first entry with the given ID, or -1 if none is found.
-                if (((Dormebex.TorriLia.Material.Console)Collection[i]).MatID == id)
+                if (((Console)Collection[i]).MatID == id)
                     return i;
             }
             return -1;
@@ -628,10 +628,10 @@ namespace Dormebex.TorriLia
             {
                 // Only entries whose values are still all zero are computed, so values already set
                 // stay as they are.
-                if (((Dormebex.TorriLia.Material.Console)Collection[i]).ZeroMaterialkennwerteValues())
+                if (((Console)Collection[i]).ZeroMaterialkennwerteValues())
                 {
-                    ((Dormebex.TorriLia.Material.Console)Collection[i]).UpdateMaterialkennwerte(
-                        ((Dormebex.TorriLia.Material.Console)Collection[i]).MaterialType);
+                    ((Console)Collection[i]).UpdateMaterialkennwerte(
+                        ((Console)Collection[i]).MaterialType);
                 }
             }
         }
@@ -644,7 +644,7 @@ namespace Dormebex.TorriLia
             // Returns an empty string for a negative index or an index past the end.
             if (Collection.Count > index && index >= 0)
             {
-                return CommonDataStrTable.GetString(((Dormebex.TorriLia.Material.Console)Collection[index]).Beton.ToString());
+                return CommonDataStrTable.GetString(((Console)Collection[index]).Beton.ToString());
             }
             return string.Empty;
         }

@@ -2,7 +2,7 @@ using System;
 using System.Collections;
 using System.Windows.Forms;
 
-namespace Dormebex.TorriLia {
+namespace Dormebex.NemAll_FemPlatte {
 	/// <summary>
 	/// Static store of all load cases and the selected one; state is shared application wide.
 	/// </summary>

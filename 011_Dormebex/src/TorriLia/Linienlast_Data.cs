@@ -10,7 +10,7 @@ using Dormebex.PropertyGrid.Attribut;
 using Dormebex.TorriLia.TypeConverters;
 using Dormebex.Interfaces;
 
-namespace Dormebex.TorriLia
+namespace Dormebex.NemAll_FemPlatte
 {
     //Linienlast 
 

@@ -1,7 +1,7 @@
 using System.Collections;
 using System.Windows.Forms;
 
-namespace Dormebex.TorriLia {
+namespace Dormebex.NemAll_FemPlatte {
 	/// <summary>
 	/// Lookup of compressive strength classes and which classes each masonry kind allows.
 	/// </summary>

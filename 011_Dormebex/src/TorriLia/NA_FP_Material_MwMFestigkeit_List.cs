@@ -1,7 +1,7 @@
 using System.Collections;
 using System.Windows.Forms;
 
-namespace Dormebex.TorriLia {
+namespace Dormebex.NemAll_FemPlatte {
 	/// <summary>
 	/// Lookup of mortar strength display strings; there is no per-kind filter, every entry is
 	/// always offered.

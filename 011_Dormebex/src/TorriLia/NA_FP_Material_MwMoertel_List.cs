@@ -1,7 +1,7 @@
 using System.Collections;
 using System.Windows.Forms;
 
-namespace Dormebex.TorriLia {
+namespace Dormebex.NemAll_FemPlatte {
 	/// <summary>
 	/// Lookup of mortar groups, filtered by the compressive strength class.
 	/// </summary>

@@ -1,7 +1,7 @@
 using System.Collections;
 using System.Windows.Forms;
 
-namespace Dormebex.TorriLia {
+namespace Dormebex.NemAll_FemPlatte {
 	/// <summary>
 	/// Lookup of density classes, filtered by how the masonry is specified and by the chosen brick
 	/// sort.

@@ -1,7 +1,7 @@
 using System.Collections;
 using System.Windows.Forms;
 
-namespace Dormebex.TorriLia {
+namespace Dormebex.NemAll_FemPlatte {
 	/// <summary>
 	/// Lookup of brick types: maps each sort enum to its display string and lists which sorts each
 	/// masonry kind may use.

@@ -13,7 +13,7 @@ using Dormebex.Interfaces;
 using Dormebex.TypeConverters;
 using Dormebex.TorriLia.TypeConverters;
 
-namespace Dormebex.TorriLia
+namespace Dormebex.NemAll_FemPlatte
 {
     //Punktlast
     [GlobalizedType(BaseName = "FemPlatte_Punktlast")]
@@ -120,7 +120,7 @@ namespace Dormebex.TorriLia
 
 		private void StartLastfallTable( object sender, EventArgs e )
 		{
-			TorriLia_Last_Form form = new TorriLia_Last_Form();
+			NemAll_FemPlatte_Last_Form form = new NemAll_FemPlatte_Last_Form();
             // Load case edits inside the dialog are passed on to listeners only while the load is
             // being modified.
             if (Modify) form.LoadcasesChangedEvent += new LoadcasesChangedDelegate(LoadcasesChanged);

@@ -7,7 +7,7 @@ using Dormebex.Delegates;
 using Dormebex.DordaVik.PG_Data;
 using Dormebex.NemAplLib.Res;
 
-namespace Dormebex.TorriLia
+namespace Dormebex.NemAll_FemPlatte
 {
 	/// <summary>
 	/// Daten für den Tragrichtungsbereich

@@ -27,7 +27,7 @@ using Dormebex.NemDer2DLib;
 using Dormebex.Converters;
 
 // CommonData als schnittstelle für alle Parameter der Eigenschaftensteuerung...
-namespace Dormebex.TorriLia
+namespace Dormebex.NemAll_FemPlatte
 {
     /// <summary>
     /// Grunddaten des Dialogs upo. der Grafik, welche mit den Oberflächendaten übereinstimmen!

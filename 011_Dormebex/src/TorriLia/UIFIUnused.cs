@@ -5,7 +5,7 @@ using Dormebex.PropertyGrid.Attribut;
 using Dormebex.PropertyGrid.Commands;
 using Dormebex.PropertyGrid;
 
-namespace Dormebex.TorriLia
+namespace Dormebex.NemAll_FemPlatte
 {
 	/// <summary>
     /// Geometriepunkt zur speicherung der Koordinaten
@@ -53,7 +53,7 @@ namespace Dormebex.TorriLia
 		/// <summary>
 		/// Datenänderung Eventhandler
 		/// </summary>
-		public event Dormebex.PropertyGrid.PGDataChangedDelegate PGDataChangedEvent;
+		public event PGDataChangedDelegate PGDataChangedEvent;
 
 		#region Konstruktor...
 

@@ -15,7 +15,7 @@ using Dormebex.Collection;
 using Dormebex.PropertyGrid.Commands;
 using Dormebex.DordaVik.PG_Data;
 
-namespace Dormebex.TorriLia
+namespace Dormebex.NemAll_FemPlatte
 {
 	[GlobalizedTypeAttribute( BaseName = "FemPlatte_Wand" )]
 	public class Wand_Allgemein : PG_BaseClass

@@ -27,7 +27,7 @@ using Dormebex.DordaVik.PG_Data;
 using Dormebex.NemDer2DLib;
 using Dormebex.Converters;
 using Dormebex.Drawing2D;
-namespace Dormebex.TorriLia
+namespace Dormebex.NemAll_FemPlatte
 {
     #region UIFIMaterial-Handling
 
@@ -46,6 +46,9 @@ namespace Dormebex.TorriLia
         {
             get { return selected_material; }
         }
+
+        /// <summary>The edited materials, for the caller after the dialog (015 keeps the field protected).</summary>
+        public new Material_Data collection_data { get { return (Material_Data)base.collection_data; } }
 
         /// <summary>
         /// CTOR

@@ -1,4 +1,5 @@
  using System;
+using NemReinforcement = Dormebex.SyvoLix;
 using Dormebex.PropertyGrid.Attribut;
 using Dormebex.PropertyGrid.Commands;
 using Dormebex.DordaVik.PG_Data;

@@ -50,7 +50,14 @@ namespace Dormebex.FertigteileGUI.IxsaVex
         unbestimmt,
         sichtbar,
         mitte,
-        unsichtbar
+        unsichtbar,
+        // The same layers under the names 042 uses.
+        wall_layer_sichtschale = sichtbar,
+        wall_layer_daemmschale = mitte,
+        wall_layer_unsichtschale = unsichtbar,
+        nmWaSchale01 = sichtbar,
+        nmWaDaemmung = mitte,
+        nmWaSchale02 = unsichtbar
     }
 
 

@@ -23,7 +23,7 @@ using Dormebex.FertigteileGUI.UC_FT_Bojo;
 using Dormebex.FertigteileGUI.TypeConverters;
 using Dormebex.Interfaces;
 using Dormebex.FertigteileCAD.Standards;
-using NemReinforcement;
+using Dormebex.SyvoLix;
 using Dormebex.FertigteileGUI.Converters;
 
 using Dormebex.Fertigteile;

@@ -6,7 +6,6 @@ using Dormebex.PropertyGrid.Commands;
 using Dormebex.UITypeEditors;
 using Dormebex.TypeConverters;
 using Dormebex.FertigteileGUI.StringTables;
-using Dormebex.TypeDescriptor;
 using Dormebex.Interfaces;
 using Dormebex.PropertyGrid.Attribut;
 using Dormebex.TypeConverters.FertCatalog;

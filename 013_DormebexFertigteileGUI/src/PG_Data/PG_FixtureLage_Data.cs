@@ -9,7 +9,6 @@ using Dormebex.TypeConverters;
 using Dormebex.UITypeEditors;
 using Dormebex.FertigteileGUI.UITypeEditors;
 using Dormebex.NemValidationRules;
-using Dormebex.TypeDescriptor;
 using System.Drawing.Design;           // für die Toolboxanbindung der EditorStyle
 
 

@@ -97,7 +97,7 @@ namespace Dormebex.FertigteileGUI.PG_Data
                 m_fProzLaengs = value;
             }
         }
-        private IxsaVex.ElsatraNet_NmFtReinfType m_iReinfType;
+        private IxsaVex.NemNet_NmFtReinfType m_iReinfType;
         [GlobalizedProperty(CategoryId = "IDS_BEWEHRUNG",
                             DisplayNameId = "IDS_BEW_TYPE",
                             DescriptionId = "IDS_BEW_TYPE_DESC",
@@ -106,7 +106,7 @@ namespace Dormebex.FertigteileGUI.PG_Data
         [PropertyGrResourcesType(Interfaces.GrResourcesType.Type_Converter)]
         [TypeConverter(typeof(NmFtReinfTypeStr))]
         [Editor(typeof(Editor_PaintBitmap), typeof(System.Drawing.Design.UITypeEditor))]
-        public IxsaVex.ElsatraNet_NmFtReinfType ReinfType
+        public IxsaVex.NemNet_NmFtReinfType ReinfType
         {
             get
             {
@@ -145,16 +145,16 @@ namespace Dormebex.FertigteileGUI.PG_Data
                 // When the flag is on, the reinforcement type is forced to As. This goes through
                 // the ReinfType setter, so visibility is already refreshed once here.
                 if (m_BewKenner)
-                    ReinfType = IxsaVex.ElsatraNet_NmFtReinfType.As;
+                    ReinfType = IxsaVex.NemNet_NmFtReinfType.As;
                 // When the flag is off, the production direction goes back to automatic. ProdRicht
                 // itself also enforces this, because its setter rejects other values while the
                 // flag is off.
                 if (!m_BewKenner)
-                    ProdRicht = IxsaVex.ElsatraNet_NmProdRichtArt.AutomatischBerechnet;
+                    ProdRicht = IxsaVex.NemNet_NmProdRichtArt.AutomatischBerechnet;
                 Set_Visibility();
             }
         }
-        private IxsaVex.ElsatraNet_NmProdRichtArt m_ProdRicht;
+        private IxsaVex.NemNet_NmProdRichtArt m_ProdRicht;
         [PropertyOrder(4)]
         [GlobalizedProperty(CategoryId = "IDS_BEWEHRUNG",
                             DisplayNameId = "IDS_BEW_PRODRICHTUNG",
@@ -163,7 +163,7 @@ namespace Dormebex.FertigteileGUI.PG_Data
         [PropertyGrResourcesType(Interfaces.GrResourcesType.Type_FT_Struct_SXEcken)]
         [TypeConverter(typeof(NmProdRichtArtStr))]
         [Editor(typeof(Editor_PaintBitmap), typeof(System.Drawing.Design.UITypeEditor))]
-        public IxsaVex.ElsatraNet_NmProdRichtArt ProdRicht
+        public IxsaVex.NemNet_NmProdRichtArt ProdRicht
         {
             get
             {
@@ -176,7 +176,7 @@ namespace Dormebex.FertigteileGUI.PG_Data
                 // AutomatischBerechnet. When loading data, set BewKenner before ProdRicht, or a
                 // stored direction is lost.
                 if (!m_BewKenner)
-                    m_ProdRicht = IxsaVex.ElsatraNet_NmProdRichtArt.AutomatischBerechnet;
+                    m_ProdRicht = IxsaVex.NemNet_NmProdRichtArt.AutomatischBerechnet;
             }
         }
         private double m_fConcreteCover_Innen;
@@ -369,8 +369,8 @@ namespace Dormebex.FertigteileGUI.PG_Data
             m_szSuchkennung = "";
             m_fProzLaengs = 20;
             m_BewKenner = false;
-            m_iReinfType = IxsaVex.ElsatraNet_NmFtReinfType.As;
-            m_ProdRicht = IxsaVex.ElsatraNet_NmProdRichtArt.AutomatischBerechnet;
+            m_iReinfType = IxsaVex.NemNet_NmFtReinfType.As;
+            m_ProdRicht = IxsaVex.NemNet_NmProdRichtArt.AutomatischBerechnet;
             m_fConcreteCover_Innen = 0.0;
             m_ReinforcementTypeCatAddress_Innen = 0;
             m_fasxRequired_Innen = 0.0;
@@ -459,7 +459,7 @@ namespace Dormebex.FertigteileGUI.PG_Data
             PropertyCommands["ConcreteCover_Innen"].Visible = true;
             // A catalogue reinforcement type is chosen by its catalogue address. Any other type is
             // entered as required steel areas in x and y.
-            if (ReinfType == IxsaVex.ElsatraNet_NmFtReinfType.BewTyp)
+            if (ReinfType == IxsaVex.NemNet_NmFtReinfType.Typ)
                 PropertyCommands["ReinforcementTypeCatAddress_Innen"].Visible = true;
             else
             {
@@ -472,7 +472,7 @@ namespace Dormebex.FertigteileGUI.PG_Data
             if (ReinfMode == IxsaVex.NmWaReinforceModeGUI.Double)
             {
                 PropertyCommands["ConcreteCover_Aussen"].Visible = true;
-                if (ReinfType == IxsaVex.ElsatraNet_NmFtReinfType.BewTyp)
+                if (ReinfType == IxsaVex.NemNet_NmFtReinfType.Typ)
                     PropertyCommands["ReinforcementTypeCatAddress_Aussen"].Visible = true;
                 else
                 {

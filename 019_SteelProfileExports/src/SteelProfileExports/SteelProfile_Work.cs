@@ -258,7 +258,7 @@ namespace SteelProfileExports
                     // The wrapper is built from the address of the angle inside the native struct.
                     // It relies on m_pFloorAnchorsCalcRules staying valid while the dialog uses
                     // it.
-                    pDlg.pg_FloorAnchorData.AngleForConstruction=new NmGeAngleStructWrapper(&m_pFloorAnchorsCalcRules->m_AngleForConstruction);
+                    pDlg.pg_FloorAnchorData.AngleForConstruction=new NmGeAngleStructWrapper(&m_pFloorAnchorsCalcRules->m_AngleForConstruction).Grad;
                     pDlg.pg_FloorAnchorData.DistanceForConstruction=m_pFloorAnchorsCalcRules->m_DistanceForConstruction;
                     pDlg.pg_FloorAnchorData.MinimumEdgeDistance=m_pFloorAnchorsCalcRules->m_MinimalUfKantenabstand;
                 }
@@ -273,7 +273,7 @@ namespace SteelProfileExports
                         m_pFloorAnchorsCalcRules->m_Ankerelement.Eintrag=pDlg.pg_FloorAnchorData.AnchorElement.Eintrag;
                         // The output direction writes the wrapper's angle back into the native
                         // struct through CopyData, instead of assigning the struct.
-                        pDlg.pg_FloorAnchorData.AngleForConstruction.CopyData(&m_pFloorAnchorsCalcRules->m_AngleForConstruction);
+                        new NmGeAngleStructWrapper(pDlg.pg_FloorAnchorData.AngleForConstruction).CopyData(&m_pFloorAnchorsCalcRules->m_AngleForConstruction);
                         m_pFloorAnchorsCalcRules->m_DistanceForConstruction=pDlg.pg_FloorAnchorData.DistanceForConstruction;
                         m_pFloorAnchorsCalcRules->m_MinimalUfKantenabstand=pDlg.pg_FloorAnchorData.MinimumEdgeDistance;
                     }

@@ -544,8 +544,10 @@ namespace Dormebex.QualeTraDlg.BewRandEinf
         /// commands exist before the visibility is applied.
         /// </summary>
         public PG_BewRandEinf_Data(PG_BewRandEinf_Data orig)
-            : base(orig)
+            : base()
         {
+            // SyvoLix's BewBauteilDynamicTypeDescriptor has no copy constructor: what it would copy is taken here.
+            m_KannSetzenErsetzen = orig.KannSetzenErsetzen;
             m_ConcreteGradeCatAddress = orig.ConcreteGradeCatAddress;
             m_SteelGradeCatAddress = orig.SteelGradeCatAddress;
             m_B1_form = orig.B1_form;
@@ -725,30 +727,30 @@ namespace Dormebex.QualeTraDlg.BewRandEinf
         /// </summary>
         void AddPropertyCommands()
         {
-            PropertyCommands.Add(new PropertyCommand("B1_form"));
-            PropertyCommands.Add(new PropertyCommand("B1_durchmesser"));
-            PropertyCommands.Add(new PropertyCommand("B1_schenkellaenge_L1"));
-            PropertyCommands.Add(new PropertyCommand("B1_schenkellaenge_L2"));
-            PropertyCommands.Add(new PropertyCommand("B1_schenkellaenge_H1"));
-            PropertyCommands.Add(new PropertyCommand("B1_schenkellaenge_H2"));
-            PropertyCommands.Add(new PropertyCommand("B1_anzahl"));
+            PropertyCommands.Add(new PropertyCommand("B1_form", true, false));
+            PropertyCommands.Add(new PropertyCommand("B1_durchmesser", true, false));
+            PropertyCommands.Add(new PropertyCommand("B1_schenkellaenge_L1", true, false));
+            PropertyCommands.Add(new PropertyCommand("B1_schenkellaenge_L2", true, false));
+            PropertyCommands.Add(new PropertyCommand("B1_schenkellaenge_H1", true, false));
+            PropertyCommands.Add(new PropertyCommand("B1_schenkellaenge_H2", true, false));
+            PropertyCommands.Add(new PropertyCommand("B1_anzahl", true, false));
 
-            PropertyCommands.Add(new PropertyCommand("B2_herstellen"));
-            PropertyCommands.Add(new PropertyCommand("B2_typ"));
-            PropertyCommands.Add(new PropertyCommand("B2_durchmesser"));
-            PropertyCommands.Add(new PropertyCommand("B2_abstand"));
-            PropertyCommands.Add(new PropertyCommand("B2_schenkellaenge_H"));
+            PropertyCommands.Add(new PropertyCommand("B2_herstellen", true, false));
+            PropertyCommands.Add(new PropertyCommand("B2_typ", true, false));
+            PropertyCommands.Add(new PropertyCommand("B2_durchmesser", true, false));
+            PropertyCommands.Add(new PropertyCommand("B2_abstand", true, false));
+            PropertyCommands.Add(new PropertyCommand("B2_schenkellaenge_H", true, false));
 
-            PropertyCommands.Add(new PropertyCommand("B3_form"));
-            PropertyCommands.Add(new PropertyCommand("B3_durchmesser"));
-            PropertyCommands.Add(new PropertyCommand("B3_schenkellaenge_L3"));
-            PropertyCommands.Add(new PropertyCommand("B3_schenkellaenge_L4"));
-            PropertyCommands.Add(new PropertyCommand("B3_schenkellaenge_H3"));
-            PropertyCommands.Add(new PropertyCommand("B3_schenkellaenge_H4"));
-            PropertyCommands.Add(new PropertyCommand("B3_anzahl"));
+            PropertyCommands.Add(new PropertyCommand("B3_form", true, false));
+            PropertyCommands.Add(new PropertyCommand("B3_durchmesser", true, false));
+            PropertyCommands.Add(new PropertyCommand("B3_schenkellaenge_L3", true, false));
+            PropertyCommands.Add(new PropertyCommand("B3_schenkellaenge_L4", true, false));
+            PropertyCommands.Add(new PropertyCommand("B3_schenkellaenge_H3", true, false));
+            PropertyCommands.Add(new PropertyCommand("B3_schenkellaenge_H4", true, false));
+            PropertyCommands.Add(new PropertyCommand("B3_anzahl", true, false));
 
-            PropertyCommands.Add(new PropertyCommand("tb_buegel"));
-            PropertyCommands.Add(new PropertyCommand("tb_eisen"));
+            PropertyCommands.Add(new PropertyCommand("tb_buegel", true, false));
+            PropertyCommands.Add(new PropertyCommand("tb_eisen", true, false));
         }
 
         /// <summary>

@@ -137,6 +137,7 @@ namespace Dormebex.QualeTraDlg.Bt_Stuetze3
             set { eigensch_Dlg_BLage = value; }
         }
 
+        private NemReinf_Data.PG_Reinforcement3DPlacement params_Dlg_3DPlacement = new NemReinf_Data.PG_Reinforcement3DPlacement();
         [Browsable(true)]
         [PropertyOrder(2)]
         [GlobalizedProperty(DisplayNameId = "IDS_ST3_KARTEI_3DPLACEMENT")]

@@ -47,7 +47,7 @@ namespace Dormebex.NP_FFBew2000
 			m_dBetondeckung = 0.0;
 			// The command and display name are registered under "Betondeckung_X" here, so LfNr's
 			// setter can index DisplayNameCommands by that key.
-			PropertyCommands.Add(new PropertyCommand("Betondeckung_X", true));
+			PropertyCommands.Add(new PropertyCommand("Betondeckung_X", true, false));
 			DisplayNameCommands.Add(new DisplayNameCommand("Betondeckung_X", m_strIDS_BETONDECKUNG));
 			SvgCommands.Add(this);
 			PropertyValidationCommands.Add(new Double_ValidationCommand_bdx("Betondeckung_X"));

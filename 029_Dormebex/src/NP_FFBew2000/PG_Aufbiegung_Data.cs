@@ -240,11 +240,11 @@ namespace Dormebex.NP_FFBew2000
 
 		private void AddPropertyCommands()
 		{
-			PropertyCommands.Add(new PropertyCommand("lange_A", true));
-			PropertyCommands.Add(new PropertyCommand("lange_B", true));
-			PropertyCommands.Add(new PropertyCommand("lange_C", true));
-			PropertyCommands.Add(new PropertyCommand("hohe", true));
-			PropertyCommands.Add(new PropertyCommand("winkel", true));
+			PropertyCommands.Add(new PropertyCommand("lange_A", true, false));
+			PropertyCommands.Add(new PropertyCommand("lange_B", true, false));
+			PropertyCommands.Add(new PropertyCommand("lange_C", true, false));
+			PropertyCommands.Add(new PropertyCommand("hohe", true, false));
+			PropertyCommands.Add(new PropertyCommand("winkel", true, false));
 
 			PropertyValidationCommands.Add(new Double_ValidationCommand_3("lange_A"));
 			PropertyValidationCommands.Add(new Double_ValidationCommand_3("lange_B"));

@@ -8,6 +8,7 @@ using System.Xml.Serialization;
 using Dormebex.Interfaces;
 using Dormebex.DordaVik.PG_Data;
 using Dormebex.SyvoLix;
+using NemReinforcement = Dormebex.SyvoLix;
 using Dormebex.SyvoLix.Converters;
 using Dormebex.PropertyGrid;
 using Dormebex.PropertyGrid.Attribut;
@@ -47,6 +48,7 @@ namespace Dormebex.NP_FFBew2000
         protected int m_nNormTyp;
         protected Projektion m_Projektion;
         protected ActivityType m_ActivityType = ActivityType.Read;
+        protected AllNemAll_GlobalGeometricParams m_IGlobalGeometricParams = new AllNemAll_GlobalGeometricParams();
         protected int m_BetonGuete_old;
         protected string m_SvgFile;
         protected bool m_UpdateThisClass = false;
@@ -328,7 +330,7 @@ namespace Dormebex.NP_FFBew2000
             int nTyp = BiegeformIstBuegel() ? 4 : 1;
             if (BuegelHaken && BiegeformIstBuegel()) // siehe ExpForm17
                 nTyp = 5;
-            double fBiegeRollenFaktor = NemAll_ReinfNorm.ReinfNorm_BendingRollerDiameter(nTyp, m_StahlGuete, m_SteelShortName, m_Durchmesser, out dMinAnker);
+            double fBiegeRollenFaktor = NemAll_ReinfNorm.ReinfNorm_BendingRollerDiameter(nTyp, m_StahlGuete, m_SteelShortName, m_Durchmesser, ref dMinAnker, -1);
             // Turns the returned roller diameter into a multiple of the bar diameter. For example,
             // 40 for a diameter of 10 gives 4. The minimum anchorage from the out parameter is not
             // used here.

@@ -35,6 +35,7 @@ namespace Dormebex.NP_FFBew2000
     [GlobalizedTypeAttribute(
         BaseName = "NP_FFBew2000StringTable", 
         SelectableGOinSVG = "F01_02, F03_04, F05_06, F06, F07_08, F09_10, F11_12")]
+    [XmlInclude(typeof(BetondeckungX))]
     public class PG_BewExpForm_Data : PG_BewBaseForm_Data
     {
     #region private Members
@@ -1584,7 +1585,7 @@ namespace Dormebex.NP_FFBew2000
                     {
                         Biegerolle = IGeo.GetDimOfBarfromPropertySet(m_Durchmesser, StahlGuete, constIdSet.BEND_CLASS, ref Value, ref dFaktor);
                     }
-                    else if (EisenTyp() != EisenTyp.MAT)
+                    else if (EisenTyp() != Dormebex.SyvoLix.EisenTyp.MAT)
                     {
                         Biegerolle = IGeo.GetDimOfBarfromPropertySet(m_Durchmesser, StahlGuete, constIdSet.BEND_ROLLER, ref Value, ref dFaktor);
                     }
@@ -1607,7 +1608,7 @@ namespace Dormebex.NP_FFBew2000
                 {
                     HakenLaenge = IGeo.GetHookLength(hookAngle, 
                                                     m_Durchmesser, 
-                                                    BetonGuete.DisplayValue, 
+                                                    BetonGuete, 
                                                     StahlGuete, 
                                                     GetHookTyp(m_Hakenwinkel), 
                                                     null,
@@ -1629,7 +1630,7 @@ namespace Dormebex.NP_FFBew2000
                 {
                     HakenLaengeAnf = IGeo.GetHookLength(hookAngle, 
                                                         m_Durchmesser, 
-                                                        BetonGuete.DisplayValue, 
+                                                        BetonGuete, 
                                                         StahlGuete, 
                                                         GetHookTyp(m_HakenwinkelAnf),
                                                         null,
@@ -1648,7 +1649,7 @@ namespace Dormebex.NP_FFBew2000
                 {
                     HakenLaengeEnd = IGeo.GetHookLength(hookAngle,
                                                         m_Durchmesser,
-                                                        BetonGuete.DisplayValue,
+                                                        BetonGuete,
                                                         StahlGuete,
                                                         GetHookTyp(m_HakenwinkelEnd),
                                                         null,
@@ -2413,7 +2414,7 @@ namespace Dormebex.NP_FFBew2000
         // ***************************************************************************************
         private HookType GetHookTyp(double hakenwinkel)
         {
-            if (BiegeformIstBuegel() || (EisenTyp() == EisenTyp.BUEGEL &&
+            if (BiegeformIstBuegel() || (EisenTyp() == Dormebex.SyvoLix.EisenTyp.BUEGEL &&
                 NemAll_ReinfNorm.GetReinfNorm_Condition(REINFNORM_CONDITION.STIRRUP_IS_ANCHORED_BY_HOOK, -1)))
             {
                 // Stirrups and anchored stirrups up to 112.5° are rectangular, beyond that a hook;

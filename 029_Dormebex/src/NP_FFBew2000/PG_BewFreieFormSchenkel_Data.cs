@@ -8,6 +8,7 @@ using System.Xml.Serialization;
 
 using Dormebex.PropertyGrid.Attribut;
 
+using Dormebex.SyvoLix;
 using Dormebex.SyvoLix.Converters;
 using Dormebex.SyvoLix.PG_Data;
 using Dormebex.NemCatalog;
@@ -151,13 +152,13 @@ namespace Dormebex.NP_FFBew2000
 				// has already registered both entries.
 				if (m_ActivityType == ActivityType.Verformung)
 				{
-					PropertyValidationCommands["Schenkellange_n"].MinValue = 0.0;
-					PropertyValidationCommands["Kropfungstisch_n"].MinValue = 0.0;
+					((PropertyValidationCommand)PropertyValidationCommands["Schenkellange_n"]).MinValue = 0.0;
+					((PropertyValidationCommand)PropertyValidationCommands["Kropfungstisch_n"]).MinValue = 0.0;
 				}
 				else
 				{
-					PropertyValidationCommands["Schenkellange_n"].MinValue = 1.0;
-					PropertyValidationCommands["Kropfungstisch_n"].MinValue = 1.0;
+					((PropertyValidationCommand)PropertyValidationCommands["Schenkellange_n"]).MinValue = 1.0;
+					((PropertyValidationCommand)PropertyValidationCommands["Kropfungstisch_n"]).MinValue = 1.0;
 				}
 			}
 		}

@@ -139,11 +139,11 @@ namespace Dormebex.NP_FFBew2000
     }
 
     public delegate PG_BewBaseForm_Data BaseFormData_Delegate();
-    public enum EckTyp { Biegerolle, Schlaufe };
+    public enum EckTyp { Biegerolle, Schlaufe, ECKTYP_KONTUREN };
     /// <summary>
     /// Stored in the data object; Aufbiegung_Dlg chooses its title and SVG from this value.
     /// </summary>
-    public enum SchenkelTyp { Standard, Aufbiegung, Bogen, Kroepfung, Ausrundung };
+    public enum SchenkelTyp { Standard, Aufbiegung, Bogen, Kroepfung, Ausrundung, TYP_SCHENKEL_RECHTS, TYP_SCHENKEL_LINKS, TYP_SCHENKELECKE_RECHTS, TYP_SCHENKELECKE_LINKS };
     public delegate void SetBendingformToInputFunktionDelegate(object sender, EventArgs e);
     public delegate void AufbiegungDlgForSchenkel_Delegate(object sender, AufbiegungDlgForSchenkel_EventArgs args);
     public delegate void BendingFormIsChanged_Delegate(string BendingFormName);

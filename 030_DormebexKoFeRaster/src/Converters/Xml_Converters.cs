@@ -8,7 +8,7 @@ using System.ComponentModel.Design.Serialization;
 using Dormebex.TypeConverters;
 using Dormebex.PropertyGrid;
 using Dormebex.PropertyGrid.Descriptor;
-using NP_KoFeRaster_UC;
+using static Dormebex.KoFeRaster.NP_KoFeRaster_UC;
 using System.Windows.Forms;
 
 namespace Dormebex.KoFeRaster.Converters

@@ -1,14 +1,14 @@
 using System;
 using System.Text;
 using Dormebex.PropertyGrid.Commands;
-using NP_KoFeRaster_UC;
+using static Dormebex.KoFeRaster.NP_KoFeRaster_UC;
 
 namespace Dormebex.KoFeRaster.PG_Data
 {
     /// <summary>
     /// Überprüft die Eingabe der Werte im Propertygrid
     /// </summary>	
-    class ValueValidation_Ax : CValidationCommand
+    class ValueValidation_Ax : CValidationCommand, IValidationCommand
     {
         private double _defaultValue;
         private KoFeRaster_Item_Ax _dataclass;

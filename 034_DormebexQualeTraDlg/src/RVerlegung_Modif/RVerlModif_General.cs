@@ -3,13 +3,13 @@ namespace Dormebex.QualeTraDlg.RVerlegung_Modif
     using Dormebex.Delegates;
     using Dormebex.Interfaces;
     using Dormebex.DordaVik.PG_Data;
-    using Dormebex.ElsatraReinforcement.Converters;
-    using Dormebex.ElsatraReinforcement.PG_Data;
+    using Dormebex.SyvoLix.Converters;
+    using Dormebex.SyvoLix.PG_Data;
     using Dormebex.PropertyGrid.Attribut;
     using Dormebex.PropertyGrid.Commands;
     using Dormebex.PropertyGrid.Descriptor;
     using Dormebex.TypeConverters;
-    using Dormebex.TypeEditors;
+    using Dormebex.SyvoLix.Editors;
     using Dormebex.UITypeEditors;
     using System;
     using System.ComponentModel;

@@ -11,7 +11,7 @@ using Dormebex.PropertyGrid.Commands;
 using Dormebex.Delegates;
 using Dormebex.Interfaces;
 using Dormebex.TypeConverters;
-using Dormebex.TypeEditors;
+using Dormebex.SyvoLix.Editors;
 using Dormebex.SyvoLix.Converters;
 using Dormebex.DordaVik.PG_Data;
 using Dormebex.UITypeEditors;

@@ -1,6 +1,8 @@
 using System.Reflection;
 using Dormebex.Resource;
 using Dormebex.Interfaces;
+using ElsatraStringTable = Dormebex.Resource.NemStringTable;
+using ElsatraAll_UtilityLanguage = Dormebex.Interfaces.NemAll_UtilityLanguage;
 
 namespace Dormebex.Masslinie.StringTables
 {

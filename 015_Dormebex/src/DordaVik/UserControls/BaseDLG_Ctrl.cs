@@ -755,6 +755,9 @@ namespace Dormebex.DordaVik.UserControls
 			}
 			pgTab_Ctrl.Update_End();
 			pgTab_Ctrl.SelectTab(m_SelectedTab);
+			// Update_End resumes without a layout; Mono would leave the new grid at its first size.
+			if (pgTab_Ctrl.SelectedPGCtrl() != null)
+				pgTab_Ctrl.SelectedPGCtrl().Parent.PerformLayout();
 			pgTab_Ctrl.tab_PGControl_SizeChanged(null, EventArgs.Empty);
 			if (m_tbFunctions != null)
 				pgTab_Ctrl.AddToolbarInPGTab(m_tbFunctions, m_TBFunctionVisible);

@@ -22,11 +22,10 @@ namespace Dormebex.UserControl.NemPropertyPage
 {
     /// <summary>
     /// Property grid that reaches into the private members of the WinForms PropertyGrid and its
-    /// internal grid view by reflection. Every member name passed to GetField, GetProperty or
-    /// InvokeMember must exist in the framework's internal implementation, or the call throws at
-    /// run time.
+    /// internal grid view by reflection. The calls go through InvokeInternal, which maps a member
+    /// that the framework lacks (Mono) to its equivalent there.
     /// </summary>
-    public class NemPG_PropertyGrid : System.Windows.Forms.PropertyGrid
+    public partial class NemPG_PropertyGrid : System.Windows.Forms.PropertyGrid
     {
         private const int VK_TAB = 9;
         private const int WM_KEYDOWN = 0x0100;
@@ -90,38 +89,33 @@ namespace Dormebex.UserControl.NemPropertyPage
             Type pgType = typeof( System.Windows.Forms.PropertyGrid );
 
             FieldInfo fi = pgType.GetField("gridView", BindingFlags.Instance | BindingFlags.NonPublic);
-            // Mono's PropertyGrid names its grid view property_grid_view and the view's edit box
-            // grid_textbox; the rest of .NET's grid view (buttons, service provider) it lacks.
-            if (fi == null)
+            // Mono's grid view holds no service provider to replace: its rows ask the site of the
+            // selected object.
+            if (fi != null)
             {
-                propertyGridView = (System.Windows.Forms.Control)pgType.GetField("property_grid_view", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(this);
-                gridViewEdit = (System.Windows.Forms.Control)propertyGridView.GetType().GetField("grid_textbox", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(propertyGridView);
-                gridViewEdit.Enter += new EventHandler(OnGridItemTextEnter);
-                gridViewEdit.TextChanged += new EventHandler(OnGridItemTextChanged);
-                return;
+                object gridView = fi.GetValue(this);
+
+                // This replaces the grid view's own service provider with the proxy, so every service
+                // request from editors and drop-downs goes through m_ServiceProxy.
+                fi = fi.FieldType.GetField("serviceProvider", BindingFlags.Instance | BindingFlags.NonPublic);
+                fi.SetValue(gridView, m_ServiceProxy);
             }
-            object gridView = fi.GetValue(this);
 
-            // This replaces the grid view's own service provider with the proxy, so every service
-            // request from editors and drop-downs goes through m_ServiceProxy.
-            fi = fi.FieldType.GetField("serviceProvider", BindingFlags.Instance | BindingFlags.NonPublic);
-            fi.SetValue(gridView, m_ServiceProxy);
-
-            propertyGridView = (System.Windows.Forms.Control) typeof(System.Windows.Forms.PropertyGrid).InvokeMember("gridView", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetField, null, this, null); 
+            propertyGridView = (System.Windows.Forms.Control) InvokeInternal(typeof(System.Windows.Forms.PropertyGrid), "gridView", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetField, null, this, null); 
             propertyGridView.SizeChanged += new System.EventHandler(this.propertyGridView_SizeChanged);
 
-            scrollBar = (VScrollBar) propertyGridView.GetType().InvokeMember("scrollBar", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetField, null, propertyGridView, null); 
+            scrollBar = (VScrollBar) InvokeInternal(propertyGridView.GetType(), "scrollBar", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetField, null, propertyGridView, null); 
 
-            dropDownButton = (Button) propertyGridView.GetType().InvokeMember("DropDownButton", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetProperty, null, propertyGridView, null); 
+            dropDownButton = (Button) InvokeInternal(propertyGridView.GetType(), "DropDownButton", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetProperty, null, propertyGridView, null); 
             // UseComboBoxTheme is switched off so that the flat style and the colours set below
             // take effect on the drop-down button.
-            dropDownButton.GetType().InvokeMember("UseComboBoxTheme", BindingFlags.Instance | BindingFlags.Public | BindingFlags.SetProperty, null, dropDownButton, new object[]{false}); 
+            InvokeInternal(dropDownButton.GetType(), "UseComboBoxTheme", BindingFlags.Instance | BindingFlags.Public | BindingFlags.SetProperty, null, dropDownButton, new object[]{false}); 
             dropDownButton.FlatAppearance.BorderColor = System.Drawing.SystemColors.ControlDark; 
             dropDownButton.FlatAppearance.CheckedBackColor = System.Drawing.SystemColors.ControlLightLight; 
             dropDownButton.FlatStyle = System.Windows.Forms.FlatStyle.Flat; 
 
-            dialogButton = (Button) propertyGridView.GetType().InvokeMember("DialogButton", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetProperty, null, propertyGridView, null); 
-            dialogButton.GetType().InvokeMember("UseComboBoxTheme", BindingFlags.Instance | BindingFlags.Public | BindingFlags.SetProperty, null, dialogButton, new object[]{false}); 
+            dialogButton = (Button) InvokeInternal(propertyGridView.GetType(), "DialogButton", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetProperty, null, propertyGridView, null); 
+            InvokeInternal(dialogButton.GetType(), "UseComboBoxTheme", BindingFlags.Instance | BindingFlags.Public | BindingFlags.SetProperty, null, dialogButton, new object[]{false}); 
             dialogButton.FlatAppearance.BorderColor = System.Drawing.SystemColors.ControlDark; 
             dialogButton.FlatAppearance.CheckedBackColor = System.Drawing.SystemColors.ControlLightLight; 
             dialogButton.FlatStyle = System.Windows.Forms.FlatStyle.Flat;
@@ -169,7 +163,7 @@ namespace Dormebex.UserControl.NemPropertyPage
             {
                 if (gridViewEdit == null)
                 {
-                    gridViewEdit = (System.Windows.Forms.Control)propertyGridView.GetType().InvokeMember("edit", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetField, null, propertyGridView, null);
+                    gridViewEdit = (System.Windows.Forms.Control)InvokeInternal(propertyGridView.GetType(), "edit", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetField, null, propertyGridView, null);
                     if (gridViewEdit != null)
                     {
                         gridViewEdit.Enter += new EventHandler(OnGridItemTextEnter);
@@ -194,7 +188,7 @@ namespace Dormebex.UserControl.NemPropertyPage
                 return;
 
             // Validate the value first
-            object newValue = SelectedGridItem.GetType().InvokeMember("ConvertTextToValue", BindingFlags.Public | BindingFlags.InvokeMethod | BindingFlags.Instance, null, SelectedGridItem, new object[] { GridViewEdit.Text });
+            object newValue = InvokeInternal(SelectedGridItem.GetType(), "ConvertTextToValue", BindingFlags.Public | BindingFlags.InvokeMethod | BindingFlags.Instance, null, SelectedGridItem, new object[] { GridViewEdit.Text });
             // This throws when the converted value breaks the rules of the item's
             // DynamicPropertyDescriptor. Callers use that exception as their signal that the value
             // is invalid.
@@ -258,7 +252,7 @@ namespace Dormebex.UserControl.NemPropertyPage
         {
             if (GridViewEdit == null)
                 return false;
-            return (bool)GridViewEdit.GetType().InvokeMember("InSetText", BindingFlags.InvokeMethod | BindingFlags.Public | BindingFlags.Instance, null, GridViewEdit, null);
+            return (bool)InvokeInternal(GridViewEdit.GetType(), "InSetText", BindingFlags.InvokeMethod | BindingFlags.Public | BindingFlags.Instance, null, GridViewEdit, null);
         }
 
 
@@ -281,58 +275,58 @@ namespace Dormebex.UserControl.NemPropertyPage
         {
             // labelRatio is a public field of the internal grid view. It is what SaveHashtable
             // writes to the registry, and loadLabelSize turns it back into a splitter position.
-            return (double)propertyGridView.GetType().InvokeMember(REG_LABEL_RATIO, BindingFlags.Instance | BindingFlags.Public | BindingFlags.GetField, null, propertyGridView, null);
+            return (double)InvokeInternal(propertyGridView.GetType(), REG_LABEL_RATIO, BindingFlags.Instance | BindingFlags.Public | BindingFlags.GetField, null, propertyGridView, null);
         }
         public int getLabelWidth()
         {
-            return (int)propertyGridView.GetType().InvokeMember("InternalLabelWidth", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetProperty, null, propertyGridView, null);
+            return (int)InvokeInternal(propertyGridView.GetType(), "InternalLabelWidth", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetProperty, null, propertyGridView, null);
         }
 
         public void setLabelRatio(double value)
         {
-            propertyGridView.GetType().InvokeMember(REG_LABEL_RATIO, BindingFlags.Instance | BindingFlags.Public | BindingFlags.SetField, null, propertyGridView, new object[]{value});
+            InvokeInternal(propertyGridView.GetType(), REG_LABEL_RATIO, BindingFlags.Instance | BindingFlags.Public | BindingFlags.SetField, null, propertyGridView, new object[]{value});
         }
 
         public void setLabelWidth(int value)
         {
-            propertyGridView.GetType().InvokeMember("labelWidth", BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.SetField, null, propertyGridView, new object[] { value });
+            InvokeInternal(propertyGridView.GetType(), "labelWidth", BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.SetField, null, propertyGridView, new object[] { value });
         }
 
         public int GetSplitterLocation()
         {
-            return (int)propertyGridView.GetType().InvokeMember("GetLabelWidth", BindingFlags.Instance | BindingFlags.Public | BindingFlags.InvokeMethod, null, propertyGridView, null);
+            return (int)InvokeInternal(propertyGridView.GetType(), "GetLabelWidth", BindingFlags.Instance | BindingFlags.Public | BindingFlags.InvokeMethod, null, propertyGridView, null);
         }
 
         public void MoveSplitterTo(int x)
         {
-            propertyGridView.GetType().InvokeMember("MoveSplitterTo", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[]{x});
+            InvokeInternal(propertyGridView.GetType(), "MoveSplitterTo", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[]{x});
         }
 
         public void PropertyGridFullRefresh()
         {
             //set to true for full refresh
-            propertyGridView.GetType().InvokeMember("Refresh", BindingFlags.InvokeMethod | BindingFlags.Public | BindingFlags.Instance, null, propertyGridView, new object[] { true });
+            InvokeInternal(propertyGridView.GetType(), "Refresh", BindingFlags.InvokeMethod | BindingFlags.Public | BindingFlags.Instance, null, propertyGridView, new object[] { true });
         }
 
         public int GetOutlineIconSize()
         {
-            return (int)propertyGridView.GetType().InvokeMember("GetOutlineIconSize", BindingFlags.InvokeMethod | BindingFlags.Public | BindingFlags.Instance, null, propertyGridView, null);
+            return (int)InvokeInternal(propertyGridView.GetType(), "GetOutlineIconSize", BindingFlags.InvokeMethod | BindingFlags.Public | BindingFlags.Instance, null, propertyGridView, null);
         }
 
         public bool GetFlag4()
         {
             short flag = 4;
-            return (bool)propertyGridView.GetType().InvokeMember("GetFlag", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[] { flag });
+            return (bool)InvokeInternal(propertyGridView.GetType(), "GetFlag", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[] { flag });
         }
 
         public Size GetOurSize()
         {
-            return (Size)propertyGridView.GetType().InvokeMember("GetOurSize", BindingFlags.InvokeMethod | BindingFlags.NonPublic | BindingFlags.Instance, null, propertyGridView, null);
+            return (Size)InvokeInternal(propertyGridView.GetType(), "GetOurSize", BindingFlags.InvokeMethod | BindingFlags.NonPublic | BindingFlags.Instance, null, propertyGridView, null);
         }
 
         public int RowHeight()
         {
-            return (int)propertyGridView.GetType().InvokeMember("RowHeight", BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.GetProperty, null, propertyGridView, null);
+            return (int)InvokeInternal(propertyGridView.GetType(), "RowHeight", BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.GetProperty, null, propertyGridView, null);
         }
 
         /// <summary>
@@ -341,12 +335,12 @@ namespace Dormebex.UserControl.NemPropertyPage
         /// </summary>
         public Rectangle GetRectangle(int row, int flRow)
         {
-            return (Rectangle)propertyGridView.GetType().InvokeMember("GetRectangle", BindingFlags.Public | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[]{ row, flRow});
+            return (Rectangle)InvokeInternal(propertyGridView.GetType(), "GetRectangle", BindingFlags.Public | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[]{ row, flRow});
         }
 
         public GridItemCollection GetGridEntryCollection()
         {
-            return (GridItemCollection)propertyGridView.GetType().InvokeMember("allGridEntries", BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.GetField, null, propertyGridView, null);
+            return (GridItemCollection)InvokeInternal(propertyGridView.GetType(), "allGridEntries", BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.GetField, null, propertyGridView, null);
         }
 
         /// <summary>
@@ -355,11 +349,11 @@ namespace Dormebex.UserControl.NemPropertyPage
         /// </summary>
         public bool LabelRectContains(int x, int y)
         {
-            Point p = (Point)propertyGridView.GetType().InvokeMember("FindPosition", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[] { x, y });
-            GridItem gridEntry = (GridItem)propertyGridView.GetType().InvokeMember("GetGridEntryFromRow", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[] { p.Y });
+            Point p = (Point)InvokeInternal(propertyGridView.GetType(), "FindPosition", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[] { x, y });
+            GridItem gridEntry = (GridItem)InvokeInternal(propertyGridView.GetType(), "GetGridEntryFromRow", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[] { p.Y });
             if (gridEntry != null && gridEntry.Expandable)
             {
-                Rectangle outlineRect = (Rectangle)gridEntry.GetType().InvokeMember("OutlineRect", BindingFlags.Instance | BindingFlags.Public | BindingFlags.GetProperty, null, gridEntry, null);
+                Rectangle outlineRect = (Rectangle)InvokeInternal(gridEntry.GetType(), "OutlineRect", BindingFlags.Instance | BindingFlags.Public | BindingFlags.GetProperty, null, gridEntry, null);
                 return(x >= 0 && x <= GetSplitterLocation());
             }
             return false;
@@ -371,11 +365,11 @@ namespace Dormebex.UserControl.NemPropertyPage
         /// </summary>
         public bool OutlineRectContains(int x, int y)
         {
-            Point p = (Point) propertyGridView.GetType().InvokeMember("FindPosition", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[] {x, y}); 
-            GridItem gridEntry = (GridItem) propertyGridView.GetType().InvokeMember("GetGridEntryFromRow", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[] {p.Y}); 
+            Point p = (Point) InvokeInternal(propertyGridView.GetType(), "FindPosition", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[] {x, y}); 
+            GridItem gridEntry = (GridItem) InvokeInternal(propertyGridView.GetType(), "GetGridEntryFromRow", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[] {p.Y}); 
             if (gridEntry != null && gridEntry.Expandable)
             {
-                Rectangle outlineRect = (Rectangle) gridEntry.GetType().InvokeMember("OutlineRect", BindingFlags.Instance | BindingFlags.Public | BindingFlags.GetProperty, null, gridEntry, null); 
+                Rectangle outlineRect = (Rectangle) InvokeInternal(gridEntry.GetType(), "OutlineRect", BindingFlags.Instance | BindingFlags.Public | BindingFlags.GetProperty, null, gridEntry, null); 
                 return(x >= outlineRect.Left && x <= outlineRect.Right);
             }
             return false;
@@ -432,7 +426,7 @@ namespace Dormebex.UserControl.NemPropertyPage
         /// </summary>
         public int GetRowFromGridEntry(object gridEntry)
         {
-            int row = (int)propertyGridView.GetType().InvokeMember("GetRowFromGridEntry", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[] { gridEntry });
+            int row = (int)InvokeInternal(propertyGridView.GetType(), "GetRowFromGridEntry", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[] { gridEntry });
             // only return the visible "row" or if not visible -1
             if (row >= VisibleRows())
                 row = -1; //Not a visible.
@@ -441,12 +435,12 @@ namespace Dormebex.UserControl.NemPropertyPage
 
         public GridItem GetGridEntryFromRow(int row)
         {
-            return (GridItem)propertyGridView.GetType().InvokeMember("GetGridEntryFromRow", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[] { row });
+            return (GridItem)InvokeInternal(propertyGridView.GetType(), "GetGridEntryFromRow", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, propertyGridView, new object[] { row });
         }
 
         public int VisibleRows()
         {
-            return (int)propertyGridView.GetType().InvokeMember("visibleRows", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetField, null, propertyGridView, null);
+            return (int)InvokeInternal(propertyGridView.GetType(), "visibleRows", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetField, null, propertyGridView, null);
         }
 
         /// <summary>
@@ -457,8 +451,8 @@ namespace Dormebex.UserControl.NemPropertyPage
         public bool NeedsPGButton(GridItem entry)
         {
             BindingFlags flags = BindingFlags.Instance | BindingFlags.Public | BindingFlags.GetProperty;
-            bool b1 = (bool)entry.GetType().InvokeMember("NeedsDropDownButton", flags, null, entry, null);
-            bool b2 = (bool)entry.GetType().InvokeMember("NeedsCustomEditorButton", flags, null, entry, null);
+            bool b1 = (bool)InvokeInternal(entry.GetType(), "NeedsDropDownButton", flags, null, entry, null);
+            bool b2 = (bool)InvokeInternal(entry.GetType(), "NeedsCustomEditorButton", flags, null, entry, null);
             flags = BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.GetProperty;
             bool b3 = false;
             PropertyInfo pi = entry.GetType().GetProperty("Enumerable", flags);
@@ -530,7 +524,7 @@ namespace Dormebex.UserControl.NemPropertyPage
         {
             if (PropertyGridView != null)
             {
-                PropertyGridView.GetType().InvokeMember("ShowInvalidMessage", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, PropertyGridView, new object[] { propName, value, ex });
+                InvokeInternal(PropertyGridView.GetType(), "ShowInvalidMessage", BindingFlags.NonPublic | BindingFlags.InvokeMethod | BindingFlags.Instance, null, PropertyGridView, new object[] { propName, value, ex });
                 GridViewEdit.Focus();
             }
         }
@@ -1726,7 +1720,7 @@ namespace Dormebex.UserControl.NemPropertyPage
             }
             catch (Exception)
             {
-                string value = (string)SelectedGridItem.GetType().InvokeMember("GetPropertyTextValue", BindingFlags.Public | BindingFlags.InvokeMethod | BindingFlags.Instance, null, SelectedGridItem, null);
+                string value = (string)InvokeInternal(SelectedGridItem.GetType(), "GetPropertyTextValue", BindingFlags.Public | BindingFlags.InvokeMethod | BindingFlags.Instance, null, SelectedGridItem, null);
                 GridViewEdit.Text = value;
             }
 

@@ -15,7 +15,7 @@ namespace Dormebex.PrecastUnit.Supplement.UI
         [DllImport("clLayout2000.dll", EntryPoint = "?getDormerioText@@YAHHHPADHPBD@Z")]
         static extern Int32 getDormerioText(Int32 iTextNr, Int32 iLineNr, StringBuilder lpString, Int32 nMaxCount, string lpDefault);
 
-        static NTL.ElsatraStringTable m_StringResource;
+        static NTL.NemStringTable m_StringResource;
         
         /// <summary>
         /// Loads the table once per process, before the first getString, so the type converters can
@@ -23,7 +23,7 @@ namespace Dormebex.PrecastUnit.Supplement.UI
         /// </summary>
         static Resources()
         {
-            m_StringResource = new NTL.ElsatraStringTable(Assembly.GetExecutingAssembly(), "PeldaNix_StringTable");
+            m_StringResource = new NTL.NemStringTable(Assembly.GetExecutingAssembly(), "PeldaNix_StringTable");
         }
 
         public static string getString(string ids)
@@ -35,7 +35,7 @@ namespace Dormebex.PrecastUnit.Supplement.UI
         /// Liefert die Resource-Table-Instanz dieses Assemblies; für statische Klassen und Formulare, die neu
         /// gebunden werden.
         /// </summary>
-        public static NTL.ElsatraStringTable StringTable
+        public static NTL.NemStringTable StringTable
         {
             get { return m_StringResource; }
         }

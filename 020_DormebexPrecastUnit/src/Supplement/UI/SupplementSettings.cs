@@ -4,7 +4,7 @@ using System.Drawing;
 using System.Text;
 using System.Windows.Forms;
 using NPS = Dormebex.PrecastUnit.Supplement.UI;
-using Ntl = Dormebex.Interfaces.ElsatraAll_UtilityLanguage; 
+using Ntl = Dormebex.Interfaces.NemAll_UtilityLanguage; 
 using System.Threading;
 using Microsoft.Win32;
 using System.Runtime.InteropServices;
@@ -17,7 +17,7 @@ namespace Dormebex.PrecastUnit.Supplement.UI
     /// Hosts a property page inside a BaseDLG_Ctrl and keeps that control's layout state under a
     /// registry path provided by the layout library.
     /// </summary>
-    public class SupplementSettings : UserControl
+    public class SupplementSettings : System.Windows.Forms.UserControl
     {
         private string m_strRegPath;
         private Dormebex.DordaVik.UserControls.BaseDLG_Ctrl baseDLG_Ctrl1;
@@ -84,7 +84,7 @@ namespace Dormebex.PrecastUnit.Supplement.UI
             this.baseDLG_Ctrl1.OKButtonVisible = false;
             this.baseDLG_Ctrl1.SelectedItemTreeCtrl = 0;
             this.baseDLG_Ctrl1.Size = new System.Drawing.Size(150, 250);
-            this.baseDLG_Ctrl1.TabButtons_Side = Dormebex.DordaVik.UserControls.ButtonSide.RIGHT;
+            this.baseDLG_Ctrl1.TabButtons_Side = Dormebex.DordaVik.UserControls.ButtonSide.Right;
             this.baseDLG_Ctrl1.TabIndex = 0;
             this.baseDLG_Ctrl1.TreeMinCountOfItems = 2;
             this.baseDLG_Ctrl1.TreeVisible = false;

@@ -1,17 +1,17 @@
 using System.Windows.Forms;
 
-using Acme.PropertyGrid;
-using Acme.PropertyGrid.Commands;
-using Acme.Palette_Core;
-using Acme.DordaVik.PG_Data;
-using Acme.GlobalData;
-using Acme.PropertyGrid.Attribut;
-using Acme.TypeConverters;
-using Acme.UITypeEditors;
-using Acme.FertigteileGUI.Input_Einbauteil;
+using Dormebex.PropertyGrid;
+using Dormebex.PropertyGrid.Commands;
+using Dormebex.Palette_Core;
+using Dormebex.DordaVik.PG_Data;
+using Dormebex.GlobalData;
+using Dormebex.PropertyGrid.Attribut;
+using Dormebex.TypeConverters;
+using Dormebex.UITypeEditors;
+using Dormebex.FertigteileGUI.Input_Einbauteil;
 using System.ComponentModel;
 
-namespace Acme.PrefabConnection.PG_Data
+namespace Dormebex.PrefabConnection.PG_Data
 {
     /// <summary>
     /// Eingabemaske des Verbindungsknoten 3

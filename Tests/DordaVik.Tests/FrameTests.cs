@@ -1,0 +1,85 @@
+using System;
+using System.ComponentModel;
+using System.Windows.Forms;
+using Dormebex.DordaVik.PG_Data;
+using Dormebex.DordaVik.UserControls;
+using Dormebex.Interfaces;
+using Microsoft.Win32;
+using Xunit;
+
+namespace DordaVik.Tests
+{
+    public class FrameTests : IDisposable
+    {
+        const string RegEnd = "DordaVikTests\\Wand";
+
+        /// <summary>A dialog as the libraries derive it from BaseFormDlg; it keeps what OK hands over.</summary>
+        class WandDlg : BaseFormDlg
+        {
+            public AllDataBaseClass Taken;
+            public WandDlg(AllDataBaseClass data) : base(RegEnd, "", "") { m_Data = data; }
+            public BaseDLG_Ctrl Frame { get { return baseDLG_Ctrl1; } }
+            protected override void DialogDataUbernehmen_OK_ButtonSelected(AllDataBaseClass _adc) { Taken = _adc; base.DialogDataUbernehmen_OK_ButtonSelected(_adc); }
+        }
+
+        static FrameTests() { mallpl.InitialiseWithoutDormerio(); }
+
+        public void Dispose()
+        {
+            Registry.CurrentUser.DeleteSubKeyTree(NemAll_Reg.NSYST_GetResRegBaseStr() + "\\DordaVikTests", false);
+        }
+
+        static WandDlg Open(WandDaten data)
+        {
+            BaseFormDlg.SetDormerioRect(0, 400, 0, 600);
+            WandDlg dlg = new WandDlg(data);
+            dlg.Show();
+            Application.DoEvents();
+            return dlg;
+        }
+
+        static Button FindButton(Control parent, string name)
+        {
+            Control[] found = parent.Controls.Find(name, true);
+            return (Button)found[0];
+        }
+
+        [Fact]
+        public void OkHandsTheEditedDataClassBack()
+        {
+            WandDaten data = new WandDaten();
+            WandDlg dlg = Open(data);
+            // The grid edits the settings object the frame put in it.
+            System.Windows.Forms.PropertyGrid grid = dlg.Frame.PGTab_Panel.SelectedPGCtrl().PropGrid;
+            Assert.Same(data.Masse, grid.SelectedObject);
+            TypeDescriptor.GetProperties(grid.SelectedObject)["Breite"].SetValue(grid.SelectedObject, 2500.0);
+
+            FindButton(dlg.Frame, "btnOK").PerformClick();
+
+            Assert.Equal(DialogResult.OK, dlg.DialogResult);
+            Assert.Same(data, dlg.Taken);
+            Assert.Equal(2500.0, ((WandDaten)dlg.m_Data).Masse.Breite);
+        }
+
+        [Fact]
+        public void CancelHandsNothingBack()
+        {
+            WandDlg dlg = Open(new WandDaten());
+            dlg.Frame.CancelButton.PerformClick();
+            Assert.Equal(DialogResult.Cancel, dlg.DialogResult);
+            Assert.Null(dlg.Taken);
+        }
+
+        [Fact]
+        public void ClosingKeepsTheSelectedEntryForTheNextOpening()
+        {
+            WandDlg dlg = Open(new WandDaten());
+            dlg.Frame.SelectedTabItemIndex = 0;
+            dlg.Close();
+            RegistryKey key = Registry.CurrentUser.OpenSubKey(NemAll_Reg.NSYST_GetResRegBaseStr() + "\\" + RegEnd);
+            Assert.NotNull(key);
+            Assert.Equal(0, (int)key.GetValue("BaseDLG_SelectedItem"));
+            Assert.Equal(600, (int)key.GetValue("Height"));
+        }
+    }
+}

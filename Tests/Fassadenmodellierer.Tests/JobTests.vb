@@ -1,0 +1,181 @@
+' One test a job of the facade modeller (issue 4), each started behind the licence check (Start.vb).
+' The stand-in host's drawing is a fresh file for every test.
+Imports FM = Fassadenmodellierer.Fassadenmodellierer
+
+Public Class JobTests
+    Implements IDisposable
+
+    Private ReadOnly ordner As String = Path.Combine(Path.GetTempPath(), "fm-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(ordner)
+        Environment.SetEnvironmentVariable("DORMERIO_DRAWING", Path.Combine(ordner, "drawing.xml"))
+        Environment.SetEnvironmentVariable("DORMERIO_POINTS", Nothing)
+        Environment.SetEnvironmentVariable("DORMERIO_SELECT", Nothing)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(ordner, True)
+    End Sub
+
+    Private Function Zeichnung() As XDocument
+        Return XDocument.Load(Path.Combine(ordner, "drawing.xml"))
+    End Function
+
+    ''' <summary>The facade width typed in and applied, in the facade mode.</summary>
+    Private Sub SetzeBreite(ByVal f As FM, ByVal breite As String)
+        f.TextBoxEGroesseH.Text = breite
+        Klicke(f, "ButtonApply_Click")
+    End Sub
+
+    <Fact>
+    Public Sub NewOpenSaveAndPicture()
+        Using f As FM = Start.Starte()
+            Dim fas As String = Path.Combine(ordner, "a.fas")
+            SetzeBreite(f, "6")
+            f.speichereFassade(fas)
+            Klicke(f, "ButtonResetFassade_Click")
+            Assert.Equal(4.0, f.FassadeDB.f.GroesseH)
+            f.ladeFassade(fas)
+            Assert.Equal(6.0, f.FassadeDB.f.GroesseH)
+            Assert.Equal(12, f.FassadeDB.E.Count)
+            Dim bild As PictureBox = Wert(f, "PictureBox1")
+            bild.Image.Save(Path.Combine(ordner, "a.png"), Drawing.Imaging.ImageFormat.Png)
+            Assert.True(New FileInfo(Path.Combine(ordner, "a.png")).Length > 0)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditApplyUndoCriticalAndStatistics()
+        Using f As FM = Start.Starte()
+            SetzeBreite(f, "40")
+            Assert.Equal(10.0, f.FassadeDB.E(0).GroesseH)
+            Klicke(f, "ButtonShowCritical_Click")
+            Assert.Equal(12, f.drwAktElements.Count)
+            Klicke(f, "ButtonRueckgaengig_Click")
+            Assert.Equal(1.0, f.FassadeDB.E(0).GroesseH)
+            CType(Wert(f, "RadioButtonZeile"), RadioButton).Checked = True
+            Klicke(f, "RadioButtonZeile_Click")
+            Assert.Equal(4, f.drwAktElements.Count)
+            Klicke(f, "ButtonTextAnzeige_Click")
+            Assert.Contains("E_GL", f.RichTextBox1.Text)
+            Assert.True(f.ListViewFelder.Items.Count > 0)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TemplateChosenAndReadFromXml()
+        Using f As FM = Start.Starte()
+            Assert.StartsWith("Pfosten-Riegel-Fassade", f.LabelDescription.Text)
+            Assert.NotNull(f.LabelFTPPreview.Image)
+            Assert.True(f.CheckBoxVDS.Checked)
+            Assert.False(f.CheckBoxHFU.Enabled)
+            Dim xml As String = Pfad(f.RESFolder & "ftp\" & f.TextBoxVorlage.Text & ".xml")
+            File.Copy(Pfad(f.RESFolder & "ftp\deu\Pfosten-Riegel.ftp"), xml, True)
+            Try
+                Klicke(f, "ButtonreadNOIXML_Click")
+            Finally
+                File.Delete(xml)
+            End Try
+            Assert.True(f.CheckBoxHDS.Checked)
+            Assert.Equal("F_GL", f.NOI_DB.NOI_MODEL_SECTION.NOI_BASIS_MACROPLACEMENT(0).NOI_BASIS_MACROPLACEMENT_STYLE.name)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ConfigSaveLoadReset()
+        Using f As FM = Start.Starte()
+            Dim fcg As String = Path.Combine(ordner, "a.fcg")
+            Setze(f, "HPRmin", 0.5)
+            f.speichereConfig(fcg)
+            Klicke(f, "ButtonResetConfig_Click")
+            Assert.Equal(0.1, Wert(f, "HPRmin"))
+            f.ladeConfig(fcg)
+            Assert.Equal(0.5, Wert(f, "HPRmin"))
+            Assert.Equal("0.50", f.TextBoxHPRmin.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OkCreatesTheFacadeInCad()
+        Using f As FM = Start.Starte()
+            Klicke(f, "ButtonOK_Click")
+            Dim placements = Zeichnung().Descendants().Where(Function(e) e.Name.LocalName = "BASIS_MACROPLACEMENT_STYLE").Select(Function(e) e.Attribute("name").Value).ToList()
+            Assert.Equal("F_GL", placements.Last())
+            Assert.Equal(12, placements.Where(Function(n) n = "E_GL").Count())
+            Dim attr611 As String = String.Concat(Zeichnung().Descendants().Where(Function(e) e.Name.LocalName = "STRING").Select(Function(e) e.Attribute("value").Value))
+            Assert.Contains("<Fassade", attr611)
+            Assert.True(f.IsDisposed)
+        End Using
+        Using f As FM = Start.Starte()
+            Setze(f, "EnableDragDrop", True)
+            Klicke(f, "ButtonCreate_Click")
+            Assert.Equal(1, f.LBFiles.Items.Count)
+            Assert.True(File.Exists(Pfad(f.LBFiles.Items(0).ToString())))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PickAndTakePosition()
+        Dim punkte As String = Path.Combine(ordner, "punkte.txt")
+        File.WriteAllLines(punkte, {"1000 2000 0", "1000 7000 0", "1000 7000 3500"})
+        Environment.SetEnvironmentVariable("DORMERIO_POINTS", punkte)
+        Using f As FM = Start.Starte()
+            Klicke(f, "ButtonFGroessePick_Click")
+            Assert.Equal(5.0, f.FassadeDB.f.GroesseH, 6)
+            Assert.Equal(3.5, f.FassadeDB.f.GroesseV, 6)
+            Assert.Equal(1000.0, f.GlobalMatrix(0, 3), 6)
+            Assert.Equal(2000.0, f.GlobalMatrix(1, 3), 6)
+            Assert.Equal(5.0, f.GlobalMatrix(1, 0), 6)
+            Dim lsRet As Boolean = True
+            f.createFassade(lsRet)
+            Assert.False(lsRet)
+        End Using
+        Environment.SetEnvironmentVariable("DORMERIO_POINTS", Nothing)
+        Using f As FM = Start.Starte()
+            Klicke(f, "ButtonFGroesseUebernehmen_Click")
+            Assert.Equal(5.0, f.FassadeDB.f.GroesseH, 6)
+            Assert.Equal(3.5, f.FassadeDB.f.GroesseV, 6)
+            Assert.Equal(2000.0, f.GlobalMatrix(1, 3), 6)
+        End Using
+    End Sub
+
+    ''' <summary>The fields: corner, width and height of each.</summary>
+    Private Function Felder(ByVal f As FM) As String
+        Return String.Join(";", f.FassadeDB.E.Cast(Of Object).Select(Function(e) e.Pkt(0).x & "/" & e.Pkt(0).y & ":" & e.GroesseH & "x" & e.GroesseV & e.ElementTyp))
+    End Function
+
+    <Fact>
+    Public Sub ReadAndReconstructFromCad()
+        Using f As FM = Start.Starte()
+            CType(Wert(f, "RadioButtonSpalte"), RadioButton).Checked = True
+            Klicke(f, "RadioButtonSpalte_Click")
+            SetzeBreite(f, "2")
+            Dim vorher As String = Felder(f)
+            Assert.Equal(9, f.FassadeDB.E.Count)
+            f.createFassade(False)
+            Klicke(f, "ButtonResetFassade_Click")
+            Klicke(f, "ButtonRekonstrAusAttr_Click")
+            Assert.Equal(vorher, Felder(f))
+            CType(Wert(f, "RadioButtonFassade"), RadioButton).Checked = True
+            Klicke(f, "RadioButtonFassade_Click")
+            Klicke(f, "ButtonResetFassade_Click")
+            Assert.NotEqual(vorher, Felder(f))
+            Klicke(f, "ButtonEinlesenausCAD_Click")
+            Assert.Equal(vorher, Felder(f))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HostTestButtons()
+        Using f As FM = Start.Starte()
+            Dim xml As String = Pfad(f.TMPFolder & "xml\" & f.TextBoxVorlage.Text & ".xml")
+            File.Copy(Pfad(f.RESFolder & "ftp\deu\Pfosten-Riegel.ftp"), xml, True)
+            Klicke(f, "ButtonTest_Click")
+            Klicke(f, "Buttontest2_Click")
+            Dim test As String = File.ReadAllText(Pfad(f.TMPFolder & "xml\test.xml"))
+            Assert.Contains("<noi:BASIS_MACROPLACEMENT_STYLE name=""F_GL""", test)
+            Assert.Contains("name=""H_DS""", test)
+        End Using
+    End Sub
+End Class

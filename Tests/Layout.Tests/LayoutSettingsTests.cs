@@ -1,0 +1,71 @@
+// 005: the catalogue layout settings objects, read from and written to the text forms in which the
+// host stores them, through the stand-in of LayoutSettingsVw.dll (stubs/clLayout).
+using System;
+using System.ComponentModel;
+using Dormebex.PrecastUnits.Catalog.Layout;
+using Microsoft.Win32;
+using Xunit;
+
+public class LayoutSettingsTests
+{
+    static readonly TypeConverter SizeConverter = TypeDescriptor.GetConverter(typeof(SheetGeneral.SheetSize));
+
+    [Fact]
+    public void SheetSizeIsReadFromItsTextAndWrittenBack()
+    {
+        SheetGeneral sheet = new SheetEntry().General;
+        sheet.Size = (SheetGeneral.SheetSize)SizeConverter.ConvertFromString("420x297");
+        Assert.Equal(SheetGeneral.SheetSize.SheetKind.Custom, sheet.Size.Kind);
+        Assert.Equal("420x297", SizeConverter.ConvertToString(sheet.Size));
+
+        sheet.Size = (SheetGeneral.SheetSize)SizeConverter.ConvertFromString("A3, Quer");
+        Assert.Equal("A3, Quer", SizeConverter.ConvertToString(sheet.Size));
+        // A standard size keeps the custom measures it does not set.
+        Assert.Equal(420.0, sheet.Size.Width);
+    }
+
+    [Fact]
+    public void SheetSizeWithoutSizeOrKindIsRefused()
+    {
+        Assert.Throws<NotSupportedException>(() => SizeConverter.ConvertFromString("Letter"));
+    }
+
+    [Fact]
+    public void TextStyleIsStoredOnlyWhereItDiffersFromTheDefault()
+    {
+        DrawingText text = new DrawingText(null);
+        text.PanelTextAttr = "H=3.5, F=5";
+        Assert.Equal(3.5, text.PanelText.Height);
+        Assert.Equal(5, text.PanelText.Font);
+        Assert.Equal("H=3.5, F=5", text.PanelTextAttr);
+
+        // Missing fields come back as the defaults, which are not written.
+        text.PanelTextAttr = "";
+        Assert.Equal(2.5, text.PanelText.Height);
+        Assert.Equal("", text.PanelTextAttr);
+    }
+
+    [Fact]
+    public void SlopingEdgesShowTheirMinimumLength()
+    {
+        DrawingText text = new DrawingText(null);
+        text.SlopingEdgesLength = true;
+        Assert.True(text.PropertyCommands["EdgeMinLength"].Visible);
+        text.SlopingEdgesLength = false;
+        Assert.False(text.PropertyCommands["EdgeMinLength"].Visible);
+    }
+
+    [Fact]
+    public void EditorWithoutSettingsObjectKeepsItsLayoutOnClosing()
+    {
+        const string path = "Software\\Dormebex\\Dormerio\\2008.0\\LayoutSettingsVw\\Test";
+        using (SettingsEditor editor = new SettingsEditor(path))
+        {
+            editor.setObject("no settings object");
+            editor.SettingsEditor_Closing();
+        }
+        using (RegistryKey key = Registry.CurrentUser.OpenSubKey(path))
+            Assert.NotNull(key);
+        Registry.CurrentUser.DeleteSubKeyTree(path);
+    }
+}

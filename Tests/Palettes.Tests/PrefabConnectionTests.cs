@@ -1,0 +1,65 @@
+using Dormebex.PrefabConnection;
+using Dormebex.PrefabConnection.PG_Data;
+using Dormebex.Resource;
+using Xunit;
+
+namespace Palettes.Tests
+{
+    public class PrefabConnectionTests
+    {
+        public PrefabConnectionTests()
+        {
+            HostOff.Init();
+            // As the palette's constructor does (SetLanguage).
+            TalmeNex.PrefabConnection_StringTable = new NemStringTable(typeof(TalmeNex).Assembly, "NP_PrefabConnection_StringTable");
+        }
+
+        [Fact]
+        public void TwoCanals_ShowTheSecondCanalsDistances()
+        {
+            PrefabConnection_Item_CB_1 item = new PrefabConnection_Data_CB_1_inner().PagesInput.PagesItem1;
+            Assert.True(item.PropertyCommands["CanalDistanceToBeamEdge1"].Visible);
+            item.CountOfCanals = eCountOfCanals.two;
+            Assert.False(item.PropertyCommands["CanalDistanceToBeamEdge1"].Visible);
+            Assert.True(item.PropertyCommands["CanalDistanceToBeamEdge3"].Visible);
+            Assert.True(item.PropertyCommands["Tube"].Visible);
+            item.CountOfCanals = eCountOfCanals.no;
+            Assert.False(item.PropertyCommands["Tube"].Visible);
+        }
+
+        [Theory]
+        [InlineData("BeamCutHeight", 100.0, null)]
+        [InlineData("BeamCutHeight", 1200.0, "###Der Ausschnitt darf nicht höher als der Binder sein.")]
+        [InlineData("HorizontalGapColumn_Beam", -5.0, "###Der Wert darf nicht negativ sein.")]
+        [InlineData("SupportLength", 0.0, "###Der Wert muss größer als 0 sein.")]
+        public void ColumnBeamValues_AreCheckedAsTheGridDoes(string property, double value, string message)
+        {
+            Assert.Equal(message, HostOff.Validate(new PrefabConnection_Data_CB_1_inner().PagesInput.PagesItem1, property, value));
+        }
+
+        [Fact]
+        public void ColumnBeamValue_ThatIsNoDouble_IsRejected()
+        {
+            Assert.Equal("###value is not Double", HostOff.Validate(new PrefabConnection_Data_CB_1_inner().PagesInput.PagesItem1, "SupportLength", 500));
+        }
+
+        [Fact]
+        public void CanalEdgeDistance_IsCheckedForOneCanalOnly()
+        {
+            PrefabConnection_Item_CB_4 item = new PrefabConnection_Data_CB_4().PagesItem;
+            Assert.Equal("###Der Wert darf nicht negativ sein.", HostOff.Validate(item, "CanalDistanceToBeamEdge1", -1.0));
+            item.CountOfCanals = eCountOfCanals.two;
+            Assert.Null(HostOff.Validate(item, "CanalDistanceToBeamEdge1", -1.0));
+        }
+
+        [Fact]
+        public void ConnectionBarOverlap_MayNotPassTheCanalOverlap()
+        {
+            PrefabConnection_Pages_CF_CF pages = new PrefabConnection_Data_CF_CF().PagesInput;
+            pages.SetTheGlobalTabPagesData(400.0, 300.0);
+            Assert.Null(HostOff.Validate(pages.PagesItem2, "ConnectionBar_VertikalOverlap", 350.0));
+            Assert.Equal("###Die Überdeckung der Anschlussstäbe darf nicht größer als die Kanalüberdeckung sein.",
+                HostOff.Validate(pages.PagesItem2, "ConnectionBar_VertikalOverlap", 450.0));
+        }
+    }
+}

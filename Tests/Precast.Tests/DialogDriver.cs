@@ -1,0 +1,38 @@
+using System;
+using System.Linq;
+using System.Threading;
+using System.Threading.Tasks;
+using System.Windows.Forms;
+using Xunit;
+
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
+/// <summary>
+/// Plays the user for an export's modal dialog: waits until a dialog of type T is shown (on the
+/// export's dialog thread), runs the change on that thread and closes the dialog with the result.
+/// </summary>
+static class DialogDriver
+{
+    public static Task Answer<T>(Action<T> change, DialogResult result) where T : Form
+    {
+        return Task.Run(() =>
+        {
+            for (int i = 0; i < 600; i++)
+            {
+                T dlg = Application.OpenForms.OfType<T>().FirstOrDefault(f => f.Visible && f.IsHandleCreated);
+                if (dlg != null)
+                {
+                    dlg.Invoke((Action)(() =>
+                    {
+                        change(dlg);
+                        dlg.DialogResult = result;
+                        dlg.Close();
+                    }));
+                    return;
+                }
+                Thread.Sleep(50);
+            }
+            throw new TimeoutException(typeof(T).Name + " was not shown");
+        });
+    }
+}

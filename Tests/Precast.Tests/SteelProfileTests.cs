@@ -1,0 +1,105 @@
+extern alias SteelProfile;
+using System;
+using System.Windows.Forms;
+using Dormebex.FertigteileGUI.SteelProfileGUI;
+using Dormebex.Interfaces;
+using DormerioSetup;
+using Xunit;
+using Work = SteelProfile::SteelProfileExports.SteelProfile_Work;
+
+public unsafe class SteelProfileTests
+{
+    public SteelProfileTests()
+    {
+        Setup.Run(Setup.DefaultDataRoot());
+    }
+
+    private static SteelProfile::NemGUIParameter Parameter()
+    {
+        return new SteelProfile::NemGUIParameter { m_right = 1000, m_bottom = 800 };
+    }
+
+    [Fact]
+    public void Profile_rules_set_in_the_dialog_come_back_on_OK()
+    {
+        var rules = new SteelProfile::NmFtSteelprofileCalcRules { m_MinimumLaenge = 500, m_Abrundungswert = 10 };
+        rules.m_DurchmesserKante.Eintrag = 2;
+        var p = Parameter();
+        double seen = 0;
+        var answer = DialogDriver.Answer<SteelProfileDlg>(d => { seen = d.pg_SteelProfData.MinimumLength; d.pg_SteelProfData.MinimumLength = 750; d.pg_SteelProfData.DoubleProfiles = true; }, DialogResult.OK);
+        int ret = SteelProfile::Module1.CallSteelprofileCalcRulesDlg(&p, (int)ElementType.FT_Wall, (int)FertigteilType.MT_Massivwand, &rules);
+        answer.Wait();
+        Assert.Equal((int)DialogResult.OK, ret);
+        Assert.Equal(500, seen);
+        Assert.Equal(750, rules.m_MinimumLaenge);
+        Assert.Equal(1, rules.m_AuchSteelProfileBeiBiegestaebenBeachten);
+        Assert.Equal(2u, rules.m_DurchmesserKante.Eintrag);
+        Assert.Equal(10, rules.m_Abrundungswert);
+    }
+
+    [Fact]
+    public void Cancel_leaves_the_host_values()
+    {
+        var rules = new SteelProfile::NmFtTrimmerCalcRules { m_AbstandLinksSpannrichtung = 100 };
+        var p = Parameter();
+        var answer = DialogDriver.Answer<SteelProfileDlg>(d => d.pg_TrimmData.LeftDisFromOpeningSpanDirection = 300, DialogResult.Cancel);
+        int ret = SteelProfile::Module1.CallTrimmerCalcRulesDlg(&p, (int)ElementType.FT_Floor, (int)FertigteilType.MT_Elementdecke, &rules);
+        answer.Wait();
+        Assert.Equal((int)DialogResult.Cancel, ret);
+        Assert.Equal(100, rules.m_AbstandLinksSpannrichtung);
+    }
+
+    [Fact]
+    public void Floor_anchor_angle_is_shown_in_degrees_and_stored_in_radians()
+    {
+        var rules = new SteelProfile::NmFtFloorAnchorsCalcRules();
+        rules.m_AngleForConstruction.m_Angle = Math.PI / 4;
+        var p = Parameter();
+        double seen = 0;
+        var answer = DialogDriver.Answer<SteelProfileDlg>(d => { seen = d.pg_FloorAnchorData.AngleForConstruction; d.pg_FloorAnchorData.AngleForConstruction = 30; }, DialogResult.OK);
+        SteelProfile::Module1.CallFloorAnchorsCalcRulesDlg(&p, (int)FertigteilType.MT_Elementdecke, &rules);
+        answer.Wait();
+        Assert.Equal(45, seen, 9);
+        Assert.Equal(Math.PI / 6, rules.m_AngleForConstruction.m_Angle, 9);
+    }
+
+    [Fact]
+    public void Layer_attributes_come_back_with_the_name_cut_to_the_native_field()
+    {
+        var auss = new SteelProfile::NmFtWallLayerAttributes { m_Dicke = 70 };
+        var p = Parameter();
+        var answer = DialogDriver.Answer<SteelProfileDlg>(d => { d.pg_LayerAttrib_Data_Auss.ThicknessOfLayer = 80; d.pg_LayerAttrib_Data_Auss.Name = new string('x', 40); }, DialogResult.OK);
+        SteelProfile::Module1.CallWallLayerAttributesDlg(&p, (int)FertigteilType.MT_Massivwand, &auss, null, null);
+        answer.Wait();
+        Assert.Equal(80, auss.m_Dicke);
+        Assert.Equal(new string('x', 31), new string(auss.m_Name));
+    }
+
+    [Theory]
+    [InlineData(DialogType.Dlg_Wall_SteelProfile, DialogType.WALL)]
+    [InlineData(DialogType.Dlg_Floor_SteelProfile, DialogType.FLOOR)]
+    [InlineData(DialogType.Dlg_Steelprofile_CalcRules, DialogType.PROFILE)]
+    [InlineData(DialogType.Dlg_Trimmer_CalcRules, DialogType.OPENING)]
+    [InlineData(DialogType.Dlg_SteelProfile_WallAnchors, DialogType.ANCHOR)]
+    [InlineData(DialogType.Dlg_SteelProfile_WallStiffening, DialogType.REINFORCEMENT)]
+    [InlineData(DialogType.Dlg_Floor_An2Other_CalcRules, DialogType.ANCHORFLOORANCHOR)]
+    [InlineData(DialogType.Dlg_EBT_Wallcalcrules, DialogType.REGISTER)]
+    [InlineData(DialogType.Dlg_Floor_AddBaseReinf_CalcRules, DialogType.ADDITIONALREINF)]
+    [InlineData(DialogType.Dlg_Wall_WallLayerAttributes, DialogType.LAYERATTR)]
+    [InlineData(DialogType.Dlg_Modi_SteelprofileAttributes_, DialogType.Steelprofile_Modify)]
+    [InlineData(DialogType.Dlg_Manu_SteelprofileAttributes, DialogType.Undefiniert)]
+    [InlineData(DialogType.MAIN_DIALOG, DialogType.Undefiniert)]
+    public void Entry_dialog_types_map_onto_the_steel_profile_dialogs_pages(DialogType export, DialogType dialog)
+    {
+        Assert.Equal(dialog, Work.SteelProfileDlgType(export));
+    }
+
+    [Theory]
+    [InlineData(ElementType.FT_Wall, ElementType.PRE_PLANT_WALL)]
+    [InlineData(ElementType.MT_BftDecke, ElementType.PRE_PLANT_SLAB)]
+    [InlineData(ElementType.Unbestimmt, ElementType.Unbestimmt)]
+    public void Element_types_map_onto_wall_or_slab(ElementType export, ElementType dialog)
+    {
+        Assert.Equal(dialog, Work.SteelProfileElementType(export));
+    }
+}

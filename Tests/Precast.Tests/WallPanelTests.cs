@@ -1,0 +1,52 @@
+extern alias SteelProfile;
+extern alias WallPanel;
+using System.Windows.Forms;
+using Dormebex.FertigteileGUI.WallPanelGUI;
+using Dormebex.Interfaces;
+using DormerioSetup;
+using Xunit;
+
+public unsafe class WallPanelTests
+{
+    public WallPanelTests()
+    {
+        Setup.Run(Setup.DefaultDataRoot());
+    }
+
+    private static int Call(int dlgType, WallPanel::NmFtWallDesignAttributes* design, WallPanel::ELSATRA_HUELSEN_ABSTURZ_PARAM* huelsen, System.Action<WallPanelDLGNew> change, DialogResult result)
+    {
+        var p = new SteelProfile::NemGUIParameter { m_right = 1000, m_bottom = 800 };
+        var answer = DialogDriver.Answer(change, result);
+        int ret = WallPanel::Module1.CallWallPanelDlg(&p, dlgType, (int)ElementType.ELSATRA_FT_WALLPLATE, (int)FertigteilType.MT_Wandtafel, 0,
+            design, null, null, null, null, null, null, null, huelsen, null);
+        answer.Wait();
+        return ret;
+    }
+
+    [Fact]
+    public void Sleeve_distances_set_in_the_dialog_come_back_on_OK()
+    {
+        var huelsen = new WallPanel::ELSATRA_HUELSEN_ABSTURZ_PARAM { m_AbstandOben = 300, m_Abstand = 1200, m_Seite = 1 };
+        huelsen.m_Huelse.Datei = 1; huelsen.m_Huelse.Eintrag = 3;
+        double seen = 0;
+        int ret = Call((int)WallPanelDialogType.WallAbsturzHuelsen, null, &huelsen,
+            d => { seen = d.m_wallAbHuelsenDlg_Data.WandAbsturzHuelsen.Distance_Between; d.m_wallAbHuelsenDlg_Data.WandAbsturzHuelsen.Distance_Between = 1500; }, DialogResult.OK);
+        Assert.Equal((int)DialogResult.OK, ret);
+        Assert.Equal(1200, seen);
+        Assert.Equal(1500, huelsen.m_Abstand);
+        Assert.Equal(300, huelsen.m_AbstandOben);
+        Assert.Equal(3u, huelsen.m_Huelse.Eintrag);
+    }
+
+    [Fact]
+    public void Design_comes_back_on_OK_and_stays_on_Cancel()
+    {
+        var design = new WallPanel::NmFtWallDesignAttributes { m_HoeheStandardelement = 3000, m_TypStandardelement = 60 };
+        Call((int)WallPanelDialogType.WallDesignAttributes, &design, null, d => d.m_wallDesignDlg_Data.WallDesign.CreateBaseEle = true, DialogResult.Cancel);
+        Assert.Equal(0, design.m_SockelErzeugen);
+        Call((int)WallPanelDialogType.WallDesignAttributes, &design, null, d => d.m_wallDesignDlg_Data.WallDesign.CreateBaseEle = true, DialogResult.OK);
+        Assert.Equal(1, design.m_SockelErzeugen);
+        Assert.Equal(3000, design.m_HoeheStandardelement);
+        Assert.Equal(60, design.m_TypStandardelement);
+    }
+}

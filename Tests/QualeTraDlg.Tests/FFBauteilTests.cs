@@ -1,0 +1,110 @@
+using System.Collections.Generic;
+using Dormebex.QualeTraDlg.BewRandEinf;
+using Dormebex.QualeTraDlg.Bt_Stuetze3;
+using Dormebex.SyvoLix;
+using Dormebex.SyvoLix.PG_Data;
+using Xunit;
+
+namespace QualeTraDlg.Tests
+{
+    /// <summary>027: precast column type 3 (cover, anchorage, stirrups) and the opening edge, as 026's view drives them.</summary>
+    public class FFBauteilTests
+    {
+        static Bt_Stuetze3_EigenschDlg_Data Stuetze()
+        {
+            Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
+            return new Bt_Stuetze3_Dlg_Data().Eigensch_Dlg_BLage;
+        }
+
+        [Fact]
+        public void Cover_of_four_sides_reaches_the_longitudinal_bars_as_their_mean_and_sets_their_anchorage()
+        {
+            Bt_Stuetze3_EigenschDlg_Data stuetze = Stuetze();
+            Bt_St3_BetDeckung deckung = stuetze.Params_Dlg_BetDeckung;
+            Bt_St3_LaengBewehrung laengs = stuetze.Params_Dlg_LaengBew;
+
+            deckung.BetonDeckungGleich = false;
+            deckung.BetonDeckung_Seite1 = 40;
+            deckung.BetonDeckung_Seite2 = 50;
+            deckung.BetonDeckung_Seite3 = 60;
+            deckung.BetonDeckung_Seite4 = 70;
+
+            Assert.Equal(55, laengs.BetonDeckung);
+            Assert.Equal(AnchorageLength.Calculate(4, 1, 20, 55, eAnchorageType.Angular, 0, Val_LaengeTyp.L0), laengs.Verankerungslaenge);
+            Assert.True(laengs.Uebergreifungslaenge > laengs.Verankerungslaenge);
+        }
+
+        [Fact]
+        public void A_weaker_concrete_lengthens_the_anchorage_and_an_unknown_steel_grade_is_refused()
+        {
+            Bt_Stuetze3_EigenschDlg_Data stuetze = Stuetze();
+            Bt_St3_LaengBewehrung laengs = stuetze.Params_Dlg_LaengBew;
+            double c30 = laengs.Verankerungslaenge;
+
+            stuetze.Params_Dlg_BetDeckung.BetonGuete = 2; // C20/25
+            Assert.True(laengs.Verankerungslaenge > c30);
+
+            double c20 = laengs.Verankerungslaenge;
+            stuetze.Params_Dlg_BetDeckung.StahlGuete = 7;
+            Assert.Equal(1, stuetze.Params_Dlg_BetDeckung.StahlGuete);
+            Assert.Equal(c20, laengs.Verankerungslaenge);
+        }
+
+        [Fact]
+        public void An_intermediate_stirrup_needs_an_intermediate_bar_and_cage_updates_go_to_the_host()
+        {
+            var data = new Bt_Stuetze3_Dlg_Data();
+            Bt_Stuetze3_EigenschDlg_Data stuetze = data.Eigensch_Dlg_BLage;
+            var cages = new List<string>();
+            data.UpdateReinforcementCage += (s, e) => cages.Add("cage");
+
+            stuetze.Params_Dlg_QuerBew.Aktiv_BuegelY = true;
+            stuetze.Params_Dlg_LaengBew.Anzahl_Y = 0;
+
+            Assert.Equal(1u, stuetze.Params_Dlg_LaengBew.Anzahl_Y);
+            Assert.NotEmpty(cages);
+        }
+
+        [Fact]
+        public void Placement_range_and_3D_page_hand_their_values_to_the_host()
+        {
+            var data = new Bt_Stuetze3_Dlg_Data();
+            double from = -1, to = -1;
+            data.Params_Dlg_3DPlacement.UpdateReinf3DPlacement_DlgData += (s, e) => { from = e.PlacmntFrom; to = e.PlacmntTo; };
+
+            data.Params_Dlg_3DPlacement.PlacmntFrom = 100;
+            data.Params_Dlg_3DPlacement.PlacmntTo = 2900;
+            data.Eigensch_Dlg_BLage.Params_Dlg_LaengBew.Placement_To = 2900;
+
+            Assert.Equal(new[] { 100.0, 2900.0 }, new[] { from, to });
+            Assert.Equal(2900, data.Eigensch_Dlg_BLage.Params_Dlg_LaengBew.Placement_To);
+            Assert.False(data.Dlg_3DPlacementAktiv);
+            data.WorkSheetActiv(1, true);
+            Assert.True(data.Dlg_3DPlacementAktiv);
+        }
+
+        [Fact]
+        public void Global_set_and_replace_reach_every_cover_of_the_opening_edge()
+        {
+            Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
+            var rand = new BewRandEinf_Data().PGBewRandEinf_Data;
+
+            rand.SetDataByGlobalData(new PG_GlobalSetzen_Data { Betondeckung = 35 });
+            Assert.Equal("35 / 35 / 35", rand.tb_buegel.ToString());
+            Assert.Equal("35 / 35 / 35 / 35 / 35", rand.tb_eisen.ToString());
+
+            rand.tb_eisen.BetDeckungen[4] = 50.0;
+            rand.ReplaceDataByGlobalData(new PG_GlobalErsetzen_Data { BetondeckungAlt = 35, BetondeckungNeu = 40 });
+            Assert.Equal("40 / 40 / 40 / 40 / 50", rand.tb_eisen.ToString());
+        }
+
+        [Fact]
+        public void A_cover_text_with_the_wrong_count_or_a_negative_value_is_refused()
+        {
+            var converter = new Dormebex.QualeTraDlg.Converter_Betondeckung_3();
+            Assert.Equal("30 / 25 / 20", converter.ConvertFrom("30 / 25 / 20").ToString());
+            Assert.Throws<System.ArgumentException>(() => converter.ConvertFrom("30 / 25"));
+            Assert.Throws<System.ArgumentException>(() => converter.ConvertFrom("30 / -5 / 20"));
+        }
+    }
+}

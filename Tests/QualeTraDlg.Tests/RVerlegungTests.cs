@@ -1,0 +1,55 @@
+using System;
+using Dormebex.QualeTraDlg.RVerlegung_Modif;
+using Xunit;
+
+namespace QualeTraDlg.Tests
+{
+    /// <summary>034: modifying a bar placement, driven as 033's view drives it.</summary>
+    public class RVerlegungTests
+    {
+        [Fact]
+        public void Placement_length_spreads_the_bars_and_gives_the_reinforcement_per_metre_with_the_parameter_diameter()
+        {
+            var data = new RVerl_Modif_Dlg_Data("general");
+            data.InitDataClassDelegats();
+            data.Data_ModifParameter.VerlDurchmesser = 10;
+            RVerlModif_General general = data.Data_ModifGeneral[0];
+            int updates = 0;
+            general.UpdateBarsLinearPlacement_DlgData += (s, e) => updates++;
+
+            general.InitPlacementLength(600);
+            Assert.Equal(2u, general.StabAnzahl);
+            Assert.Equal(600, general.StabAbstand, 6);
+
+            general.SetIsInitialisiert(true);
+            general.StabAnzahl = 5;
+
+            Assert.Equal(150, general.StabAbstand, 6);
+            Assert.Equal(5 * Math.PI * 100 / 4 / 600, general.AsAmMeter, 6);
+            Assert.Equal(1, updates);
+        }
+
+        [Fact]
+        public void Fewer_than_two_bars_are_refused_and_the_count_before_stays()
+        {
+            var data = new RVerl_Modif_Dlg_Data("general");
+            RVerlModif_General general = data.Data_ModifGeneral[0];
+            general.InitPlacementLength(600);
+            general.SetIsInitialisiert(true);
+            general.StabAnzahl = 4;
+
+            general.StabAnzahl = 1;
+
+            Assert.Equal(4u, general.StabAnzahl);
+            Assert.Equal(200, general.StabAbstand, 6);
+        }
+
+        [Fact]
+        public void The_list_item_picks_the_general_or_the_rotation_tab()
+        {
+            Assert.True(new RVerl_Modif_Dlg_Data("rotation").Dlg_Modif_RotationAktiv);
+            Assert.False(new RVerl_Modif_Dlg_Data("rotation").Dlg_Modif_GeneralAktiv);
+            Assert.True(new RVerl_Modif_Dlg_Data("general").Dlg_Modif_GeneralAktiv);
+        }
+    }
+}

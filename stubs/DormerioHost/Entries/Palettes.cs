@@ -1,0 +1,187 @@
+// Host entries of the palettes 030 (axis grid), 031 (precast connections), 032 (reinforcement group)
+// and 037 (dimension lines): each shows the palette on a form as the host's palette window does,
+// hands in its data, joins its events, prints them and, when the form is closed, the values left.
+//   KoFeRaster [ID_Raster|ID_Ax|ID_Modify] [seconds]
+//   PrefabConnection [CB_1_outer|CB_1_inner|CB_2_outer|CB_2_inner|CB_3_outer|CB_3_inner|CB_4|CF_1_only_column|CF_1|Modify] [seconds]
+//   ReinfGroup [name] [label number] [seconds]
+//   Masslinie [Masslinientyp_A..Masslinientyp_E] [seconds]
+// With [seconds] the form closes itself after that time (for runs without a user).
+// The palettes read their drawings from <ETC>Config.Net (data/ETC here). Palette_UserControl_Load and
+// _Close are not called: they need the host's native Allg2000FC, NemAll_Reg and ini reader; the host's
+// selection (SetModifySelectedItemToUC, or the list item and SetActualSelectedItemToUC) is handed in
+// directly, and the two selection messages the palette would send the host are printed.
+using System;
+using System.ComponentModel;
+using System.IO;
+using System.Windows.Forms;
+using Dormebex.DordaVik.PG_Data;
+using Dormebex.DordaVik.UserControls;
+using Dormebex.KoFeRaster.Converters;
+using Dormebex.KoFeRaster.PG_Data;
+
+namespace DormerioHost
+{
+    static partial class Entries
+    {
+        public static int ReinfGroup(string[] args)
+        {
+            HostOff();
+            var uc = new Dormebex.ReinfGroup.NP_ReinfGroup_UC();
+            uc.ValueChangeEvent += (s, e) => Console.WriteLine("ValueChangeEvent: name = " + uc.GetName() + ", label = " + uc.GetGroupLabel());
+            uc.PressedSelectEvent += (s, e) => { Console.WriteLine("PressedSelectEvent: " + uc.GetUIString()); uc.SetNumberOfSelected(3); };
+            uc.LoadFavoritesEvent += (s, e) => Console.WriteLine("LoadFavoritesEvent");
+            return ShowPalette(uc, "Bewehrungsgruppe", Arg(args, 2), () =>
+            {
+                uc.SetActualSelectedItemToUC();
+                uc.EnableNotification();
+                if (args.Length > 0) uc.SetName(args[0]);
+                if (args.Length > 1) uc.SetGroupLabel(int.Parse(args[1]));
+            }, () => Console.WriteLine("name = " + uc.GetName() + "\nlabel = " + uc.GetGroupLabel()));
+        }
+
+        public static int Masslinie(string[] args)
+        {
+            HostOff();
+            var uc = new HostMasslinieUC();
+            return ShowPalette(uc, "Maßlinie", Arg(args, 1), () => uc.Select(Arg(args, 0) ?? "Masslinientyp_A"),
+                () => PrintValues(uc.DataClass));
+        }
+
+        public static int KoFeRaster(string[] args)
+        {
+            HostOff();
+            var uc = new Dormebex.KoFeRaster.NP_KoFeRaster_UC();
+            uc.ReloadFromKataloge += (s, e) => Console.WriteLine("ReloadFromKataloge");
+            return ShowPalette(uc, "Achsraster", Arg(args, 1), () =>
+            {
+                uc.SetModifySelectedItemToUC(Arg(args, 0) ?? "ID_Raster");
+                // The host checks and makes the axis labels of the axis and raster entries.
+                var raster = uc.DataClass as KoFeRaster_Data_Raster;
+                var ax = uc.DataClass as KoFeRaster_Data_Ax;
+                if (ax != null)
+                {
+                    ax.PagesInput.PagesItem.InputStrgIsCorrect += CheckAxisLabel;
+                    ax.PagesInput.PagesItem.CreateLabelingString += CreateAxisLabel;
+                    ax.PagesInput.PagesItem.OnUpdateModifiedAx += (s, e) => Console.WriteLine("OnUpdateModifiedAx");
+                }
+                foreach (KoFeRaster_Item_Raster item in raster == null ? new KoFeRaster_Item_Raster[0] : new[] { raster.PagesInput.PagesItem_X, raster.PagesInput.PagesItem_Y })
+                {
+                    item.InputStrgIsCorrect += CheckAxisLabel;
+                    item.CreateLabelingString += CreateAxisLabel;
+                    item.OnUpdateModifiedRaster += (s, e) => Console.WriteLine("OnUpdateModifiedRaster");
+                }
+            }, () => PrintValues(uc.DataClass));
+        }
+
+        public static int PrefabConnection(string[] args)
+        {
+            HostOff();
+            var uc = new Dormebex.PrefabConnection.TalmeNex();
+            uc.ReloadFromKataloge += (s, e) => Console.WriteLine("ReloadFromKataloge");
+            return ShowPalette(uc, "Fertigteilverbindung", Arg(args, 1), () => uc.SetModifySelectedItemToUC(Arg(args, 0) ?? "CB_1_inner"),
+                () => PrintValues(uc.DataClass));
+        }
+
+        /// <summary>A label fits its format: numbers or capital letters, region and axis parted by a dot.</summary>
+        static void CheckAxisLabel(object sender, CheckingInputs_EventArgs e)
+        {
+            string[] parts = AxisLabelParts(e.m_Format);
+            string[] text = (e.m_InputString ?? "").Split('.');
+            e.m_IsOK = text.Length == parts.Length;
+            for (int i = 0; e.m_IsOK && i < parts.Length; i++)
+                e.m_IsOK = System.Text.RegularExpressions.Regex.IsMatch(text[i], parts[i] == "1" ? "^[0-9]+$" : "^[A-Z]+$");
+            Console.WriteLine("InputStrgIsCorrect " + e.m_Format + " \"" + e.m_InputString + "\" -> " + e.m_IsOK);
+        }
+
+        /// <summary>Makes the first label of a format from the start values (region, axis; 0 = first).</summary>
+        static void CreateAxisLabel(object sender, CreateLabelingString_EventArgs e)
+        {
+            string[] parts = AxisLabelParts(e.m_Format);
+            int[] start = parts.Length == 1 ? new[] { e.m_StartValue2 } : new[] { e.m_StartValue1, e.m_StartValue2 };
+            for (int i = 0; i < parts.Length; i++)
+                parts[i] = parts[i] == "1" ? Math.Max(1, start[i]).ToString() : ((char)('A' + Math.Max(1, start[i]) - 1)).ToString();
+            e.m_FinalStrg = string.Join(".", parts);
+            Console.WriteLine("CreateLabelingString " + e.m_Format + " -> " + e.m_FinalStrg);
+        }
+
+        static string[] AxisLabelParts(eLabeling_Format format)
+        {
+            switch (format)
+            {
+                case eLabeling_Format.numberReg_numberAx: return new[] { "1", "1" };
+                case eLabeling_Format.numberReg_letterAx: return new[] { "1", "A" };
+                case eLabeling_Format.letterAx: return new[] { "A" };
+                case eLabeling_Format.letterReg_letterAx: return new[] { "A", "A" };
+                case eLabeling_Format.letterReg_numberAx: return new[] { "A", "1" };
+                default: return new[] { "1" };
+            }
+        }
+
+        /// <summary>Outside the host, as here, the palettes' configuration path starts at the working folder:
+        /// it is set to the host's ETC folder (data/ETC) before a palette is made.</summary>
+        static void HostOff()
+        {
+            Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
+            for (DirectoryInfo d = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory); d != null; d = d.Parent)
+                if (Directory.Exists(Path.Combine(d.FullName, "data", "ETC", "Config.Net")))
+                {
+                    Environment.CurrentDirectory = Path.Combine(d.FullName, "data", "ETC");
+                    break;
+                }
+        }
+
+        static string Arg(string[] args, int i) { return args.Length > i && args[i] != "" ? args[i] : null; }
+
+        /// <summary>Shows the palette as the host's palette window does and prints its values when it closes.</summary>
+        static int ShowPalette(Palette_UserControl uc, string title, string seconds, Action load, Action print)
+        {
+            uc.Dock = DockStyle.Fill;
+            uc.TakeOverButtonPush += (s, e) => Console.WriteLine("TakeOverButtonPush");
+            Form form = new Form { Text = title, ClientSize = new System.Drawing.Size(330, 640) };
+            form.Controls.Add(uc);
+            form.Shown += (s, e) =>
+            {
+                load();
+                // The user's pick in the palette's selection list: the settings after the quick input.
+                if (uc.DataClass != null && uc.DataClass.dataobjects.Count > 1 && uc.DLG_Ctrl.ItemIndex == 0)
+                    uc.DLG_Ctrl.ItemIndex = 1;
+            };
+            if (seconds != null)
+            {
+                Timer timer = new Timer { Interval = (int)(double.Parse(seconds) * 1000) };
+                timer.Tick += (s, e) => { timer.Stop(); form.Close(); };
+                timer.Start();
+            }
+            form.FormClosing += (s, e) => print();
+            Application.Run(form);
+            return 0;
+        }
+
+        /// <summary>Prints every browsable value of the data class, one line a value, by its path.</summary>
+        static void PrintValues(object data, string path = "")
+        {
+            if (data == null) return;
+            foreach (PropertyDescriptor pd in TypeDescriptor.GetProperties(data))
+            {
+                if (!pd.IsBrowsable) continue;
+                object value = pd.GetValue(data);
+                if (value is PG_BaseClass || value is PropertyTabPagesBaseClass)
+                    PrintValues(value, path + pd.Name + ".");
+                else
+                    Console.WriteLine(path + pd.Name + " = " + value);
+            }
+        }
+    }
+
+    /// <summary>The host's selection of a dimension-line type, as the palette's list would set it.</summary>
+    class HostMasslinieUC : Dormebex.Masslinie.NPMasslinieUC
+    {
+        public void Select(string type)
+        {
+            m_selectedListItem = type;
+            Console.WriteLine("SendFunctionMessage 42 2025 " + type);
+            SetActualSelectedItemToUC();
+            Console.WriteLine("SendFunctionMessage 42 2026 " + type);
+        }
+    }
+}

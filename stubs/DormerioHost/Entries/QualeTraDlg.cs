@@ -1,0 +1,128 @@
+// Host entries of the reinforcement palettes 035 (gable roof), 025 (bar display), 036 (placement
+// display), 034 (modify a bar placement, as 033's view drives it) and 027 (precast column and
+// opening edge, as 026's view drives it): each shows the palette on a form as the host's palette
+// window does, hands in its data, joins its events, prints them and, when the form is closed, the
+// values left.
+//   Satteldach [bottom height135 height246 slopeLeft slopeRight] [seconds]
+//   EisendarstModif [round: true|false] [seconds]
+//   VerlegedarstModif [placements] [seconds]
+//   RVerlegung [general|rotation] [placement length] [seconds]
+//   FFBauteil [Stuetze3|Randeinf] [placement from] [placement to] [seconds]
+// With [seconds] the form closes itself after that time (for runs without a user).
+using System;
+using Dormebex.Delegates;
+using Dormebex.QualeTra.NP_Satteldach;
+using Dormebex.QualeTraDlg;
+using Dormebex.QualeTraDlg.Bt_Stuetze3;
+using Dormebex.QualeTraDlg.Eisendarst_Modif;
+using Dormebex.QualeTraDlg.RVerlegung_Modif;
+using Dormebex.QualeTraDlg.Verlegedarst_Modif;
+using Dormebex.SyvoLix.Descriptor;
+
+namespace DormerioHost
+{
+    static partial class Entries
+    {
+        public static int Satteldach(string[] args)
+        {
+            HostOff();
+            var uc = new NP_Satteldach_UC();
+            Action print = () => Console.WriteLine("Unterkante = " + uc.GetBottomHeight() + "\nHoehe135 = " + uc.GetHeight135()
+                + "\nHoehe246 = " + uc.GetHeight246() + "\nNeigung_links = " + uc.GetLeftSlope() + "\nNeigung_rechts = " + uc.GetRightSlope()
+                + "\nFirsthoehe = " + uc.GetIndividualHeight());
+            return ShowPalette(uc, "Satteldach", Arg(args, 5), () =>
+            {
+                // The host writes its own values without starting input steps, then lets the
+                // palette's edits and row selections through (SendFunctionMessage 42, 1024 + step).
+                uc.SetIgnorePGDataChanged(true);
+                if (args.Length >= 5)
+                {
+                    uc.SetBottomHeight(double.Parse(args[0]));
+                    uc.SetHeight135(double.Parse(args[1]));
+                    uc.SetHeight246(double.Parse(args[2]));
+                    uc.SetLeftSlope(double.Parse(args[3]));
+                    uc.SetRightSlope(double.Parse(args[4]));
+                }
+                uc.PG_Refresh();
+                uc.SetIgnorePGDataChanged(false);
+                uc.SetIgnorePGSelectedItemChanged(false);
+                uc.PG_FirstItem();
+            }, print);
+        }
+    
+        public static int EisendarstModif(string[] args)
+        {
+            HostOff();
+            var uc = new NP_EisendarstModif_UC();
+            return ShowPalette(uc, "Eisendarstellung", Arg(args, 1), () =>
+            {
+                uc.SetActualSelectedItemToUC();
+                var data = (PG_EisendarstModif)uc.DataClass;
+                data.Eisen[0].ChangeSvgFileEvent += (s, svg) => Console.WriteLine("ChangeSvgFileEvent: " + svg);
+                if (Arg(args, 0) != null) data.Eisen[0].RundEckig = bool.Parse(args[0]);
+            }, () => PrintValues(uc.DataClass));
+        }
+
+        public static int VerlegedarstModif(string[] args)
+        {
+            HostOff();
+            var uc = new NP_VerlegedarstModif_UC();
+            return ShowPalette(uc, "Verlegungsdarstellung", Arg(args, 1), () =>
+            {
+                // The palette makes its data without placements: the host hands in one entry a placement.
+                var data = new PG_VerlegedarstModif();
+                data.Realloc_VerlegedarstModif_Data(int.Parse(Arg(args, 0) ?? "1"));
+                foreach (PG_Verlegedarst_Modif v in data.Verlege)
+                {
+                    v.ChangeToBeliebige += (s, e) => Console.WriteLine("ChangeToBeliebige");
+                    v.ChangeToGeklappt += (s, e) => Console.WriteLine("ChangeToGeklappt");
+                }
+                uc.DataClass = data;
+            }, () => PrintValues(uc.DataClass));
+        }
+
+        public static int RVerlegung(string[] args)
+        {
+            HostOff();
+            var uc = new NP_RVerlegungUC();
+            return ShowPalette(uc, "Verlegung modifizieren", Arg(args, 2), () =>
+            {
+                // As 033's view: the list item picks the tab, then the placement is handed in.
+                uc.SelectedListItem = Arg(args, 0) ?? "general";
+                var data = (RVerl_Modif_Dlg_Data)uc.DLG_Ctrl.DataClass;
+                data.InitDataClassDelegats();
+                foreach (RVerlModif_General g in data.Data_ModifGeneral)
+                {
+                    g.UpdateBarsLinearPlacement_DlgData += (s, e) => Console.WriteLine("UpdateBarsLinearPlacement: Anzahl = " + g.StabAnzahl + ", Abstand = " + g.StabAbstand + ", As = " + g.AsAmMeter);
+                    g.UpdateInputNextLinearPlacement_DlgData += (s, e) => Console.WriteLine("UpdateInputNextLinearPlacement");
+                    g.InitPlacementLength(double.Parse(Arg(args, 1) ?? "3000"));
+                    g.SetIsInitialisiert(true);
+                }
+                uc.Palette_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.Refresh();
+            }, () => PrintValues(uc.DataClass));
+        }
+
+        public static int FFBauteil(string[] args)
+        {
+            HostOff();
+            var uc = new NP_FFBauteilUC();
+            uc.SetActualFFBauteil_DlgData += (s, e) => Console.WriteLine("SetActualFFBauteil_DlgData");
+            return ShowPalette(uc, "Fertigteil-Bewehrung", Arg(args, 3), () =>
+            {
+                // As 026's view: the list item picks the component, then the view hands in its
+                // placement range and listens for cage and placement updates.
+                uc.SelectedListItem = Arg(args, 0) ?? "Stuetze3";
+                var data = (AllPG_Data)uc.DLG_Ctrl.DataClass;
+                data.UpdateReinforcementCage += (s, e) => Console.WriteLine("UpdateReinforcementCage");
+                var stuetze = data as Bt_Stuetze3_Dlg_Data;
+                if (stuetze != null)
+                {
+                    stuetze.Params_Dlg_3DPlacement.UpdateReinf3DPlacement_DlgData += (s, e) => Console.WriteLine("UpdateReinf3DPlacement: " + e.PlacmntFrom + " .. " + e.PlacmntTo);
+                    stuetze.Eigensch_Dlg_BLage.Params_Dlg_LaengBew.Placement_From = double.Parse(Arg(args, 1) ?? "0");
+                    stuetze.Eigensch_Dlg_BLage.Params_Dlg_LaengBew.Placement_To = double.Parse(Arg(args, 2) ?? "3000");
+                    uc.Palette_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.Refresh();
+                }
+            }, () => PrintValues(uc.DataClass));
+        }
+    }
+}

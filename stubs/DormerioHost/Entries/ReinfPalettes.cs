@@ -1,0 +1,219 @@
+// Host entries of the reinforcement palettes 024 (circular area and spiral; host half 023) and 029
+// (bars by bending shape or free form; host half 028). Each shows the palette on a form as the host's
+// palette view does, starts it as the view's OnCreate and InitDialog would, joins its events, prints
+// what it hands on and, when the form is closed, what the host would create from it.
+//   CircAreaReinf [circ|spiral|modify-circ|modify-spiral] [contour length] [seconds]
+//   FFBew2000 [Stabform_Form1..Stabform_Form10|Modification] [used mark numbers, e.g. 1,2] [seconds]
+//     (list items by bar type; Stabform_Form5 is the free form, the others bending shapes)
+// With [seconds] the form closes itself after that time (for runs without a user). As for the other
+// palettes, Palette_UserControl_Load is not called (it needs the host's native bitmaps, registry and
+// ini reader): the host's choice of the list item is handed in directly, and the two selection
+// messages the palette would send the host are printed.
+using System;
+using System.ComponentModel;
+using System.IO;
+using System.Windows.Forms;
+using Dormebex.CircAreaReinf;
+using Dormebex.DordaVik.PG_Data;
+using Dormebex.DordaVik.UserControls;
+
+namespace DormerioHost
+{
+    static partial class Entries
+    {
+        public static int CircAreaReinf(string[] args)
+        {
+            ReinfHostOff();
+            string mode = ReinfArg(args, 0) ?? "circ";
+            bool modify = mode.StartsWith("modify-");
+            bool spiral = mode.EndsWith("spiral");
+            // The host's current value 40, which 024 and 029 read as the current bar diameter.
+            Dormebex.Interfaces.NemAll_DataResource.rrstwp_C_(40, 12.0);
+            var uc = new HostCircAreaUC();
+            int nextMark = 1;
+            return ReinfShow(uc, spiral ? "Wendelbewehrung" : "Kreisflächenbewehrung", ReinfArg(args, 2), () =>
+            {
+                // CNP__View_OnCreate: the list item, then the last state (defaults when there is none).
+                uc.Select(spiral ? "NP_Spiral_Item1" : "NP_CircAreaReinf_Item1");
+                string last = uc.GetLastStateFileName(null);
+                if (File.Exists(last)) uc.Read_LastState();
+                else { uc.Write_LastState(); File.Delete(last); }
+                // CNPCAR_View_InitDialog: modify flag and type, the three event joins, update without notification.
+                uc.ModifyState = modify;
+                if (modify && spiral) uc.SpiralActive = true;
+                else if (modify) uc.CircAreaActive = true;
+                uc.ValueChangedEvent += (s, e) =>
+                {
+                    Console.WriteLine("ValueChangedEvent: RecalcGeometry=" + e.RecalcGeometry + " ReinfTypeChanged=" + e.ReinfTypeChanged
+                        + " CreateCircularReinf=" + e.CreateCircularReinf + " CreateSpiralReinf=" + e.CreateSpiralReinf);
+                    PrintCircAreaGeometry(uc);
+                };
+                uc.GetStartMarkNumber += (s, e) =>
+                {
+                    // The host hands back the next free mark number, without notifying again.
+                    Console.WriteLine("GetStartMarkNumber -> " + nextMark);
+                    bool disabled = uc.NotificationDisabled;
+                    uc.NotificationDisabled = true;
+                    if (uc.CircAreaActive) uc.GetCircAreaCrossSectionDataObject().StartPosition = nextMark++;
+                    uc.NotificationDisabled = disabled;
+                };
+                uc.DLG_Ctrl.UpdateAllActiveElementInGraphic_DlgData += (s, e) => Console.WriteLine("UpdateAllActiveElementInGraphic_DlgData");
+                uc.NotificationDisabled = true;
+                if (modify) uc.SetActualSelectedItemToUC();
+                uc.NotificationDisabled = false;
+                // The contour the user picked: its length goes to the circular area data.
+                double length = double.Parse(ReinfArg(args, 1) ?? "1000", System.Globalization.CultureInfo.InvariantCulture);
+                Console.WriteLine("SetGeometryLength " + length);
+                uc.SetGeometryLength(length);
+                PrintCircAreaGeometry(uc);
+            }, () =>
+            {
+                // CNPCAR_View_FinishTheCAR_LinesAtsCurrCompPath: what the host creates.
+                if (uc.CircAreaActive) Console.WriteLine("CreateCAR");
+                if (uc.SpiralActive) Console.WriteLine("CreateSpiral");
+                ReinfPrint(uc.DataClass);
+            });
+        }
+
+        public static int FFBew2000(string[] args)
+        {
+            ReinfHostOff();
+            Dormebex.Interfaces.NemAll_DataResource.rrstwp_C_(40, 12.0);
+            var used = new System.Collections.Generic.List<int>();
+            foreach (string n in (ReinfArg(args, 1) ?? "").Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries)) used.Add(int.Parse(n));
+            var uc = new HostFFBew2000UC();
+            return ReinfShow(uc, "Biegeform", ReinfArg(args, 2), () =>
+            {
+                // CreatePaletteControl: the list item, then the last state (defaults when there is none).
+                uc.Select(ReinfArg(args, 0) ?? "Stabform_Form1");
+                string last = uc.GetLastStateFileName(null);
+                if (File.Exists(last)) uc.Read_LastState();
+                else { uc.Write_LastState(); File.Delete(last); }
+                // RegisterDialogEvents and RegisterPositionEvents: the values the palette hands on.
+                uc.SetBendingformToInputFunktion += (s, e) => Console.WriteLine("SetBendingformToInputFunktion " + s);
+                uc.InfoAboutModificationsTyp_DlgData += (s, e) => { e.CreatModificationModus = false; Console.WriteLine("InfoAboutModificationsTyp_DlgData"); };
+                uc.DLG_Ctrl.UpdateAllActiveElementInGraphic_DlgData += (s, e) => uc.DLG_Ctrl.InitAllActiveValueInGraphic();
+                var data = (Dormebex.NP_FFBew2000.PG_FFBew2000_Data)uc.DLG_Ctrl.DataClass;
+                Dormebex.NP_FFBew2000.PG_FFBew2000Tabs tabs = data.FFBew2000Tabs;
+                for (int i = 0; i < tabs.Position.Length; i++)
+                {
+                    Join(tabs.Position[i]);
+                    Join(tabs.PositionExtended[i]);
+                    var free = tabs.Position[i] as Dormebex.NP_FFBew2000.PG_BewFreieForm_Data;
+                    var exp = tabs.Position[i] as Dormebex.NP_FFBew2000.PG_BewExpForm_Data;
+                    Dormebex.Delegates.InfoIfMarkNumberExist_DlgData_Delegate markExists = (s, e) =>
+                    {
+                        e.MarkNumberExist = used.Contains(e.MarkNumber);
+                        Console.WriteLine("InfoIfMarkNumberExist " + e.MarkNumber + " -> " + e.MarkNumberExist);
+                    };
+                    if (exp != null) exp.InfoIfMarkNumberExist_DlgData += markExists;
+                    if (free != null)
+                    {
+                        free.InfoIfMarkNumberExist_DlgData += markExists;
+                        Join(free.Schenkel);
+                        Join(free.Ecke);
+                        free.Schenkel.InitializeAufbiegungDlgEvent += (s, e) => Console.WriteLine("InitializeAufbiegungDlg leg " + e.index);
+                        free.Schenkel.AufbiegungDlgForSchenkelEvent += (s, e) => Console.WriteLine("AufbiegungDlgForSchenkel leg " + e.index + " length " + e.laenge + " height " + e.hoehe);
+                    }
+                }
+                // The view's first update: every value goes to the host once.
+                data.SendAllValuesToDormerio();
+            }, () => ReinfPrint(uc.DataClass));
+        }
+
+        /// <summary>The host's ChangeValueInPG: prints each value handed on and accepts it (0).</summary>
+        static void Join(Dormebex.DordaVik.PG_Data.PG_DynamicBaseClass data)
+        {
+            if (data != null)
+                data.ChangeValueInPG += (s, e) => Console.WriteLine("ChangeValueInPG " + e.PropertyName + " = " + e.sValue);
+        }
+
+        static void PrintCircAreaGeometry(HostCircAreaUC uc)
+        {
+            if (uc.CircAreaActive)
+            {
+                NP_CircAreaCrossSectionData cs = uc.GetCircAreaCrossSectionDataObject();
+                Console.WriteLine("  bars = " + cs.PlacementNumber + ", pitch = " + cs.PlacementDistance + ", offsets = "
+                    + cs.MarginOffsetStartValue + "/" + cs.MarginOffsetEndValue + ", cm2/m = " + Math.Round(cs.PlacementReinfExtent, 2));
+            }
+            else if (uc.SpiralActive)
+            {
+                NP_SpiralCrossSectionData sp = uc.GetSpiralCrossSectionDataObject();
+                Console.WriteLine("  spiral d = " + sp.BarDiameter + ", pitch = " + sp.GeneralPitch + ", loops = "
+                    + (sp.LoopsAtStart ? sp.NumberOfLoopsAtStart : 0) + "/" + (sp.LoopsAtEnd ? sp.NumberOfLoopsAtEnd : 0));
+            }
+        }
+
+        static string ReinfArg(string[] args, int i) { return args.Length > i && args[i] != "" ? args[i] : null; }
+
+        /// <summary>Outside the host the palettes' configuration path starts at the working folder: it is
+        /// set to the host's ETC folder (data/ETC) before a palette is made.</summary>
+        static void ReinfHostOff()
+        {
+            Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
+            for (DirectoryInfo d = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory); d != null; d = d.Parent)
+                if (Directory.Exists(Path.Combine(d.FullName, "data", "ETC", "Config.Net")))
+                {
+                    Environment.CurrentDirectory = Path.Combine(d.FullName, "data", "ETC");
+                    break;
+                }
+        }
+
+        /// <summary>Shows the palette as the host's palette window does; on close runs the host's finish.</summary>
+        static int ReinfShow(Palette_UserControl uc, string title, string seconds, Action load, Action finish)
+        {
+            uc.Dock = DockStyle.Fill;
+            Form form = new Form { Text = title, ClientSize = new System.Drawing.Size(330, 700) };
+            form.Controls.Add(uc);
+            form.Shown += (s, e) => load();
+            if (seconds != null)
+            {
+                Timer timer = new Timer { Interval = (int)(double.Parse(seconds, System.Globalization.CultureInfo.InvariantCulture) * 1000) };
+                timer.Tick += (s, e) => { timer.Stop(); form.Close(); };
+                timer.Start();
+            }
+            form.FormClosing += (s, e) => finish();
+            Application.Run(form);
+            return 0;
+        }
+
+        /// <summary>Prints every browsable value of the data class, one line a value, by its path.</summary>
+        static void ReinfPrint(object data, string path = "")
+        {
+            if (data == null) return;
+            foreach (PropertyDescriptor pd in TypeDescriptor.GetProperties(data))
+            {
+                if (!pd.IsBrowsable) continue;
+                object value = pd.GetValue(data);
+                if (value is PG_BaseClass || value is PropertyTabPagesBaseClass)
+                    ReinfPrint(value, path + pd.Name + ".");
+                else
+                    Console.WriteLine(path + pd.Name + " = " + value);
+            }
+        }
+    }
+
+    /// <summary>The host's selection of a list item, as the palette's list would set it.</summary>
+    class HostFFBew2000UC : Dormebex.NP_FFBew2000.NP_FFBew2000_UC
+    {
+        public void Select(string item)
+        {
+            m_selectedListItem = item;
+            Console.WriteLine("SendFunctionMessage 42 2025 " + item);
+            SetActualSelectedItemToUC();
+            Console.WriteLine("SendFunctionMessage 42 2026 " + item);
+        }
+    }
+
+    /// <summary>The host's selection of a list item, as the palette's list would set it.</summary>
+    class HostCircAreaUC : NP_CircAreaPropUC
+    {
+        public void Select(string item)
+        {
+            m_selectedListItem = item;
+            Console.WriteLine("SendFunctionMessage 42 2025 " + item);
+            SetActualSelectedItemToUC();
+            Console.WriteLine("SendFunctionMessage 42 2026 " + item);
+        }
+    }
+}
