@@ -19,7 +19,7 @@ public class AktiveGrafikTests
     /// <summary>The sample configuration shipped in data/ETC/Config.Net/AktiveGrafik.</summary>
     static string SampleDir()
     {
-        DirectoryInfo dir = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory);
+        DirectoryInfo dir = new DirectoryInfo(Path.GetDirectoryName(typeof(AktiveGrafikTests).Assembly.Location));
         while (!Directory.Exists(Path.Combine(dir.FullName, "data")))
             dir = dir.Parent;
         return Path.Combine(dir.FullName, "data", "ETC", "Config.Net", "AktiveGrafik");

@@ -11,7 +11,7 @@ namespace ReinfPalettes.Tests
             Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
             // The host's current value 40, which 024 and 029 read as the current bar diameter.
             Dormebex.Interfaces.NemAll_DataResource.rrstwp_C_(40, 12.0);
-            for (DirectoryInfo d = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory); d != null; d = d.Parent)
+            for (DirectoryInfo d = new DirectoryInfo(Path.GetDirectoryName(typeof(HostData).Assembly.Location)); d != null; d = d.Parent)
                 if (Directory.Exists(Path.Combine(d.FullName, "data", "ETC", "Config.Net")))
                 {
                     Environment.CurrentDirectory = Path.Combine(d.FullName, "data", "ETC");

@@ -15,11 +15,11 @@ Public Module Setup
 
     ''' <summary>The folder data/ of the checkout this program was built in.</summary>
     Public Function DefaultDataRoot() As String
-        Dim dir As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Dim dir As New IO.DirectoryInfo(IO.Path.GetDirectoryName(GetType(Setup).Assembly.Location))
         While dir IsNot Nothing AndAlso Not IO.Directory.Exists(IO.Path.Combine(dir.FullName, "data"))
             dir = dir.Parent
         End While
-        If dir Is Nothing Then Throw New IO.DirectoryNotFoundException("no folder data/ above " & AppDomain.CurrentDomain.BaseDirectory)
+        If dir Is Nothing Then Throw New IO.DirectoryNotFoundException("no folder data/ above " & GetType(Setup).Assembly.Location)
         Return IO.Path.Combine(dir.FullName, "data")
     End Function
 

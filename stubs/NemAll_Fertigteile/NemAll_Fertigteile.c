@@ -4,7 +4,7 @@
    "current combo list", the profile cross-sections, and a status-to-locking rule that stands in for
    the host's: a status from 590 (data handed to production) on locks all, one from 510
    (positioned, stacked, plan made) on locks the geometry, any lower one locks nothing.
-   Built by NemAll_Fertigteile.targets with gcc into a shared library named NemAll_Fertigteile10.dll,
+   Built by ../HostNatives.targets with gcc into a shared library named NemAll_Fertigteile10.dll,
    which Mono finds beside the assemblies. */
 #include <string.h>
 

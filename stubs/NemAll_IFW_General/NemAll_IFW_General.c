@@ -3,8 +3,8 @@
    message names; the stand-in prints each message on stdout, so a run shows what the palette asked
    of the host, and reports it as taken.
    The real entry points have C++ decorated names, which a shared library here can't export:
-   Dormebex.Interfaces.dll.config (beside this file) maps them onto the plain names below for Mono.
-   Built by NemAll_IFW_General.targets with gcc into a shared library named NemAll_IFW_General.dll. */
+   ../Dormebex.Interfaces.dll.config maps them onto the plain names below for Mono.
+   Built by ../HostNatives.targets with gcc into a shared library named NemAll_IFW_General.dll. */
 #include <stdio.h>
 
 /* SendFunctionMessage(eFunctionMessage, idd, bWert, iWert, dWert, sWert) */

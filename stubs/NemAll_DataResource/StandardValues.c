@@ -3,8 +3,7 @@
    (STW) as an in-memory store: integer values (iqstw*, iestw*, get/putFertIntValue), real values
    (restw*) and fixed-length texts (get/putFertText, padded with blanks to the length asked for).
    It starts with a loaded element plan (value 462: plan 1, page 101, automatic scale, scale 25),
-   the plan stack's filter "with element plan" on, and all other values 0 or empty. Built by clLayout.targets with gcc into a shared library named
-   NemAll_DataResource20.dll, which Mono finds beside the assemblies. */
+   the plan stack's filter "with element plan" on, and all other values 0 or empty. Compiled into NemAll_DataResource.c. */
 #include <string.h>
 
 #define MAX_VALUES 256
