@@ -757,7 +757,7 @@ namespace Dormebex.FertigteileGUI.IxsaVex
         /// and visibility and labels follow orig's B2_typ and Typ.
         /// </summary>
         public PG_BewRandEinf_Data(PG_BewRandEinf_Data orig)
-            : base() // TEMP-017: base(orig) once 017 holds the copy constructor
+            : base(orig)
         {
             m_typ = orig.Typ;
 

@@ -40,6 +40,14 @@ namespace Dormebex.SyvoLix.Descriptor
 			m_oAktEing = null;
 		}
 
+		/// <summary>
+		/// A copy of a page takes what the global dialogs may change on it.
+		/// </summary>
+		public BewBauteilDynamicTypeDescriptor(BewBauteilDynamicTypeDescriptor orig) : this()
+		{
+			m_KannSetzenErsetzen = orig.m_KannSetzenErsetzen;
+		}
+
 		[XmlIgnore()]
 		[Browsable(false)]
 		public EB KannSetzenErsetzen

@@ -544,10 +544,8 @@ namespace Dormebex.QualeTraDlg.BewRandEinf
         /// commands exist before the visibility is applied.
         /// </summary>
         public PG_BewRandEinf_Data(PG_BewRandEinf_Data orig)
-            : base()
+            : base(orig)
         {
-            // SyvoLix's BewBauteilDynamicTypeDescriptor has no copy constructor: what it would copy is taken here.
-            m_KannSetzenErsetzen = orig.KannSetzenErsetzen;
             m_ConcreteGradeCatAddress = orig.ConcreteGradeCatAddress;
             m_SteelGradeCatAddress = orig.SteelGradeCatAddress;
             m_B1_form = orig.B1_form;
