@@ -73,7 +73,7 @@ internal unsafe partial class View
 
     internal static void OnResetValuesToDefault(MivoZo_View* _this)
     {
-        Dormebex.ObvoNia_FemPlatte.ColorSettings_Dlg dlg=new Dormebex.ObvoNia_FemPlatte.ColorSettings_Dlg();
+        Dormebex.NemAll_FemPlatte.ColorSettings_Dlg dlg=new Dormebex.NemAll_FemPlatte.ColorSettings_Dlg();
 
         dlg.Data.GetColorSettings();
 

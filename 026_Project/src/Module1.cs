@@ -334,7 +334,7 @@ namespace Project
 
         internal static unsafe NP_FFBauteil_Doc_DefinitionTyp cik(CNP_FFBauteil_Doc* self)
         {
-            return (NP_FFBauteil_Doc_DefinitionTyp) *(((int*)(((IntPtr) 0xfc) + ((int) self))));
+            return (NP_FFBauteil_Doc_DefinitionTyp) (*(((int*)(((IntPtr) 0xfc) + ((int) self)))));
         }
 
         internal static unsafe kv* cil(CNP_FFBauteil_Doc* self)

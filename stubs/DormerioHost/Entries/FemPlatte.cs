@@ -33,6 +33,11 @@ namespace DormerioHost
                 CommonData.SetNewIDsForMaterials();
                 uc.Select(element == 12 ? 12 : 40 + element);
                 uc.Read_LastState();
+                // 012's OnMaterialChanged: a changed material goes to the host's material buttons.
+                Dormebex.Delegates.MaterialParamsChangedDelegate material = (s, e) => Console.WriteLine("MaterialParamsChanged " + CommonData.ExchangeMaterial.MaterialType);
+                if (uc.DataClass is Platte_Data p) foreach (var a in p.Allgemein) a.MaterialParamsChangedEvent += material;
+                if (uc.DataClass is Wand_Data w) foreach (var a in w.Allgemein) a.MaterialParamsChangedEvent += material;
+                if (uc.DataClass is Stuetze_Data st) foreach (var a in st.Abmessungen) a.MaterialParamsChangedEvent += material;
             }, () =>
             {
                 PrintValues(uc.DataClass);

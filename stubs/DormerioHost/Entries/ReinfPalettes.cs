@@ -93,6 +93,9 @@ namespace DormerioHost
                 uc.SetBendingformToInputFunktion += (s, e) => Console.WriteLine("SetBendingformToInputFunktion " + s);
                 uc.InfoAboutModificationsTyp_DlgData += (s, e) => { e.CreatModificationModus = false; Console.WriteLine("InfoAboutModificationsTyp_DlgData"); };
                 uc.DLG_Ctrl.UpdateAllActiveElementInGraphic_DlgData += (s, e) => uc.DLG_Ctrl.InitAllActiveValueInGraphic();
+                uc.DLG_Ctrl.UpdateNOIObject_DlgData += (s, e) => Console.WriteLine("UpdateNOIObject_DlgData");
+                uc.MainSelectionChanged += (s, e) => Console.WriteLine("MainSelectionChanged");
+                uc.OptionenButtonPush += (s, e) => Console.WriteLine("OptionenButtonPush");
                 var data = (Dormebex.NP_FFBew2000.PG_FFBew2000_Data)uc.DLG_Ctrl.DataClass;
                 Dormebex.NP_FFBew2000.PG_FFBew2000Tabs tabs = data.FFBew2000Tabs;
                 for (int i = 0; i < tabs.Position.Length; i++)
