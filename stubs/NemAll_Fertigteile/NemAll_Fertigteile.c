@@ -117,3 +117,7 @@ void External_Modal_Start(void) { }
 void External_Modal_Ende(void) { }
 
 double Get_Stahlfestigkeit(unsigned entry) { return entry == 3 ? 235.0 : 500.0; }
+
+/* 038's price positions: the name of the production file of the active project; off the host
+   there is none, so the palette reads <TBP>\Local.vpos. */
+void GetProdFileNameNET(char *fileName) { fileName[0] = 0; }

@@ -46,6 +46,35 @@ namespace Dormebex.NBase.View
 			set { m_Document = value; }
 		}
 
+		private BorderStyle m_borderStyle = BorderStyle.None;
+
+		/// <summary>The view's frame, as a UserControl's (038's section view takes the active graphic's).</summary>
+		public BorderStyle BorderStyle
+		{
+			get { return m_borderStyle; }
+			set
+			{
+				if (m_borderStyle == value)
+					return;
+				m_borderStyle = value;
+				if (IsHandleCreated)
+					RecreateHandle();
+			}
+		}
+
+		protected override CreateParams CreateParams
+		{
+			get
+			{
+				CreateParams cp = base.CreateParams;
+				if (m_borderStyle == BorderStyle.Fixed3D)
+					cp.ExStyle |= 0x200;       // WS_EX_CLIENTEDGE
+				else if (m_borderStyle == BorderStyle.FixedSingle)
+					cp.Style |= 0x800000;      // WS_BORDER
+				return cp;
+			}
+		}
+
 		public float Zoom
 		{
 			get { return m_fZoom; }

@@ -419,7 +419,7 @@ namespace Dormebex.Modelierer.PG_Data
 			{
 				StartInputFunctionEventArgs eIP = new StartInputFunctionEventArgs(ModeliererStringTbl.GetString("IDS_KONST_FERT_PARAM_AUSW"), 
 					MasseType.NP_None);
-				StartInputFunction(this, eIP);
+				__StartInputFunction(this, eIP);
 			}
 		}
 	}

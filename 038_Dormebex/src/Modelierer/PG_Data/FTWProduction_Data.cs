@@ -234,6 +234,7 @@ namespace Dormebex.Modelierer.PG_Data
 			uitec_sr.AddButton(12, new Property_Edit(this.Spannrichtung_RichtungUmdrehen), ModeliererStringTbl.GetString("IDS_MASSE_RICHT_UMDREH"));
 			uitec_sr.AddButton(13, new Property_Edit(this.Spannrichtung_2PointsInput), ModeliererStringTbl.GetString("IDS_GEOM_EING_2PUNKT"));
 			uitec_sr.AddButton(9, new Property_Edit(this.Spannrichtung_AngleInput), ModeliererStringTbl.GetString("IDS_MASSE_WINKEL_EING_GRUND"));
+			uitec_sr.AddButton(1, new Property_Edit(this.Attribut_Change_SR1), ModeliererStringTbl.GetString("IDS_GEOM_SPANNRICHTUNG"));
             UITypeEditorExCommands.Add(uitec_sr);
         }
 

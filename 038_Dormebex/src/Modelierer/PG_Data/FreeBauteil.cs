@@ -30,8 +30,8 @@ namespace Dormebex.Modelierer.PG_Data
 		public override void Attribut_Change_UG(object sender, Dormebex.Delegates.Property_Edit_EventArgs e)
 		{
 			// Starts the input function for picking a 3D body.
-			Dormebex.Modelierer.StartInputFunctionEventArgs pg = new Dormebex.Modelierer.StartInputFunctionEventArgs(Dormebex.Modelierer.StringTables.ModeliererStringTbl.GetString("IDS_3D_KOERPER_AUSW"), MasseType.NP_None);
-			StartInputFunction(this, pg);
+			Dormebex.Modelierer.PG_Data.StartInputFunctionEventArgs pg = new Dormebex.Modelierer.PG_Data.StartInputFunctionEventArgs(Dormebex.Modelierer.StringTables.ModeliererStringTbl.GetString("IDS_3D_KOERPER_AUSW"), MasseType.NP_None);
+			__StartInputFunction(this, pg);
 		}
 		
 		private void AddBtnForProperty()

@@ -76,11 +76,11 @@ namespace Dormebex.Modelierer.PG_Data
 				
 				// Each change requests a full rebuild: create the object, set quantities, change
 				// geometry.
-				Dormebex.Modelierer.UpdateModifiedNOIObjectEventArgs pg = new Dormebex.Modelierer.UpdateModifiedNOIObjectEventArgs(MasseType.NP_Masse);
+				Dormebex.Modelierer.PG_Data.UpdateModifiedNOIObjectEventArgs pg = new Dormebex.Modelierer.PG_Data.UpdateModifiedNOIObjectEventArgs(MasseType.NP_Masse);
 				pg.m_createObject = true;
 				pg.m_setMasse = true;
 				pg.m_changeGeometry = true;
-				UpdateModifiedNOIObject(this, pg);
+				__UpdateModifiedNOIObject(this, pg);
 			}
 		}
 		
@@ -103,11 +103,11 @@ namespace Dormebex.Modelierer.PG_Data
 					
 				if (m_refreshHandler != null) m_refreshHandler();
 				
-				Dormebex.Modelierer.UpdateModifiedNOIObjectEventArgs pg = new Dormebex.Modelierer.UpdateModifiedNOIObjectEventArgs(MasseType.NP_Masse);
+				Dormebex.Modelierer.PG_Data.UpdateModifiedNOIObjectEventArgs pg = new Dormebex.Modelierer.PG_Data.UpdateModifiedNOIObjectEventArgs(MasseType.NP_Masse);
 				pg.m_createObject = true;
 				pg.m_setMasse = true;
 				pg.m_changeGeometry = true;
-				UpdateModifiedNOIObject(this, pg);
+				__UpdateModifiedNOIObject(this, pg);
 			}
 		}
 		
@@ -131,8 +131,8 @@ namespace Dormebex.Modelierer.PG_Data
 		public override void Attribut_Change_UG(object sender, Dormebex.Delegates.Property_Edit_EventArgs e)
 		{
 			// Starts the input function for picking an architecture slab.
-			Dormebex.Modelierer.StartInputFunctionEventArgs pg = new Dormebex.Modelierer.StartInputFunctionEventArgs(Dormebex.Modelierer.StringTables.ModeliererStringTbl.GetString("IDS_ARCH_SLAB_AUSW"), MasseType.NP_None);
-			StartInputFunction(this, pg);
+			Dormebex.Modelierer.PG_Data.StartInputFunctionEventArgs pg = new Dormebex.Modelierer.PG_Data.StartInputFunctionEventArgs(Dormebex.Modelierer.StringTables.ModeliererStringTbl.GetString("IDS_ARCH_SLAB_AUSW"), MasseType.NP_None);
+			__StartInputFunction(this, pg);
 		}
 		
 		private void AddBtnForProperty()

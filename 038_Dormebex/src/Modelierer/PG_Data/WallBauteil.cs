@@ -93,11 +93,11 @@ namespace Dormebex.Modelierer.PG_Data
 				
 				// Every dimension change asks for the object to be created again, its quantities
 				// set and its geometry updated.
-				Dormebex.Modelierer.UpdateModifiedNOIObjectEventArgs pg = new Dormebex.Modelierer.UpdateModifiedNOIObjectEventArgs(MasseType.NP_Masse);
+				Dormebex.Modelierer.PG_Data.UpdateModifiedNOIObjectEventArgs pg = new Dormebex.Modelierer.PG_Data.UpdateModifiedNOIObjectEventArgs(MasseType.NP_Masse);
 				pg.m_createObject = true;
 				pg.m_setMasse = true;
 				pg.m_changeGeometry = true;
-				UpdateModifiedNOIObject(this, pg);
+				__UpdateModifiedNOIObject(this, pg);
 			}
 		}
 		
@@ -121,11 +121,11 @@ namespace Dormebex.Modelierer.PG_Data
 				
 				if (m_refreshHandler != null) m_refreshHandler();
 				
-				Dormebex.Modelierer.UpdateModifiedNOIObjectEventArgs pg = new Dormebex.Modelierer.UpdateModifiedNOIObjectEventArgs(MasseType.NP_Masse);
+				Dormebex.Modelierer.PG_Data.UpdateModifiedNOIObjectEventArgs pg = new Dormebex.Modelierer.PG_Data.UpdateModifiedNOIObjectEventArgs(MasseType.NP_Masse);
 				pg.m_createObject = true;
 				pg.m_setMasse = true;
 				pg.m_changeGeometry = true;
-				UpdateModifiedNOIObject(this, pg);
+				__UpdateModifiedNOIObject(this, pg);
 			}
 		}
 		
@@ -150,8 +150,8 @@ namespace Dormebex.Modelierer.PG_Data
 		{
 			// Starts the input function that lets the user pick an architecture wall; no quantity
 			// type is passed.
-			Dormebex.Modelierer.StartInputFunctionEventArgs pg = new Dormebex.Modelierer.StartInputFunctionEventArgs(Dormebex.Modelierer.StringTables.ModeliererStringTbl.GetString("IDS_ARCH_WALL_AUSW"), MasseType.NP_None);
-			StartInputFunction(this, pg);
+			Dormebex.Modelierer.PG_Data.StartInputFunctionEventArgs pg = new Dormebex.Modelierer.PG_Data.StartInputFunctionEventArgs(Dormebex.Modelierer.StringTables.ModeliererStringTbl.GetString("IDS_ARCH_WALL_AUSW"), MasseType.NP_None);
+			__StartInputFunction(this, pg);
 		}
 	
 		/// <summary>
