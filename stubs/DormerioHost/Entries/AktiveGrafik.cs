@@ -13,10 +13,7 @@ namespace DormerioHost
     {
         public static int AktiveGrafik(string[] args)
         {
-            string dir = args.Length > 0 && args[0] != "" ? args[0] : null;
-            for (DirectoryInfo d = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory); dir == null && d != null; d = d.Parent)
-                if (Directory.Exists(Path.Combine(d.FullName, "data", "ETC", "Config.Net", "AktiveGrafik")))
-                    dir = Path.Combine(d.FullName, "data", "ETC", "Config.Net", "AktiveGrafik");
+            string dir = Arg(args, 0) ?? Path.Combine(DataDir(), "ETC", "Config.Net", "AktiveGrafik");
             var values = new Dictionary<string, string> { { "S_Breite", "2400" }, { "S_Hoehe", "1500" }, { "S_Oeffnung", "500" }, { "S_Dicke", "200" } };
             string active = null;
 

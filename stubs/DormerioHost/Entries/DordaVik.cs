@@ -16,10 +16,7 @@ namespace DormerioHost
     {
         public static int DordaVik(string[] args)
         {
-            string dir = args.Length > 0 && args[0] != "" ? args[0] : null;
-            for (DirectoryInfo d = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory); dir == null && d != null; d = d.Parent)
-                if (Directory.Exists(Path.Combine(d.FullName, "data", "ETC", "Config.Net", "AktiveGrafik")))
-                    dir = Path.Combine(d.FullName, "data", "ETC", "Config.Net", "AktiveGrafik");
+            string dir = Arg(args, 0) ?? Path.Combine(DataDir(), "ETC", "Config.Net", "AktiveGrafik");
             Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
 
             // The host's window, which a dialog without saved placement fills.

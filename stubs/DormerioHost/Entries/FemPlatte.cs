@@ -17,13 +17,9 @@ namespace DormerioHost
     {
         public static int FemPlatte(string[] args)
         {
-            Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
+            HostOff();
             string arg = Arg(args, 0) ?? "1";
             int element = int.TryParse(arg, out int n) ? n : (int)Enum.Parse(typeof(NA_FP_Element_Type_Enum), arg, true);
-            // The palette's drawings are in <ETC>Config.Net; the host's ETC path is data/ETC here.
-            for (string d = AppDomain.CurrentDomain.BaseDirectory; d != null; d = System.IO.Path.GetDirectoryName(d))
-                if (System.IO.Directory.Exists(System.IO.Path.Combine(d, "data/ETC/Config.Net/NemAll_FemPlatte")))
-                { Environment.CurrentDirectory = System.IO.Path.Combine(d, "data/ETC"); break; }
             var uc = new HostFemPlatteUC();
             return ShowPalette(uc, "FEM-Platte - " + (NA_FP_Element_Type_Enum)element, Arg(args, 1), () =>
             {

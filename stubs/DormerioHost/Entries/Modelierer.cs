@@ -17,12 +17,7 @@ namespace DormerioHost
     {
         public static int Modelierer(string[] args)
         {
-            Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
-            // Without the installer's key the ETC path is empty: the palette's drawings are then
-            // found from the working folder data/ETC.
-            for (DirectoryInfo d = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory); d != null; d = d.Parent)
-                if (Directory.Exists(Path.Combine(d.FullName, "data", "ETC", "Config.Net", "Npmodelierer")))
-                { Environment.CurrentDirectory = Path.Combine(d.FullName, "data", "ETC"); break; }
+            HostOff();
             string item = Arg(args, 0) ?? "ID_RectangleColumn";
             HostModeliererUC uc = new HostModeliererUC();
             uc.ReloadFromKataloge += (s, e) => Console.WriteLine("ReloadFromKataloge");

@@ -117,60 +117,6 @@ namespace DormerioHost
             }
         }
 
-        /// <summary>Outside the host, as here, the palettes' configuration path starts at the working folder:
-        /// it is set to the host's ETC folder (data/ETC) before a palette is made.</summary>
-        static void HostOff()
-        {
-            Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
-            for (DirectoryInfo d = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory); d != null; d = d.Parent)
-                if (Directory.Exists(Path.Combine(d.FullName, "data", "ETC", "Config.Net")))
-                {
-                    Environment.CurrentDirectory = Path.Combine(d.FullName, "data", "ETC");
-                    break;
-                }
-        }
-
-        static string Arg(string[] args, int i) { return args.Length > i && args[i] != "" ? args[i] : null; }
-
-        /// <summary>Shows the palette as the host's palette window does and prints its values when it closes.</summary>
-        static int ShowPalette(Palette_UserControl uc, string title, string seconds, Action load, Action print)
-        {
-            uc.Dock = DockStyle.Fill;
-            uc.TakeOverButtonPush += (s, e) => Console.WriteLine("TakeOverButtonPush");
-            Form form = new Form { Text = title, ClientSize = new System.Drawing.Size(330, 640) };
-            form.Controls.Add(uc);
-            form.Shown += (s, e) =>
-            {
-                load();
-                // The user's pick in the palette's selection list: the settings after the quick input.
-                if (uc.DataClass != null && uc.DataClass.dataobjects.Count > 1 && uc.DLG_Ctrl.ItemIndex == 0)
-                    uc.DLG_Ctrl.ItemIndex = 1;
-            };
-            if (seconds != null)
-            {
-                Timer timer = new Timer { Interval = (int)(double.Parse(seconds) * 1000) };
-                timer.Tick += (s, e) => { timer.Stop(); form.Close(); };
-                timer.Start();
-            }
-            form.FormClosing += (s, e) => print();
-            Application.Run(form);
-            return 0;
-        }
-
-        /// <summary>Prints every browsable value of the data class, one line a value, by its path.</summary>
-        static void PrintValues(object data, string path = "")
-        {
-            if (data == null) return;
-            foreach (PropertyDescriptor pd in TypeDescriptor.GetProperties(data))
-            {
-                if (!pd.IsBrowsable) continue;
-                object value = pd.GetValue(data);
-                if (value is PG_BaseClass || value is PropertyTabPagesBaseClass)
-                    PrintValues(value, path + pd.Name + ".");
-                else
-                    Console.WriteLine(path + pd.Name + " = " + value);
-            }
-        }
     }
 
     /// <summary>The host's selection of a dimension-line type, as the palette's list would set it.</summary>

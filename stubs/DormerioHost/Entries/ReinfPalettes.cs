@@ -23,15 +23,15 @@ namespace DormerioHost
     {
         public static int CircAreaReinf(string[] args)
         {
-            ReinfHostOff();
-            string mode = ReinfArg(args, 0) ?? "circ";
+            HostOff();
+            string mode = Arg(args, 0) ?? "circ";
             bool modify = mode.StartsWith("modify-");
             bool spiral = mode.EndsWith("spiral");
             // The host's current value 40, which 024 and 029 read as the current bar diameter.
             Dormebex.Interfaces.NemAll_DataResource.rrstwp_C_(40, 12.0);
             var uc = new HostCircAreaUC();
             int nextMark = 1;
-            return ReinfShow(uc, spiral ? "Wendelbewehrung" : "Kreisflächenbewehrung", ReinfArg(args, 2), () =>
+            return ShowPalette(uc, spiral ? "Wendelbewehrung" : "Kreisflächenbewehrung", Arg(args, 2), () =>
             {
                 // CNP__View_OnCreate: the list item, then the last state (defaults when there is none).
                 uc.Select(spiral ? "NP_Spiral_Item1" : "NP_CircAreaReinf_Item1");
@@ -62,7 +62,7 @@ namespace DormerioHost
                 if (modify) uc.SetActualSelectedItemToUC();
                 uc.NotificationDisabled = false;
                 // The contour the user picked: its length goes to the circular area data.
-                double length = double.Parse(ReinfArg(args, 1) ?? "1000", System.Globalization.CultureInfo.InvariantCulture);
+                double length = double.Parse(Arg(args, 1) ?? "1000", System.Globalization.CultureInfo.InvariantCulture);
                 Console.WriteLine("SetGeometryLength " + length);
                 uc.SetGeometryLength(length);
                 PrintCircAreaGeometry(uc);
@@ -71,21 +71,21 @@ namespace DormerioHost
                 // CNPCAR_View_FinishTheCAR_LinesAtsCurrCompPath: what the host creates.
                 if (uc.CircAreaActive) Console.WriteLine("CreateCAR");
                 if (uc.SpiralActive) Console.WriteLine("CreateSpiral");
-                ReinfPrint(uc.DataClass);
-            });
+                PrintValues(uc.DataClass);
+            }, false);
         }
 
         public static int FFBew2000(string[] args)
         {
-            ReinfHostOff();
+            HostOff();
             Dormebex.Interfaces.NemAll_DataResource.rrstwp_C_(40, 12.0);
             var used = new System.Collections.Generic.List<int>();
-            foreach (string n in (ReinfArg(args, 1) ?? "").Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries)) used.Add(int.Parse(n));
+            foreach (string n in (Arg(args, 1) ?? "").Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries)) used.Add(int.Parse(n));
             var uc = new HostFFBew2000UC();
-            return ReinfShow(uc, "Biegeform", ReinfArg(args, 2), () =>
+            return ShowPalette(uc, "Biegeform", Arg(args, 2), () =>
             {
                 // CreatePaletteControl: the list item, then the last state (defaults when there is none).
-                uc.Select(ReinfArg(args, 0) ?? "Stabform_Form1");
+                uc.Select(Arg(args, 0) ?? "Stabform_Form1");
                 string last = uc.GetLastStateFileName(null);
                 if (File.Exists(last)) uc.Read_LastState();
                 else { uc.Write_LastState(); File.Delete(last); }
@@ -121,7 +121,7 @@ namespace DormerioHost
                 }
                 // The view's first update: every value goes to the host once.
                 data.SendAllValuesToDormerio();
-            }, () => ReinfPrint(uc.DataClass));
+            }, () => PrintValues(uc.DataClass), false);
         }
 
         /// <summary>The host's ChangeValueInPG: prints each value handed on and accepts it (0).</summary>
@@ -144,54 +144,6 @@ namespace DormerioHost
                 NP_SpiralCrossSectionData sp = uc.GetSpiralCrossSectionDataObject();
                 Console.WriteLine("  spiral d = " + sp.BarDiameter + ", pitch = " + sp.GeneralPitch + ", loops = "
                     + (sp.LoopsAtStart ? sp.NumberOfLoopsAtStart : 0) + "/" + (sp.LoopsAtEnd ? sp.NumberOfLoopsAtEnd : 0));
-            }
-        }
-
-        static string ReinfArg(string[] args, int i) { return args.Length > i && args[i] != "" ? args[i] : null; }
-
-        /// <summary>Outside the host the palettes' configuration path starts at the working folder: it is
-        /// set to the host's ETC folder (data/ETC) before a palette is made.</summary>
-        static void ReinfHostOff()
-        {
-            Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
-            for (DirectoryInfo d = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory); d != null; d = d.Parent)
-                if (Directory.Exists(Path.Combine(d.FullName, "data", "ETC", "Config.Net")))
-                {
-                    Environment.CurrentDirectory = Path.Combine(d.FullName, "data", "ETC");
-                    break;
-                }
-        }
-
-        /// <summary>Shows the palette as the host's palette window does; on close runs the host's finish.</summary>
-        static int ReinfShow(Palette_UserControl uc, string title, string seconds, Action load, Action finish)
-        {
-            uc.Dock = DockStyle.Fill;
-            Form form = new Form { Text = title, ClientSize = new System.Drawing.Size(330, 700) };
-            form.Controls.Add(uc);
-            form.Shown += (s, e) => load();
-            if (seconds != null)
-            {
-                Timer timer = new Timer { Interval = (int)(double.Parse(seconds, System.Globalization.CultureInfo.InvariantCulture) * 1000) };
-                timer.Tick += (s, e) => { timer.Stop(); form.Close(); };
-                timer.Start();
-            }
-            form.FormClosing += (s, e) => finish();
-            Application.Run(form);
-            return 0;
-        }
-
-        /// <summary>Prints every browsable value of the data class, one line a value, by its path.</summary>
-        static void ReinfPrint(object data, string path = "")
-        {
-            if (data == null) return;
-            foreach (PropertyDescriptor pd in TypeDescriptor.GetProperties(data))
-            {
-                if (!pd.IsBrowsable) continue;
-                object value = pd.GetValue(data);
-                if (value is PG_BaseClass || value is PropertyTabPagesBaseClass)
-                    ReinfPrint(value, path + pd.Name + ".");
-                else
-                    Console.WriteLine(path + pd.Name + " = " + value);
             }
         }
     }

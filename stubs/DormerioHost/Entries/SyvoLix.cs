@@ -16,12 +16,7 @@ namespace DormerioHost
     {
         public static int BendingDefDlg(string[] args)
         {
-            mallpl.InitialiseWithoutDormerio();
-            // Off the host the ETC path is empty, so the dialog finds Config.Net\IxsaVex beside
-            // the working folder: start in data/ETC.
-            for (DirectoryInfo d = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory); d != null; d = d.Parent)
-                if (Directory.Exists(Path.Combine(d.FullName, "data", "ETC", "Config.Net", "IxsaVex")))
-                { Directory.SetCurrentDirectory(Path.Combine(d.FullName, "data", "ETC")); break; }
+            HostOff();
 
             Form host = new Form { Text = "Dormerio", Left = 0, Top = 0, Width = 1000, Height = 760, StartPosition = FormStartPosition.Manual };
             host.Show();

@@ -1,0 +1,73 @@
+// What the host's palette window does for every palette entry: the host's folders, the window that
+// shows a palette, and the values printed when it closes.
+using System;
+using System.ComponentModel;
+using System.IO;
+using System.Windows.Forms;
+using Dormebex.DordaVik.PG_Data;
+using Dormebex.DordaVik.UserControls;
+
+namespace DormerioHost
+{
+    static partial class Entries
+    {
+        /// <summary>The host's data folder: data/ of this checkout.</summary>
+        static string DataDir()
+        {
+            for (DirectoryInfo d = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory); d != null; d = d.Parent)
+                if (Directory.Exists(Path.Combine(d.FullName, "data", "ETC", "Config.Net")))
+                    return Path.Combine(d.FullName, "data");
+            throw new DirectoryNotFoundException("no folder data/ETC/Config.Net above " + AppDomain.CurrentDomain.BaseDirectory);
+        }
+
+        /// <summary>Outside the host, as here, the palettes' configuration path starts at the working folder:
+        /// it is set to the host's ETC folder (data/ETC) before a palette is made.</summary>
+        static void HostOff()
+        {
+            Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
+            Environment.CurrentDirectory = Path.Combine(DataDir(), "ETC");
+        }
+
+        static string Arg(string[] args, int i) { return args.Length > i && args[i] != "" ? args[i] : null; }
+
+        /// <summary>Shows the palette as the host's palette window does and prints its values when it closes;
+        /// with pickSettings the user's pick in the selection list is the settings after the quick input.</summary>
+        static int ShowPalette(Palette_UserControl uc, string title, string seconds, Action load, Action print, bool pickSettings = true)
+        {
+            uc.Dock = DockStyle.Fill;
+            uc.TakeOverButtonPush += (s, e) => Console.WriteLine("TakeOverButtonPush");
+            Form form = new Form { Text = title, ClientSize = new System.Drawing.Size(330, 700) };
+            form.Controls.Add(uc);
+            form.Shown += (s, e) =>
+            {
+                load();
+                if (pickSettings && uc.DataClass != null && uc.DataClass.dataobjects.Count > 1 && uc.DLG_Ctrl.ItemIndex == 0)
+                    uc.DLG_Ctrl.ItemIndex = 1;
+            };
+            if (seconds != null)
+            {
+                Timer timer = new Timer { Interval = (int)(double.Parse(seconds, System.Globalization.CultureInfo.InvariantCulture) * 1000) };
+                timer.Tick += (s, e) => { timer.Stop(); form.Close(); };
+                timer.Start();
+            }
+            form.FormClosing += (s, e) => print();
+            Application.Run(form);
+            return 0;
+        }
+
+        /// <summary>Prints every browsable value of the data class, one line a value, by its path.</summary>
+        static void PrintValues(object data, string path = "")
+        {
+            if (data == null) return;
+            foreach (PropertyDescriptor pd in TypeDescriptor.GetProperties(data))
+            {
+                if (!pd.IsBrowsable) continue;
+                object value = pd.GetValue(data);
+                if (value is PG_BaseClass || value is PropertyTabPagesBaseClass)
+                    PrintValues(value, path + pd.Name + ".");
+                else
+                    Console.WriteLine(path + pd.Name + " = " + value);
+            }
+        }
+    }
+}
