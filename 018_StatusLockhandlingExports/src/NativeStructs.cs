@@ -1,5 +1,6 @@
-// The host's native structs that the export receives, as unsafe stand-ins with the fields the code
+// The host's native structs that the exports receive, as unsafe stand-ins with the fields the code
 // reads, laid out as the host's 32-bit structs (NemGUIParameter 20 bytes, NmBtAddress 8 bytes).
+// Compiled into each export's own assembly: 018 here, 019 (and 022 through 019) by a link.
 using System.Runtime.InteropServices;
 
 /// <summary>A native window (only ever used through its pointer, the window handle).</summary>
@@ -45,11 +46,10 @@ public unsafe struct NmBtAddress
         fixed (uint* p = &Eintrag)
             return p;
     }
-}
 
-/// <summary>The host's locking level of a precast unit (an int: 0 none, 1 geometry, 2 attributes, 9 all).</summary>
-[StructLayout(LayoutKind.Sequential, Size = 4)]
-public struct NmFtLockingType
-{
-    public int m_value;
+    /// <summary>Nonzero when no catalogue entry is chosen.</summary>
+    public int IsEmpty()
+    {
+        return Eintrag == 0 ? 1 : 0;
+    }
 }

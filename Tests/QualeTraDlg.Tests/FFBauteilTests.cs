@@ -101,7 +101,7 @@ namespace QualeTraDlg.Tests
         [Fact]
         public void A_cover_text_with_the_wrong_count_or_a_negative_value_is_refused()
         {
-            var converter = new Dormebex.QualeTraDlg.Converter_Betondeckung_3();
+            var converter = new Dormebex.SyvoLix.Converters.Converter_Betondeckung_3();
             Assert.Equal("30 / 25 / 20", converter.ConvertFrom("30 / 25 / 20").ToString());
             Assert.Throws<System.ArgumentException>(() => converter.ConvertFrom("30 / 25"));
             Assert.Throws<System.ArgumentException>(() => converter.ConvertFrom("30 / -5 / 20"));

@@ -1,7 +1,3 @@
-using System;
-using System.ComponentModel;
-using System.Globalization;
-using Dormebex.PropertyGrid;
 using Dormebex.PropertyGrid.DormerioResources;
 
 namespace Dormebex.TypeConverters
@@ -11,35 +7,21 @@ namespace Dormebex.TypeConverters
 	/// shown as that number; Editor_Pattern draws the pattern beside it. Building one reads the
 	/// host's pattern list.
 	/// </summary>
-	public class Converter_Pattern : Int32Converter
+	public class Converter_Pattern : Converter_DormerioIntList
 	{
-		int CountOfItems;
-		TypeConverter.StandardValuesCollection svc;
-
-		public Converter_Pattern()
+		public Converter_Pattern() : base(PatternIDs())
 		{
-			CountOfItems = DORMERIO_RES.GetCountOfDormerioPatterns();
-			int[] patternIDs = new int[CountOfItems];
-			for (int i = 0; i < CountOfItems; i++)
+		}
+
+		static int[] PatternIDs()
+		{
+			int countOfItems = DORMERIO_RES.GetCountOfDormerioPatterns();
+			int[] patternIDs = new int[countOfItems];
+			for (int i = 0; i < countOfItems; i++)
 			{
 				patternIDs[i] = DORMERIO_RES.GetDormerioPattern(i).ID;
 			}
-			svc = new TypeConverter.StandardValuesCollection(patternIDs);
-		}
-
-		public override bool GetStandardValuesSupported(ITypeDescriptorContext context)
-		{
-			return CountOfItems > 0;
-		}
-
-		public override TypeConverter.StandardValuesCollection GetStandardValues(ITypeDescriptorContext context)
-		{
-			return svc;
-		}
-
-		public override bool GetStandardValuesExclusive(ITypeDescriptorContext context)
-		{
-			return CountOfItems > 0;
+			return patternIDs;
 		}
 	}
 }

@@ -1,7 +1,3 @@
-using System;
-using System.ComponentModel;
-using System.Globalization;
-using Dormebex.PropertyGrid;
 using Dormebex.PropertyGrid.DormerioResources;
 
 namespace Dormebex.TypeConverters
@@ -10,35 +6,21 @@ namespace Dormebex.TypeConverters
 	/// Lets an int property choose one of the host's line strokes. The value is the stroke ID,
 	/// shown as that number; Editor_Stroke draws the stroke beside it.
 	/// </summary>
-	public class Converter_Stroke : Int32Converter
+	public class Converter_Stroke : Converter_DormerioIntList
 	{
-		int CountOfItems;
-		TypeConverter.StandardValuesCollection svc;
-
-		public Converter_Stroke()
+		public Converter_Stroke() : base(StrokeIDs())
 		{
-			CountOfItems = DORMERIO_RES.GetCountOfDormerioStrokes();
-			int[] strokeIDs = new int[CountOfItems];
-			for (int i = 0; i < CountOfItems; i++)
+		}
+
+		static int[] StrokeIDs()
+		{
+			int countOfItems = DORMERIO_RES.GetCountOfDormerioStrokes();
+			int[] strokeIDs = new int[countOfItems];
+			for (int i = 0; i < countOfItems; i++)
 			{
 				strokeIDs[i] = DORMERIO_RES.GetDormerioStroke(i).ID;
 			}
-			svc = new TypeConverter.StandardValuesCollection(strokeIDs);
-		}
-
-		public override bool GetStandardValuesSupported(ITypeDescriptorContext context)
-		{
-			return CountOfItems > 0;
-		}
-
-		public override TypeConverter.StandardValuesCollection GetStandardValues(ITypeDescriptorContext context)
-		{
-			return svc;
-		}
-
-		public override bool GetStandardValuesExclusive(ITypeDescriptorContext context)
-		{
-			return CountOfItems > 0;
+			return strokeIDs;
 		}
 	}
 }

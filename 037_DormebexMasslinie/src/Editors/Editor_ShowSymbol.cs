@@ -1,6 +1,4 @@
-using System;
-using System.ComponentModel;
-using System.Drawing.Design;
+using System.Drawing;
 using System.Windows.Forms.Design;
 using Dormebex.Masslinie.TypeConverters;
 using Dormebex.Masslinie.UserControls;
@@ -11,33 +9,19 @@ namespace Dormebex.Masslinie.Editors
 	/// Drop-down editor of ShowSymbols: ShowSymbolCtrl lists the six end symbols with their
 	/// bitmaps; the grid cell shows the bitmap of the current value.
 	/// </summary>
-	public class Editor_ShowSymbol : UITypeEditor
+	public class Editor_ShowSymbol : Editor_DropDownBitmap<ShowSymbols>
 	{
-		public override UITypeEditorEditStyle GetEditStyle(ITypeDescriptorContext context)
+		protected override ShowSymbols DropDown(IWindowsFormsEditorService editorService, ShowSymbols value)
 		{
-			return UITypeEditorEditStyle.DropDown;
-		}
-
-		public override object EditValue(ITypeDescriptorContext context, IServiceProvider provider, object value)
-		{
-			IWindowsFormsEditorService editorService = provider == null ? null : (IWindowsFormsEditorService)provider.GetService(typeof(IWindowsFormsEditorService));
-			if (editorService == null || !(value is ShowSymbols))
-				return value;
 			ShowSymbolCtrl showSymbolCtrl = new ShowSymbolCtrl(editorService);
-			showSymbolCtrl.ShowSymbol = (ShowSymbols)value;
+			showSymbolCtrl.ShowSymbol = value;
 			editorService.DropDownControl(showSymbolCtrl);
 			return showSymbolCtrl.ShowSymbol;
 		}
 
-		public override bool GetPaintValueSupported(ITypeDescriptorContext context)
+		protected override Image GetImage(ShowSymbols value)
 		{
-			return true;
-		}
-
-		public override void PaintValue(PaintValueEventArgs e)
-		{
-			if (e.Value is ShowSymbols)
-				e.Graphics.DrawImage(ResHelper.GetShowSymbolImageList(typeof(ResHelper), (int)(ShowSymbols)e.Value), e.Bounds);
+			return ResHelper.GetShowSymbolImageList(typeof(ResHelper), (int)value);
 		}
 	}
 }

@@ -1,8 +1,9 @@
+// The concrete covers of an opening edge (PG_BewRandEinf_Data), which 013 and 027 name in this namespace.
 using System;
 using System.Collections;
 using System.Globalization;
 
-namespace Dormebex.QualeTraDlg
+namespace Dormebex.SyvoLix.PG_Data
 {
 	/// <summary>
 	/// The concrete covers of a reinforcement part, one value (mm) a position: 3 for the stirrups,
