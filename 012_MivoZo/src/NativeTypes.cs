@@ -2,7 +2,7 @@
 // document and input classes, the NOI objects, MFC and its Windows Forms bridge, COM's _bstr_t and
 // _variant_t and the C++ library (the short names are the host's own). The host is not rebuilt:
 // each native type is an opaque struct, only ever handled through a pointer the host hands in (the
-// view shows the one field the bridges read); its functions are externs whose native bodies lie
+// view and its palette show the fields the bridges and View.cs read); its functions are externs whose native bodies lie
 // in the host's own image (signatures from the call sites).
 using System;
 using System.Runtime.CompilerServices;
@@ -28,6 +28,53 @@ internal enum NA_FP_InputFunction { NA_FP_INPUT_AUSSPARUNG, NA_FP_INPUT_BETTUNGS
 internal unsafe struct MivoZo_View
 {
 	internal Microsoft.VisualC.MFC.CWinFormsControlSite* groundPlate;
+	internal CPalette* pal0;
+	internal int m_bNeu;
+}
+/// <summary>The host's palette: its item lists, one a kind of item.</summary>
+internal unsafe struct CPalette
+{
+	internal PaletteItemList_Type* ItemLists;
+}
+/// <summary>A list of the host's item references (a C++ vector: its elements and their count).</summary>
+internal unsafe struct PaletteItemList_Type
+{
+	internal void** m_items;
+	internal uint Count;
+	internal void* get_at(uint i) { return m_items[i]; }
+	internal void* this[uint i] { get { return m_items[i]; } }
+}
+/// <summary>The host's function messages that the view sends.</summary>
+internal enum eFunctionMessage { ResetAllSettingsToDefault }
+/// <summary>The view's native members that View.cs calls; their bodies lie in the host.</summary>
+internal unsafe partial class View
+{
+	/// <summary>The index of the list of all sub-items in the host's palette (the host's value).</summary>
+	internal const int PALETTE_ALLSUBFOR_ITEMS = 0;
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	internal static extern void WerteAusItemNachDlgS(MivoZo_View* view, void* item, int startUC);
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	internal static extern void NachEinzelItem(PaletteItemList_Type* list);
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	internal static extern void WerteAusItemListeNachDlg(MivoZo_View* view, PaletteItemList_Type* list);
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	internal static extern bool RefIsEqual(void* reference, int other);
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	internal static extern void* RefGet(void* reference);
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	internal static extern bool IsKindOf(CNOI_Object* item, CNOI_RuntimeClass* runtimeClass);
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	internal static extern CNOI_RuntimeClass* RequiredItemClass();
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	internal static extern CNOI_RuntimeClass* RequiredItemBaseClass();
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	internal static extern int GetAktivesEvent();
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	internal static extern void SetAktivesEvent(int aktivesEvent);
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	internal static extern void OnBnZentrierespositionsmarkerItemsbasen(MivoZo_View* view, PaletteItemList_Type* list);
+	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
+	internal static extern bool SendFunctionMessage(eFunctionMessage message, int id);
 }
 internal unsafe struct MivoZo_Doc { }
 internal unsafe struct MivoZo_CoordinateInput { }
