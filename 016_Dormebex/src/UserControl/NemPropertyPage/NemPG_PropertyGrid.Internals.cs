@@ -13,6 +13,20 @@ namespace Dormebex.UserControl.NemPropertyPage
     public partial class NemPG_PropertyGrid
     {
         /// <summary>
+        /// .NET's grid tells of the row it selects in newly shown objects (SelectedGridItemChanged);
+        /// Mono's selects it silently. There the change is told here, so the data class and its
+        /// graphic learn of the first row as they do on .NET.
+        /// </summary>
+        protected override void OnSelectedObjectsChanged(EventArgs e)
+        {
+            base.OnSelectedObjectsChanged(e);
+            if (typeof(System.Windows.Forms.PropertyGrid).GetField("gridView", BindingFlags.Instance | BindingFlags.NonPublic) == null && SelectedGridItem != null)
+            {
+                OnSelectedGridItemChanged(new SelectedGridItemChangedEventArgs(null, SelectedGridItem));
+            }
+        }
+
+        /// <summary>
         /// Every reflective call into the framework's grid goes through here. Where the framework has
         /// the member (.NET), it is invoked as it is. Mono's PropertyGrid keeps other internals: the
         /// grid view property_grid_view, whose grid_textbox holds the edit box and both buttons, the
