@@ -52,7 +52,9 @@ namespace Dormebex.SyvoLix.UserControls
 			{
 				m_Selected_Item = value;
 				m_bSetting = true;
-				listView.SelectedItems.Clear();
+				// Item by item: before the list has its window, Mono's SelectedItems.Clear keeps the items selected.
+				foreach (ListViewItem item in listView.Items)
+					item.Selected = false;
 				if (value >= 0 && value < listView.Items.Count)
 				{
 					listView.Items[value].Selected = true;
@@ -65,7 +67,8 @@ namespace Dormebex.SyvoLix.UserControls
 
 		private void listView_SelectedIndexChanged(object sender, EventArgs e)
 		{
-			if (m_bSetting || listView.SelectedIndices.Count == 0)
+			// Mono also reports the selection when the list gets its window: only a change is a choice.
+			if (m_bSetting || listView.SelectedIndices.Count == 0 || listView.SelectedIndices[0] == m_Selected_Item)
 				return;
 			m_Selected_Item = listView.SelectedIndices[0];
 			if (SelectedViewItemChange != null)

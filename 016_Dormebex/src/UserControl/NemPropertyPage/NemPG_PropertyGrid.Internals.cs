@@ -14,13 +14,13 @@ namespace Dormebex.UserControl.NemPropertyPage
     {
         /// <summary>
         /// .NET's grid tells of the row it selects in newly shown objects (SelectedGridItemChanged);
-        /// Mono's selects it silently. There the change is told here, so the data class and its
-        /// graphic learn of the first row as they do on .NET.
+        /// Mono's selects it silently. There the change of a shown grid is told here, so the data
+        /// class and its graphic learn of the first row as they do on .NET.
         /// </summary>
         protected override void OnSelectedObjectsChanged(EventArgs e)
         {
             base.OnSelectedObjectsChanged(e);
-            if (typeof(System.Windows.Forms.PropertyGrid).GetField("gridView", BindingFlags.Instance | BindingFlags.NonPublic) == null && SelectedGridItem != null)
+            if (typeof(System.Windows.Forms.PropertyGrid).GetField("gridView", BindingFlags.Instance | BindingFlags.NonPublic) == null && IsHandleCreated && SelectedGridItem != null)
             {
                 OnSelectedGridItemChanged(new SelectedGridItemChangedEventArgs(null, SelectedGridItem));
             }
