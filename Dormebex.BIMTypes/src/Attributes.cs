@@ -19,13 +19,10 @@ namespace Dormebex.BIMTypes
 	}
 
 	/// <summary>
-	/// An attribute of the host, known by its number.
+	/// What every kind of attribute holds: one typed value and a list of properties.
 	/// </summary>
-	public class NBS_DormerioAttribute
+	public abstract class NBS_Attribute
 	{
-		[XmlAttribute]
-		public int ID { get; set; }
-
 		[XmlElement("Integer", typeof(NBS_Integer))]
 		[XmlElement("Decimal", typeof(NBS_Decimal))]
 		[XmlElement("IntegerArray", typeof(NBS_IntegerArray))]
@@ -40,9 +37,18 @@ namespace Dormebex.BIMTypes
 	}
 
 	/// <summary>
+	/// An attribute of the host, known by its number.
+	/// </summary>
+	public class NBS_DormerioAttribute : NBS_Attribute
+	{
+		[XmlAttribute]
+		public int ID { get; set; }
+	}
+
+	/// <summary>
 	/// An attribute the user defined, known by its id and name, with a unit.
 	/// </summary>
-	public class NBS_UserDefinedAttribute
+	public class NBS_UserDefinedAttribute : NBS_Attribute
 	{
 		[XmlAttribute]
 		public string ID { get; set; }
@@ -52,39 +58,15 @@ namespace Dormebex.BIMTypes
 
 		[XmlAttribute]
 		public string Unit { get; set; }
-
-		[XmlElement("Integer", typeof(NBS_Integer))]
-		[XmlElement("Decimal", typeof(NBS_Decimal))]
-		[XmlElement("IntegerArray", typeof(NBS_IntegerArray))]
-		[XmlElement("DecimalArray", typeof(NBS_DecimalArray))]
-		[XmlElement("Date", typeof(NBS_Date))]
-		[XmlElement("Logical", typeof(NBS_Logical))]
-		[XmlElement("String", typeof(NBS_String))]
-		public object Item { get; set; }
-
-		[XmlElement("Property")]
-		public NBS_Property[] Property { get; set; }
 	}
 
 	/// <summary>
 	/// An attribute the program keeps for itself, known by its key.
 	/// </summary>
-	public class NBS_InternalAttribute
+	public class NBS_InternalAttribute : NBS_Attribute
 	{
 		[XmlAttribute]
 		public string Key { get; set; }
-
-		[XmlElement("Integer", typeof(NBS_Integer))]
-		[XmlElement("Decimal", typeof(NBS_Decimal))]
-		[XmlElement("IntegerArray", typeof(NBS_IntegerArray))]
-		[XmlElement("DecimalArray", typeof(NBS_DecimalArray))]
-		[XmlElement("Date", typeof(NBS_Date))]
-		[XmlElement("Logical", typeof(NBS_Logical))]
-		[XmlElement("String", typeof(NBS_String))]
-		public object Item { get; set; }
-
-		[XmlElement("Property")]
-		public NBS_Property[] Property { get; set; }
 	}
 
 	public class NBS_Property
