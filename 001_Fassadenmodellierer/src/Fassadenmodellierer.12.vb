@@ -260,7 +260,8 @@ Partial Public Class Fassadenmodellierer
             If Not ComFehler Then ' message is shown
                 MsgBox(strMsgBoxNoLicense, MsgBoxStyle.Critical, Me.Text)
             End If
-            Me.Close()
+            ' Closed once Load has returned: a form closed inside its own Load is still shown on Mono.
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
             Exit Sub
         End If
 
