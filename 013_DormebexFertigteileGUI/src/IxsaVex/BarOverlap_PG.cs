@@ -34,6 +34,7 @@ namespace Dormebex.FertigteileGUI.IxsaVex
     }
   }
 
+#if BAROVERLAP_PG_DATA // second copy of PG_BarOverlap_Data: IxsaVex/PG_BarOverlap_Data.cs is the fuller one and is built
   /// <summary>
   /// Plain holder for the four edge overhangs. It has no command or validation lists, so no range
   /// check is applied to these values here.
@@ -121,5 +122,6 @@ namespace Dormebex.FertigteileGUI.IxsaVex
       set {m_Right = value;}
     }
   }
+#endif
   #endregion 
 }

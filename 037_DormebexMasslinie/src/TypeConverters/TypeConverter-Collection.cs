@@ -43,10 +43,12 @@ namespace Dormebex.Masslinie.TypeConverters
     [System.ComponentModel.TypeConverter(typeof(Converter_Positions))]
 	public enum Positions { Down, Up, Right, Left, LeftDown, RightDown, RightUp, LeftUp, Middle };
     
+#if TYPECONVERTER_COLLECTION_CONVERTERS // second copy: TypeConverters/TypeConverter.cs holds the fuller one and is built
 	public class Converter_Positions:TypeConverter_General
 	{
 		public Converter_Positions() : base(typeof(Positions)){}
 	}
+#endif
 	[System.ComponentModel.TypeConverter(typeof(Converter_TextPointer))]
 	public enum TextPointers { Off, Auto, Manu};
  
@@ -59,58 +61,72 @@ namespace Dormebex.Masslinie.TypeConverters
 		public TypeConverter_TextPointerBase(System.Type tp) : base(tp){}
 
 	}
+#if TYPECONVERTER_COLLECTION_CONVERTERS // second copy: TypeConverters/TypeConverter.cs holds the fuller one and is built
 	public class Converter_TextPointer:TypeConverter_TextPointerBase
 	{
 		public Converter_TextPointer() : base(typeof(TextPointers)){}
 	}
+#endif
 	
 	[System.ComponentModel.TypeConverter(typeof(Converter_TextPointer1))]
 	public enum TextPointers1 { Off, Auto, Manu, Auto3, Auto2};
 
+#if TYPECONVERTER_COLLECTION_CONVERTERS // second copy: TypeConverters/TypeConverter.cs holds the fuller one and is built
 	public class Converter_TextPointer1:TypeConverter_TextPointerBase
 	{
 		public Converter_TextPointer1() : base(typeof(TextPointers1)){}
 	}
+#endif
 	[System.ComponentModel.TypeConverter(typeof(Converter_TextPointer2))]
 	public enum TextPointers2 { Off, Comb, Comb2, Comb3};
 
+#if TYPECONVERTER_COLLECTION_CONVERTERS // second copy: TypeConverters/TypeConverter.cs holds the fuller one and is built
 	public class Converter_TextPointer2:TypeConverter_TextPointerBase
 	{
 		public Converter_TextPointer2() : base(typeof(TextPointers2)){}
 	}
+#endif
 
 
 	[System.ComponentModel.TypeConverter(typeof(Converter_ShowSymbol))]
 	public enum ShowSymbols { ShowSymbol_A, ShowSymbol_B, ShowSymbol_C, ShowSymbol_D , ShowSymbol_E, ShowSymbol_F};
 	
+#if TYPECONVERTER_COLLECTION_CONVERTERS // second copy: TypeConverters/TypeConverter.cs holds the fuller one and is built
 	public class Converter_ShowSymbol:TypeConverter_General
 	{
 		public Converter_ShowSymbol():base(typeof(ShowSymbols)){}
 	} 
+#endif
 	
 	//Place
 	[System.ComponentModel.TypeConverter(typeof(Converter_Place))]
 	public enum Places { Head, Off, Tail};
 	
+#if TYPECONVERTER_COLLECTION_CONVERTERS // second copy: TypeConverters/TypeConverter.cs holds the fuller one and is built
 	public class Converter_Place:TypeConverter_General
 	{
 		public Converter_Place():base(typeof(Places)){}
 	} 
+#endif
 
 	//Unit
 	[System.ComponentModel.TypeConverter(typeof(Converter_Units))]
 	public enum Units{ mm, cm, dm, m};
 
+#if TYPECONVERTER_COLLECTION_CONVERTERS // second copy: TypeConverters/TypeConverter.cs holds the fuller one and is built
 	public class Converter_Units:TypeConverter_General
 	{
 		public Converter_Units():base(typeof(Units)){}
 	}
+#endif
     [System.ComponentModel.TypeConverterAttribute(typeof(Converter_SymbolTyp))]
     public enum SymbolTyps { SymbolTyp_A, SymbolTyp_B, SymbolTyp_C, SymbolTyp_D};
     
+#if TYPECONVERTER_COLLECTION_CONVERTERS // second copy: TypeConverters/TypeConverter.cs holds the fuller one and is built
     public class Converter_SymbolTyp : TypeConverter_General
     {
         public Converter_SymbolTyp() : base(typeof(SymbolTyps)) { }
     }   
+#endif
 	
 }
