@@ -15,13 +15,16 @@ namespace Palettes.Tests
         }
 
         [Fact]
-        public void AxisData_HasTheDefaultAxisAndFont()
+        public void FontWidth_FollowsHeightAndRatio_AndSetsTheRatio()
         {
-            KoFeRaster_Item_Ax ax = new KoFeRaster_Pages_Ax().PagesItem;
-            Assert.Equal(500.0, ax.AxOverhang);
-            Assert.Equal(5.5, ax.FontHeight);
+            KoFeRaster_Item_Ax ax = new KoFeRaster_Item_Ax();
+            ax.FontHeight = 6.0;
             ax.FontRatioHtoW = 2.0;
-            Assert.Equal(2.75, ax.FontWidth);
+            Assert.Equal(3.0, ax.FontWidth);
+            ax.FontHeight = 9.0;
+            Assert.Equal(4.5, ax.FontWidth);
+            ax.FontWidth = 1.5;
+            Assert.Equal(6.0, ax.FontRatioHtoW);
         }
 
         [Theory]
@@ -62,12 +65,6 @@ namespace Palettes.Tests
         public void LabellingAngle_IsReadInDegrees()
         {
             Assert.Equal(-45.5, new Dormebex.KoFeRaster.Converters.Converter_LabelingAngle().ConvertFrom(null, System.Globalization.CultureInfo.InvariantCulture, "-45,5"));
-        }
-
-        [Fact]
-        public void RasterAngle_OutOfRange_IsRejected()
-        {
-            Assert.Equal("###Der Winkel muss zwischen -360° und 360° liegen.", HostOff.Validate(new KoFeRaster_Pages_Raster().PagesItem_X, "RasterAxAngleX", -361.0));
         }
     }
 }

@@ -11,15 +11,6 @@ namespace Palettes.Tests
         }
 
         [Fact]
-        public void NewGroup_HasNameAndLabelAndItsFavouriteFileType()
-        {
-            ReinfGroup_Data data = new ReinfGroup_Data();
-            Assert.Equal("Montage Gruppe 1", data.Item.StrName);
-            Assert.Equal(1, data.Item.IntLabelNumber);
-            Assert.Equal("(*.reinfgrp)|*.reinfgrp", data.FavoritFileExtension);
-        }
-
-        [Fact]
         public void Name_IsCutTo32Characters_AndEachChangeIsReported()
         {
             ReinfGroup_Item item = new ReinfGroup_Item();

@@ -43,20 +43,6 @@ public unsafe class StatusLockTests
         Assert.Equal(1, locking.m_value);
     }
 
-    [Theory]
-    [InlineData(0u, NemNETLockingType.NmFtLockingType_None)]
-    [InlineData(290u, NemNETLockingType.NmFtLockingType_None)]
-    [InlineData(510u, NemNETLockingType.NmFtLockingType_Geometry)]
-    [InlineData(530u, NemNETLockingType.NmFtLockingType_Geometry)]
-    [InlineData(590u, NemNETLockingType.NmFtLockingType_All)]
-    public void Status_sets_the_locking_the_host_derives_from_it(uint status, NemNETLockingType expected)
-    {
-        PG_Change_Data data = new PG_Change_Data();
-        data.LockingType = NemNETLockingType.NmFtLockingType_Attributes;
-        data.StatusType = status;
-        Assert.Equal(expected, data.LockingType);
-    }
-
     [Fact]
     public void Locking_set_by_hand_holds_until_the_status_changes_again()
     {

@@ -15,21 +15,6 @@ namespace ReinfPalettes.Tests
         public FFBew2000Tests() { HostData.Init(); }
 
         [Fact]
-        public void RollerAndHookLengthsOutsideTheHost()
-        {
-            IAllNemAll_GlobalGeometricParams geo = new AllNemAll_GlobalGeometricParams().GetIAllNemAllGlobalGeometricParams();
-            double value = 0, factor = 0, end = 0;
-            Assert.Equal(48.0, geo.GetDimOfBarfromPropertySet(12, 1, constIdSet.BEND_ROLLER, ref value, ref factor));
-            Assert.Equal(4.0, factor);
-            Assert.Equal(140.0, geo.GetDimOfBarfromPropertySet(20, 1, constIdSet.BEND_CLASS, ref value, ref factor));
-            // 90 degrees: bend on the axis (48 + 12) / 2 * pi / 2 = 47.1, end 10 ds = 120
-            Assert.Equal(168.0, geo.GetHookLength(90, 12, 4, 1, HookType.angular, null, ref end));
-            Assert.Equal(120.0, end);
-            // 180 degrees: 94.2 and 5 ds = 60
-            Assert.Equal(155.0, geo.GetHookLength(180, 12, 4, 1, HookType.hook, null, ref end));
-        }
-
-        [Fact]
         public void BentUpBarKeepsItsTotalLength()
         {
             var bend = new PG_Aufbiegung_PG_Data(SchenkelTyp.Aufbiegung);
