@@ -42,7 +42,8 @@ namespace DormerioHost
                 for (int i = 0; i < CommonData.Material_Collection.Collection.Count; i++)
                     Console.WriteLine("Material " + ((Material)CommonData.Material_Collection.Collection[i]).MatID
                         + " " + ((Material)CommonData.Material_Collection.Collection[i]).Name);
-                uc.Write_LastState();
+                // 012's OnClose: Closing, then (ShowPalette) Palette_UserControl_Close.
+                uc.Closing();
             });
         }
     }

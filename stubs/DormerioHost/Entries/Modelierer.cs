@@ -23,7 +23,7 @@ namespace DormerioHost
             uc.ReloadFromKataloge += (s, e) => Console.WriteLine("ReloadFromKataloge");
             return ShowPalette(uc, "Modellierer - " + item, Arg(args, 1), () =>
             {
-                uc.Select(item);
+                PickItem(uc, Arg(args, 0), uc.Select);
                 Bauteil_Pages pages = ((Bauteil_Data)uc.DataClass).PagesInput;
                 pages.BauteilInput.UpdateModifiedNOIObject += (s, e) => Console.WriteLine("UpdateModifiedNOIObject " + s.GetType().Name + " " + e.m_type + " create=" + e.m_createObject + " masse=" + e.m_setMasse + " geometry=" + e.m_changeGeometry);
                 pages.BauteilInput.StartInputFunction += (s, e) => Console.WriteLine("StartInputFunction " + e.strInputFunction + " " + e.type);
@@ -43,7 +43,6 @@ namespace DormerioHost
                 PrintValues(pages.BauteilInput, "Geometrie.");
                 foreach (System.Drawing.Point p in pages.BauteilInput.GetGeometryPoints())
                     Console.WriteLine("Punkt " + p.X + " " + p.Y);
-                uc.Write_LastState();
             });
         }
     }

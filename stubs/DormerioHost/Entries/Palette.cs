@@ -30,8 +30,10 @@ namespace DormerioHost
 
         static string Arg(string[] args, int i) { return args.Length > i && args[i] != "" ? args[i] : null; }
 
-        /// <summary>Shows the palette as the host's palette window does and prints its values when it closes;
-        /// with pickSettings the user's pick in the selection list is the settings after the quick input.</summary>
+        /// <summary>Shows the palette as the host's palette window does: starts it as the host's view does
+        /// (OnCreate of 023, 026, 028, 033: the palette's own start, its item, its last state), then runs the
+        /// entry's load; prints its values when it closes and closes it as the view's OnClose does.
+        /// With pickSettings the user's pick in the selection list is the settings after the quick input.</summary>
         static int ShowPalette(Palette_UserControl uc, string title, string seconds, Action load, Action print, bool pickSettings = true)
         {
             uc.Dock = DockStyle.Fill;
@@ -40,6 +42,11 @@ namespace DormerioHost
             form.Controls.Add(uc);
             form.Shown += (s, e) =>
             {
+                uc.Palette_UserControl_Load(false);
+                uc.SetActualSelectedItemToUC();
+                string last = uc.GetLastStateFileName(null);
+                if (File.Exists(last)) uc.Read_LastState();
+                else { uc.Write_LastState(); File.Delete(last); }
                 load();
                 if (pickSettings && uc.DataClass != null && uc.DataClass.dataobjects.Count > 1 && uc.DLG_Ctrl.ItemIndex == 0)
                     uc.DLG_Ctrl.ItemIndex = 1;
@@ -50,9 +57,20 @@ namespace DormerioHost
                 timer.Tick += (s, e) => { timer.Stop(); form.Close(); };
                 timer.Start();
             }
-            form.FormClosing += (s, e) => print();
+            form.FormClosing += (s, e) => { print(); uc.Palette_UserControl_Close(); };
             Application.Run(form);
             return 0;
+        }
+
+        /// <summary>The host's choice of a list item (none: the palette keeps the item its start chose): the
+        /// user's pick in the palette's selection list; an item the list does not hold (a modification
+        /// mode) the host hands in itself.</summary>
+        static void PickItem(Palette_UserControl uc, string item, Action<string> handIn)
+        {
+            if (item == null) return;
+            int index = uc.Get_cmbSelectionItemIndex(item);
+            if (index >= 0) uc.ComboBox_Selection.SelectedIndex = index;
+            else handIn(item);
         }
 
         /// <summary>Prints every browsable value of the data class, one line a value, by its path.</summary>

@@ -6,10 +6,9 @@
 //   ReinfGroup [name] [label number] [seconds]
 //   Masslinie [Masslinientyp_A..Masslinientyp_E] [seconds]
 // With [seconds] the form closes itself after that time (for runs without a user).
-// The palettes read their drawings from <ETC>Config.Net (data/ETC here). Palette_UserControl_Load and
-// _Close are not called: they need the host's native Allg2000FC, NemAll_Reg and ini reader; the host's
-// selection (SetModifySelectedItemToUC, or the list item and SetActualSelectedItemToUC) is handed in
-// directly, and the two selection messages the palette would send the host are printed.
+// The palettes read their drawings and selection lists from <ETC>Config.Net (data/ETC here). Each starts
+// and closes as the host's view starts it (ShowPalette); an item given is picked in the selection list,
+// a modification mode is handed in by SetModifySelectedItemToUC.
 using System;
 using System.ComponentModel;
 using System.IO;
@@ -32,7 +31,6 @@ namespace DormerioHost
             uc.LoadFavoritesEvent += (s, e) => Console.WriteLine("LoadFavoritesEvent");
             return ShowPalette(uc, "Bewehrungsgruppe", Arg(args, 2), () =>
             {
-                uc.SetActualSelectedItemToUC();
                 uc.EnableNotification();
                 if (args.Length > 0) uc.SetName(args[0]);
                 if (args.Length > 1) uc.SetGroupLabel(int.Parse(args[1]));
@@ -42,8 +40,8 @@ namespace DormerioHost
         public static int Masslinie(string[] args)
         {
             HostOff();
-            var uc = new HostMasslinieUC();
-            return ShowPalette(uc, "Maßlinie", Arg(args, 1), () => uc.Select(Arg(args, 0) ?? "Masslinientyp_A"),
+            var uc = new Dormebex.Masslinie.NPMasslinieUC();
+            return ShowPalette(uc, "Maßlinie", Arg(args, 1), () => PickItem(uc, Arg(args, 0), s => uc.SelectedListItem = s),
                 () => PrintValues(uc.DataClass));
         }
 
@@ -54,7 +52,7 @@ namespace DormerioHost
             uc.ReloadFromKataloge += (s, e) => Console.WriteLine("ReloadFromKataloge");
             return ShowPalette(uc, "Achsraster", Arg(args, 1), () =>
             {
-                uc.SetModifySelectedItemToUC(Arg(args, 0) ?? "ID_Raster");
+                PickItem(uc, Arg(args, 0), uc.SetModifySelectedItemToUC);
                 // The host checks and makes the axis labels of the axis and raster entries.
                 var raster = uc.DataClass as KoFeRaster_Data_Raster;
                 var ax = uc.DataClass as KoFeRaster_Data_Ax;
@@ -78,7 +76,7 @@ namespace DormerioHost
             HostOff();
             var uc = new Dormebex.PrefabConnection.TalmeNex();
             uc.ReloadFromKataloge += (s, e) => Console.WriteLine("ReloadFromKataloge");
-            return ShowPalette(uc, "Fertigteilverbindung", Arg(args, 1), () => uc.SetModifySelectedItemToUC(Arg(args, 0) ?? "CB_1_inner"),
+            return ShowPalette(uc, "Fertigteilverbindung", Arg(args, 1), () => PickItem(uc, Arg(args, 0), uc.SetModifySelectedItemToUC),
                 () => PrintValues(uc.DataClass));
         }
 
@@ -117,17 +115,5 @@ namespace DormerioHost
             }
         }
 
-    }
-
-    /// <summary>The host's selection of a dimension-line type, as the palette's list would set it.</summary>
-    class HostMasslinieUC : Dormebex.Masslinie.NPMasslinieUC
-    {
-        public void Select(string type)
-        {
-            m_selectedListItem = type;
-            Console.WriteLine("SendFunctionMessage 42 2025 " + type);
-            SetActualSelectedItemToUC();
-            Console.WriteLine("SendFunctionMessage 42 2026 " + type);
-        }
     }
 }

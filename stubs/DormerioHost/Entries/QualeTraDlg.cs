@@ -56,7 +56,6 @@ namespace DormerioHost
             var uc = new NP_EisendarstModif_UC();
             return ShowPalette(uc, "Eisendarstellung", Arg(args, 1), () =>
             {
-                uc.SetActualSelectedItemToUC();
                 var data = (PG_EisendarstModif)uc.DataClass;
                 data.Eisen[0].ChangeSvgFileEvent += (s, svg) => Console.WriteLine("ChangeSvgFileEvent: " + svg);
                 if (Arg(args, 0) != null) data.Eisen[0].RundEckig = bool.Parse(args[0]);
@@ -88,7 +87,7 @@ namespace DormerioHost
             return ShowPalette(uc, "Verlegung modifizieren", Arg(args, 2), () =>
             {
                 // As 033's view: the list item picks the tab, then the placement is handed in.
-                uc.SelectedListItem = Arg(args, 0) ?? "general";
+                PickItem(uc, Arg(args, 0), s => uc.SelectedListItem = s);
                 var data = (RVerl_Modif_Dlg_Data)uc.DLG_Ctrl.DataClass;
                 data.InitDataClassDelegats();
                 foreach (RVerlModif_General g in data.Data_ModifGeneral)
@@ -111,7 +110,7 @@ namespace DormerioHost
             {
                 // As 026's view: the list item picks the component, then the view hands in its
                 // placement range and listens for cage and placement updates.
-                uc.SelectedListItem = Arg(args, 0) ?? "Stuetze3";
+                PickItem(uc, Arg(args, 0), s => uc.SelectedListItem = s);
                 var data = (AllPG_Data)uc.DLG_Ctrl.DataClass;
                 data.UpdateReinforcementCage += (s, e) => Console.WriteLine("UpdateReinforcementCage");
                 var stuetze = data as Bt_Stuetze3_Dlg_Data;

@@ -5,10 +5,9 @@
 //   CircAreaReinf [circ|spiral|modify-circ|modify-spiral] [contour length] [seconds]
 //   FFBew2000 [Stabform_Form1..Stabform_Form10|Modification] [used mark numbers, e.g. 1,2] [seconds]
 //     (list items by bar type; Stabform_Form5 is the free form, the others bending shapes)
-// With [seconds] the form closes itself after that time (for runs without a user). As for the other
-// palettes, Palette_UserControl_Load is not called (it needs the host's native bitmaps, registry and
-// ini reader): the host's choice of the list item is handed in directly, and the two selection
-// messages the palette would send the host are printed.
+// With [seconds] the form closes itself after that time (for runs without a user). Each palette starts
+// and closes as the host's view starts it (ShowPalette); an item given is picked in the selection list
+// (without one the palette keeps the item its start chose), the modification mode is handed in.
 using System;
 using System.ComponentModel;
 using System.IO;
@@ -24,20 +23,16 @@ namespace DormerioHost
         public static int CircAreaReinf(string[] args)
         {
             HostOff();
-            string mode = Arg(args, 0) ?? "circ";
-            bool modify = mode.StartsWith("modify-");
-            bool spiral = mode.EndsWith("spiral");
+            string mode = Arg(args, 0);
+            bool modify = mode != null && mode.StartsWith("modify-");
+            bool spiral = mode != null && mode.EndsWith("spiral");
             // The host's current value 40, which 024 and 029 read as the current bar diameter.
             Dormebex.Interfaces.NemAll_DataResource.rrstwp_C_(40, 12.0);
-            var uc = new HostCircAreaUC();
+            var uc = new NP_CircAreaPropUC();
             int nextMark = 1;
             return ShowPalette(uc, spiral ? "Wendelbewehrung" : "Kreisflächenbewehrung", Arg(args, 2), () =>
             {
-                // CNP__View_OnCreate: the list item, then the last state (defaults when there is none).
-                uc.Select(spiral ? "NP_Spiral_Item1" : "NP_CircAreaReinf_Item1");
-                string last = uc.GetLastStateFileName(null);
-                if (File.Exists(last)) uc.Read_LastState();
-                else { uc.Write_LastState(); File.Delete(last); }
+                if (mode != null) PickItem(uc, spiral ? "NP_Spiral_Item1" : "NP_CircAreaReinf_Item1", s => uc.SelectedListItem = s);
                 // CNPCAR_View_InitDialog: modify flag and type, the three event joins, update without notification.
                 uc.ModifyState = modify;
                 if (modify && spiral) uc.SpiralActive = true;
@@ -81,14 +76,10 @@ namespace DormerioHost
             Dormebex.Interfaces.NemAll_DataResource.rrstwp_C_(40, 12.0);
             var used = new System.Collections.Generic.List<int>();
             foreach (string n in (Arg(args, 1) ?? "").Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries)) used.Add(int.Parse(n));
-            var uc = new HostFFBew2000UC();
+            var uc = new Dormebex.NP_FFBew2000.NP_FFBew2000_UC();
             return ShowPalette(uc, "Biegeform", Arg(args, 2), () =>
             {
-                // CreatePaletteControl: the list item, then the last state (defaults when there is none).
-                uc.Select(Arg(args, 0) ?? "Stabform_Form1");
-                string last = uc.GetLastStateFileName(null);
-                if (File.Exists(last)) uc.Read_LastState();
-                else { uc.Write_LastState(); File.Delete(last); }
+                PickItem(uc, Arg(args, 0), s => uc.SelectedListItem = s);
                 // RegisterDialogEvents and RegisterPositionEvents: the values the palette hands on.
                 uc.SetBendingformToInputFunktion += (s, e) => Console.WriteLine("SetBendingformToInputFunktion " + s);
                 uc.InfoAboutModificationsTyp_DlgData += (s, e) => { e.CreatModificationModus = false; Console.WriteLine("InfoAboutModificationsTyp_DlgData"); };
@@ -121,7 +112,7 @@ namespace DormerioHost
                 }
                 // The view's first update: every value goes to the host once.
                 data.SendAllValuesToDormerio();
-            }, () => PrintValues(uc.DataClass), false);
+            }, () => PrintValues(uc.DataClass));
         }
 
         /// <summary>The host's ChangeValueInPG: prints each value handed on and accepts it (0).</summary>
@@ -131,7 +122,7 @@ namespace DormerioHost
                 data.ChangeValueInPG += (s, e) => Console.WriteLine("ChangeValueInPG " + e.PropertyName + " = " + e.sValue);
         }
 
-        static void PrintCircAreaGeometry(HostCircAreaUC uc)
+        static void PrintCircAreaGeometry(NP_CircAreaPropUC uc)
         {
             if (uc.CircAreaActive)
             {
@@ -145,30 +136,6 @@ namespace DormerioHost
                 Console.WriteLine("  spiral d = " + sp.BarDiameter + ", pitch = " + sp.GeneralPitch + ", loops = "
                     + (sp.LoopsAtStart ? sp.NumberOfLoopsAtStart : 0) + "/" + (sp.LoopsAtEnd ? sp.NumberOfLoopsAtEnd : 0));
             }
-        }
-    }
-
-    /// <summary>The host's selection of a list item, as the palette's list would set it.</summary>
-    class HostFFBew2000UC : Dormebex.NP_FFBew2000.NP_FFBew2000_UC
-    {
-        public void Select(string item)
-        {
-            m_selectedListItem = item;
-            Console.WriteLine("SendFunctionMessage 42 2025 " + item);
-            SetActualSelectedItemToUC();
-            Console.WriteLine("SendFunctionMessage 42 2026 " + item);
-        }
-    }
-
-    /// <summary>The host's selection of a list item, as the palette's list would set it.</summary>
-    class HostCircAreaUC : NP_CircAreaPropUC
-    {
-        public void Select(string item)
-        {
-            m_selectedListItem = item;
-            Console.WriteLine("SendFunctionMessage 42 2025 " + item);
-            SetActualSelectedItemToUC();
-            Console.WriteLine("SendFunctionMessage 42 2026 " + item);
         }
     }
 }
