@@ -210,7 +210,7 @@ namespace Dormebex.Interfaces
         DlgType_Abstuerzung = WallAbsturzHuelsen, // 042's two dialogs name the host's three by these
         DlgType_Element = ElementParameter,
         DlgType_Teilung = WallDesignAttributes,
-        NmFT_DIALOG_WALLPANEL_STD = 6,
+        NmFT_DIALOG_WALLPANEL_STD = WallDesignAttributes, // the standard dialog: the design attributes
         WallAbHuelsenDlg = WallAbsturzHuelsen,
         WallDesignDlg = WallDesignAttributes,
         WallParamDlg = ElementParameter,

@@ -44,7 +44,9 @@ public unsafe class WallPanelTests
         var design = new WallPanel::NmFtWallDesignAttributes { m_HoeheStandardelement = 3000, m_TypStandardelement = 60 };
         Call((int)WallPanelDialogType.WallDesignAttributes, &design, null, d => d.m_wallDesignDlg_Data.WallDesign.CreateBaseEle = true, DialogResult.Cancel);
         Assert.Equal(0, design.m_SockelErzeugen);
-        Call((int)WallPanelDialogType.WallDesignAttributes, &design, null, d => d.m_wallDesignDlg_Data.WallDesign.CreateBaseEle = true, DialogResult.OK);
+        bool shown = false;
+        Call((int)WallPanelDialogType.WallDesignAttributes, &design, null, d => { shown = d.m_wallDesignDlg_Data.WallDesign.PropertyCommands["HeightStdEle"].Visible; d.m_wallDesignDlg_Data.WallDesign.CreateBaseEle = true; }, DialogResult.OK);
+        Assert.True(shown);
         Assert.Equal(1, design.m_SockelErzeugen);
         Assert.Equal(3000, design.m_HoeheStandardelement);
         Assert.Equal(60, design.m_TypStandardelement);
