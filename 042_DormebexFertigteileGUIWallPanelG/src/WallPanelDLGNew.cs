@@ -122,7 +122,7 @@ namespace Dormebex.FertigteileGUI.WallPanelGUI
             {
                 // With no saved key, the dialog goes on the right 35 percent of dormerioRect. Until
                 // SetDormerioRect is called the rectangle is empty, so every value here is zero.
-                if (WallPanelDlg.DlgType == WallPanelDialogType.WallAbHuelsenDlg)
+                if (DlgType == WallPanelDialogType.WallAbHuelsenDlg)
                 {
                     // The multiplication comes before the division so integer math does not
                     // truncate to zero. With Left 0, Width 2000, Height 1000 this gives x 1300,

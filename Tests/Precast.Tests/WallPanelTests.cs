@@ -39,6 +39,16 @@ public unsafe class WallPanelTests
     }
 
     [Fact]
+    public void Sleeve_dialog_opens_first_on_its_own_default_placement()
+    {
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(NemAll_Reg.NSYST_GetResRegBaseStr() + "\\WallPanelGUI\\WallAbsturzHuelsen", false);
+        var huelsen = new WallPanel::ELSATRA_HUELSEN_ABSTURZ_PARAM();
+        int height = 0;
+        Call((int)WallPanelDialogType.WallAbsturzHuelsen, null, &huelsen, d => height = d.Height, DialogResult.Cancel);
+        Assert.Equal(800 * 70 / 100, height);
+    }
+
+    [Fact]
     public void Design_comes_back_on_OK_and_stays_on_Cancel()
     {
         var design = new WallPanel::NmFtWallDesignAttributes { m_HoeheStandardelement = 3000, m_TypStandardelement = 60 };
