@@ -75,6 +75,20 @@ public unsafe class SteelProfileTests
         Assert.Equal(new string('x', 31), new string(auss.m_Name));
     }
 
+    [Fact]
+    public void Edge_reinforcement_lengths_follow_the_host_diameters_at_opening()
+    {
+        var era = new SteelProfile::NmFtFFBauteilParam { m_G_Durchmesser = 12, m_B1_Durchmesser = 12, m_B3_Durchmesser = 10 };
+        era.m_Betonguete.Eintrag = 4; era.m_Stahlguete.Eintrag = 1;
+        var p = Parameter();
+        double b1 = 0, b3 = 0;
+        var answer = DialogDriver.Answer<Dormebex.FertigteileGUI.Forms.BewRandReinfDlg>(d => { b1 = d.m_BewRandEinf_Data.PGBewRandEinf_Data.B1_schenkellaenge_L1.lb_value; b3 = d.m_BewRandEinf_Data.PGBewRandEinf_Data.B3_schenkellaenge_L3.lb_value; }, DialogResult.Cancel);
+        SteelProfile::Module1.CallBewRandReinfAttribsDlg(&p, &era);
+        answer.Wait();
+        Assert.Equal(new Dormebex.SyvoLix.PG_Data.PG_VerAnkLanR_Data(12).lb_value, b1);
+        Assert.Equal(new Dormebex.SyvoLix.PG_Data.PG_VerAnkLanR_Data(10).lb_value, b3);
+    }
+
     [Theory]
     [InlineData(DialogType.Dlg_Wall_SteelProfile, DialogType.WALL)]
     [InlineData(DialogType.Dlg_Floor_SteelProfile, DialogType.FLOOR)]

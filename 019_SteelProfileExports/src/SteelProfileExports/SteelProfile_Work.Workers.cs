@@ -160,6 +160,7 @@ namespace SteelProfileExports
             try
             {
                 BewRandEinf_Data data = new BewRandEinf_Data();
+                data.PGBewRandEinf_Data.DialogUpdate = true; // the host's diameters and grades reach the lengths, as the dialog's own edits do
                 FFBauteilParamDataExchange(data, 0);
                 BewRandReinfDlg pDlg = new BewRandReinfDlg(data);
                 m_ReturnValue = (int)pDlg.ShowDialog(Owner());

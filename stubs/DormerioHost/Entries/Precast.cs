@@ -84,6 +84,7 @@ namespace DormerioHost
             SteelProfile::NmFtSteelprofileManu manu = new SteelProfile::NmFtSteelprofileManu { m_Kippen = 1 };
             manu.m_Steelprofil.Eintrag = 3;
             SteelProfile::NmFtFFBauteilParam era = new SteelProfile::NmFtFFBauteilParam { m_G_Durchmesser = 12, m_G_Anzahl = 2, m_B1_Durchmesser = 12, m_B1_Anzahl = 2, m_B2_Durchmesser = 8, m_B2_Abstand = 150, m_B3_Durchmesser = 10, m_B3_Anzahl = 2 };
+            era.m_Betonguete.Eintrag = 4; era.m_Stahlguete.Eintrag = 1; // C30/37, B500
             using (Form host = PrecastHostWindow())
             {
                 SteelProfile::NemGUIParameter p = new SteelProfile::NemGUIParameter { m_hWnd = (int)host.Handle, m_left = host.Left, m_top = host.Top, m_right = host.Right, m_bottom = host.Bottom };
