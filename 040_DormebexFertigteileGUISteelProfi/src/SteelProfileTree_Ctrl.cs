@@ -58,7 +58,7 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
 			node.ImageIndex = 2;
 			node.SelectedImageIndex = 2;
 			node.Tag = SteelProfileWallTreeItems.Schalenanttribute;
-			TreeNode child = new TreeNode(SteelProfileDlg.STR_TABLE.GetString("IDS_SCHALE_INN"));
+			TreeNode child = new TreeNode(SteelProfileDlg.STR_TABLE.GetString("IDS_SCHALE_AUSS"));
 			child.ImageIndex = 0;
 			child.SelectedImageIndex = 1;
 			child.Tag = SteelProfileWallTreeItems.Aussenschale;
@@ -68,7 +68,7 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
 			child.SelectedImageIndex = 1;
 			child.Tag = SteelProfileWallTreeItems.Profilschale;
 			node.Nodes.Add(child);
-			child = new TreeNode(SteelProfileDlg.STR_TABLE.GetString("IDS_SCHALE_AUSS"));
+			child = new TreeNode(SteelProfileDlg.STR_TABLE.GetString("IDS_SCHALE_INN"));
 			child.ImageIndex = 0;
 			child.SelectedImageIndex = 1;
 			child.Tag = SteelProfileWallTreeItems.Innenschale;
@@ -118,7 +118,7 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
 			node.ImageIndex = 2;
 			node.SelectedImageIndex = 2;
 			node.Tag = num;
-			TreeNode child = new TreeNode(SteelProfileDlg.STR_TABLE.GetString("IDS_SCHALE_INN"));
+			TreeNode child = new TreeNode(SteelProfileDlg.STR_TABLE.GetString("IDS_SCHALE_AUSS"));
 			child.ImageIndex = 0;
 			child.SelectedImageIndex = 1;
 			child.Tag = ++num;
@@ -128,7 +128,7 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
 			child.SelectedImageIndex = 1;
 			child.Tag = ++num;
 			node.Nodes.Add(child);
-			child = new TreeNode(SteelProfileDlg.STR_TABLE.GetString("IDS_SCHALE_AUSS"));
+			child = new TreeNode(SteelProfileDlg.STR_TABLE.GetString("IDS_SCHALE_INN"));
 			child.ImageIndex = 0;
 			child.SelectedImageIndex = 1;
 			child.Tag = ++num;

@@ -1,5 +1,6 @@
 extern alias SteelProfile;
 using System;
+using System.Linq;
 using System.Windows.Forms;
 using Dormebex.FertigteileGUI.SteelProfileGUI;
 using Dormebex.Interfaces;
@@ -73,6 +74,26 @@ public unsafe class SteelProfileTests
         answer.Wait();
         Assert.Equal(80, auss.m_Dicke);
         Assert.Equal(new string('x', 31), new string(auss.m_Name));
+    }
+
+    [Fact]
+    public void Each_shell_node_edits_its_own_layer()
+    {
+        var p = Parameter();
+        SteelProfileWallTreeItems inn = 0, auss = 0;
+        var answer = DialogDriver.Answer<SteelProfileDlg>(d =>
+        {
+            TreeView tree = d.Controls.Find("treeView1", true).OfType<TreeView>().First();
+            foreach (TreeNode node in tree.Nodes[0].Nodes)
+            {
+                if (node.Text == SteelProfileDlg.STR_TABLE.GetString("IDS_SCHALE_INN")) inn = (SteelProfileWallTreeItems)node.Tag;
+                if (node.Text == SteelProfileDlg.STR_TABLE.GetString("IDS_SCHALE_AUSS")) auss = (SteelProfileWallTreeItems)node.Tag;
+            }
+        }, DialogResult.Cancel);
+        SteelProfile::Module1.CallWallLayerAttributesDlg(&p, (int)FertigteilType.MT_Massivwand, null, null, null);
+        answer.Wait();
+        Assert.Equal(SteelProfileWallTreeItems.Innenschale, inn);
+        Assert.Equal(SteelProfileWallTreeItems.Aussenschale, auss);
     }
 
     [Fact]

@@ -112,7 +112,7 @@ namespace DormerioHost
                 if (dialog == "wall" || dialog == "wallanchors" || dialog == "stiffening" || dialog == "ebtwall") PrintStruct("NmFtWallStiffeningAnchorsCalcRules", anchors);
                 if (dialog == "floor" || dialog == "flooranchors" || dialog == "ebtfloor") PrintStruct("NmFtFloorAnchorsCalcRules", floorAnchors);
                 if (dialog == "floor" || dialog == "addbasereinf") PrintStruct("NmGbAddBaseReinfCalcRules", baseReinf);
-                if (dialog == "wall" || dialog == "layers") { PrintStruct("NmFtWallLayerAttributes (outer)", auss); PrintStruct("NmFtWallLayerAttributes (profile)", prof); PrintStruct("NmFtWallLayerAttributes (inner)", inn); }
+                if (dialog == "wall" || dialog == "layers") { PrintStruct("NmFtWallLayerAttributes (outer)", auss); PrintStruct("NmFtWallLayerAttributes (profile)", prof); PrintStruct("NmFtWallLayerAttributes (inner)", inn); Console.WriteLine("names: outer '" + new string(auss.m_Name) + "', inner '" + new string(inn.m_Name) + "'"); }
                 if (dialog == "manu" || dialog == "modi") PrintStruct("NmFtSteelprofileManu", manu);
                 if (dialog == "bewrand") PrintStruct("NmFtFFBauteilParam", era);
                 return ret == (int)DialogResult.OK ? 0 : 1;
