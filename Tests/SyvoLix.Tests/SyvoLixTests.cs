@@ -51,6 +51,18 @@ namespace SyvoLix.Tests
         }
 
         [Fact]
+        public void BendingShape_HookLengthFromTheNormWhenTheHookIsOn()
+        {
+            PG_Bending_Data b = new PG_Bending_Data();
+            PropertyDescriptor hook = TypeDescriptor.GetProperties(b)["Hathaken"];
+            hook.SetValue(b, true);
+            // 6 mm (the catalogue's first), 135 degrees: mandrel 4 ds, bend on the axis, 10 ds end.
+            Assert.Equal(Math.Ceiling(15.0 * 135.0 * Math.PI / 180.0 + 60.0), b.Hakenlaenge);
+            hook.SetValue(b, false);
+            Assert.Equal(0.0, b.Hakenlaenge);
+        }
+
+        [Fact]
         public void AnchorageLength_ZeroWithoutDiameterOrKnownGrade()
         {
             Assert.Equal(0, new PG_IngBauAnchoringLength_Data(0, 30, 0).calculate_length);

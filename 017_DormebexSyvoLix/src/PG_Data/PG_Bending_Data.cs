@@ -288,7 +288,7 @@ namespace Dormebex.SyvoLix.PG_Data
 		public bool Hathaken
 		{
 			get { return m_Hathaken; }
-			set { m_Hathaken = value; }
+			set { m_Hathaken = value; HakenlaengeBerechnen(); }
 		}
 
 		[Browsable(true)]
@@ -309,7 +309,20 @@ namespace Dormebex.SyvoLix.PG_Data
 		public NmGeAngleStructWrapper Hakenwinkel
 		{
 			get { return m_Hakenwinkel; }
-			set { m_Hakenwinkel = value; }
+			set { m_Hakenwinkel = value; HakenlaengeBerechnen(); }
+		}
+
+		/// <summary>
+		/// The hook length the reinforcement norm asks for (as 029's bending shapes compute it), for
+		/// the hook angle, the current grades and the catalogue's first diameter; 0 without a hook.
+		/// </summary>
+		private void HakenlaengeBerechnen()
+		{
+			double laenge = 0.0;
+			System.Text.StringBuilder steelShortName = new System.Text.StringBuilder(255);
+			NemAll_DataResource.CNEM_CrossSectionCatalogWrapper_GetCurrentSteelShortName(steelShortName);
+			m_Hakenlaenge = m_Hathaken ? NemAll_ReinfNorm.ReinfNorm_HookLength(System.Math.Abs(m_Hakenwinkel.Grad), NemAll_DataResource.CNEM_CrossSectionCatalogWrapper_GetTabDu(0),
+				System.Convert.ToInt32(NemAll_DataResource.rrstwg_C_(12)), System.Convert.ToInt32(NemAll_DataResource.getaktuelleStahlguete()), steelShortName.ToString(), (int)HookType.Standard, ref laenge, -1) : 0.0;
 		}
 
 		public override string ToString()

@@ -1,7 +1,7 @@
 // Host entries for 017's dialogs: BendingDefDlg (bending shape with the active graphic of
 // data/ETC/Config.Net/IxsaVex) and RefPoint_UC (pick a reference point on an outline). Each prints
 // what the user leaves on OK.
-// Start: mono DormerioHost.exe BendingDefDlg [type 0-8]   |   mono DormerioHost.exe RefPoint_UC
+// Start: mono DormerioHost.exe BendingDefDlg [type 0-8] [haken]   |   mono DormerioHost.exe RefPoint_UC
 using System;
 using System.IO;
 using System.Windows.Forms;
@@ -24,6 +24,7 @@ namespace DormerioHost
             dlg.Owner = host;
             dlg.pg_Bending_Data.Typ = (NmBwBiegeformTyp)(args.Length > 0 ? int.Parse(args[0]) : 3);
             dlg.pg_Bending_Data.Laenge_a = 300; dlg.pg_Bending_Data.Laenge_b = 500;
+            dlg.pg_Bending_Data.Hathaken = args.Length > 1 && args[1] == "haken";
             dlg.SetPG();
             if (dlg.ShowDialog(host) != DialogResult.OK)
             {
@@ -31,7 +32,7 @@ namespace DormerioHost
                 return 1;
             }
             PG_Bending_Data b = dlg.pg_Bending_Data;
-            Console.WriteLine("Typ = " + b.Typ + ", a = " + b.Laenge_a + ", b = " + b.Laenge_b + ", Haken = " + b.Hathaken);
+            Console.WriteLine("Typ = " + b.Typ + ", a = " + b.Laenge_a + ", b = " + b.Laenge_b + ", Haken = " + b.Hathaken + ", Hakenlaenge = " + b.Hakenlaenge + ", Hakenwinkel = " + b.Hakenwinkel.Grad);
             return 0;
         }
 
