@@ -2123,6 +2123,23 @@ internal partial class Module1
         return SteelProfileExports.SteelProfile_Work.m_ReturnValue;
     }
 
+    /// <summary>
+    /// The manual trimmer (ManuAuswechsDlg) of a solid wall and of a sandwich wall's two shells;
+    /// a null layer leaves its part out.
+    /// </summary>
+    internal unsafe static int CallManuAuswechsDlg(NemGUIParameter* parameter, NmFtWallLayerAttributes* massiv, NmFtWallLayerAttributes* sandwichSicht, NmFtWallLayerAttributes* sandwichUnsicht)
+    {
+        SteelProfileExports.SteelProfile_Work.m_autoEvent = new AutoResetEvent(initialState: false);
+        NemGUIParameter* ptr = (NemGUIParameter*)@new(20u);
+        SteelProfileExports.SteelProfile_Work.m_pParameter = ptr != null ? GuiParameterCopy(ptr, parameter) : null;
+        SteelProfileExports.SteelProfile_Work.m_pManuAuswechsMassiv = massiv;
+        SteelProfileExports.SteelProfile_Work.m_pManuAuswechsSandwitchSicht = sandwichSicht;
+        SteelProfileExports.SteelProfile_Work.m_pManuAuswechsSandwitchUnsicht = sandwichUnsicht;
+        new Thread(new ThreadStart(SteelProfileExports.SteelProfile_Work.CallManuAuswechsDlg)).Start();
+        SteelProfileExports.SteelProfile_Work.m_autoEvent.WaitOne();
+        return SteelProfileExports.SteelProfile_Work.m_ReturnValue;
+    }
+
 #if HOST_CRT_STARTUP // the host's C runtime, MFC and ATL start-up and helpers: left out (README)
     /// <summary>
     /// Creating a font first checks that GDI+ text setup works with the current floating-point

@@ -110,6 +110,26 @@ public unsafe class SteelProfileTests
         Assert.Equal(new Dormebex.SyvoLix.PG_Data.PG_VerAnkLanR_Data(10).lb_value, b3);
     }
 
+    [Fact]
+    public void Manual_trimmer_limits_set_in_the_dialog_come_back_on_OK()
+    {
+        var massiv = new SteelProfile::NmFtWallLayerAttributes { m_AuswechslungErzeugen = 1, m_GrenzabstandOben = 300 };
+        var p = Parameter();
+        double seen = 0;
+        var answer = DialogDriver.Answer<Dormebex.FertigteileGUI.Forms.ManuAuswechsDlg>(d =>
+        {
+            var limits = ((Dormebex.FertigteileGUI.PG_Data.ManuAuswechs_Data)d.m_Data).Massiv_Data.BewRandAbstd_Data;
+            seen = limits.NearFarLimitTOP;
+            limits.NearFarLimitTOP = 450;
+        }, DialogResult.OK);
+        int ret = SteelProfile::Module1.CallManuAuswechsDlg(&p, &massiv, null, null);
+        answer.Wait();
+        Assert.Equal((int)DialogResult.OK, ret);
+        Assert.Equal(300, seen);
+        Assert.Equal(450, massiv.m_GrenzabstandOben);
+        Assert.Equal(1, massiv.m_AuswechslungErzeugen);
+    }
+
     [Theory]
     [InlineData(DialogType.Dlg_Wall_SteelProfile, DialogType.WALL)]
     [InlineData(DialogType.Dlg_Floor_SteelProfile, DialogType.FLOOR)]

@@ -174,6 +174,27 @@ namespace SteelProfileExports
             }
         }
 
+        /// <summary>
+        /// Worker of CallManuAuswechsDlg: the manual trimmer in ManuAuswechsDlg; on OK the dialog's
+        /// result is written back.
+        /// </summary>
+        public static unsafe void CallManuAuswechsDlg()
+        {
+            try
+            {
+                ManuAuswechsDlg pDlg = new ManuAuswechsDlg(null);
+                ManuelAuswechslungDataExchange(pDlg, 0);
+                m_ReturnValue = (int)pDlg.ShowDialog(Owner());
+                if (m_ReturnValue == (int)DialogResult.OK)
+                    ManuelAuswechslungDataExchange(pDlg, 1);
+                pDlg.Dispose();
+            }
+            finally
+            {
+                m_autoEvent.Set();
+            }
+        }
+
         public static unsafe void TrimmerCalcRulesDataExchange(SteelProfileDlg pDlg, int iken)
         {
             NmFtTrimmerCalcRules* r = m_pTrimmerCalcRules;

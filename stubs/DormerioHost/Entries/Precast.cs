@@ -2,7 +2,7 @@
 // host shows its window, fills the native structs as it would, calls the export over its window
 // and prints the struct values after the dialog (the exports write them back on OK only).
 //   StatusLock [status] [locking]     018: status and locking of a precast unit
-//   SteelProfile <dialog>             019: one of its 14 entry points (no dialog: the list)
+//   SteelProfile <dialog>             019: one of its 15 entry points (no dialog: the list)
 //   WallPanel <design|sleeves|element> 022: design, fall-protection sleeves or element parameters
 extern alias StatusLock;
 extern alias SteelProfile;
@@ -60,7 +60,7 @@ namespace DormerioHost
 
         public static unsafe int SteelProfile(string[] args)
         {
-            string[] dialogs = { "wall", "floor", "profile", "trimmer", "flooranchors", "wallanchors", "stiffening", "ebtwall", "ebtfloor", "addbasereinf", "layers", "manu", "modi", "bewrand" };
+            string[] dialogs = { "wall", "floor", "profile", "trimmer", "flooranchors", "wallanchors", "stiffening", "ebtwall", "ebtfloor", "addbasereinf", "layers", "manu", "modi", "bewrand", "manuauswechs" };
             string dialog = args.Length > 0 ? args[0].ToLowerInvariant() : "";
             if (Array.IndexOf(dialogs, dialog) < 0)
             {
@@ -85,6 +85,9 @@ namespace DormerioHost
             manu.m_Steelprofil.Eintrag = 3;
             SteelProfile::NmFtFFBauteilParam era = new SteelProfile::NmFtFFBauteilParam { m_G_Durchmesser = 12, m_G_Anzahl = 2, m_B1_Durchmesser = 12, m_B1_Anzahl = 2, m_B2_Durchmesser = 8, m_B2_Abstand = 150, m_B3_Durchmesser = 10, m_B3_Anzahl = 2 };
             era.m_Betonguete.Eintrag = 4; era.m_Stahlguete.Eintrag = 1; // C30/37, B500
+            // Manual trimmer: a solid wall's layer (trimmer on) and a sandwich wall's visible and hidden shells.
+            SteelProfile::NmFtWallLayerAttributes massiv = new SteelProfile::NmFtWallLayerAttributes { m_AuswechslungErzeugen = 1, m_GrenzabstandOben = 300, m_GrenzabstandUnten = 200, m_GrenzabstandSeite = 250 },
+                sicht = new SteelProfile::NmFtWallLayerAttributes { m_GrenzabstandOben = 150, m_GrenzabstandUnten = 150, m_GrenzabstandSeite = 150 }, unsicht = sicht;
             using (Form host = PrecastHostWindow())
             {
                 SteelProfile::NemGUIParameter p = new SteelProfile::NemGUIParameter { m_hWnd = (int)host.Handle, m_left = host.Left, m_top = host.Top, m_right = host.Right, m_bottom = host.Bottom };
@@ -105,6 +108,7 @@ namespace DormerioHost
                     case "manu": ret = SteelProfile::Module1.CallSteelProfileParametersDlg_Manu(&p, &manu); break;
                     case "modi": ret = SteelProfile::Module1.CallSteelProfileParametersDlg_Modi(&p, &manu); break;
                     case "bewrand": ret = SteelProfile::Module1.CallBewRandReinfAttribsDlg(&p, &era); break;
+                    case "manuauswechs": ret = SteelProfile::Module1.CallManuAuswechsDlg(&p, &massiv, &sicht, &unsicht); break;
                 }
                 Console.WriteLine("result " + ret + (ret == (int)DialogResult.OK ? " (OK)" : ""));
                 if (dialog == "wall" || dialog == "floor" || dialog == "profile") PrintStruct("NmFtSteelprofileCalcRules", profile);
@@ -115,6 +119,9 @@ namespace DormerioHost
                 if (dialog == "wall" || dialog == "layers") { PrintStruct("NmFtWallLayerAttributes (outer)", auss); PrintStruct("NmFtWallLayerAttributes (profile)", prof); PrintStruct("NmFtWallLayerAttributes (inner)", inn); Console.WriteLine("names: outer '" + new string(auss.m_Name) + "', inner '" + new string(inn.m_Name) + "'"); }
                 if (dialog == "manu" || dialog == "modi") PrintStruct("NmFtSteelprofileManu", manu);
                 if (dialog == "bewrand") PrintStruct("NmFtFFBauteilParam", era);
+                if (dialog == "manuauswechs")
+                    foreach (var l in new[] { new { n = "solid", v = massiv }, new { n = "sandwich visible", v = sicht }, new { n = "sandwich hidden", v = unsicht } })
+                        Console.WriteLine("trimmer " + l.n + ": made " + l.v.m_AuswechslungErzeugen + ", limits top " + l.v.m_GrenzabstandOben + ", bottom " + l.v.m_GrenzabstandUnten + ", side " + l.v.m_GrenzabstandSeite);
                 return ret == (int)DialogResult.OK ? 0 : 1;
             }
         }
