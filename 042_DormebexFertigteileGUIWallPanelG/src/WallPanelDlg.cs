@@ -578,7 +578,8 @@ namespace Dormebex.FertigteileGUI.WallPanelGUI
 		private void SetLanguage()
 		{
 			NemAll_UtilityLanguage.SetLanguageForThread ();
-			STR_TABLE= new NemStringTable (System.Reflection.Assembly.GetExecutingAssembly(),"WallPanelGUIStringTable");
+			// The design and layer pages' converters read the table through WallPanelDLGNew.
+			STR_TABLE= WallPanelDLGNew.STR_TABLE= new NemStringTable (System.Reflection.Assembly.GetExecutingAssembly(),"WallPanelGUIStringTable");
 		}
 		#endregion
 
@@ -660,9 +661,9 @@ namespace Dormebex.FertigteileGUI.WallPanelGUI
 				}
 				else
 				{
-					// With dormerioRect (0,0,1000,800) this gives location (700,0) and size 300x8.
+					// With dormerioRect (0,0,1000,800) this gives location (700,0) and size 300x800.
 					Location=		  new Point	( dormerioRect.Left+dormerioRect.Width * 70/100, dormerioRect.Top);
-					Size=			  new Size	( dormerioRect.Width * 30/100, dormerioRect.Height * 1/100);
+					Size=			  new Size	( dormerioRect.Width * 30/100, dormerioRect.Height * 100/100);
 				}
 
 				// den ersten Eintrag des Treeview selektieren

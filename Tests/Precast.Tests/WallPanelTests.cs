@@ -1,6 +1,8 @@
 extern alias SteelProfile;
 extern alias WallPanel;
+using System.Linq;
 using System.Windows.Forms;
+using Dormebex.DordaVik.UserControls;
 using Dormebex.FertigteileGUI.WallPanelGUI;
 using Dormebex.Interfaces;
 using DormerioSetup;
@@ -60,5 +62,47 @@ public unsafe class WallPanelTests
         Assert.Equal(1, design.m_SockelErzeugen);
         Assert.Equal(3000, design.m_HoeheStandardelement);
         Assert.Equal(60, design.m_TypStandardelement);
+    }
+
+    [Fact]
+    public void Element_data_change_opens_on_its_element_type_and_hands_back_edits()
+    {
+        var dlg = new WallChangeParamDlg(NmFtElementType.WallPanelSandwich);
+        int page = -1;
+        var answer = DialogDriver.Answer<WallChangeParamDlg>(d =>
+        {
+            page = d.Controls.OfType<BaseDLG_Ctrl>().First().SelectedItemTreeCtrl;
+            ((WallParamDlg_Data)d.m_Data).LayerParams_Dlg_Sandwich.LayerAttrib_Data_sandwich_daemm.ThicknessOfLayer = 120;
+        }, DialogResult.OK);
+        Assert.Equal(DialogResult.OK, dlg.ShowDialog());
+        answer.Wait();
+        Assert.Equal(1, page);
+        Assert.Equal(120, ((WallParamDlg_Data)dlg.m_Data).LayerParams_Dlg_Sandwich.LayerAttrib_Data_sandwich_daemm.ThicknessOfLayer);
+    }
+
+    [Fact]
+    public void Element_dialog_opens_with_the_pages_of_its_design_type_and_hands_back_edits()
+    {
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(NemAll_Reg.NSYST_GetResRegBaseStr() + "\\WallPanelGUI\\ElementParameter", false);
+        WallPanelDlg.DlgType = WallPanelDialogType.DlgType_Element;
+        WallPanelDlg.dormerioRect = new System.Drawing.Rectangle(0, 0, 1000, 800);
+        WallPanelDLGNew.DlgType = WallPanelDialogType.NmFT_DIALOG_WALLPANEL_STD;
+        WallPanelDLGNew.fertigteiltype = FertigteilType.MT_Wandtafel;
+        var dlg = new WallPanelDlg();
+        dlg.pg_WallDesignAttribData.TypeStdEle = NmFtElementType.NmGT_SANDWICH_WALL_ELEMENT;
+        string[] pages = null;
+        int height = 0;
+        var answer = DialogDriver.Answer<WallPanelDlg>(d =>
+        {
+            pages = d.Controls.Find("treeView1", true).OfType<TreeView>().First().Nodes.Cast<TreeNode>().Select(n => n.Text).ToArray();
+            height = d.Height;
+            d.pg_LayerAttrib_Data_sandwich_daemm.ThicknessOfLayer = 120;
+        }, DialogResult.OK);
+        Assert.Equal(DialogResult.OK, dlg.ShowDialog());
+        answer.Wait();
+        Assert.Contains(WallPanelDlg.STR_TABLE.GetString("IDS_PG_WANDTAFEL_SANDWICH"), pages);
+        Assert.DoesNotContain(WallPanelDlg.STR_TABLE.GetString("IDS_PG_WANDTAFEL_MASSIV"), pages);
+        Assert.Equal(800, height);
+        Assert.Equal(120, dlg.pg_LayerAttrib_Data_sandwich_daemm.ThicknessOfLayer);
     }
 }

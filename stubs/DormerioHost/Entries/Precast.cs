@@ -4,6 +4,7 @@
 //   StatusLock [status] [locking]     018: status and locking of a precast unit
 //   SteelProfile <dialog>             019: one of its 15 entry points (no dialog: the list)
 //   WallPanel <design|sleeves|element> 022: design, fall-protection sleeves or element parameters
+//   WallPanel <change|tree> [massiv|sandwich]  042's WallChangeParamDlg and WallPanelDlg for a solid or sandwich panel
 extern alias StatusLock;
 extern alias SteelProfile;
 extern alias WallPanel;
@@ -130,9 +131,11 @@ namespace DormerioHost
         {
             string[] dialogs = { "design", "element", "sleeves" };
             int dlgType = Array.IndexOf(dialogs, args.Length > 0 ? args[0].ToLowerInvariant() : "");
+            if (dlgType < 0 && args.Length > 0 && (args[0] == "change" || args[0] == "tree"))
+                return WallPanelDialog(args[0], args.Length > 1 && args[1] == "sandwich");
             if (dlgType < 0)
             {
-                Console.WriteLine("usage: WallPanel <design|element|sleeves>");
+                Console.WriteLine("usage: WallPanel <design|element|sleeves|change|tree> [massiv|sandwich]");
                 return 2;
             }
             // The host's values: a solid wall panel of 3 m standard height on a 0.5 m plinth,
@@ -163,6 +166,61 @@ namespace DormerioHost
                 Console.WriteLine("lower anchor: active " + *((int*)&inserts + 3));
                 PrintStruct("NmFtWallInsert_WaTa (lower anchor)", *anchor);
                 PrintStruct("ELSATRA_HUELSEN_ABSTURZ_PARAM", huelsen);
+                return ret == (int)DialogResult.OK ? 0 : 1;
+            }
+        }
+
+        /// <summary>
+        /// 042's own dialogs as the host opens them for a solid or a sandwich wall panel:
+        /// WallChangeParamDlg ("Elementdaten ändern", over its element type) and WallPanelDlg (tree
+        /// and grid, the element dialog over its design's element type); prints the layers after OK.
+        /// </summary>
+        static int WallPanelDialog(string dialog, bool sandwich)
+        {
+            using (Form host = PrecastHostWindow())
+            {
+                Dormebex.FertigteileGUI.IxsaVex.PG_LayerAttrib_Data[] layers;
+                Form dlg;
+                if (dialog == "change")
+                {
+                    Dormebex.DordaVik.UserControls.BaseFormDlg.SetDormerioRect(host.Left, host.Right, host.Top, host.Bottom);
+                    var change = new Dormebex.FertigteileGUI.WallPanelGUI.WallChangeParamDlg(sandwich ? Dormebex.Interfaces.NmFtElementType.WallPanelSandwich : Dormebex.Interfaces.NmFtElementType.WallPanelMassiv);
+                    var data = (Dormebex.FertigteileGUI.WallPanelGUI.WallParamDlg_Data)change.m_Data;
+                    layers = new[] { data.LayerParams_Dlg_Massiv.LayerAttrib_Data_massiv, data.LayerParams_Dlg_Sandwich.LayerAttrib_Data_sandwich_sicht, data.LayerParams_Dlg_Sandwich.LayerAttrib_Data_sandwich_daemm, data.LayerParams_Dlg_Sandwich.LayerAttrib_Data_sandwich_unsicht };
+                    dlg = change;
+                }
+                else
+                {
+                    Dormebex.FertigteileGUI.WallPanelGUI.WallPanelDlg.DlgType = Dormebex.Interfaces.WallPanelDialogType.DlgType_Element;
+                    Dormebex.FertigteileGUI.WallPanelGUI.WallPanelDlg.elementtype = Dormebex.Interfaces.ElementType.ELSATRA_FT_WALLPLATE;
+                    Dormebex.FertigteileGUI.WallPanelGUI.WallPanelDlg.fertigteiltype = Dormebex.Interfaces.FertigteilType.MT_Wandtafel;
+                    Dormebex.FertigteileGUI.WallPanelGUI.WallPanelDlg.dormerioRect = new Rectangle(host.Left, host.Top, host.Width, host.Height);
+                    // Its design page shows what the standard wall-panel dialog's statics ask for.
+                    Dormebex.FertigteileGUI.WallPanelGUI.WallPanelDLGNew.DlgType = Dormebex.Interfaces.WallPanelDialogType.NmFT_DIALOG_WALLPANEL_STD;
+                    Dormebex.FertigteileGUI.WallPanelGUI.WallPanelDLGNew.fertigteiltype = Dormebex.Interfaces.FertigteilType.MT_Wandtafel;
+                    var tree = new Dormebex.FertigteileGUI.WallPanelGUI.WallPanelDlg();
+                    tree.pg_WallDesignAttribData.TypeStdEle = sandwich ? Dormebex.Interfaces.NmFtElementType.NmGT_SANDWICH_WALL_ELEMENT : Dormebex.Interfaces.NmFtElementType.NmGT_SOLID_WALL_ELEMENT;
+                    tree.pg_WallDesignAttribData.HeightStdEle = 3000;
+                    layers = new[] { tree.pg_LayerAttrib_Data_massiv, tree.pg_LayerAttrib_Data_sandwich_sicht, tree.pg_LayerAttrib_Data_sandwich_daemm, tree.pg_LayerAttrib_Data_sandwich_unsicht };
+                    dlg = tree;
+                }
+                // The host's layers: a 200 mm solid panel, a sandwich of 70 + 100 + 150 mm.
+                double[] thickness = { 200, 70, 100, 150 };
+                for (int i = 0; i < layers.Length; i++)
+                    layers[i].ThicknessOfLayer = thickness[i];
+                int ret = (int)dlg.ShowDialog(host);
+                Console.WriteLine("result " + ret + (ret == (int)DialogResult.OK ? " (OK)" : ""));
+                if (dialog == "change")
+                {
+                    var data = (Dormebex.FertigteileGUI.WallPanelGUI.WallParamDlg_Data)((Dormebex.FertigteileGUI.WallPanelGUI.WallChangeParamDlg)dlg).m_Data;
+                    layers = new[] { data.LayerParams_Dlg_Massiv.LayerAttrib_Data_massiv, data.LayerParams_Dlg_Sandwich.LayerAttrib_Data_sandwich_sicht, data.LayerParams_Dlg_Sandwich.LayerAttrib_Data_sandwich_daemm, data.LayerParams_Dlg_Sandwich.LayerAttrib_Data_sandwich_unsicht };
+                }
+                else
+                    Console.WriteLine("design: type " + ((Dormebex.FertigteileGUI.WallPanelGUI.WallPanelDlg)dlg).pg_WallDesignAttribData.TypeStdEle + ", height " + ((Dormebex.FertigteileGUI.WallPanelGUI.WallPanelDlg)dlg).pg_WallDesignAttribData.HeightStdEle);
+                string[] names = { "solid", "sandwich visible", "sandwich insulation", "sandwich hidden" };
+                for (int i = 0; i < layers.Length; i++)
+                    Console.WriteLine("layer " + names[i] + ": thickness " + layers[i].ThicknessOfLayer + ", name '" + layers[i].Name + "'");
+                dlg.Dispose();
                 return ret == (int)DialogResult.OK ? 0 : 1;
             }
         }
