@@ -1,5 +1,6 @@
 extern alias SteelProfile;
 using System;
+using System.Linq;
 using System.Windows.Forms;
 using Dormebex.FertigteileGUI.SteelProfileGUI;
 using Dormebex.Interfaces;
@@ -73,6 +74,60 @@ public unsafe class SteelProfileTests
         answer.Wait();
         Assert.Equal(80, auss.m_Dicke);
         Assert.Equal(new string('x', 31), new string(auss.m_Name));
+    }
+
+    [Fact]
+    public void Each_shell_node_edits_its_own_layer()
+    {
+        var p = Parameter();
+        SteelProfileWallTreeItems inn = 0, auss = 0;
+        var answer = DialogDriver.Answer<SteelProfileDlg>(d =>
+        {
+            TreeView tree = d.Controls.Find("treeView1", true).OfType<TreeView>().First();
+            foreach (TreeNode node in tree.Nodes[0].Nodes)
+            {
+                if (node.Text == SteelProfileDlg.STR_TABLE.GetString("IDS_SCHALE_INN")) inn = (SteelProfileWallTreeItems)node.Tag;
+                if (node.Text == SteelProfileDlg.STR_TABLE.GetString("IDS_SCHALE_AUSS")) auss = (SteelProfileWallTreeItems)node.Tag;
+            }
+        }, DialogResult.Cancel);
+        SteelProfile::Module1.CallWallLayerAttributesDlg(&p, (int)FertigteilType.MT_Massivwand, null, null, null);
+        answer.Wait();
+        Assert.Equal(SteelProfileWallTreeItems.Innenschale, inn);
+        Assert.Equal(SteelProfileWallTreeItems.Aussenschale, auss);
+    }
+
+    [Fact]
+    public void Edge_reinforcement_lengths_follow_the_host_diameters_at_opening()
+    {
+        var era = new SteelProfile::NmFtFFBauteilParam { m_G_Durchmesser = 12, m_B1_Durchmesser = 12, m_B3_Durchmesser = 10 };
+        era.m_Betonguete.Eintrag = 4; era.m_Stahlguete.Eintrag = 1;
+        var p = Parameter();
+        double b1 = 0, b3 = 0;
+        var answer = DialogDriver.Answer<Dormebex.FertigteileGUI.Forms.BewRandReinfDlg>(d => { b1 = d.m_BewRandEinf_Data.PGBewRandEinf_Data.B1_schenkellaenge_L1.lb_value; b3 = d.m_BewRandEinf_Data.PGBewRandEinf_Data.B3_schenkellaenge_L3.lb_value; }, DialogResult.Cancel);
+        SteelProfile::Module1.CallBewRandReinfAttribsDlg(&p, &era);
+        answer.Wait();
+        Assert.Equal(new Dormebex.SyvoLix.PG_Data.PG_VerAnkLanR_Data(12).lb_value, b1);
+        Assert.Equal(new Dormebex.SyvoLix.PG_Data.PG_VerAnkLanR_Data(10).lb_value, b3);
+    }
+
+    [Fact]
+    public void Manual_trimmer_limits_set_in_the_dialog_come_back_on_OK()
+    {
+        var massiv = new SteelProfile::NmFtWallLayerAttributes { m_AuswechslungErzeugen = 1, m_GrenzabstandOben = 300 };
+        var p = Parameter();
+        double seen = 0;
+        var answer = DialogDriver.Answer<Dormebex.FertigteileGUI.Forms.ManuAuswechsDlg>(d =>
+        {
+            var limits = ((Dormebex.FertigteileGUI.PG_Data.ManuAuswechs_Data)d.m_Data).Massiv_Data.BewRandAbstd_Data;
+            seen = limits.NearFarLimitTOP;
+            limits.NearFarLimitTOP = 450;
+        }, DialogResult.OK);
+        int ret = SteelProfile::Module1.CallManuAuswechsDlg(&p, &massiv, null, null);
+        answer.Wait();
+        Assert.Equal((int)DialogResult.OK, ret);
+        Assert.Equal(300, seen);
+        Assert.Equal(450, massiv.m_GrenzabstandOben);
+        Assert.Equal(1, massiv.m_AuswechslungErzeugen);
     }
 
     [Theory]

@@ -160,11 +160,33 @@ namespace SteelProfileExports
             try
             {
                 BewRandEinf_Data data = new BewRandEinf_Data();
+                data.PGBewRandEinf_Data.DialogUpdate = true; // the host's diameters and grades reach the lengths, as the dialog's own edits do
                 FFBauteilParamDataExchange(data, 0);
                 BewRandReinfDlg pDlg = new BewRandReinfDlg(data);
                 m_ReturnValue = (int)pDlg.ShowDialog(Owner());
                 if (m_ReturnValue == (int)DialogResult.OK)
                     FFBauteilParamDataExchange(pDlg.m_BewRandEinf_Data, 1);
+                pDlg.Dispose();
+            }
+            finally
+            {
+                m_autoEvent.Set();
+            }
+        }
+
+        /// <summary>
+        /// Worker of CallManuAuswechsDlg: the manual trimmer in ManuAuswechsDlg; on OK the dialog's
+        /// result is written back.
+        /// </summary>
+        public static unsafe void CallManuAuswechsDlg()
+        {
+            try
+            {
+                ManuAuswechsDlg pDlg = new ManuAuswechsDlg(null);
+                ManuelAuswechslungDataExchange(pDlg, 0);
+                m_ReturnValue = (int)pDlg.ShowDialog(Owner());
+                if (m_ReturnValue == (int)DialogResult.OK)
+                    ManuelAuswechslungDataExchange(pDlg, 1);
                 pDlg.Dispose();
             }
             finally
