@@ -22,12 +22,19 @@ static class DialogDriver
                 T dlg = Application.OpenForms.OfType<T>().FirstOrDefault(f => f.Visible && f.IsHandleCreated);
                 if (dlg != null)
                 {
-                    dlg.Invoke((Action)(() =>
+                    // The handle stands before the dialog's Load has run: the change waits for its loop's first idle.
+                    var done = new ManualResetEventSlim();
+                    EventHandler idle = null;
+                    idle = (s, e) =>
                     {
+                        Application.Idle -= idle;
                         change(dlg);
                         dlg.DialogResult = result;
                         dlg.Close();
-                    }));
+                        done.Set();
+                    };
+                    dlg.Invoke((Action)(() => Application.Idle += idle));
+                    done.Wait();
                     return;
                 }
                 Thread.Sleep(50);

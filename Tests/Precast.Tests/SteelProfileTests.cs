@@ -101,7 +101,11 @@ public unsafe class SteelProfileTests
     {
         var era = new SteelProfile::NmFtFFBauteilParam { m_G_Durchmesser = 12, m_B1_Durchmesser = 12, m_B3_Durchmesser = 10 };
         era.m_Betonguete.Eintrag = 4; era.m_Stahlguete.Eintrag = 1;
+        // At its first use the dialog covers its owner, the host's window.
+        using var host = new Form();
+        host.Show();
         var p = Parameter();
+        p.m_hWnd = (int)host.Handle;
         double b1 = 0, b3 = 0;
         var answer = DialogDriver.Answer<Dormebex.FertigteileGUI.Forms.BewRandReinfDlg>(d => { b1 = d.m_BewRandEinf_Data.PGBewRandEinf_Data.B1_schenkellaenge_L1.lb_value; b3 = d.m_BewRandEinf_Data.PGBewRandEinf_Data.B3_schenkellaenge_L3.lb_value; }, DialogResult.Cancel);
         SteelProfile::Module1.CallBewRandReinfAttribsDlg(&p, &era);
