@@ -69,8 +69,21 @@ namespace DormerioHost
                     item.InputStrgIsCorrect += CheckAxisLabel;
                     item.CreateLabelingString += CreateAxisLabel;
                     item.OnUpdateModifiedRaster += (s, e) => Console.WriteLine("OnUpdateModifiedRaster");
+                    JoinRegion(item);
                 }
+                // A favourite read replaces the data with its items and regions: the host joins the new regions.
+                uc.DLG_Ctrl.BaseDLG_RestoreLayout += (s, adc) =>
+                {
+                    if (adc is KoFeRaster_Data_Raster r) { JoinRegion(r.PagesInput.PagesItem_X); JoinRegion(r.PagesInput.PagesItem_Y); }
+                };
             }, () => PrintValues(uc.DataClass));
+        }
+
+        /// <summary>The region's own edits (Anzahl Felder, Achsabstand) reach the host as the item's do.</summary>
+        static void JoinRegion(KoFeRaster_Item_Raster item)
+        {
+            item.RasterRegionProperty.OnUpdateModifiedRaster += (s, e) => Console.WriteLine("OnUpdateModifiedRaster region " + item.AxDircetType
+                + ": Anzahl = " + item.RasterRegionProperty.RasterPitchNumber + ", Abstand = " + item.RasterRegionProperty.RasterPitchWidth);
         }
 
         public static int PrefabConnection(string[] args)
