@@ -59,6 +59,8 @@ namespace DormerioHost
                 uc.SetActualSelectedItemToUC();
                 var data = (PG_EisendarstModif)uc.DataClass;
                 data.Eisen[0].ChangeSvgFileEvent += (s, svg) => Console.WriteLine("ChangeSvgFileEvent: " + svg);
+                // The data class has set the entry's drawing: the host redraws the graphic with it.
+                data.Eisen[0].ChangeSvgFileEvent += (s, svg) => uc.DLG_Ctrl.RefreshPictureByActualTabItem();
                 if (Arg(args, 0) != null) data.Eisen[0].RundEckig = bool.Parse(args[0]);
             }, () => PrintValues(uc.DataClass));
         }
@@ -122,6 +124,21 @@ namespace DormerioHost
                     stuetze.Eigensch_Dlg_BLage.Params_Dlg_LaengBew.Placement_To = double.Parse(Arg(args, 2) ?? "3000");
                     uc.Palette_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.Refresh();
                 }
+                // 026's view keeps the placement range in the 3D placement (cjb): the host's range goes
+                // there too, for the opening edge the only range; the bars' range edits follow it.
+                var rand = data as Dormebex.QualeTraDlg.BewRandEinf.BewRandEinf_Data;
+                if (rand != null)
+                    rand.PG_3DPlacement.UpdateReinf3DPlacement_DlgData += (s, e) => Console.WriteLine("UpdateReinf3DPlacement: " + e.PlacmntFrom + " .. " + e.PlacmntTo);
+                Dormebex.SyvoLix.PG_Data.PG_Reinforcement3DPlacement placement = stuetze != null ? stuetze.Params_Dlg_3DPlacement : rand.PG_3DPlacement;
+                placement.PlacmntFrom = double.Parse(Arg(args, 1) ?? "0");
+                placement.PlacmntTo = double.Parse(Arg(args, 2) ?? "3000");
+                if (stuetze != null)
+                    data.UpdateReinforcementCage += (s, e) =>
+                    {
+                        var bars = stuetze.Eigensch_Dlg_BLage.Params_Dlg_LaengBew;
+                        if (placement.PlacmntFrom != bars.Placement_From) placement.PlacmntFrom = bars.Placement_From;
+                        if (placement.PlacmntTo != bars.Placement_To) placement.PlacmntTo = bars.Placement_To;
+                    };
             }, () => PrintValues(uc.DataClass));
         }
     }

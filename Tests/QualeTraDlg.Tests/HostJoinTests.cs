@@ -1,0 +1,61 @@
+using System;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.IO;
+using Dormebex.QualeTraDlg;
+using Dormebex.QualeTraDlg.Bt_Stuetze3;
+using Dormebex.QualeTraDlg.Eisendarst_Modif;
+using Dormebex.SyvoLix.PG_Data;
+using Xunit;
+
+namespace QualeTraDlg.Tests
+{
+    /// <summary>025 and 027 as the host joins them: the bar drawing follows its display, the 3D placement the bars' range.</summary>
+    public class HostJoinTests
+    {
+        [Fact]
+        public void Angular_bars_redraw_the_graphic_with_the_angular_drawing()
+        {
+            Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
+            for (DirectoryInfo d = new DirectoryInfo(Path.GetDirectoryName(typeof(HostJoinTests).Assembly.Location)); d != null; d = d.Parent)
+                if (Directory.Exists(Path.Combine(d.FullName, "data", "ETC", "Config.Net")))
+                {
+                    Environment.CurrentDirectory = Path.Combine(d.FullName, "data", "ETC");
+                    break;
+                }
+            using (var uc = new NP_EisendarstModif_UC())
+            {
+                uc.SetActualSelectedItemToUC();
+                var data = (PG_EisendarstModif)uc.DataClass;
+                data.Eisen[0].ChangeSvgFileEvent += (s, svg) => uc.DLG_Ctrl.RefreshPictureByActualTabItem();
+                Assert.Equal("Rund", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
+
+                TypeDescriptor.GetProperties(data.Eisen[0])["RundEckig"].SetValue(data.Eisen[0], false);
+
+                Assert.Equal("Eckig", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
+            }
+        }
+
+        [Fact]
+        public void The_bars_range_edited_reaches_the_3D_placement_and_the_host()
+        {
+            Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
+            var data = new Bt_Stuetze3_Dlg_Data();
+            Bt_St3_LaengBewehrung bars = data.Eigensch_Dlg_BLage.Params_Dlg_LaengBew;
+            PG_Reinforcement3DPlacement placement = data.Params_Dlg_3DPlacement;
+            var host = new List<string>();
+            placement.UpdateReinf3DPlacement_DlgData += (s, e) => host.Add(e.PlacmntFrom + ".." + e.PlacmntTo);
+            data.UpdateReinforcementCage += (s, e) =>
+            {
+                if (placement.PlacmntFrom != bars.Placement_From) placement.PlacmntFrom = bars.Placement_From;
+                if (placement.PlacmntTo != bars.Placement_To) placement.PlacmntTo = bars.Placement_To;
+            };
+
+            TypeDescriptor.GetProperties(bars)["Placement_To"].SetValue(bars, 2800.0);
+            TypeDescriptor.GetProperties(bars)["Placement_From"].SetValue(bars, 500.0);
+
+            Assert.Equal(new[] { 500.0, 2800.0 }, new[] { placement.PlacmntFrom, placement.PlacmntTo });
+            Assert.Equal(new[] { "0..2800", "500..2800" }, host);
+        }
+    }
+}
