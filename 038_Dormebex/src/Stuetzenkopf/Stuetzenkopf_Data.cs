@@ -53,9 +53,13 @@ namespace Dormebex.Stuetzenkopf
 			set { m_adbc = value; }
 		}
 
+		/// <summary>The kind of head and, for a head, its side: what the grid shows.</summary>
 		public override string ToString()
 		{
-			return m_adbc.ToString();
+			Kopf k = m_adbc.Kopf;
+			string id = (k is Kopf_1) ? "IDS_STUETZENKOPF_1" : (k is Kopf_2) ? "IDS_STUETZENKOPF_2" : "IDS_STUETZENKOPF_KEIN";
+			string text = Dormebex.Modelierer.StringTables.ModeliererStringTbl.GetString(id);
+			return (k is Kopf_kein) ? text : text + " " + m_adbc.ToString();
 		}
 
 		public override bool Equals(object obj)
@@ -70,19 +74,13 @@ namespace Dormebex.Stuetzenkopf
 		}
 	}
 
-	/// <summary>Column head in the grid: the kind of head and its position.</summary>
+	/// <summary>Column head in the grid: the kind of head and its position, as the data tells it.</summary>
 	public class Converter_Stuetzenkopf : TypeConverter
 	{
 		public override object ConvertTo(ITypeDescriptorContext context, CultureInfo culture, object value, Type destinationType)
 		{
 			if (destinationType == typeof(string) && value is Stuetzenkopf_Data)
-			{
-				Stuetzenkopf_Data data = (Stuetzenkopf_Data)value;
-				Kopf k = data.Stuetzenkopf_adbc.Kopf;
-				string id = (k is Kopf_1) ? "IDS_STUETZENKOPF_1" : (k is Kopf_2) ? "IDS_STUETZENKOPF_2" : "IDS_STUETZENKOPF_KEIN";
-				string text = Dormebex.Modelierer.StringTables.ModeliererStringTbl.GetString(id);
-				return (k is Kopf_kein) ? text : text + " " + data.ToString();
-			}
+				return value.ToString();
 			return base.ConvertTo(context, culture, value, destinationType);
 		}
 	}

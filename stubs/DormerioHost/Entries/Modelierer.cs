@@ -2,7 +2,7 @@
 // view opens it (the part's list id), joins the pages' events (modified object, input functions,
 // masses, position number, concrete grade, billing connection) and prints each call, and prints
 // the part's values and its outline (GetGeometryPoints) when the form closes.
-//   Modelierer [item] [seconds]   items: ID_RectangleColumn ID_RectangleFoundation ID_6EdgesFoundation
+//   Modelierer [item | modify-item] [seconds]   items: ID_RectangleColumn ID_RectangleFoundation ID_6EdgesFoundation
 //   ID_TieBeam1 ID_Girder1 ID_Board1 ID_Wall1 ID_Column ID_Foundation ID_TieBeam ID_Girder ID_Stairs ID_Wall ID_Board
 // Price positions come from <TBP>Local.vpos (data/TBP, when the installer's key points at data).
 using System;
@@ -19,11 +19,14 @@ namespace DormerioHost
         {
             HostOff();
             string item = Arg(args, 0) ?? "ID_RectangleColumn";
+            // "modify-<item>": the host changes an existing part and sets the modification mode with its id.
+            string modify = item.StartsWith("modify-") ? item.Substring(7) : null;
             HostModeliererUC uc = new HostModeliererUC();
             uc.ReloadFromKataloge += (s, e) => Console.WriteLine("ReloadFromKataloge");
             return ShowPalette(uc, "Modellierer - " + item, Arg(args, 1), () =>
             {
-                uc.Select(item);
+                if (modify != null) uc.ModifySelectedListItem = modify;
+                else uc.Select(item);
                 Bauteil_Pages pages = ((Bauteil_Data)uc.DataClass).PagesInput;
                 pages.BauteilInput.UpdateModifiedNOIObject += (s, e) => Console.WriteLine("UpdateModifiedNOIObject " + s.GetType().Name + " " + e.m_type + " create=" + e.m_createObject + " masse=" + e.m_setMasse + " geometry=" + e.m_changeGeometry);
                 pages.BauteilInput.StartInputFunction += (s, e) => Console.WriteLine("StartInputFunction " + e.strInputFunction + " " + e.type);

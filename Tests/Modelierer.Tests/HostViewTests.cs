@@ -1,0 +1,51 @@
+using System;
+using System.ComponentModel;
+using System.IO;
+using Dormebex.Modelierer;
+using Dormebex.Modelierer.Converters;
+using Dormebex.Modelierer.PG_Data;
+using Dormebex.Stuetzenkopf;
+using Xunit;
+
+namespace Modelierer.Tests
+{
+    /// <summary>038 as the host's view shows it: the column head shown is the one held; the modification mode with its graphic.</summary>
+    public class HostViewTests
+    {
+        public HostViewTests()
+        {
+            Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
+        }
+
+        [Fact]
+        public void The_column_head_shown_in_the_grid_is_the_head_held()
+        {
+            ColumnBauteil column = (ColumnBauteil)new Bauteil_Data("ID_RectangleColumn").PagesInput.BauteilInput;
+            PropertyDescriptor pd = TypeDescriptor.GetProperties(column)["Stuetzenkopf"];
+            Assert.Equal("Kein Stützenkopf", pd.Converter.ConvertToString(column.Stuetzenkopf));
+
+            column.Stuetzenkopf.Stuetzenkopf_adbc.Kopf = new Kopf_1 { Position = Positions.Right };
+
+            Assert.Equal("Stützenkopf Form 1 Rechts", pd.Converter.ConvertToString(column.Stuetzenkopf));
+            Assert.Equal(column.Stuetzenkopf.ToString(), pd.Converter.ConvertToString(column.Stuetzenkopf));
+        }
+
+        [Fact]
+        public void The_modification_mode_set_by_the_host_shows_the_part_and_its_drawing()
+        {
+            for (DirectoryInfo d = new DirectoryInfo(Path.GetDirectoryName(typeof(HostViewTests).Assembly.Location)); d != null; d = d.Parent)
+                if (Directory.Exists(Path.Combine(d.FullName, "data", "ETC", "Config.Net")))
+                {
+                    Environment.CurrentDirectory = Path.Combine(d.FullName, "data", "ETC");
+                    break;
+                }
+            using (var uc = new NPModeliererUC())
+            {
+                uc.ModifySelectedListItem = "ID_Girder1";
+
+                Assert.IsType<GirderBauteil>(((Bauteil_Data)uc.DataClass).PagesInput.BauteilInput);
+                Assert.Equal("Pic:1", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
+            }
+        }
+    }
+}
