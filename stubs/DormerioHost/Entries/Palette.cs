@@ -55,7 +55,7 @@ namespace DormerioHost
             return 0;
         }
 
-        /// <summary>Prints every browsable value of the data class, one line a value, by its path.</summary>
+        /// <summary>Prints every browsable value of the data class, one line a value, by its path (arrays of data classes item by item).</summary>
         static void PrintValues(object data, string path = "")
         {
             if (data == null) return;
@@ -65,6 +65,9 @@ namespace DormerioHost
                 object value = pd.GetValue(data);
                 if (value is PG_BaseClass || value is PropertyTabPagesBaseClass)
                     PrintValues(value, path + pd.Name + ".");
+                else if (value is PG_BaseClass[])
+                    for (int i = 0; i < ((PG_BaseClass[])value).Length; i++)
+                        PrintValues(((PG_BaseClass[])value)[i], path + pd.Name + "[" + i + "].");
                 else
                     Console.WriteLine(path + pd.Name + " = " + value);
             }
