@@ -55,7 +55,7 @@ namespace DormerioHost
             return 0;
         }
 
-        /// <summary>Prints every browsable value of the data class, one line a value, by its path (arrays of data classes item by item).</summary>
+        /// <summary>Prints every browsable value of the data class, one line a value, by its path.</summary>
         static void PrintValues(object data, string path = "")
         {
             if (data == null) return;
@@ -65,7 +65,7 @@ namespace DormerioHost
                 object value = pd.GetValue(data);
                 if (value is PG_BaseClass || value is PropertyTabPagesBaseClass)
                     PrintValues(value, path + pd.Name + ".");
-                else if (value is PG_BaseClass[])
+                else if (value is PG_BaseClass[])   // arrays of data classes item by item
                     for (int i = 0; i < ((PG_BaseClass[])value).Length; i++)
                         PrintValues(((PG_BaseClass[])value)[i], path + pd.Name + "[" + i + "].");
                 else
