@@ -19,14 +19,11 @@ namespace DormerioHost
         {
             HostOff();
             string item = Arg(args, 0) ?? "ID_RectangleColumn";
-            // "modify-<item>": the host changes an existing part and sets the modification mode with its id.
-            string modify = item.StartsWith("modify-") ? item.Substring(7) : null;
             HostModeliererUC uc = new HostModeliererUC();
             uc.ReloadFromKataloge += (s, e) => Console.WriteLine("ReloadFromKataloge");
             return ShowPalette(uc, "Modellierer - " + item, Arg(args, 1), () =>
             {
-                if (modify != null) uc.ModifySelectedListItem = modify;
-                else uc.Select(item);
+                uc.Select(item);
                 Bauteil_Pages pages = ((Bauteil_Data)uc.DataClass).PagesInput;
                 pages.BauteilInput.UpdateModifiedNOIObject += (s, e) => Console.WriteLine("UpdateModifiedNOIObject " + s.GetType().Name + " " + e.m_type + " create=" + e.m_createObject + " masse=" + e.m_setMasse + " geometry=" + e.m_changeGeometry);
                 pages.BauteilInput.StartInputFunction += (s, e) => Console.WriteLine("StartInputFunction " + e.strInputFunction + " " + e.type);
@@ -56,6 +53,12 @@ namespace DormerioHost
     {
         public void Select(string item)
         {
+            // "modify-<item>": the host changes an existing part and sets the modification mode with its id.
+            if (item.StartsWith("modify-"))
+            {
+                ModifySelectedListItem = item.Substring(7);
+                return;
+            }
             m_selectedListItem = item;
             SetActualSelectedItemToUC();
         }
