@@ -2,7 +2,7 @@
 // view opens it (the part's list id), joins the pages' events (modified object, input functions,
 // masses, position number, concrete grade, billing connection) and prints each call, and prints
 // the part's values and its outline (GetGeometryPoints) when the form closes.
-//   Modelierer [item] [seconds]   items: ID_RectangleColumn ID_RectangleFoundation ID_6EdgesFoundation
+//   Modelierer [item | modify-item] [seconds]   items: ID_RectangleColumn ID_RectangleFoundation ID_6EdgesFoundation
 //   ID_TieBeam1 ID_Girder1 ID_Board1 ID_Wall1 ID_Column ID_Foundation ID_TieBeam ID_Girder ID_Stairs ID_Wall ID_Board
 // Price positions come from <TBP>Local.vpos (data/TBP, when the installer's key points at data).
 using System;
@@ -52,6 +52,12 @@ namespace DormerioHost
     {
         public void Select(string item)
         {
+            // "modify-<item>": the host changes an existing part and sets the modification mode with its id.
+            if (item.StartsWith("modify-"))
+            {
+                ModifySelectedListItem = item.Substring(7);
+                return;
+            }
             m_selectedListItem = item;
             SetActualSelectedItemToUC();
         }

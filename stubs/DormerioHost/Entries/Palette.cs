@@ -83,6 +83,9 @@ namespace DormerioHost
                 object value = pd.GetValue(data);
                 if (value is PG_BaseClass || value is PropertyTabPagesBaseClass)
                     PrintValues(value, path + pd.Name + ".");
+                else if (value is PG_BaseClass[])   // arrays of data classes item by item
+                    for (int i = 0; i < ((PG_BaseClass[])value).Length; i++)
+                        PrintValues(((PG_BaseClass[])value)[i], path + pd.Name + "[" + i + "].");
                 else
                     Console.WriteLine(path + pd.Name + " = " + value);
             }
