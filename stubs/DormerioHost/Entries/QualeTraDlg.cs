@@ -70,9 +70,7 @@ namespace DormerioHost
             var uc = new NP_VerlegedarstModif_UC();
             return ShowPalette(uc, "Verlegungsdarstellung", Arg(args, 1), () =>
             {
-                // The palette makes its data without placements and loads its graphic (SetActualSelectedItemToUC):
-                // the host hands in one entry a placement.
-                uc.SetActualSelectedItemToUC();
+                // The palette makes its data without placements: the host hands in one entry a placement.
                 var data = new PG_VerlegedarstModif();
                 data.Realloc_VerlegedarstModif_Data(int.Parse(Arg(args, 0) ?? "1"));
                 foreach (PG_Verlegedarst_Modif v in data.Verlege)
