@@ -12,6 +12,9 @@ namespace Dormebex.Tests
     {
         [PropertyDecPlaces(DecimalPlaces = 2)]
         public double Winkel { get; set; }
+
+        [PropertyDecPlaces(DecimalPlaces = 0)]
+        public double Abstand { get; set; }
     }
 
     /// <summary>
@@ -48,6 +51,14 @@ namespace Dormebex.Tests
             Assert.Equal(45.0, (double)gon.ConvertFrom(ctx, null, "50"), 9);
             // A unit typed after the number is cut off, a decimal comma is read.
             Assert.Equal(22.5, (double)gon.ConvertFrom(ctx, null, "25,0 gon"), 9);
+        }
+
+        [Fact]
+        public void LengthInMetresIsShownToTheMillimetre()
+        {
+            Bar bar = new Bar();
+            GridContext ctx = new GridContext(bar, bar.GetProperties(new Attribute[0])["Abstand"]);
+            Assert.Equal("0.150", new Converter_Dimension().ConvertTo(ctx, null, 150.0, typeof(string)));
         }
 
         [Fact]

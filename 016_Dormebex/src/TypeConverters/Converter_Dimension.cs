@@ -86,6 +86,9 @@ namespace Dormebex.TypeConverters
 				}			
 			}
 			
+			// A length is shown to the millimetre at least: in metres (factor 1000) three places.
+			if (!this.IstZollFuss() && m_dimFactor > 1)
+				decplaces = Math.Max(decplaces, (int)Math.Round(Math.Log10(m_dimFactor)));
 			if ( destinationType == typeof( System.String ) && value is double )
 			{				
 				double dwert =  (double)value ;
