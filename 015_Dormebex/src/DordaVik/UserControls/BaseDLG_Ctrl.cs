@@ -73,7 +73,7 @@ namespace Dormebex.DordaVik.UserControls
 		public event BaseDLG_LayoutDelegate BaseDLG_RestoreLayout;
 		/// <summary>Ein Wert im Grid wurde geändert: das Objekt im CAD nachführen.</summary>
 		public event UpdateNOIObject_DlgData_Delegate UpdateNOIObject_DlgData;
-		/// <summary>Alle aktiven Werte wurden in die Grafik geschrieben.</summary>
+		/// <summary>A value changed in the grid: the host is asked to write all active values into the graphic (InitAllActiveValueInGraphic).</summary>
 		public event UpdateAllActiveElementInGraphic_DlgData_Delegate UpdateAllActiveElementInGraphic_DlgData;
 		/// <summary>Fragt nach, ob die Funktionsleiste existiert (Kontextmenü des Grids).</summary>
 		public event EventHandler ExistFunctionToolbar;
@@ -152,7 +152,7 @@ namespace Dormebex.DordaVik.UserControls
 			pgTab_Ctrl.PGUpdateTextInActiveGraphic += new BasePG_Ctrl.PropertyGridUpdateActiveText(PGTab_Panel_PGUpdateTextInActiveGraphic);
 			pgTab_Ctrl.PGUpdateCheckBoxInActiveGraphic += new BasePG_Ctrl.PropertyGridUpdateCheckBox(PGTab_Panel_PGUpdateCheckBoxInActiveGraphic);
 			pgTab_Ctrl.PGSelectedtemValueChange += new BasePG_Ctrl.PropertyGridItemValueChange(PGTab_Panel_PGSelectedtemValueChange);
-			pgTab_Ctrl.BasePGTab_AGUpdateAllObjects += new BasePG_Ctrl.AGUpdateAllObjectsDelegate(InitAllActiveValueInGraphic);
+			pgTab_Ctrl.BasePGTab_AGUpdateAllObjects += new BasePG_Ctrl.AGUpdateAllObjectsDelegate(PGTab_Panel_AGUpdateAllObjects);
 			pgTab_Ctrl.BasePGTab_AGCountOfPicture += new BasePG_Ctrl.AGCountOfPictureDelegate(PGTab_Panel_AGCountOfPicture);
 			pgTab_Ctrl.SelectedGIChanged += new BasePG_Ctrl.SelectedGridItemChanged(PGTab_Panel_SelectedGIChanged);
 			pgTab_Ctrl.ActualDesignMode += new ServiceOfDesignMode(ReturnDesignMode);
@@ -982,8 +982,6 @@ namespace Dormebex.DordaVik.UserControls
 					}
 				}
 			}
-			if (UpdateAllActiveElementInGraphic_DlgData != null)
-				UpdateAllActiveElementInGraphic_DlgData(this, EventArgs.Empty);
 		}
 
 		/// <summary>Zeichnet das Bild der aktuellen Registerseite, sonst das des Eintrags.</summary>
@@ -1149,6 +1147,15 @@ namespace Dormebex.DordaVik.UserControls
 		{
 			if (UpdateNOIObject_DlgData != null)
 				UpdateNOIObject_DlgData(this, EventArgs.Empty);
+		}
+
+		/// <summary>A value changed in the grid: the host writes all active values into the graphic, without a host the frame does.</summary>
+		private void PGTab_Panel_AGUpdateAllObjects()
+		{
+			if (UpdateAllActiveElementInGraphic_DlgData != null)
+				UpdateAllActiveElementInGraphic_DlgData(this, EventArgs.Empty);
+			else
+				InitAllActiveValueInGraphic();
 		}
 
 		private int PGTab_Panel_AGCountOfPicture()
