@@ -111,8 +111,10 @@ namespace Dormebex.UserControl.NemPropertyPage
                     }
                 case "ShowInvalidMessage":
                     {
+                        // As .NET's grid view, through the grid's IUIService (without FailureArgs.PREFIX).
                         Exception ex = (Exception)args[2];
-                        return MonoMember(this, "ShowError", ex != null ? ex.Message : (string)args[0]);
+                        m_ServiceProxy.ShowError(ex != null ? ex.Message : (string)args[0]);
+                        return null;
                     }
                 case "OutlineRect":
                     return MonoMember(target, "PlusMinusBounds");
