@@ -894,6 +894,12 @@ namespace Dormebex.PropertyGrid.Descriptor
         }
 
         /// <summary>
+        /// The value that the last SetValue replaced: the old value of a change in the grid, which
+        /// Mono's grid does not hand in its PropertyValueChanged event.
+        /// </summary>
+        internal object ReplacedValue;
+
+        /// <summary>
         /// Methode ³bergibt einen Wert einer Eigenschaften an die Datenklasse.
         /// Ruft die entsprechende Methode des implementierten PropertyDescriptors auf.
         /// </summary>
@@ -901,6 +907,7 @@ namespace Dormebex.PropertyGrid.Descriptor
         /// <param name="value"> Wert der Eigenschaft und der Datenklasse</param>
         public override void SetValue(object component, object value)
         {
+            ReplacedValue = basePropertyDescriptor.GetValue(Instance);
             basePropertyDescriptor.SetValue(Instance, value);
         }
 

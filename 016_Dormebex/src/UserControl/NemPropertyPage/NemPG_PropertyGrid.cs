@@ -1396,8 +1396,8 @@ namespace Dormebex.UserControl.NemPropertyPage
                     if (vc != null)
                     {
                         // save off the last known value as the default value
-
-                        vc.DefaultValue = e.OldValue;
+                        // (Mono's grid reads OldValue after the change: then the value the change replaced)
+                        vc.DefaultValue = Equals(e.OldValue, e.ChangedItem.Value) ? dpd.ReplacedValue : e.OldValue;
 
                         FailureArgs args = new FailureArgs();
 

@@ -1,0 +1,87 @@
+extern alias SteelProfile;
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using Dormebex.FertigteileGUI.SteelProfileGUI;
+using Dormebex.Interfaces;
+using Dormebex.UserControl.NemPropertyPage;
+using DormerioSetup;
+using Xunit;
+
+/// <summary>Values typed into the grid of an export's dialog, as Mono's grid takes them, then OK.</summary>
+public unsafe class GridInputTests
+{
+    public GridInputTests()
+    {
+        Setup.Run(Setup.DefaultDataRoot());
+    }
+
+    static NemPG_PropertyGrid Grid(Control parent)
+    {
+        foreach (Control c in parent.Controls)
+        {
+            NemPG_PropertyGrid grid = c as NemPG_PropertyGrid ?? Grid(c);
+            if (grid != null && grid.SelectedObject != null)
+                return grid;
+        }
+        return null;
+    }
+
+    static GridItem Row(GridItem parent, string name)
+    {
+        foreach (GridItem item in parent.GridItems)
+        {
+            GridItem found = item.PropertyDescriptor != null && item.PropertyDescriptor.Name == name ? item : Row(item, name);
+            if (found != null)
+                return found;
+        }
+        return null;
+    }
+
+    /// <summary>
+    /// What Mono's grid does with the text typed into a row (PropertyGridView.TrySetEntry), with the
+    /// grid's message boxes answered; returns their texts.
+    /// </summary>
+    static List<string> Type(NemPG_PropertyGrid grid, string name, string text)
+    {
+        GridItem root = grid.SelectedGridItem;
+        while (root.Parent != null)
+            root = root.Parent;
+        GridItem row = Row(root, name);
+        List<string> messages = new List<string>();
+        System.Windows.Forms.Timer timer = new System.Windows.Forms.Timer { Interval = 50 };
+        timer.Tick += (s, e) =>
+        {
+            foreach (Form box in Application.OpenForms.Cast<Form>().Where(f => f.GetType().Name == "MessageBoxForm").ToArray())
+            {
+                messages.Add((string)box.GetType().GetField("msgbox_text", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(box));
+                box.Close();
+            }
+        };
+        timer.Start();
+        row.GetType().GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(row, new object[] { text, null });
+        timer.Dispose();
+        return messages;
+    }
+
+    private static SteelProfile::NemGUIParameter Parameter()
+    {
+        return new SteelProfile::NemGUIParameter { m_right = 1000, m_bottom = 800 };
+    }
+
+    [Fact]
+    public void An_angle_out_of_range_is_refused_and_the_host_keeps_its_angle()
+    {
+        var rules = new SteelProfile::NmFtFloorAnchorsCalcRules();
+        rules.m_AngleForConstruction.m_Angle = Math.PI / 4;
+        var p = Parameter();
+        List<string> messages = null;
+        var answer = DialogDriver.Answer<SteelProfileDlg>(d => messages = Type(Grid(d), "AngleForConstruction", "400"), DialogResult.OK);
+        SteelProfile::Module1.CallFloorAnchorsCalcRulesDlg(&p, (int)FertigteilType.MT_Elementdecke, &rules);
+        answer.Wait();
+        Assert.Equal(new[] { "Bitte einen Wert zwischen 0 und 360 eingeben." }, messages);
+        Assert.Equal(Math.PI / 4, rules.m_AngleForConstruction.m_Angle, 9);
+    }
+}
