@@ -3,7 +3,10 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Reflection;
+using System.Threading;
+using System.Threading.Tasks;
 using System.Windows.Forms;
+using Dormebex.FertigteileGUI.Forms;
 using Dormebex.FertigteileGUI.SteelProfileGUI;
 using Dormebex.Interfaces;
 using Dormebex.UserControl.NemPropertyPage;
@@ -66,6 +69,21 @@ public unsafe class GridInputTests
         return messages;
     }
 
+    /// <summary>Waits until a dialog of type T shows its grid (it fills it in Load).</summary>
+    static Task Filled<T>() where T : Form
+    {
+        return Task.Run(() =>
+        {
+            for (int i = 0; i < 600; i++)
+            {
+                T dlg = Application.OpenForms.OfType<T>().FirstOrDefault(f => f.Visible && f.IsHandleCreated);
+                if (dlg != null && (bool)dlg.Invoke((Func<bool>)(() => Grid(dlg) != null)))
+                    return;
+                Thread.Sleep(50);
+            }
+        });
+    }
+
     private static SteelProfile::NemGUIParameter Parameter()
     {
         return new SteelProfile::NemGUIParameter { m_right = 1000, m_bottom = 800 };
@@ -83,5 +101,24 @@ public unsafe class GridInputTests
         answer.Wait();
         Assert.Equal(new[] { "Bitte einen Wert zwischen 0 und 360 eingeben." }, messages);
         Assert.Equal(Math.PI / 4, rules.m_AngleForConstruction.m_Angle, 9);
+    }
+
+    [Fact]
+    public void A_bar_count_typed_in_reaches_the_host()
+    {
+        var era = new SteelProfile::NmFtFFBauteilParam { m_G_Durchmesser = 12, m_G_Anzahl = 2, m_B1_Durchmesser = 12, m_B1_Anzahl = 2, m_B2_Durchmesser = 8, m_B2_Abstand = 150, m_B3_Durchmesser = 10, m_B3_Anzahl = 2 };
+        List<string> messages = null;
+        // The dialog covers its owner, the host's window.
+        using (Form host = new Form())
+        {
+            host.Show();
+            var p = new SteelProfile::NemGUIParameter { m_hWnd = (int)host.Handle, m_right = 1000, m_bottom = 800 };
+            var answer = Filled<BewRandReinfDlg>().ContinueWith(t => DialogDriver.Answer<BewRandReinfDlg>(d => messages = Type(Grid(d), "G_anzahl", "3"), DialogResult.OK).Wait());
+            SteelProfile::Module1.CallBewRandReinfAttribsDlg(&p, &era);
+            answer.Wait();
+        }
+        Assert.Empty(messages);
+        Assert.Equal(3u, era.m_G_Anzahl);
+        Assert.Equal(3u, era.m_B1_Anzahl);
     }
 }

@@ -143,8 +143,8 @@ namespace Dormebex.PropertyGrid.Commands
 
 		#region IValidationCommand Members
 		/// <summary>
-		/// Only boxed double or int values are checked, by exact type, so float, long or decimal
-		/// fail with "Invalid cast!". A null value throws before args is touched.
+		/// Only boxed double, int or uint (counts) values are checked, by exact type, so float, long
+		/// or decimal fail with "Invalid cast!". A null value throws before args is touched.
 		/// </summary>
 		public virtual bool isValid(object value, FailureArgs args)
 		{
@@ -155,6 +155,10 @@ namespace Dormebex.PropertyGrid.Commands
 			else if (value.GetType() == typeof(int)) 
 			{
 				return isValidInt32((int)value, args);
+			}
+			else if (value.GetType() == typeof(uint)) 
+			{
+				return isValidDouble((uint)value, args);
 			}
 			else 
 			{
