@@ -12,6 +12,10 @@ namespace Dormebex.Tests
     {
         [PropertyDecPlaces(DecimalPlaces = 2)]
         public double Winkel { get; set; }
+
+        /// <summary>A spacing in mm whose decimal places are those of millimetres.</summary>
+        [PropertyDecPlaces(DecimalPlaces = 0)]
+        public double Abstand { get; set; }
     }
 
     /// <summary>
@@ -64,6 +68,15 @@ namespace Dormebex.Tests
             GridContext ctx = WinkelContext();
             Assert.Equal("3.14", rad.ConvertTo(ctx, null, 180.0, typeof(string)));
             Assert.Equal(90.0, (double)rad.ConvertFrom(ctx, null, (Math.PI / 2).ToString("R")), 9);
+        }
+
+        [Fact]
+        public void LengthInMetresKeepsItsMillimetres()
+        {
+            Bar bar = new Bar();
+            GridContext ctx = new GridContext(bar, bar.GetProperties(new Attribute[0])["Abstand"]);
+            // The host's unit without a host is the metre.
+            Assert.Equal("0.150", new Converter_Dimension().ConvertTo(ctx, null, 150.0, typeof(string)));
         }
 
         [Fact]

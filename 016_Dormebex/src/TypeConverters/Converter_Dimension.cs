@@ -89,6 +89,9 @@ namespace Dormebex.TypeConverters
 			if ( destinationType == typeof( System.String ) && value is double )
 			{				
 				double dwert =  (double)value ;
+				// At least the places of whole millimetres in the unit shown (3 in metres), so a
+				// length given fewer places (those of millimetres) does not show as 0.
+				decplaces = Math.Max(decplaces, (int)Math.Round(Math.Log10(m_dimFactor)));
 				string s = WertMitEinheiten(dwert, decplaces);
 				return s;
 			}			
