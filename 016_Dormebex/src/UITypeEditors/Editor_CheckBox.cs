@@ -30,8 +30,9 @@ namespace Dormebex.UITypeEditors
                 state = ButtonState.Checked;
                 }
 
-            // Read-only properties are always greyed out, whatever their value.
-            if (pe.Context.PropertyDescriptor.IsReadOnly)
+            // Read-only properties are always greyed out, whatever their value. Mono's grid
+            // paints without a context (PaintValue(value, graphics, rect)).
+            if (pe.Context != null && pe.Context.PropertyDescriptor.IsReadOnly)
                 {
                 state |= ButtonState.Inactive;
                 }
