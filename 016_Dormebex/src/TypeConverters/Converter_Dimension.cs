@@ -86,12 +86,12 @@ namespace Dormebex.TypeConverters
 				}			
 			}
 			
-			// A length is shown to the millimetre at least: in metres (factor 1000) three places.
-			if (!this.IstZollFuss() && m_dimFactor > 1)
-				decplaces = Math.Max(decplaces, (int)Math.Round(Math.Log10(m_dimFactor)));
 			if ( destinationType == typeof( System.String ) && value is double )
 			{				
 				double dwert =  (double)value ;
+				// At least the places of whole millimetres in the unit shown (3 in metres), so a
+				// length given fewer places (those of millimetres) does not show as 0.
+				decplaces = Math.Max(decplaces, (int)Math.Round(Math.Log10(m_dimFactor)));
 				string s = WertMitEinheiten(dwert, decplaces);
 				return s;
 			}			
