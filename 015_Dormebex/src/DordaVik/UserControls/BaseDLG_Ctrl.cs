@@ -717,8 +717,9 @@ namespace Dormebex.DordaVik.UserControls
 
 		private void SelectItem(int index)
 		{
+			// The tab index set while the item had no pages takes effect on the item's pages.
 			if (m_DataClass != null && !m_Filling)
-				ShowItem(index, 0);
+				ShowItem(index, m_SelectedTab);
 			else
 				m_SelectedItem = index;
 		}
@@ -754,7 +755,8 @@ namespace Dormebex.DordaVik.UserControls
 				pgTab_Ctrl.SetTheName(ItemName(dbc));
 			}
 			pgTab_Ctrl.Update_End();
-			pgTab_Ctrl.SelectTab(m_SelectedTab);
+			// The new pages tell of their first tab (m_SelectedTab 0): the tab asked for is selected.
+			pgTab_Ctrl.SelectTab(tab);
 			// Update_End resumes without a layout; Mono would leave the new grid at its first size.
 			if (pgTab_Ctrl.SelectedPGCtrl() != null)
 				pgTab_Ctrl.SelectedPGCtrl().Parent.PerformLayout();
