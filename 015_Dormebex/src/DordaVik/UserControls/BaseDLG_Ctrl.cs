@@ -15,7 +15,7 @@ using Dormebex.Nem_AktiveGrafik.AktiveGrafik;
 namespace Dormebex.DordaVik.UserControls
 {
 	/// <summary>
-	/// Seite, an der die Registerknöpfe stehen (und der Baum, wenn er rechts stehen soll).
+	/// Side on which the tab buttons stand (and the tree, when it is to stand on the right).
 	/// </summary>
 	public enum ButtonSide
 	{
@@ -24,7 +24,7 @@ namespace Dormebex.DordaVik.UserControls
 	}
 
 	/// <summary>
-	/// Wie die Einträge der obersten Ebene der Datenklasse zur Auswahl angeboten werden.
+	/// How the top-level entries of the data class are offered for selection.
 	/// </summary>
 	public enum DesignOfSelection
 	{
@@ -35,8 +35,8 @@ namespace Dormebex.DordaVik.UserControls
 	}
 
 	/// <summary>
-	/// Tree_One_Level: der Baum zeigt nur die oberste Ebene; Word: unter jedem Eintrag mit
-	/// Registerseiten stehen die Seiten als Unterpunkte (wie im Optionen-Dialog von Word).
+	/// Tree_One_Level: the tree shows the top level only; Word: each entry with tab pages has
+	/// its pages as sub-items (as in Word's options dialog).
 	/// </summary>
 	public enum DesignOfTree
 	{
@@ -45,39 +45,39 @@ namespace Dormebex.DordaVik.UserControls
 	}
 
 	/// <summary>
-	/// Rahmen jedes Dialogs und jeder Palette: Auswahl der Einträge der Datenklasse (Baum,
-	/// Registerknöpfe, Liste oder Klappliste), die Property-Grid-Register, die aktive Grafik,
-	/// Favoriten und OK/Abbrechen. Hier erreicht die Auswahl im Grid die Datenklasse und die
-	/// aktive Grafik, und die Grafik das Grid.
+	/// Frame of every dialog and palette: selection of the data class's entries (tree, tab
+	/// buttons, list or drop-down list), the property-grid tabs, the active graphic, favourites
+	/// and OK/Cancel. Here the selection in the grid reaches the data class and the active
+	/// graphic, and the graphic reaches the grid.
 	/// </summary>
 	public class BaseDLG_Ctrl : System.Windows.Forms.UserControl
 	{
-		#region Delegates und Events
+		#region Delegates and events
 		public delegate void BaseDLG_OK_ButtonSelectedDelegate(AllDataBaseClass _adc);
 		public delegate void BaseDLG_Cancel_ButtonSelectedDelegate();
 		public delegate void BaseDLG_ADC_Class_ChangedDelegate(AllDataBaseClass adc);
 		public delegate void BaseDLG_SelectedTreeItemChangedDelegate(object sender, int item_index);
 		public delegate void BaseDLG_LayoutDelegate(object sender, AllDataBaseClass value);
 
-		/// <summary>OK gedrückt: die Datenklasse mit den Werten des Users.</summary>
+		/// <summary>OK pressed: the data class with the user's values.</summary>
 		public event BaseDLG_OK_ButtonSelectedDelegate BaseDLG_OK_ButtonSelected;
-		/// <summary>Abbrechen gedrückt.</summary>
+		/// <summary>Cancel pressed.</summary>
 		public event BaseDLG_Cancel_ButtonSelectedDelegate BaseDLG_Cancel_ButtonSelected;
-		/// <summary>Die Datenklasse wurde ersetzt (Favorit geladen).</summary>
+		/// <summary>The data class was replaced (favourite loaded).</summary>
 		public event BaseDLG_ADC_Class_ChangedDelegate BaseDLG_ADC_Class_Changed;
-		/// <summary>Ein anderer Eintrag der obersten Ebene wurde gewählt.</summary>
+		/// <summary>Another top-level entry was selected.</summary>
 		public event BaseDLG_SelectedTreeItemChangedDelegate BaseDLG_SelectedTreeItemChanged;
-		/// <summary>Vor dem Wechsel der Datenklasse: Layout der alten merken.</summary>
+		/// <summary>Before the data class changes: record the layout of the old one.</summary>
 		public event BaseDLG_LayoutDelegate BaseDLG_RecordLayout;
-		/// <summary>Nach dem Wechsel der Datenklasse: Layout der neuen herstellen.</summary>
+		/// <summary>After the data class changed: restore the layout of the new one.</summary>
 		public event BaseDLG_LayoutDelegate BaseDLG_RestoreLayout;
-		/// <summary>Ein Wert im Grid wurde geändert: das Objekt im CAD nachführen.</summary>
+		/// <summary>A value in the grid was changed: update the object in CAD.</summary>
 		public event UpdateNOIObject_DlgData_Delegate UpdateNOIObject_DlgData;
 		/// <summary>A value changed in the grid: the host is asked to write all active values into the graphic (InitAllActiveValueInGraphic).</summary>
 		public event UpdateAllActiveElementInGraphic_DlgData_Delegate UpdateAllActiveElementInGraphic_DlgData;
-		/// <summary>Fragt nach, ob die Funktionsleiste existiert (Kontextmenü des Grids).</summary>
+		/// <summary>Asks whether the function toolbar exists (the grid's context menu).</summary>
 		public event EventHandler ExistFunctionToolbar;
-		/// <summary>Die Funktionsleiste soll ein- bzw. ausgeblendet werden.</summary>
+		/// <summary>The function toolbar is to be shown or hidden.</summary>
 		public event EventHandler ChangeVisibilityFunctionToolbar;
 
 		private ServiceOfDesignMode m_ActualDesignMode;
@@ -88,7 +88,7 @@ namespace Dormebex.DordaVik.UserControls
 		}
 		#endregion
 
-		#region Member
+		#region Members
 		private System.Windows.Forms.Panel panelGrid;
 		private System.Windows.Forms.Panel panelSelection;
 		private System.Windows.Forms.Splitter splitterSelection;
@@ -130,21 +130,21 @@ namespace Dormebex.DordaVik.UserControls
 		private string m_ActiveSvgID = String.Empty;
 		private System.Windows.Forms.ToolBar m_tbFunctions = null;
 
-		/// <summary>Mindesthöhe des Grid-Bereichs, die die Grafik übrig lassen muss.</summary>
+		/// <summary>Minimum height of the grid area that the graphic must leave.</summary>
 		private const int MinimalPGHeight = 120;
 		#endregion
 
-		#region Konstruktor
+		#region Constructor
 		public BaseDLG_Ctrl()
 		{
 			InitializeComponent();
 
-			// Texte des Rahmens
+			// Texts of the frame
 			m_FrameStrTable = new NemStringTable(System.Reflection.Assembly.GetExecutingAssembly(), "IGPFavoritGloballDLL");
 			btnOK.Text = m_FrameStrTable.GetString("IDS_OK");
 			btnCancel.Text = m_FrameStrTable.GetString("IDS_ABBRECHEN");
 
-			// Grid -> Rahmen
+			// Grid -> frame
 			pgTab_Ctrl.SelectedTabChanged += new BasePGTab_Ctrl.SelectedTabChangedDelegate(PGTab_Panel_SelectedTabChanged);
 			pgTab_Ctrl.LastTabSelected += new BasePGTab_Ctrl.LastTabSelectedDelegate(PGTab_Panel_LastTabSelected);
 			pgTab_Ctrl.PGActGraphicVisibilityChange += new BasePGTab_Ctrl.PGActGraphicVisibilityChangeDelegate(PGTab_Panel_PGActGraphicVisibilityChange);
@@ -164,7 +164,7 @@ namespace Dormebex.DordaVik.UserControls
 			pgTab_Ctrl.ExistFunctionToolbar += new EventHandler(PGTab_Panel_ExistFunctionToolbar);
 			pgTab_Ctrl.ChangeVisibilityFunctionToolbar += new EventHandler(PGTab_Panel_ChangeVisibilityFunctionToolbar);
 
-			// Grafik -> Grid
+			// Graphic -> grid
 			activeGraphic.AktivierenGewSatzInPG += new AktiveGrafik_UC.WindowStateDelegate(ActiveGraphic_AktivierenGewSatzInPG);
 			activeGraphic.WertFuerGroupObjectNeu += new AktiveGrafik_UC.WindowStateDelegateStringNeu(ActiveGraphic_WertFuerGroupObjectNeu);
 			activeGraphic.GroupObjectEditBoxSchliesen += new AktiveGrafik_UC.WindowStateDelegate(ActiveGraphic_GroupObjectEditBoxSchliesen);
@@ -172,7 +172,7 @@ namespace Dormebex.DordaVik.UserControls
 			activeGraphic.CheckBoxValueInPropertyGridChange += new AktiveGrafik_UC.WindowStateDelegateTwoStrings(ActiveGraphic_CheckBoxValueInPropertyGridChange);
 			activeGraphic.IsAktiveGraphikAktiv += new AktiveGrafik_UC.WindowStateDelegatebool0(ActiveGraphic_IsAktiveGraphikAktiv);
 
-			// Auswahl -> Rahmen
+			// Selection -> frame
 			baseTree_Ctrl.SelectedItemChange += new BaseTree_Ctrl.SelectedItemChangeDelegate(Tree_SelectedItemChange);
 			tabButtons_Ctrl.SelectedItemChange += new PaletteTabButtons_Ctrl.SelectedItemChangeDelegate(TabButtons_SelectedItemChange);
 			listSelection.SelectedIndexChanged += new EventHandler(ListSelection_SelectedIndexChanged);
@@ -195,7 +195,7 @@ namespace Dormebex.DordaVik.UserControls
 		}
 		#endregion
 
-		#region Vom Designer generierter Code
+		#region Designer generated code
 		private void InitializeComponent()
 		{
 			this.panelGrid = new System.Windows.Forms.Panel();
@@ -338,7 +338,7 @@ namespace Dormebex.DordaVik.UserControls
 			// 
 			// BaseDLG_Ctrl
 			// 
-			// Die zuerst zugefügte Fläche wird zuletzt angedockt und füllt den Rest.
+			// The panel added first is docked last and fills the rest.
 			this.Controls.Add(this.panelGrid);
 			this.Controls.Add(this.splitterSelection);
 			this.Controls.Add(this.panelSelection);
@@ -355,8 +355,8 @@ namespace Dormebex.DordaVik.UserControls
 		}
 		#endregion
 
-		#region Eigenschaften
-		/// <summary>Die Datenklasse, die der Rahmen gerade zeigt (null: keine).</summary>
+		#region Properties
+		/// <summary>The data class the frame shows (null: none).</summary>
 		[Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
 		public AllDataBaseClass DataClass
 		{
@@ -389,7 +389,7 @@ namespace Dormebex.DordaVik.UserControls
 				bool show = value && !m_GrafikVisible;
 				m_GrafikVisible = value;
 				UpdateLayout();
-				// Solange die Grafik verborgen war, hat sie nichts gezeichnet.
+				// While the graphic was hidden it drew nothing.
 				if (show)
 					RefreshPictureByActualTabItem();
 			}
@@ -407,7 +407,7 @@ namespace Dormebex.DordaVik.UserControls
 			set { m_LabelVisible = value; UpdateLayout(); }
 		}
 
-		/// <summary>Ob die Funktionsleiste der Palette über dem Grid steht.</summary>
+		/// <summary>Whether the palette's function toolbar stands above the grid.</summary>
 		public bool TBFunctionVisible
 		{
 			get { return m_TBFunctionVisible; }
@@ -446,28 +446,28 @@ namespace Dormebex.DordaVik.UserControls
 			}
 		}
 
-		/// <summary>Erst ab so vielen Einträgen wird die Auswahl angezeigt.</summary>
+		/// <summary>The selection is shown from this many entries on.</summary>
 		public short TreeMinCountOfItems
 		{
 			get { return m_TreeMinCountOfItems; }
 			set { m_TreeMinCountOfItems = value; UpdateLayout(); }
 		}
 
-		/// <summary>Index des gewählten Eintrags der obersten Ebene.</summary>
+		/// <summary>Index of the selected top-level entry.</summary>
 		public short SelectedItemTreeCtrl
 		{
 			get { return (short)m_SelectedItem; }
 			set { SelectItem(value); }
 		}
 
-		/// <summary>Wie SelectedItemTreeCtrl; vor SetDataClass gesetzt, bestimmt es den ersten Eintrag.</summary>
+		/// <summary>As SelectedItemTreeCtrl; set before SetDataClass, it sets the first entry shown.</summary>
 		public int ItemIndex
 		{
 			get { return m_SelectedItem; }
 			set { SelectItem(value); }
 		}
 
-		/// <summary>Index der gewählten Registerseite des Eintrags.</summary>
+		/// <summary>Index of the selected tab page of the entry.</summary>
 		public int SelectedTabItemIndex
 		{
 			get
@@ -514,11 +514,11 @@ namespace Dormebex.DordaVik.UserControls
 		}
 		#endregion
 
-		#region Datenklasse
+		#region Data class
 		/// <summary>
-		/// Zeigt die Datenklasse an; null leert den Rahmen. Die Einträge kommen aus adc.dataobjects,
-		/// das der Aufrufer mit FillPrivateArray gefüllt hat. Bearbeitet wird die übergebene Klasse
-		/// selbst: wer Abbrechen verwerfen will, übergibt eine Kopie.
+		/// Shows the data class; null empties the frame. The entries come from adc.dataobjects,
+		/// which the caller filled with FillPrivateArray. The class handed in is edited itself:
+		/// a caller that wants Cancel to discard the edits hands in a copy.
 		/// </summary>
 		public void SetDataClass(AllDataBaseClass adc, NemStringTable strTab)
 		{
@@ -547,8 +547,8 @@ namespace Dormebex.DordaVik.UserControls
 		}
 
 		/// <summary>
-		/// Baut Auswahl und Register neu auf (nachdem Eigenschaften ein- oder ausgeblendet wurden)
-		/// und wählt danach die Registerseite tabindex.
+		/// Rebuilds the selection and the tabs (after properties were shown or hidden) and then
+		/// selects the tab page tabindex.
 		/// </summary>
 		public void RefreshTreeAndTabPages(int tabindex)
 		{
@@ -574,7 +574,7 @@ namespace Dormebex.DordaVik.UserControls
 			return (DataBaseClass)m_DataClass.dataobjects[index];
 		}
 
-		/// <summary>Name eines Eintrags aus der Stringtabelle (die eigene, wenn er es verlangt).</summary>
+		/// <summary>Name of an entry from the string table (the frame's own, when the entry asks for it).</summary>
 		private string ItemName(DataBaseClass dbc)
 		{
 			if (dbc.DataBaseClass_LocalStringTable)
@@ -584,7 +584,7 @@ namespace Dormebex.DordaVik.UserControls
 			return dbc.DataBaseClass_NameID;
 		}
 
-		/// <summary>Alle Einstellungsobjekte der Datenklasse, auch die in Registern und Feldern.</summary>
+		/// <summary>All settings objects of the data class, also those in tab pages and arrays.</summary>
 		private ArrayList AllPGObjects()
 		{
 			ArrayList list = new ArrayList();
@@ -612,7 +612,7 @@ namespace Dormebex.DordaVik.UserControls
 			}
 		}
 
-		/// <summary>Nimmt auch die Einstellungsobjekte auf, die in Eigenschaften stecken.</summary>
+		/// <summary>Also takes in the settings objects held in properties.</summary>
 		private void AddPGObject(ArrayList list, PG_BaseClass pg)
 		{
 			if (pg == null || list.Contains(pg))
@@ -626,7 +626,7 @@ namespace Dormebex.DordaVik.UserControls
 			}
 		}
 
-		/// <summary>Die Einstellungsobjekte sprechen über ihre Events mit der aktiven Grafik.</summary>
+		/// <summary>The settings objects talk to the active graphic through their events.</summary>
 		private void HookDataObjects()
 		{
 			m_HookedObjects = AllPGObjects();
@@ -670,8 +670,8 @@ namespace Dormebex.DordaVik.UserControls
 		}
 		#endregion
 
-		#region Auswahl
-		/// <summary>Füllt das Auswahl-Control der gewählten Darstellung mit den Einträgen.</summary>
+		#region Selection
+		/// <summary>Fills the selection control of the chosen design with the entries.</summary>
 		private void FillSelection()
 		{
 			m_Filling = true;
@@ -699,7 +699,7 @@ namespace Dormebex.DordaVik.UserControls
 			m_Filling = false;
 		}
 
-		/// <summary>Markiert den Eintrag im Auswahl-Control, ohne dessen Event auszuwerten.</summary>
+		/// <summary>Marks the entry in the selection controls without acting on their events.</summary>
 		private void MarkSelection(int index, int tab)
 		{
 			m_Filling = true;
@@ -725,8 +725,8 @@ namespace Dormebex.DordaVik.UserControls
 		}
 
 		/// <summary>
-		/// Zeigt den Eintrag index: Register für Registerseiten, sonst ein Grid für das Objekt
-		/// (bzw. für alle Objekte eines Feldes zusammen).
+		/// Shows the entry index: tabs for tab pages, otherwise one grid for the object (or for all
+		/// objects of an array together).
 		/// </summary>
 		private void ShowItem(int index, int tab)
 		{
@@ -808,7 +808,7 @@ namespace Dormebex.DordaVik.UserControls
 		#endregion
 
 		#region Layout
-		/// <summary>Blendet die Teile des Rahmens nach den *Visible-Schaltern und der Auswahl-Darstellung ein.</summary>
+		/// <summary>Shows the parts of the frame by the *Visible switches and the selection design.</summary>
 		private void UpdateLayout()
 		{
 			bool selection = m_TreeVisible && CountOfItems() >= m_TreeMinCountOfItems && CountOfItems() > 0;
@@ -836,13 +836,13 @@ namespace Dormebex.DordaVik.UserControls
 			favorit_Ctrl.Visible = m_FavoritVisible;
 			btnOK.Visible = m_OKButtonVisible;
 			btnCancel.Visible = m_CancelButtonVisible;
-			// OK und Abbrechen rücken nach rechts, wenn einer fehlt.
+			// OK and Cancel move to the right when one of them is missing.
 			btnOK.Left = m_CancelButtonVisible ? btnCancel.Left - btnOK.Width - 5 : btnCancel.Left;
 			favorit_Ctrl.Width = (m_OKButtonVisible ? btnOK.Left : (m_CancelButtonVisible ? btnCancel.Left : panelButtons.Width)) - 4;
 			panelButtons.Visible = m_FavoritVisible || m_OKButtonVisible || m_CancelButtonVisible;
 		}
 
-		/// <summary>Die Grafik lässt dem Grid mindestens MinimalPGHeight übrig.</summary>
+		/// <summary>The graphic leaves the grid at least MinimalPGHeight.</summary>
 		public void SetMinimalHeightForPGPanel()
 		{
 			int rest = Height - (panelButtons.Visible ? panelButtons.Height : 0) - splitterGraphic.Height - MinimalPGHeight;
@@ -850,7 +850,7 @@ namespace Dormebex.DordaVik.UserControls
 				panelGraphic.Height = rest;
 		}
 
-		/// <summary>Setzt die Funktionsleiste der Palette über das Grid der aktuellen Registerseite.</summary>
+		/// <summary>Puts the palette's function toolbar above the grid of the current tab page.</summary>
 		public void AddToolbarInAllPGTabs(System.Windows.Forms.ToolBar tbFunctions, bool visible)
 		{
 			m_tbFunctions = tbFunctions;
@@ -860,7 +860,7 @@ namespace Dormebex.DordaVik.UserControls
 		#endregion
 
 		#region Registry
-		/// <summary>Stellt Breiten, Auswahl und Sichtbarkeiten aus dem Schlüssel her (null: nichts).</summary>
+		/// <summary>Restores widths, selection and visibilities from the key (null: nothing).</summary>
 		public void Loading(RegistryKey key)
 		{
 			if (key == null)
@@ -868,7 +868,7 @@ namespace Dormebex.DordaVik.UserControls
 			restoreMode(key);
 		}
 
-		/// <summary>Schreibt Breiten, Auswahl und Sichtbarkeiten und die Favoritenliste.</summary>
+		/// <summary>Writes widths, selection, visibilities and the favourites list.</summary>
 		public void Closing(RegistryKey key)
 		{
 			recordMode(key);
@@ -890,7 +890,7 @@ namespace Dormebex.DordaVik.UserControls
 		{
 			restoreSegments(key);
 			restorePosition(key);
-			// Nur eine Grafik, die der Dialog zeigt, kann der User ausgeblendet haben.
+			// Only a graphic that the dialog shows can have been hidden by the user.
 			if (m_GrafikVisible)
 				GrafikVisible = (int)key.GetValue("BaseDLG_GrafikVisible", 1) != 0;
 			pgTab_Ctrl.SetHelpVisibility((int)key.GetValue("BaseDLG_HelpVisible", 1) != 0);
@@ -934,14 +934,14 @@ namespace Dormebex.DordaVik.UserControls
 		}
 		#endregion
 
-		#region Aktive Grafik
-		/// <summary>Lädt die Konfiguration der aktiven Grafik und beschriftet sie aus der Stringtabelle.</summary>
+		#region Active graphic
+		/// <summary>Loads the active graphic's configuration and labels it from the string table.</summary>
 		public void GrafikInitialisation(string configurationXMLFile, string configurationPath, NemStringTable strTab)
 		{
 			GrafikInitialisation(configurationXMLFile, configurationPath, strTab, null);
 		}
 
-		/// <summary>Wie oben; svgList (Aliasnamen) schränkt die geladenen Zeichnungen ein.</summary>
+		/// <summary>As above; svgList (alias names) limits the drawings loaded.</summary>
 		public void GrafikInitialisation(string configurationXMLFile, string configurationPath, NemStringTable strTab, ArrayList svgList)
 		{
 			activeGraphic.LoadKonfigurationFuerAktiveGrafik(configurationXMLFile, configurationPath, svgList);
@@ -951,7 +951,7 @@ namespace Dormebex.DordaVik.UserControls
 				activeGraphic.InitialisierenAktiveGrafik();
 		}
 
-		/// <summary>Jedes Einstellungsobjekt richtet seine Grafik ein; dann wird das aktuelle Bild gezeichnet.</summary>
+		/// <summary>Each settings object sets up its graphic; then the current picture is drawn.</summary>
 		public void InitPictureInActiveGraphic_All()
 		{
 			foreach (PG_BaseClass pg in AllPGObjects())
@@ -959,7 +959,7 @@ namespace Dormebex.DordaVik.UserControls
 			RefreshPictureByActualTabItem();
 		}
 
-		/// <summary>Schreibt die Werte aller Eigenschaften mit aktivem Text oder Kontrollkästchen in die Grafik.</summary>
+		/// <summary>Writes the values of all properties with an active text or check box into the graphic.</summary>
 		public void InitAllActiveValueInGraphic()
 		{
 			foreach (PG_BaseClass pg in AllPGObjects())
@@ -986,7 +986,7 @@ namespace Dormebex.DordaVik.UserControls
 			}
 		}
 
-		/// <summary>Zeichnet das Bild der aktuellen Registerseite, sonst das des Eintrags.</summary>
+		/// <summary>Draws the picture of the current tab page, otherwise that of the entry.</summary>
 		public void RefreshPictureByActualTabItem()
 		{
 			if (!activeGraphic.ZeichnungenFuerAktiveGrafikDefiniert())
@@ -1007,7 +1007,7 @@ namespace Dormebex.DordaVik.UserControls
 			}
 			if (String.IsNullOrEmpty(svg))
 			{
-				// Ohne eigenes Bild bleibt das aktuelle stehen; am Anfang das der Konfiguration.
+				// Without a picture of its own the current one stays; at the start, that of the configuration.
 				if (activeGraphic.AktiveName != String.Empty)
 					return;
 				svg = activeGraphic.InitName;
@@ -1031,13 +1031,13 @@ namespace Dormebex.DordaVik.UserControls
 				activeGraphic.GroupObjectSuchenUndAktivieren(svgid);
 		}
 
-		/// <summary>Grafik fragt, ob sie zeichnen darf: nur solange sie sichtbar ist.</summary>
+		/// <summary>The graphic asks whether it may draw: only while it is visible.</summary>
 		private bool ActiveGraphic_IsAktiveGraphikAktiv()
 		{
 			return m_GrafikVisible;
 		}
 
-		/// <summary>Klick auf ein Element der Grafik: die Eigenschaft im Grid wählen.</summary>
+		/// <summary>Click on an element of the graphic: select the property in the grid.</summary>
 		private void ActiveGraphic_AktivierenGewSatzInPG(ref string wert)
 		{
 			m_ActiveSvgID = wert;
@@ -1045,7 +1045,7 @@ namespace Dormebex.DordaVik.UserControls
 				pgTab_Ctrl.SelectPgItem(wert);
 		}
 
-		/// <summary>Wert der Eigenschaft zum Element, damit die Grafik ihn zum Editieren anbietet.</summary>
+		/// <summary>Value of the element's property, for the graphic to offer it for editing.</summary>
 		private object ActiveGraphic_WertFuerGroupObjectNeu(ref string wert, ref bool editaktiv, ref string[] pd_string)
 		{
 			m_ActiveSvgID = wert;
@@ -1077,7 +1077,7 @@ namespace Dormebex.DordaVik.UserControls
 			return text;
 		}
 
-		/// <summary>Eingabe in der Grafik beendet: der Wert geht in die Eigenschaft.</summary>
+		/// <summary>Input in the graphic finished: the value goes into the property.</summary>
 		private void ActiveGraphic_GroupObjectEditBoxSchliesen(ref string wert)
 		{
 			if (m_ActiveSvgID != String.Empty && pgTab_Ctrl.SelectedPGCtrl() != null)
@@ -1098,7 +1098,7 @@ namespace Dormebex.DordaVik.UserControls
 		}
 		#endregion
 
-		#region Events des Grids
+		#region Events of the grid
 		private void PGTab_Panel_SelectedTabChanged(int tab_index)
 		{
 			m_SelectedTab = tab_index;
@@ -1109,7 +1109,7 @@ namespace Dormebex.DordaVik.UserControls
 			RefreshPictureByActualTabItem();
 		}
 
-		/// <summary>Über die letzte Registerseite hinaus: zum nächsten Eintrag.</summary>
+		/// <summary>Past the last tab page: on to the next entry.</summary>
 		private bool PGTab_Panel_LastTabSelected()
 		{
 			if (CountOfItems() < 2)
@@ -1125,7 +1125,7 @@ namespace Dormebex.DordaVik.UserControls
 			return m_GrafikVisible;
 		}
 
-		/// <summary>Eigenschaft im Grid gewählt: ihr Bild zeichnen und ihr Element aktivieren.</summary>
+		/// <summary>Property selected in the grid: draw its picture and activate its element.</summary>
 		private void PGTab_Panel_PGSelectedtemChange(object sender, string svg_id, string activesvgfile)
 		{
 			if (!activeGraphic.ZeichnungenFuerAktiveGrafikDefiniert())
@@ -1165,7 +1165,7 @@ namespace Dormebex.DordaVik.UserControls
 			return activeGraphic.GrafikArrayCount();
 		}
 
-		/// <summary>Die Auswahl im Grid erreicht die Datenklasse: PG_BaseClass.SelectedItemChanged.</summary>
+		/// <summary>The selection in the grid reaches the data class: PG_BaseClass.SelectedItemChanged.</summary>
 		private void PGTab_Panel_SelectedGIChanged(object sender, SelectedGridItemChangedEventArgs e)
 		{
 			System.Windows.Forms.PropertyGrid grid = sender as System.Windows.Forms.PropertyGrid;
@@ -1198,7 +1198,7 @@ namespace Dormebex.DordaVik.UserControls
 		}
 		#endregion
 
-		#region Schnelleingabe
+		#region Quick input
 		private int QuickInputItem()
 		{
 			for (int i = 0; i < CountOfItems(); i++)
@@ -1209,7 +1209,7 @@ namespace Dormebex.DordaVik.UserControls
 			return -1;
 		}
 
-		/// <summary>-1: keine Schnelleingabe, 0: normale Eingabe, 1: in der Schnelleingabe.</summary>
+		/// <summary>-1: no quick input, 0: normal input, 1: in the quick input.</summary>
 		private int PGTab_Panel_IsQuickInput(object sender)
 		{
 			if (m_DataClass == null || QuickInputItem() < 0)
@@ -1218,8 +1218,8 @@ namespace Dormebex.DordaVik.UserControls
 		}
 
 		/// <summary>
-		/// Merkt die Eigenschaft als "Eintrag|Registerseite||Klasse|Eigenschaft" (Registerseite " "
-		/// ohne Register), wie PG_QuickInput_Data sie wiederfindet.
+		/// Records the property as "entry|tab page||class|property" (tab page " " without tabs), as
+		/// PG_QuickInput_Data finds it again.
 		/// </summary>
 		private void PGTab_Panel_ToQuickInput(object sender, GridItem item)
 		{
@@ -1259,7 +1259,7 @@ namespace Dormebex.DordaVik.UserControls
 		}
 		#endregion
 
-		#region OK, Abbrechen, Favoriten
+		#region OK, Cancel, favourites
 		private void btnOK_Click(object sender, EventArgs e)
 		{
 			if (BaseDLG_OK_ButtonSelected != null)
@@ -1272,7 +1272,7 @@ namespace Dormebex.DordaVik.UserControls
 				BaseDLG_Cancel_ButtonSelected();
 		}
 
-		/// <summary>Favorit laden: die gelesene Klasse ersetzt die Datenklasse.</summary>
+		/// <summary>Favourite loaded: the class read replaces the data class.</summary>
 		private void Favorit_FavoritFileLoad(string filename)
 		{
 			if (m_DataClass == null)
