@@ -3,31 +3,31 @@ using System;
 namespace Dormebex.SyvoLix
 {
     /// <summary>
-    /// Was ein Bauteil global setzen oder ersetzen kann. Flags: ein Bauteil meldet die Summe.
+    /// What a component can set or replace globally. Flags: a component reports the sum.
     /// </summary>
     [Flags]
     public enum EB
     {
         /// <summary>
-        /// nichts setzbar, die Dialoge öffnen nicht
+        /// nothing can be set, the dialogs do not open
         /// </summary>
         NONE_AVAILABLE = 0,
         /// <summary>
-        /// Bewehrung (Betondeckung)
+        /// reinforcement (concrete cover)
         /// </summary>
         BewehSetzen = 1,
         /// <summary>
-        /// Bügel (Durchmesser, Schenkellänge)
+        /// stirrups (diameter, leg length)
         /// </summary>
         BuegelSetzen = 2,
         /// <summary>
-        /// Eisen (Durchmesser, Eisenanzahl)
+        /// bars (diameter, number of bars)
         /// </summary>
         EisenSetzen = 4
     }
 
     /// <summary>
-    /// Art eines Eisens
+    /// Kind of a bar
     /// </summary>
     public enum EisenTyp
     {
@@ -59,48 +59,48 @@ namespace Dormebex.SyvoLix
     }
 
     /// <summary>
-    /// Lage eines Eisens zur Schalung
+    /// Position of a bar relative to the formwork
     /// </summary>
     public enum EisenLage
     {
         /// <summary>
-        /// betonseitig
+        /// on the concrete side
         /// </summary>
         lrBetonSeite = 0,
         /// <summary>
-        /// schalungsseitig
+        /// on the formwork side
         /// </summary>
         lrSchalSeite
     }
 
     /// <summary>
-    /// Einbauort
+    /// Place of installation
     /// </summary>
     public enum Einbauort
     {
         /// <summary>
-        /// nicht angegeben
+        /// not given
         /// </summary>
         NA = 0
     }
 
     /// <summary>
-    /// Verankerungsart, so wie die Norm sie rechnet: gerade oder abgewinkelt, oder mit Haken.
+    /// Kind of anchorage, as the norm computes it: straight or bent, or with a hook.
     /// </summary>
     public enum eAnchorageType
     {
         /// <summary>
-        /// gerader oder abgewinkelter Stab
+        /// straight or bent bar
         /// </summary>
         Angular = 0,
         /// <summary>
-        /// Haken
+        /// hook
         /// </summary>
         Hook = 1
     }
 
     /// <summary>
-    /// Wozu die Palette gerade läuft
+    /// What the palette is running for
     /// </summary>
     public enum ActivityType
     {
@@ -116,8 +116,8 @@ namespace Dormebex.SyvoLix
     }
 
     /// <summary>
-    /// Formen der unteren Randeinfassung: A bis I, in der Reihenfolge der Bilder in
-    /// EraUntereBewFormCtrl; die langen Namen sind dieselben Werte.
+    /// Shapes of the lower opening-edge reinforcement: A to I, in the order of the pictures in
+    /// EraUntereBewFormCtrl; the long names are the same values.
     /// </summary>
     public enum EraUntereBewForms
     {
@@ -142,7 +142,7 @@ namespace Dormebex.SyvoLix
     }
 
     /// <summary>
-    /// Formen der oberen Randeinfassung
+    /// Shapes of the upper opening-edge reinforcement
     /// </summary>
     public enum EraObereBewForms
     {
@@ -153,7 +153,7 @@ namespace Dormebex.SyvoLix
     }
 
     /// <summary>
-    /// Bügelform der Randeinfassung
+    /// Stirrup shape of the opening-edge reinforcement
     /// </summary>
     public enum BuegelTyp
     {
@@ -164,7 +164,7 @@ namespace Dormebex.SyvoLix
     }
 
     /// <summary>
-    /// Lage der Randeinfassung
+    /// Position of the opening-edge reinforcement
     /// </summary>
     public enum EraTyp
     {
@@ -174,7 +174,7 @@ namespace Dormebex.SyvoLix
     }
 
     /// <summary>
-    /// Bühnenelemente oben
+    /// Platform elements at the top
     /// </summary>
     public enum Buehnenelemente_oB
     {

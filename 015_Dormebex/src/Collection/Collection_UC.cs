@@ -11,9 +11,9 @@ using Dormebex.DordaVik.UserControls;
 namespace Dormebex.Collection
 {
 	/// <summary>
-	/// Dialog zum Bearbeiten einer Collection_Data: links die Liste der Einträge mit Hinzufügen und
-	/// Löschen, rechts der Rahmen mit den Eigenschaften der gewählten Einträge. Er bearbeitet die
-	/// übergebene Collection selbst; der Aufrufer gibt eine Kopie und übernimmt sie bei OK.
+	/// Dialog for editing a Collection_Data: on the left the list of entries with Add and Delete,
+	/// on the right the frame with the properties of the selected entries. It edits the collection
+	/// handed in itself; the caller hands in a copy and takes it over on OK.
 	/// </summary>
 	public class Collection_UC : System.Windows.Forms.Form
 	{
@@ -154,7 +154,7 @@ namespace Dormebex.Collection
 			baseDLG_Ctrl1.Closing(key);
 		}
 
-		/// <summary>Die gewählten Einträge stehen zusammen im Grid.</summary>
+		/// <summary>The selected entries stand together in the grid.</summary>
 		protected virtual void listView1_SelectedIndexChanged(object sender, EventArgs e)
 		{
 			buttonDel.Enabled = listView1.SelectedIndices.Count > 0;
@@ -172,7 +172,7 @@ namespace Dormebex.Collection
 			baseDLG_Ctrl1.SetDataClass(cdc, collection_data.stringTable);
 		}
 
-		/// <summary>Fügt einen neuen Eintrag vom Typ der Collection an und wählt ihn.</summary>
+		/// <summary>Appends a new entry of the collection's type and selects it.</summary>
 		protected virtual void buttonAdd_Click(object sender, EventArgs e)
 		{
 			PG_BaseClass item = (PG_BaseClass)Activator.CreateInstance(collection_data.type);
@@ -184,7 +184,7 @@ namespace Dormebex.Collection
 			listView1.Focus();
 		}
 
-		/// <summary>Löscht die gewählten Einträge aus Collection und Liste.</summary>
+		/// <summary>Deletes the selected entries from the collection and the list.</summary>
 		protected virtual void buttonDel_Click(object sender, EventArgs e)
 		{
 			ArrayList indices = new ArrayList(listView1.SelectedIndices);
@@ -197,7 +197,7 @@ namespace Dormebex.Collection
 			}
 		}
 
-		/// <summary>Ein Wert im Grid hat sich geändert: die Namen in der Liste nachführen.</summary>
+		/// <summary>A value in the grid changed: update the names in the list.</summary>
 		protected virtual void PGTab_Panel_PGSelectedtemValueChange(object sender, System.Windows.Forms.PropertyValueChangedEventArgs e)
 		{
 			foreach (int index in listView1.SelectedIndices)
