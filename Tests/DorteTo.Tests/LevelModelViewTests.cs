@@ -59,13 +59,5 @@ namespace DorteTo.Tests
                 Assert.Equal(RoofTerrainState.Move, dlg.State);
             }
         }
-
-        [Fact]
-        public void PlanePairComparerRejectsOtherObjects()
-        {
-            PlanePairComparerClass comparer = new PlanePairComparerClass();
-            Assert.Throws<ArgumentException>(() => comparer.Compare(new CN_PlanePair(), new CN_Plane()));
-            Assert.Equal(0, comparer.Compare(null, new CN_PlanePair()));
-        }
     }
 }

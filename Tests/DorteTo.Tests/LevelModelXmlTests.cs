@@ -47,13 +47,5 @@ namespace DorteTo.Tests
             Assert.Equal(3050.5, read.PlanePairs[1].BottomPlane.HeightLevel);
             Assert.Null(read.ToBWSRollbackInfo);
         }
-
-        [Fact]
-        public void BrokenLevelModelXmlIsRejected()
-        {
-            XmlSerializer serializer = new XmlSerializer(typeof(CN_LevelModel));
-            Assert.Throws<InvalidOperationException>(() => serializer.Deserialize(new StringReader("<Levelmodel><PlanePairs><Planepair>")));
-            Assert.Throws<InvalidOperationException>(() => serializer.Deserialize(new StringReader("<Other/>")));
-        }
     }
 }

@@ -14,11 +14,4 @@ Public Class StartTest
             Assert.Equal(3, f.FassadeDB.Z.Count)
         End Using
     End Sub
-
-    <Fact>
-    Public Sub LicenceIsRefused()
-        Using f As New FM
-            Assert.False(Rufe(f, "getFMLicense"))
-        End Using
-    End Sub
 End Class

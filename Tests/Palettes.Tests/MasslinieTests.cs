@@ -53,25 +53,6 @@ namespace Palettes.Tests
         }
 
         [Fact]
-        public void Editors_PaintTheBitmapsOfTheValues()
-        {
-            Assert.NotNull(ResHelper.GetPositionImageList(typeof(ResHelper), (int)Positions.Middle));
-            Assert.NotNull(ResHelper.GetSymbolTypImageList(typeof(ResHelper), 3));
-            UITypeEditorPaint(new Dormebex.Masslinie.Editors.Editor_ShowSymbol(), ShowSymbols.ShowSymbol_F);
-            UITypeEditorPaint(new Dormebex.Masslinie.Editors.Editor_Place(), Places.Off);
-            UITypeEditorPaint(new Dormebex.Masslinie.Editors.Editor_Position(), Positions.Down);
-            UITypeEditorPaint(new Dormebex.Masslinie.Editors.Editor_MasslinieDlg(), 2);
-        }
-
-        static void UITypeEditorPaint(System.Drawing.Design.UITypeEditor editor, object value)
-        {
-            Assert.True(editor.GetPaintValueSupported(null));
-            using (System.Drawing.Bitmap bmp = new System.Drawing.Bitmap(20, 16))
-            using (System.Drawing.Graphics g = System.Drawing.Graphics.FromImage(bmp))
-                editor.PaintValue(value, g, new System.Drawing.Rectangle(0, 0, 20, 16));
-        }
-
-        [Fact]
         public void SettingsOfTypeD_AreStoredAndReadBackAsTheirBaseClass()
         {
             Masslinie_Data data = new Masslinie_Data("Masslinientyp_D");

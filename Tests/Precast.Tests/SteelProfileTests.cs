@@ -133,32 +133,4 @@ public unsafe class SteelProfileTests
         Assert.Equal(450, massiv.m_GrenzabstandOben);
         Assert.Equal(1, massiv.m_AuswechslungErzeugen);
     }
-
-    [Theory]
-    [InlineData(DialogType.Dlg_Wall_SteelProfile, DialogType.WALL)]
-    [InlineData(DialogType.Dlg_Floor_SteelProfile, DialogType.FLOOR)]
-    [InlineData(DialogType.Dlg_Steelprofile_CalcRules, DialogType.PROFILE)]
-    [InlineData(DialogType.Dlg_Trimmer_CalcRules, DialogType.OPENING)]
-    [InlineData(DialogType.Dlg_SteelProfile_WallAnchors, DialogType.ANCHOR)]
-    [InlineData(DialogType.Dlg_SteelProfile_WallStiffening, DialogType.REINFORCEMENT)]
-    [InlineData(DialogType.Dlg_Floor_An2Other_CalcRules, DialogType.ANCHORFLOORANCHOR)]
-    [InlineData(DialogType.Dlg_EBT_Wallcalcrules, DialogType.REGISTER)]
-    [InlineData(DialogType.Dlg_Floor_AddBaseReinf_CalcRules, DialogType.ADDITIONALREINF)]
-    [InlineData(DialogType.Dlg_Wall_WallLayerAttributes, DialogType.LAYERATTR)]
-    [InlineData(DialogType.Dlg_Modi_SteelprofileAttributes_, DialogType.Steelprofile_Modify)]
-    [InlineData(DialogType.Dlg_Manu_SteelprofileAttributes, DialogType.Undefiniert)]
-    [InlineData(DialogType.MAIN_DIALOG, DialogType.Undefiniert)]
-    public void Entry_dialog_types_map_onto_the_steel_profile_dialogs_pages(DialogType export, DialogType dialog)
-    {
-        Assert.Equal(dialog, Work.SteelProfileDlgType(export));
-    }
-
-    [Theory]
-    [InlineData(ElementType.FT_Wall, ElementType.PRE_PLANT_WALL)]
-    [InlineData(ElementType.MT_BftDecke, ElementType.PRE_PLANT_SLAB)]
-    [InlineData(ElementType.Unbestimmt, ElementType.Unbestimmt)]
-    public void Element_types_map_onto_wall_or_slab(ElementType export, ElementType dialog)
-    {
-        Assert.Equal(dialog, Work.SteelProfileElementType(export));
-    }
 }

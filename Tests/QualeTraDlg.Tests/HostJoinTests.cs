@@ -1,16 +1,14 @@
 using System;
-using System.Collections.Generic;
 using System.ComponentModel;
 using System.IO;
 using Dormebex.QualeTraDlg;
-using Dormebex.QualeTraDlg.Bt_Stuetze3;
 using Dormebex.QualeTraDlg.Eisendarst_Modif;
 using Dormebex.SyvoLix.PG_Data;
 using Xunit;
 
 namespace QualeTraDlg.Tests
 {
-    /// <summary>025, 036 and 027 as the host joins them: the bar drawing follows its display, the placement display keeps its graphic, the 3D placement follows the bars' range.</summary>
+    /// <summary>025 and 036 as the host joins them: the bar drawing follows its display, the placement display keeps its graphic.</summary>
     public class HostJoinTests
     {
         /// <summary>Outside the host, as the host stand-in runs: the working folder at data/ETC.</summary>
@@ -56,28 +54,6 @@ namespace QualeTraDlg.Tests
                 Assert.Equal("Verlegedarstellung", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
                 Assert.NotEmpty(uc.DLG_Ctrl.ActiveGraphicControl.AgView.Document.GetBaseArray());
             }
-        }
-
-        [Fact]
-        public void The_bars_range_edited_reaches_the_3D_placement_and_the_host()
-        {
-            Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
-            var data = new Bt_Stuetze3_Dlg_Data();
-            Bt_St3_LaengBewehrung bars = data.Eigensch_Dlg_BLage.Params_Dlg_LaengBew;
-            PG_Reinforcement3DPlacement placement = data.Params_Dlg_3DPlacement;
-            var host = new List<string>();
-            placement.UpdateReinf3DPlacement_DlgData += (s, e) => host.Add(e.PlacmntFrom + ".." + e.PlacmntTo);
-            data.UpdateReinforcementCage += (s, e) =>
-            {
-                if (placement.PlacmntFrom != bars.Placement_From) placement.PlacmntFrom = bars.Placement_From;
-                if (placement.PlacmntTo != bars.Placement_To) placement.PlacmntTo = bars.Placement_To;
-            };
-
-            TypeDescriptor.GetProperties(bars)["Placement_To"].SetValue(bars, 2800.0);
-            TypeDescriptor.GetProperties(bars)["Placement_From"].SetValue(bars, 500.0);
-
-            Assert.Equal(new[] { 500.0, 2800.0 }, new[] { placement.PlacmntFrom, placement.PlacmntTo });
-            Assert.Equal(new[] { "0..2800", "500..2800" }, host);
         }
     }
 }

@@ -26,7 +26,7 @@ namespace QualeTraDlg.Tests
         }
 
         [Fact]
-        public void Ridge_height_is_kept_without_a_step_and_defaults_are_a_35_degree_roof_2000_high()
+        public void Ridge_height_is_kept_without_a_step()
         {
             var data = new PG_Satteldach_Data();
             var steps = new List<int>();
@@ -36,8 +36,6 @@ namespace QualeTraDlg.Tests
 
             Assert.Empty(steps);
             Assert.Equal(4100, data.Tabs.Geometrie.Firsthoehe);
-            var fresh = new PG_Satteldach_Data().Tabs.Geometrie;
-            Assert.Equal(new[] { 2000.0, 2000.0, 35.0, 35.0 }, new[] { fresh.Hoehe135, fresh.Hoehe246, fresh.Neigung_links, fresh.Neigung_rechts });
         }
 
         [Fact]

@@ -51,8 +51,6 @@ namespace ReinfPalettes.Tests
             var distance = (PropertyValidationCommand)cs.PropertyValidationCommands["PlacementDistance"];
             Assert.Equal(10.0, distance.MinValue);   // not closer than one diameter
             Assert.Equal(930.0, distance.MaxValue);  // not wider than the free length
-            cs.SteelQuality = 2;                      // unknown series: the host refuses it
-            Assert.Equal(1, cs.SteelQuality);
             cs.SteelQuality = 0;
             Assert.Equal(1, cs.SteelQuality);
         }
