@@ -1,6 +1,5 @@
 using System.Windows.Forms;
 using Dormebex.NP_FFBew2000;
-using Dormebex.UserControl.NemPropertyPage;
 using Xunit;
 
 namespace ReinfPalettes.Tests
@@ -16,11 +15,20 @@ namespace ReinfPalettes.Tests
             public Palette(string item) { m_selectedListItem = item; SetActualSelectedItemToUC(); }
         }
 
-        /// <summary>What Mono's grid does with the text typed into a row (PropertyGridView.TrySetEntry).</summary>
-        static void Type(GridItem row, string text)
+        /// <summary>What Mono's grid does with the text typed into a row (PropertyGridView.TrySetEntry); the error it would show.</summary>
+        static string Type(GridItem row, string text)
         {
             object[] args = { text, null };
             row.GetType().GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(row, args);
+            return (string)args[1];
+        }
+
+        static GridItem Root(Palette uc)
+        {
+            GridItem root = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.SelectedGridItem;
+            while (root.Parent != null)
+                root = root.Parent;
+            return root;
         }
 
         static GridItem Row(GridItem parent, string name)
@@ -49,15 +57,32 @@ namespace ReinfPalettes.Tests
                 // As the host's view (028) joins it: it writes all active values into the graphic.
                 int asked = 0;
                 uc.DLG_Ctrl.UpdateAllActiveElementInGraphic_DlgData += (s, e) => { if (++asked == 1) uc.DLG_Ctrl.InitAllActiveValueInGraphic(); };
-                NemPG_PropertyGrid grid = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid;
-                GridItem root = grid.SelectedGridItem;
-                while (root.Parent != null)
-                    root = root.Parent;
-
-                Type(Row(root, "Durchmesser"), "16");
+                Type(Row(Root(uc), "Durchmesser"), "16");
 
                 Assert.Equal(16.0, ((PG_FFBew2000_Data)uc.DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0].Durchmesser);
                 Assert.Equal(1, asked);
+            }
+        }
+
+        [Fact]
+        public void AHookLengthBelowTheNormsMinimumIsRefused()
+        {
+            Palette uc = new Palette("Stabform_Form5") { Dock = DockStyle.Fill };
+            using (Form form = new Form())
+            {
+                form.Controls.Add(uc);
+                form.Show();
+                // The item as the host hands it in, once the palette's Load has read the free form's name.
+                uc.SelectedListItem = "Stabform_Form5";
+                uc.DLG_Ctrl.ItemIndex = 1;
+                Application.DoEvents();
+                PG_BewFreieForm_Data free = (PG_BewFreieForm_Data)((PG_FFBew2000_Data)uc.DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0];
+
+                Assert.Null(Type(Row(Root(uc), "HakenLaengeAnf"), "0.2"));
+                Assert.Equal(200.0, free.HakenLaengeAnf);
+                // ds 12, 90 degrees: the host's MinHookLength gives 168 mm.
+                Assert.Contains("Bitte einen Wert zwischen 0.16800", Type(Row(Root(uc), "HakenLaengeAnf"), "0.1"));
+                Assert.Equal(200.0, free.HakenLaengeAnf);
             }
         }
     }
