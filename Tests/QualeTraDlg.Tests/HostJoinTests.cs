@@ -1,7 +1,12 @@
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
+using System.Drawing;
 using System.IO;
+using System.Linq;
+using Dormebex.DordaVik.UserControls;
+using Dormebex.NBase.Objects;
+using Dormebex.Nem_AktiveGrafik.Objects;
 using Dormebex.QualeTraDlg;
 using Dormebex.QualeTraDlg.Bt_Stuetze3;
 using Dormebex.QualeTraDlg.Eisendarst_Modif;
@@ -10,7 +15,7 @@ using Xunit;
 
 namespace QualeTraDlg.Tests
 {
-    /// <summary>025, 036 and 027 as the host joins them: the bar drawing follows its display, the placement display keeps its graphic, the 3D placement follows the bars' range.</summary>
+    /// <summary>025, 036 and 027 as the host joins them: the bar drawing follows its display, the placement display keeps its graphic and shows its areas, the 3D placement follows the bars' range.</summary>
     public class HostJoinTests
     {
         /// <summary>Outside the host, as the host stand-in runs: the working folder at data/ETC.</summary>
@@ -39,6 +44,7 @@ namespace QualeTraDlg.Tests
                 TypeDescriptor.GetProperties(data.Eisen[0])["RundEckig"].SetValue(data.Eisen[0], false);
 
                 Assert.Equal("Eckig", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
+                Assert.Equal(new[] { "ECKIG" }, AreasShownWithLabels(uc.DLG_Ctrl));
             }
         }
 
@@ -55,6 +61,37 @@ namespace QualeTraDlg.Tests
 
                 Assert.Equal("Verlegedarstellung", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
                 Assert.NotEmpty(uc.DLG_Ctrl.ActiveGraphicControl.AgView.Document.GetBaseArray());
+            }
+        }
+
+        /// <summary>The areas of the graphic shown, each with its label, not painted over in the label's colour, inside the drawing's extent.</summary>
+        static List<string> AreasShownWithLabels(BaseDLG_Ctrl frame)
+        {
+            var doc = frame.ActiveGraphicControl.AgView.Document;
+            Rectangle inner = doc.GetRectDoc(false);
+            inner.Inflate(-1, -1);
+            var shown = new List<string>();
+            foreach (GroupObject area in doc.GetBaseArray().OfType<GroupObject>())
+            {
+                Text label = area.GroupObjectArray.OfType<Text>().Single();
+                Rectangle r = Rectangle.Empty;
+                area.GetBoundingRect(ref r);
+                if (label.AktText == area.Mlname && inner.Contains(r)
+                    && !area.GroupObjectArray.OfType<Polyline>().Any(p => p.IsFilled && p.FillColor == label.Color))
+                    shown.Add(area.Mlname);
+            }
+            return shown;
+        }
+
+        [Fact]
+        public void The_placement_display_shows_each_area_with_its_label()
+        {
+            ToDataEtc();
+            using (var uc = new NP_VerlegedarstModif_UC())
+            {
+                uc.SetActualSelectedItemToUC();
+
+                Assert.Equal(new[] { "ALLE", "MITTIG", "BELIEBIG", "KLAPPEN", "UNSICHT" }, AreasShownWithLabels(uc.DLG_Ctrl));
             }
         }
 
