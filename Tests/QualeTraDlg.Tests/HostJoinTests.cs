@@ -4,18 +4,22 @@ using System.ComponentModel;
 using System.Drawing;
 using System.IO;
 using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
 using Dormebex.DordaVik.UserControls;
 using Dormebex.NBase.Objects;
 using Dormebex.Nem_AktiveGrafik.Objects;
 using Dormebex.QualeTraDlg;
 using Dormebex.QualeTraDlg.Bt_Stuetze3;
 using Dormebex.QualeTraDlg.Eisendarst_Modif;
+using Dormebex.QualeTraDlg.Verlegedarst_Modif;
 using Dormebex.SyvoLix.PG_Data;
+using Dormebex.UserControl.NemPropertyPage;
 using Xunit;
 
 namespace QualeTraDlg.Tests
 {
-    /// <summary>025, 036 and 027 as the host joins them: the bar drawing follows its display, the placement display keeps its graphic and shows its areas, the 3D placement follows the bars' range.</summary>
+    /// <summary>025, 036 and 027 as the host joins them: the bar drawing follows its display, the placement display keeps its graphic and shows its areas, a click sets a mode in every placement, the 3D placement follows the bars' range.</summary>
     public class HostJoinTests
     {
         /// <summary>Outside the host, as the host stand-in runs: the working folder at data/ETC.</summary>
@@ -92,6 +96,40 @@ namespace QualeTraDlg.Tests
                 uc.SetActualSelectedItemToUC();
 
                 Assert.Equal(new[] { "ALLE", "MITTIG", "BELIEBIG", "KLAPPEN", "UNSICHT" }, AreasShownWithLabels(uc.DLG_Ctrl));
+            }
+        }
+
+        [Fact]
+        public void A_click_on_a_mode_sets_it_in_every_placement_handed_in()
+        {
+            ToDataEtc();
+            var uc = new NP_VerlegedarstModif_UC { Dock = DockStyle.Fill };
+            using (Form form = new Form())
+            {
+                form.Controls.Add(uc);
+                form.Show();
+                uc.Palette_UserControl_Load(false);
+                uc.SetActualSelectedItemToUC();
+                File.Delete(uc.GetLastStateFileName(null));
+                var data = new PG_VerlegedarstModif();
+                data.Realloc_VerlegedarstModif_Data(3);
+                uc.DataClass = data;
+                var events = new List<PG_Verlegedarst_Modif>();
+                foreach (PG_Verlegedarst_Modif v in data.Verlege)
+                    v.ChangeToBeliebige += (s, e) => events.Add((PG_Verlegedarst_Modif)s);
+                Application.DoEvents();
+                NemPG_PropertyGrid grid = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid;
+                GridItem root = grid.SelectedGridItem;
+                while (root.Parent != null)
+                    root = root.Parent;
+                grid.SelectedGridItem = root.GridItems[0].GridItems.Cast<GridItem>().Single(row => row.PropertyDescriptor.Name == "Type_Beliebige");
+
+                // A click in the row's check box, as the grid's edit box hands it on.
+                typeof(NemPG_PropertyGrid).GetMethod("GridViewEdit_MouseDown", BindingFlags.Instance | BindingFlags.NonPublic)
+                    .Invoke(grid, new object[] { grid, new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0) });
+
+                Assert.All(data.Verlege, v => Assert.True(v.Type_Beliebige));
+                Assert.Equal(data.Verlege, events);
             }
         }
 

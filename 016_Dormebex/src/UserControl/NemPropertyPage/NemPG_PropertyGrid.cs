@@ -1202,8 +1202,9 @@ namespace Dormebex.UserControl.NemPropertyPage
             }
 
             // For a nested property, the value is written to the parent row's value rather than to
-            // the selected object. With several selected objects, the whole array is passed to
-            // SetValue.
+            // the selected object. With several selected objects, each is set through its own
+            // descriptor, as the grid's edit box does (Mono's grid hands the first object's, which
+            // writes to that object only).
             Object parent = SelectedObject;
             if (SelectedGridItem.Parent.GridItemType == GridItemType.Property)
             {
@@ -1212,7 +1213,8 @@ namespace Dormebex.UserControl.NemPropertyPage
 
             if (SelectedObjects.Length > 1)
             {
-                prop.SetValue(SelectedObjects, check_value == true ? false : true);
+                foreach (object selected in SelectedObjects)
+                    TypeDescriptor.GetProperties(selected)[prop.Name].SetValue(selected, check_value == true ? false : true);
             }
             else if (parent != null)
             {
