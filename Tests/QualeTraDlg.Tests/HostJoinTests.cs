@@ -1,14 +1,23 @@
 using System;
+using System.Collections.Generic;
 using System.ComponentModel;
+using System.Drawing;
 using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using Dormebex.DordaVik.UserControls;
+using Dormebex.NBase.Objects;
+using Dormebex.Nem_AktiveGrafik.Objects;
 using Dormebex.QualeTraDlg;
 using Dormebex.QualeTraDlg.Eisendarst_Modif;
-using Dormebex.SyvoLix.PG_Data;
+using Dormebex.QualeTraDlg.Verlegedarst_Modif;
+using Dormebex.UserControl.NemPropertyPage;
 using Xunit;
 
 namespace QualeTraDlg.Tests
 {
-    /// <summary>025 and 036 as the host joins them: the bar drawing follows its display, the placement display keeps its graphic.</summary>
+    /// <summary>025 and 036 as the host joins them: the bar drawing follows its display, the placement display keeps its graphic and shows its areas, a click sets a mode in every placement.</summary>
     public class HostJoinTests
     {
         /// <summary>Outside the host, as the host stand-in runs: the working folder at data/ETC.</summary>
@@ -37,6 +46,7 @@ namespace QualeTraDlg.Tests
                 TypeDescriptor.GetProperties(data.Eisen[0])["RundEckig"].SetValue(data.Eisen[0], false);
 
                 Assert.Equal("Eckig", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
+                Assert.Equal(new[] { "ECKIG" }, AreasShownWithLabels(uc.DLG_Ctrl));
             }
         }
 
@@ -53,6 +63,71 @@ namespace QualeTraDlg.Tests
 
                 Assert.Equal("Verlegedarstellung", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
                 Assert.NotEmpty(uc.DLG_Ctrl.ActiveGraphicControl.AgView.Document.GetBaseArray());
+            }
+        }
+
+        /// <summary>The areas of the graphic shown, each with its label, not painted over in the label's colour, inside the drawing's extent.</summary>
+        static List<string> AreasShownWithLabels(BaseDLG_Ctrl frame)
+        {
+            var doc = frame.ActiveGraphicControl.AgView.Document;
+            Rectangle inner = doc.GetRectDoc(false);
+            inner.Inflate(-1, -1);
+            var shown = new List<string>();
+            foreach (GroupObject area in doc.GetBaseArray().OfType<GroupObject>())
+            {
+                Text label = area.GroupObjectArray.OfType<Text>().Single();
+                Rectangle r = Rectangle.Empty;
+                area.GetBoundingRect(ref r);
+                if (label.AktText == area.Mlname && inner.Contains(r)
+                    && !area.GroupObjectArray.OfType<Polyline>().Any(p => p.IsFilled && p.FillColor == label.Color))
+                    shown.Add(area.Mlname);
+            }
+            return shown;
+        }
+
+        [Fact]
+        public void The_placement_display_shows_each_area_with_its_label()
+        {
+            ToDataEtc();
+            using (var uc = new NP_VerlegedarstModif_UC())
+            {
+                uc.SetActualSelectedItemToUC();
+
+                Assert.Equal(new[] { "ALLE", "MITTIG", "BELIEBIG", "KLAPPEN", "UNSICHT" }, AreasShownWithLabels(uc.DLG_Ctrl));
+            }
+        }
+
+        [Fact]
+        public void A_click_on_a_mode_sets_it_in_every_placement_handed_in()
+        {
+            ToDataEtc();
+            var uc = new NP_VerlegedarstModif_UC { Dock = DockStyle.Fill };
+            using (Form form = new Form())
+            {
+                form.Controls.Add(uc);
+                form.Show();
+                uc.Palette_UserControl_Load(false);
+                uc.SetActualSelectedItemToUC();
+                File.Delete(uc.GetLastStateFileName(null));
+                var data = new PG_VerlegedarstModif();
+                data.Realloc_VerlegedarstModif_Data(3);
+                uc.DataClass = data;
+                var events = new List<PG_Verlegedarst_Modif>();
+                foreach (PG_Verlegedarst_Modif v in data.Verlege)
+                    v.ChangeToBeliebige += (s, e) => events.Add((PG_Verlegedarst_Modif)s);
+                Application.DoEvents();
+                NemPG_PropertyGrid grid = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid;
+                GridItem root = grid.SelectedGridItem;
+                while (root.Parent != null)
+                    root = root.Parent;
+                grid.SelectedGridItem = root.GridItems[0].GridItems.Cast<GridItem>().Single(row => row.PropertyDescriptor.Name == "Type_Beliebige");
+
+                // A click in the row's check box, as the grid's edit box hands it on.
+                typeof(NemPG_PropertyGrid).GetMethod("GridViewEdit_MouseDown", BindingFlags.Instance | BindingFlags.NonPublic)
+                    .Invoke(grid, new object[] { grid, new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0) });
+
+                Assert.All(data.Verlege, v => Assert.True(v.Type_Beliebige));
+                Assert.Equal(data.Verlege, events);
             }
         }
     }
