@@ -81,5 +81,20 @@ namespace Palettes.Tests
             Assert.Equal("ID_Ax", ((ItemTagValues)uc.ComboBox_Selection.SelectedItem).m_strInternalName);
             Assert.Equal(750.0, ((KoFeRaster_Data_Ax)uc.DataClass).PagesInput.PagesItem.AxOverhang);
         }
+
+        [Fact]
+        public void StartedOnItsLastState_TheGridEditsTheDataTheHostReadsAndKeeps()
+        {
+            m_RegistryKey = new NP_KoFeRaster_UC().MainRegistryKey;
+            Dispose();
+            Start().Palette_UserControl_Close();
+
+            // Started again, the last state read: the grid shows the palette's own data, which is kept on close.
+            NP_KoFeRaster_UC uc = Start();
+            Assert.Same(uc.DataClass, uc.DLG_Ctrl.DataClass);
+            ((KoFeRaster_Data_Raster)uc.DLG_Ctrl.DataClass).PagesInput.PagesItem_X.RasterAxOverhang = 900;
+            uc.Palette_UserControl_Close();
+            Assert.Equal(900.0, ((KoFeRaster_Data_Raster)Start().DataClass).PagesInput.PagesItem_X.RasterAxOverhang);
+        }
     }
 }

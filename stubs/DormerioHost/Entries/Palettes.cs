@@ -53,28 +53,30 @@ namespace DormerioHost
             return ShowPalette(uc, "Achsraster", Arg(args, 1), () =>
             {
                 PickItem(uc, Arg(args, 0), uc.SetModifySelectedItemToUC);
-                // The host checks and makes the axis labels of the axis and raster entries.
-                var raster = uc.DataClass as KoFeRaster_Data_Raster;
-                var ax = uc.DataClass as KoFeRaster_Data_Ax;
-                if (ax != null)
-                {
-                    ax.PagesInput.PagesItem.InputStrgIsCorrect += CheckAxisLabel;
-                    ax.PagesInput.PagesItem.CreateLabelingString += CreateAxisLabel;
-                    ax.PagesInput.PagesItem.OnUpdateModifiedAx += (s, e) => Console.WriteLine("OnUpdateModifiedAx");
-                }
-                foreach (KoFeRaster_Item_Raster item in raster == null ? new KoFeRaster_Item_Raster[0] : new[] { raster.PagesInput.PagesItem_X, raster.PagesInput.PagesItem_Y })
-                {
-                    item.InputStrgIsCorrect += CheckAxisLabel;
-                    item.CreateLabelingString += CreateAxisLabel;
-                    item.OnUpdateModifiedRaster += (s, e) => Console.WriteLine("OnUpdateModifiedRaster");
-                    JoinRegion(item);
-                }
-                // A favourite read replaces the data with its items and regions: the host joins the new regions.
-                uc.DLG_Ctrl.BaseDLG_RestoreLayout += (s, adc) =>
-                {
-                    if (adc is KoFeRaster_Data_Raster r) { JoinRegion(r.PagesInput.PagesItem_X); JoinRegion(r.PagesInput.PagesItem_Y); }
-                };
+                JoinKoFeRaster(uc.DataClass);
+                // A favourite read replaces the data with its items and regions: the host joins the new ones.
+                uc.DLG_Ctrl.BaseDLG_RestoreLayout += (s, adc) => JoinKoFeRaster(adc);
             }, () => PrintValues(uc.DataClass));
+        }
+
+        /// <summary>The host checks and makes the axis labels of the axis and raster entries and hears their edits.</summary>
+        static void JoinKoFeRaster(AllDataBaseClass data)
+        {
+            var raster = data as KoFeRaster_Data_Raster;
+            var ax = data as KoFeRaster_Data_Ax;
+            if (ax != null)
+            {
+                ax.PagesInput.PagesItem.InputStrgIsCorrect += CheckAxisLabel;
+                ax.PagesInput.PagesItem.CreateLabelingString += CreateAxisLabel;
+                ax.PagesInput.PagesItem.OnUpdateModifiedAx += (s, e) => Console.WriteLine("OnUpdateModifiedAx");
+            }
+            foreach (KoFeRaster_Item_Raster item in raster == null ? new KoFeRaster_Item_Raster[0] : new[] { raster.PagesInput.PagesItem_X, raster.PagesInput.PagesItem_Y })
+            {
+                item.InputStrgIsCorrect += CheckAxisLabel;
+                item.CreateLabelingString += CreateAxisLabel;
+                item.OnUpdateModifiedRaster += (s, e) => Console.WriteLine("OnUpdateModifiedRaster");
+                JoinRegion(item);
+            }
         }
 
         /// <summary>The region's own edits (Anzahl Felder, Achsabstand) reach the host as the item's do.</summary>

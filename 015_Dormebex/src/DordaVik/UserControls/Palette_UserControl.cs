@@ -334,7 +334,9 @@ namespace Dormebex.DordaVik.UserControls
          String FileName = GetLastStateFileName( null);
          if ( System.IO.File.Exists( FileName))
          {
-            if ( m_dataClass != null)
+            // The data class the grid already shows had its last state read when it was set
+            // (DataClass): the host's call after SetActualSelectedItemToUC keeps that one object.
+            if ( m_dataClass != null && m_dataClass != Palette_Ctrl.DataClass)
             {
                // The file is read into a fresh serialized copy, which then replaces m_dataClass.
                // Returns false when no file exists or no data class is set.
