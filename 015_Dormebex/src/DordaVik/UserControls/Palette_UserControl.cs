@@ -339,7 +339,7 @@ namespace Dormebex.DordaVik.UserControls
             if ( m_dataClass != null && m_dataClass != Palette_Ctrl.DataClass)
             {
                // The file is read into a fresh serialized copy, which then replaces m_dataClass.
-               // Returns false when no file exists or no data class is set.
+               // Returns false when no file exists, no data class is set or the grid shows it already.
                AllDataBaseClass adc = m_dataClass.GetSerializedClass();
                Favorit_ReadWrite.FavoritFileRead( ref adc, FileName);
                m_dataClass = adc;
