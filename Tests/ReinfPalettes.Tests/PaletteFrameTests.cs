@@ -1,5 +1,10 @@
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Reflection;
 using System.Windows.Forms;
 using Dormebex.NP_FFBew2000;
+using Dormebex.UserControl.NemPropertyPage;
 using Xunit;
 
 namespace ReinfPalettes.Tests
@@ -21,6 +26,30 @@ namespace ReinfPalettes.Tests
             object[] args = { text, null };
             row.GetType().GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(row, args);
             return (string)args[1];
+        }
+
+        /// <summary>
+        /// Enter pressed in the grid's edit box, as Mono's message loop hands the key on (the
+        /// application's message filters, then the control); the texts of the message boxes shown, each answered.
+        /// </summary>
+        static List<string> Enter(Control edit)
+        {
+            List<string> shown = new List<string>();
+            Timer timer = new Timer { Interval = 50 };
+            timer.Tick += (s, e) =>
+            {
+                foreach (Form box in Application.OpenForms.Cast<Form>().Where(f => f.GetType().Name == "MessageBoxForm").ToArray())
+                {
+                    shown.Add((string)box.GetType().GetField("msgbox_text", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(box));
+                    box.Close();
+                }
+            };
+            timer.Start();
+            Message key = Message.Create(edit.Handle, 0x100, (IntPtr)Keys.Return, IntPtr.Zero);
+            if (!Application.FilterMessage(ref key))
+                edit.PreProcessMessage(ref key);
+            timer.Dispose();
+            return shown;
         }
 
         static GridItem Root(Palette uc)
@@ -80,8 +109,13 @@ namespace ReinfPalettes.Tests
 
                 Assert.Null(Type(Row(Root(uc), "HakenLaengeAnf"), "0.2"));
                 Assert.Equal(200.0, free.HakenLaengeAnf);
-                // ds 12, 90 degrees: the host's MinHookLength gives 168 mm.
-                Assert.Contains("Bitte einen Wert zwischen 0.16800", Type(Row(Root(uc), "HakenLaengeAnf"), "0.1"));
+                // ds 12, 90 degrees: the host's MinHookLength gives 168 mm. Typed into the row's edit box
+                // and Enter pressed, the refusal shows the code's own message, and the value is kept.
+                NemPG_PropertyGrid grid = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid;
+                Row(Root(uc), "HakenLaengeAnf").Select();
+                grid.GridViewEdit.Focus();
+                grid.GridViewEdit.Text = "0.1";
+                Assert.Equal(new[] { "Bitte einen Wert zwischen 0.16800 und 10.00000 eingeben." }, Enter(grid.GridViewEdit));
                 Assert.Equal(200.0, free.HakenLaengeAnf);
             }
         }

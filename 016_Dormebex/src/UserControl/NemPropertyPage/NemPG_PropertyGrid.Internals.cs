@@ -10,8 +10,35 @@ using System.Windows.Forms;
 
 namespace Dormebex.UserControl.NemPropertyPage
 {
-    public partial class NemPG_PropertyGrid
+    public partial class NemPG_PropertyGrid : IMessageFilter
     {
+        /// <summary>
+        /// Mono's grid view commits the edit box's text itself, on Enter and on a mouse press outside
+        /// the box (its own message filter), and shows a refusal of the row's converter in its own
+        /// box, "Property value ... is not convertible" and the message with FailureArgs.PREFIX; .NET's
+        /// grid shows it through the grid's IUIService. On Mono this filter, registered before the one
+        /// the edit box adds on taking the focus, checks a changed text first, as the grid does at
+        /// Enter's key-up: a refusal is shown through ShowInvalidMessage, the key or press goes no
+        /// further, and the value is kept.
+        /// </summary>
+        bool IMessageFilter.PreFilterMessage(ref Message m)
+        {
+            // WM_KEYDOWN; WM_LBUTTONDOWN, WM_RBUTTONDOWN, WM_MBUTTONDOWN and those on a frame.
+            bool commits = m.Msg == WM_KEYDOWN ? (Keys)(int)m.WParam == Keys.Return : Array.IndexOf(new[] { 0x201, 0x204, 0x207, 0xA1, 0xA4, 0xA7 }, m.Msg) >= 0;
+            if (!commits || !GridViewEdit.Focused || m.Msg != WM_KEYDOWN && m.HWnd == GridViewEdit.Handle || GridViewEdit.Text == (string)MonoMember(SelectedGridItem, "ValueText"))
+                return false;
+            try
+            {
+                ValidateSelectedGridItemText(GridViewEdit.Text);
+                return false;
+            }
+            catch (Exception ex)
+            {
+                ShowInvalidMessage("", null, ex);
+                return true;
+            }
+        }
+
         /// <summary>
         /// .NET's grid tells of the row it selects in newly shown objects (SelectedGridItemChanged);
         /// Mono's selects it silently. There the change of a shown grid is told here, so the data

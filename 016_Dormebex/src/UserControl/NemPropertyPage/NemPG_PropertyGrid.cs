@@ -90,7 +90,7 @@ namespace Dormebex.UserControl.NemPropertyPage
 
             FieldInfo fi = pgType.GetField("gridView", BindingFlags.Instance | BindingFlags.NonPublic);
             // Mono's grid view holds no service provider to replace: its rows ask the site of the
-            // selected object.
+            // selected object. There the edit box's text is checked before it commits (PreFilterMessage).
             if (fi != null)
             {
                 object gridView = fi.GetValue(this);
@@ -100,6 +100,8 @@ namespace Dormebex.UserControl.NemPropertyPage
                 fi = fi.FieldType.GetField("serviceProvider", BindingFlags.Instance | BindingFlags.NonPublic);
                 fi.SetValue(gridView, m_ServiceProxy);
             }
+            else
+                Application.AddMessageFilter(this);
 
             propertyGridView = (System.Windows.Forms.Control) InvokeInternal(typeof(System.Windows.Forms.PropertyGrid), "gridView", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetField, null, this, null); 
             propertyGridView.SizeChanged += new System.EventHandler(this.propertyGridView_SizeChanged);
@@ -536,6 +538,7 @@ namespace Dormebex.UserControl.NemPropertyPage
         protected override void Dispose(bool disposing)
         {
             RemoveMouseDownHandlers();
+            Application.RemoveMessageFilter(this);
 
             base.Dispose(disposing);
         }
