@@ -1,6 +1,9 @@
 using System;
 using System.ComponentModel;
+using System.Drawing.Design;
 using System.IO;
+using System.Linq;
+using System.Windows.Forms;
 using Dormebex.Modelierer;
 using Dormebex.Modelierer.Converters;
 using Dormebex.Modelierer.PG_Data;
@@ -28,6 +31,28 @@ namespace Modelierer.Tests
 
             Assert.Equal("Stützenkopf Form 1 Rechts", pd.Converter.ConvertToString(column.Stuetzenkopf));
             Assert.Equal(column.Stuetzenkopf.ToString(), pd.Converter.ConvertToString(column.Stuetzenkopf));
+        }
+
+        [Fact]
+        public void The_column_head_is_chosen_in_its_list_and_taken_with_OK()
+        {
+            ColumnBauteil column = (ColumnBauteil)new Bauteil_Data("ID_RectangleColumn").PagesInput.BauteilInput;
+            PropertyDescriptor pd = TypeDescriptor.GetProperties(column)["Stuetzenkopf"];
+            // The user, once the grid's editor has shown the dialog: the third head in the list, then OK.
+            EventHandler user = null;
+            user = (s, e) =>
+            {
+                Stuetzenkopf_UC dlg = Application.OpenForms.OfType<Stuetzenkopf_UC>().FirstOrDefault(f => f.Initialized);
+                if (dlg == null) return;
+                Application.Idle -= user;
+                dlg.Controls.OfType<Stuetzenkopf_SelectionUC>().Single().lstViewItems.Items[2].Selected = true;
+                ((Button)dlg.BaseDLG_Ctrl1.Controls.Find("btnOK", true)[0]).PerformClick();
+            };
+            Application.Idle += user;
+
+            object chosen = ((UITypeEditor)pd.GetEditor(typeof(UITypeEditor))).EditValue(null, null, column.Stuetzenkopf);
+
+            Assert.Equal("Stützenkopf Form 2 Vorne", pd.Converter.ConvertToString(chosen));
         }
 
         [Fact]
