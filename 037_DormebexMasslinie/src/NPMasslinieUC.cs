@@ -183,8 +183,8 @@ namespace Dormebex.Masslinie
 		}
 
 		/// <summary>
-		/// Returns true once the dimension-line settings file has been read; the laying-text file
-		/// is then never read, because that branch returns before reaching it.
+		/// Reads the dimension-line settings and then the laying text, each from its own file;
+		/// returns true when both files were there.
 		/// </summary>
 		public override bool Read_LastState()
 		{
@@ -203,7 +203,6 @@ namespace Dormebex.Masslinie
 					((Masslinie_Data)DataClass).PagesInput.MasslinieInput	= (MasslinieBase)basisOptions;
 					// Delegates are rebound because the settings object was replaced.
 					DataClass.InitDataClassDelegats();
-					return true;
 				}
 			}
 			else

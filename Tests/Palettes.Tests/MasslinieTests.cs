@@ -16,6 +16,30 @@ namespace Palettes.Tests
             HostOff.Init();
         }
 
+        /// <summary>The palette's start as the host's view makes it: its list and last item, the item's data and last state.</summary>
+        static NPMasslinieUC Start()
+        {
+            NPMasslinieUC uc = new NPMasslinieUC();
+            uc.Palette_UserControl_Load(false);
+            uc.SetActualSelectedItemToUC();
+            return uc;
+        }
+
+        [Fact]
+        public void LayingText_ComesBackAtTheNextStart()
+        {
+            NPMasslinieUC uc = Start();
+            uc.ComboBox_Selection.SelectedIndex = uc.Get_cmbSelectionItemIndex("Masslinientyp_E");
+            VerlegetextE text = (VerlegetextE)((Masslinie_Data)uc.DataClass).PagesInput.VerlegetextInput;
+            text.Lage = 4;
+            text.Durchmesser = true;
+            uc.Palette_UserControl_Close();
+
+            text = (VerlegetextE)((Masslinie_Data)Start().DataClass).PagesInput.VerlegetextInput;
+            Assert.Equal(4, text.Lage);
+            Assert.True(text.Durchmesser);
+        }
+
         [Theory]
         [InlineData("Masslinientyp_B", typeof(MasslinieAB), typeof(VerlegetextABD))]
         [InlineData("Masslinientyp_C", typeof(MasslinieC), typeof(VerlegetextC))]
