@@ -1,6 +1,11 @@
+using System;
 using System.ComponentModel;
 using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
 using System.Xml.Serialization;
+using Dormebex.DordaVik.UserControls;
 using Dormebex.Masslinie;
 using Dormebex.Masslinie.PG_Data;
 using Dormebex.Masslinie.TypeConverters;
@@ -38,6 +43,32 @@ namespace Palettes.Tests
             text = (VerlegetextE)((Masslinie_Data)Start().DataClass).PagesInput.VerlegetextInput;
             Assert.Equal(4, text.Lage);
             Assert.True(text.Durchmesser);
+        }
+
+        [Fact]
+        public void Favorit_SavedInTheDialog_IsListedAtTheNextStart()
+        {
+            string file = Path.Combine(Path.GetTempPath(), "MasslinieTests_" + Guid.NewGuid().ToString("N") + ".adbc");
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(Favorit_ReadWrite.m_regPath, false);
+            NPMasslinieUC uc = Start();
+            // The user names the file in the save dialog (Mono's gives it with '/') and saves.
+            EventHandler user = null;
+            user = (s, e) =>
+            {
+                Form dlg = Application.OpenForms.Cast<Form>().FirstOrDefault(f => f.Visible && f.AcceptButton != null);
+                if (dlg == null) return;
+                Application.Idle -= user;
+                dlg.Controls.OfType<ComboBox>().First(c => c.DropDownStyle == ComboBoxStyle.DropDown).Text = file;
+                dlg.AcceptButton.PerformClick();
+            };
+            Application.Idle += user;
+            ToolBar favorits = uc.ToolBarFavoritsControl;
+            typeof(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(favorits, new object[] { new ToolBarButtonClickEventArgs(favorits.Buttons[2]) });
+            uc.Palette_UserControl_Close();
+
+            object[] listed = Start().favorit_files.ToArray();
+            File.Delete(file);
+            Assert.Equal(new object[] { file }, listed);
         }
 
         [Theory]

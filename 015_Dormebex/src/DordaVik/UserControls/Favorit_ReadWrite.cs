@@ -87,8 +87,9 @@ namespace Dormebex.DordaVik.UserControls
             if (openFileDlg.ShowDialog() == DialogResult.OK && openFileDlg.FileName != String.Empty)
             {
                 string full_path = openFileDlg.FileName.TrimEnd();
-                // actual_path keeps its trailing backslash. "C:\fav\a.xml" gives "C:\fav\".
-                actual_path = full_path.Substring(0, full_path.LastIndexOf(@"\") + 1);
+                // actual_path keeps its trailing separator. "C:\fav\a.xml" gives "C:\fav\", Mono's
+                // "/fav/a.xml" gives "/fav/".
+                actual_path = full_path.Substring(0, full_path.LastIndexOfAny(new char[] { '\\', '/' }) + 1);
 
                 RegistryKey regKey = Registry.CurrentUser.CreateSubKey(m_regPath);
                 if (regKey == null)
@@ -121,7 +122,7 @@ namespace Dormebex.DordaVik.UserControls
             if (saveFileDlg.ShowDialog() == DialogResult.OK && saveFileDlg.FileName != String.Empty)
             {
                 string full_path = saveFileDlg.FileName.TrimEnd();
-                actual_path = full_path.Substring(0, full_path.LastIndexOf(@"\") + 1);
+                actual_path = full_path.Substring(0, full_path.LastIndexOfAny(new char[] { '\\', '/' }) + 1);
 
                 RegistryKey regKey = Registry.CurrentUser.CreateSubKey(m_regPath);
                 if (regKey == null)
