@@ -48,17 +48,17 @@ namespace Palettes.Tests
         [Fact]
         public void Favorit_SavedInTheDialog_IsListedAtTheNextStart()
         {
-            string file = Path.Combine(Path.GetTempPath(), "MasslinieTests_" + Guid.NewGuid().ToString("N") + ".adbc");
+            string name = "MasslinieTests_" + Guid.NewGuid().ToString("N");
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(Favorit_ReadWrite.m_regPath, false);
             NPMasslinieUC uc = Start();
-            // The user names the file in the save dialog (Mono's gives it with '/') and saves.
+            // The user names the file in the save dialog, in the folder it opens on (the host's STD), and saves.
             EventHandler user = null;
             user = (s, e) =>
             {
                 Form dlg = Application.OpenForms.Cast<Form>().FirstOrDefault(f => f.Visible && f.AcceptButton != null);
                 if (dlg == null) return;
                 Application.Idle -= user;
-                dlg.Controls.OfType<ComboBox>().First(c => c.DropDownStyle == ComboBoxStyle.DropDown).Text = file;
+                dlg.Controls.OfType<ComboBox>().First(c => c.DropDownStyle == ComboBoxStyle.DropDown).Text = name + ".adbc";
                 dlg.AcceptButton.PerformClick();
             };
             Application.Idle += user;
@@ -66,9 +66,11 @@ namespace Palettes.Tests
             typeof(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(favorits, new object[] { new ToolBarButtonClickEventArgs(favorits.Buttons[2]) });
             uc.Palette_UserControl_Close();
 
-            object[] listed = Start().favorit_files.ToArray();
-            File.Delete(file);
-            Assert.Equal(new object[] { file }, listed);
+            uc = Start();
+            string listed = (string)uc.favorit_files.Cast<object>().Single();
+            Assert.True(File.Exists(listed));
+            File.Delete(listed);
+            Assert.Equal(name, uc.ComboFavoritsNames.Items[0].ToString());
         }
 
         [Theory]

@@ -280,10 +280,11 @@ namespace Dormebex.DordaVik.UserControls
             {
                 string filename = string.Empty;
                 // The combo shows only the bare file name, without folder or extension. For
-                // "C:\fav\b.xml", the last '\' is at 6 and the '.' at 8, so look is 7 and the
-                // length is 1, giving "b".
+                // "C:\fav\b.xml", the last '\' (or Mono's '/') is at 6 and the '.' at 8, so look is 7
+                // and the length is 1, giving "b".
                 int look = file.LastIndexOf(".") - 1;
-                filename = file.Substring(file.LastIndexOf(@"\") + 1, look - file.LastIndexOf(@"\"));
+                int slash = file.LastIndexOfAny(new char[] { '\\', '/' });
+                filename = file.Substring(slash + 1, look - slash);
                 if (filename != String.Empty)
                 {
                     // File nicht vorhanden? und hinzufügen...
