@@ -838,6 +838,10 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
                 }
             }
 
+            // The single pages were bound in the constructor, before the host's values set their
+            // visibility; Mono's grid builds its rows on binding, so they are built again here.
+            SteelProfilePGCtrl.PropGrid.Refresh();
+
             btnOK.Text = STR_TABLE.GetString("IDS_OK");
             btnCancel.Text = STR_TABLE.GetString("IDS_CANCEL");
             // Other element types keep the title from the resources.

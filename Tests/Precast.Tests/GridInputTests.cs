@@ -94,6 +94,8 @@ public unsafe class GridInputTests
     {
         var rules = new SteelProfile::NmFtFloorAnchorsCalcRules();
         rules.m_AngleForConstruction.m_Angle = Math.PI / 4;
+        // The angle is shown for a chosen anchor element.
+        rules.m_Ankerelement.Datei = 1; rules.m_Ankerelement.Eintrag = 1;
         var p = Parameter();
         List<string> messages = null;
         var answer = DialogDriver.Answer<SteelProfileDlg>(d => messages = Type(Grid(d), "AngleForConstruction", "400"), DialogResult.OK);
@@ -101,6 +103,26 @@ public unsafe class GridInputTests
         answer.Wait();
         Assert.Equal(new[] { "Bitte einen Wert zwischen 0 und 360 eingeben." }, messages);
         Assert.Equal(Math.PI / 4, rules.m_AngleForConstruction.m_Angle, 9);
+    }
+
+    [Fact]
+    public void A_steel_profile_trimmer_opens_on_its_steel_profile_rows()
+    {
+        var rules = new SteelProfile::NmFtTrimmerCalcRules { m_TrimmerType = 2, m_AnzahlSpannrichtung = 1 };
+        var p = Parameter();
+        bool profile = false, fixture = true;
+        var answer = DialogDriver.Answer<SteelProfileDlg>(d =>
+        {
+            GridItem root = Grid(d).SelectedGridItem;
+            while (root.Parent != null)
+                root = root.Parent;
+            profile = Row(root, "TrimmerForSpanDirection_SP") != null;
+            fixture = Row(root, "TrimmerForCrossDirection_A_EBT") != null;
+        }, DialogResult.Cancel);
+        SteelProfile::Module1.CallTrimmerCalcRulesDlg(&p, (int)ElementType.FT_Wall, (int)FertigteilType.MT_Massivwand, &rules);
+        answer.Wait();
+        Assert.True(profile);
+        Assert.False(fixture);
     }
 
     [Fact]
