@@ -173,10 +173,10 @@ namespace Dormebex.Interfaces
         /// </summary>
         NmFtElementType_keineElementierung = 99, // Ortbeton-Element (noch benötigt für die Berechnung von FT-Wanden, die nicht elementiert sind)
         // Names used by the dialog parts (013, 042) whose host values are not known here; they follow the values above.
-        ELSATRA_FT_ELETYPE_ANGWA_STANDARD = 100,
-        ELSATRA_FT_ELETYPE_DEFAULT = 101,
-        ELSATRA_FT_ELETYPE_DRIWA_STANDARD = 102,
-        ELSATRA_FT_ELETYPE_WATA_STANDARD = 103,
+        ELSATRA_FT_ELETYPE_ANGWA_STANDARD = NmFtElementType_Wata_Vorsatz, // 042's element dialog names its items (solid, sandwich, plinth, facing) by these
+        ELSATRA_FT_ELETYPE_DEFAULT = NmFtElementType_Wata_Massiv,
+        ELSATRA_FT_ELETYPE_DRIWA_STANDARD = NmFtElementType_Wata_Sockel,
+        ELSATRA_FT_ELETYPE_WATA_STANDARD = NmFtElementType_Wata_Sandwich,
         NmFtProfilholzDeckenelement = 104,
         NmFtProfilholzRandelement = 105,
         NmFtSchale = 106,
@@ -194,8 +194,8 @@ namespace Dormebex.Interfaces
         eftp_TypWASandwich = NmFtElementType_Wata_Sandwich,
         ftBaseElem = NmFtElementType_Wata_Sockel,
         ftCurtainEle = NmFtElementType_Wata_Vorsatz,
-        ftStanchion = 121,
-        ftWdormeRiok = 122,
+        ftStanchion = NmFtElementType_Wata_Sandwich, // 042's built-in parts show the wall panels' group for these two: the sandwich and the solid panel
+        ftWdormeRiok = NmFtElementType_Wata_Massiv,
     }
 
     public enum WallPanelDialogType

@@ -5,6 +5,7 @@ using System.Windows.Forms;
 using Dormebex.DordaVik.UserControls;
 using Dormebex.FertigteileGUI.WallPanelGUI;
 using Dormebex.Interfaces;
+using Dormebex.UserControl.NemPropertyPage;
 using DormerioSetup;
 using Xunit;
 
@@ -62,6 +63,54 @@ public unsafe class WallPanelTests
         Assert.Equal(1, design.m_SockelErzeugen);
         Assert.Equal(3000, design.m_HoeheStandardelement);
         Assert.Equal(60, design.m_TypStandardelement);
+    }
+
+    /// <summary>The names of the rows that the grid of the dialog's built-in parts shows.</summary>
+    static string[] PartsRows(Control parent)
+    {
+        foreach (Control c in parent.Controls)
+        {
+            NemPG_PropertyGrid grid = c as NemPG_PropertyGrid;
+            if (grid != null && grid.SelectedObject is PG_WandTafelEBT_Data)
+            {
+                GridItem root = grid.SelectedGridItem;
+                if (root == null)
+                    return new string[0];
+                while (root.Parent != null)
+                    root = root.Parent;
+                return root.GridItems.Cast<GridItem>().SelectMany(g => g.GridItems.Cast<GridItem>()).Select(g => g.PropertyDescriptor.Name).ToArray();
+            }
+            string[] rows = PartsRows(c);
+            if (rows != null)
+                return rows;
+        }
+        return null;
+    }
+
+    [Fact]
+    public void Element_dialog_shows_the_built_in_parts_of_its_items_and_hands_back_edits()
+    {
+        var design = new WallPanel::NmFtWallDesignAttributes { m_TypStandardelement = 60 };
+        var inserts = new WallPanel::NmFtWallInsertsCalcRules_WaTa();
+        WallPanel::NmFtWallInsert_WaTa* anchor = (WallPanel::NmFtWallInsert_WaTa*)((byte*)&inserts + 8);
+        anchor->m_Einbauteil.Datei = 1; anchor->m_Einbauteil.Eintrag = 1;
+        *((int*)&inserts + 3) = 1;
+        var p = new SteelProfile::NemGUIParameter { m_right = 1000, m_bottom = 800 };
+        string[] solid = null, plinth = null;
+        var answer = DialogDriver.Answer<WallPanelDLGNew>(d =>
+        {
+            solid = PartsRows(d);
+            d.m_wallParamDlg_Data.GlobalEBT_Data.LowerAnchorStdEle_Wall.Eintrag = 4;
+            d.Controls.OfType<BaseDLG_Ctrl>().First().SelectedItemTreeCtrl = 2;
+            plinth = PartsRows(d);
+        }, DialogResult.OK);
+        WallPanel::Module1.CallWallPanelDlg(&p, (int)WallPanelDialogType.ElementParameter, (int)ElementType.ELSATRA_FT_WALLPLATE, (int)FertigteilType.MT_Wandtafel, 0,
+            &design, null, null, null, null, null, null, &inserts, null, null);
+        answer.Wait();
+        Assert.Contains("LowerAnchorStdEle_Wall", solid);
+        Assert.Contains("bLowerAnchorBaseEle", plinth);
+        Assert.DoesNotContain("bLowerAnchorStdEle", plinth);
+        Assert.Equal(4u, anchor->m_Einbauteil.Eintrag);
     }
 
     [Fact]

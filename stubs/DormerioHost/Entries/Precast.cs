@@ -201,6 +201,7 @@ namespace DormerioHost
                     var tree = new Dormebex.FertigteileGUI.WallPanelGUI.WallPanelDlg();
                     tree.pg_WallDesignAttribData.TypeStdEle = sandwich ? Dormebex.Interfaces.NmFtElementType.NmGT_SANDWICH_WALL_ELEMENT : Dormebex.Interfaces.NmFtElementType.NmGT_SOLID_WALL_ELEMENT;
                     tree.pg_WallDesignAttribData.HeightStdEle = 3000;
+                    tree.pg_WandTafelEBT_Data.FtElementType = tree.pg_WallDesignAttribData.TypeStdEle; // the built-in parts of that panel
                     layers = new[] { tree.pg_LayerAttrib_Data_massiv, tree.pg_LayerAttrib_Data_sandwich_sicht, tree.pg_LayerAttrib_Data_sandwich_daemm, tree.pg_LayerAttrib_Data_sandwich_unsicht };
                     dlg = tree;
                 }

@@ -735,6 +735,10 @@ namespace Dormebex.DordaVik.UserControls
 			bool changed = index != m_SelectedItem;
 			m_SelectedItem = index;
 			m_SelectedTab = tab;
+			// Before the pages are built: what the handler sets in the entry's data (042's element
+			// dialog, its built-in parts' type) is shown by them (Mono's grid builds its rows on binding).
+			if (changed && BaseDLG_SelectedTreeItemChanged != null)
+				BaseDLG_SelectedTreeItemChanged(this, index);
 
 			pgTab_Ctrl.Update_Begin();
 			pgTab_Ctrl.ClearAllTabs();
@@ -766,9 +770,6 @@ namespace Dormebex.DordaVik.UserControls
 
 			MarkSelection(index, m_SelectedTab);
 			RefreshPictureByActualTabItem();
-
-			if (changed && BaseDLG_SelectedTreeItemChanged != null)
-				BaseDLG_SelectedTreeItemChanged(this, index);
 		}
 
 		private void Tree_SelectedItemChange(object sender, int parent_item, int item_index)
