@@ -24,17 +24,20 @@ static class DialogDriver
                 {
                     // The handle stands before the dialog's Load has run: the change waits for its loop's first idle.
                     var done = new ManualResetEventSlim();
+                    Exception failed = null;   // a failing change still closes the dialog, and fails the test
                     EventHandler idle = null;
                     idle = (s, e) =>
                     {
                         Application.Idle -= idle;
-                        change(dlg);
+                        try { change(dlg); }
+                        catch (Exception ex) { failed = ex; }
                         dlg.DialogResult = result;
                         dlg.Close();
                         done.Set();
                     };
                     dlg.Invoke((Action)(() => Application.Idle += idle));
                     done.Wait();
+                    if (failed != null) throw failed;
                     return;
                 }
                 Thread.Sleep(50);
