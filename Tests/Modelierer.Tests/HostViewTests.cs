@@ -3,7 +3,9 @@ using System.ComponentModel;
 using System.Drawing.Design;
 using System.IO;
 using System.Linq;
+using System.Reflection;
 using System.Windows.Forms;
+using System.Windows.Forms.Design;
 using Dormebex.Modelierer;
 using Dormebex.Modelierer.Converters;
 using Dormebex.Modelierer.PG_Data;
@@ -12,7 +14,7 @@ using Xunit;
 
 namespace Modelierer.Tests
 {
-    /// <summary>038 as the host's view shows it: the column head shown is the one held; the modification mode with its graphic.</summary>
+    /// <summary>038 as the host's view shows it: the column head shown is the one held, its dialog and the corbels' editor; the modification mode with its graphic.</summary>
     public class HostViewTests
     {
         public HostViewTests()
@@ -53,6 +55,82 @@ namespace Modelierer.Tests
             object chosen = ((UITypeEditor)pd.GetEditor(typeof(UITypeEditor))).EditValue(null, null, column.Stuetzenkopf);
 
             Assert.Equal("Stützenkopf Form 2 Vorne", pd.Converter.ConvertToString(chosen));
+        }
+
+        [Fact]
+        public void The_column_head_dialog_shows_the_held_head_with_its_values_and_picture()
+        {
+            ColumnBauteil column = (ColumnBauteil)new Bauteil_Data("ID_RectangleColumn").PagesInput.BauteilInput;
+            column.Stuetzenkopf.Stuetzenkopf_adbc.Kopf = new Kopf_2 { Height = 700 };
+            object shown = null;
+            string picture = null;
+            EventHandler user = null;
+            user = (s, e) =>
+            {
+                Stuetzenkopf_UC dlg = Application.OpenForms.OfType<Stuetzenkopf_UC>().FirstOrDefault(f => f.Initialized);
+                if (dlg == null) return;
+                Application.Idle -= user;
+                shown = dlg.BaseDLG_Ctrl1.PGTab_Panel.SelectedPGCtrl()?.PropGrid.SelectedObject;
+                picture = dlg.BaseDLG_Ctrl1.ActiveGraphicControl.AktiveName;
+                ((Button)dlg.BaseDLG_Ctrl1.Controls.Find("btnCancel", true)[0]).PerformClick();
+            };
+            Application.Idle += user;
+
+            new Editor_Stuetzenkopf().EditValue(null, null, column.Stuetzenkopf);
+
+            Assert.Equal(700.0, Assert.IsType<Kopf_2>(shown).Height);
+            Assert.Equal("STUETZENKOPF_2", picture);
+        }
+
+        [Fact]
+        public void A_corbel_is_added_in_the_collection_editor_and_taken_with_OK()
+        {
+            ColumnBauteil column = (ColumnBauteil)new Bauteil_Data("ID_RectangleColumn").PagesInput.BauteilInput;
+            PropertyDescriptor pd = TypeDescriptor.GetProperties(column)["Konsole"];
+            // The user, once the grid's editor has shown the dialog: "+" (a new corbel), then OK.
+            EventHandler user = null;
+            user = (s, e) =>
+            {
+                Form dlg = Application.OpenForms.OfType<Dormebex.Collection.Collection_UC>().FirstOrDefault(f => f.Visible);
+                if (dlg == null) return;
+                Application.Idle -= user;
+                ((Button)dlg.Controls.Find("buttonAdd", true)[0]).PerformClick();
+                ((Button)dlg.Controls.Find("btnOK", true)[0]).PerformClick();
+            };
+            Application.Idle += user;
+
+            pd.SetValue(column, ((UITypeEditor)pd.GetEditor(typeof(UITypeEditor))).EditValue(null, null, column.Konsole));
+
+            Assert.Equal("Konsole 0.500x0.200 Vorne", Assert.Single(column.Konsole.collection).ToString());
+        }
+
+        [Fact]
+        public void A_corbel_side_is_chosen_in_its_drop_down()
+        {
+            Dormebex.Konsole.Console corbel = new Dormebex.Konsole.Console();
+            PropertyDescriptor pd = TypeDescriptor.GetProperties(corbel)["Position"];
+
+            object chosen = ((UITypeEditor)pd.GetEditor(typeof(UITypeEditor))).EditValue(null, new GridDropDown(), corbel.Position);
+
+            Assert.Equal(Positions.Right, chosen);
+        }
+
+        /// <summary>The grid's drop-down, where the user activates the second row (Rechts).</summary>
+        class GridDropDown : IServiceProvider, IWindowsFormsEditorService
+        {
+            public object GetService(Type serviceType) { return this; }
+            public void CloseDropDown() { }
+            public DialogResult ShowDialog(Form dialog) { return DialogResult.None; }
+            public void DropDownControl(Control control)
+            {
+                using (Form drop = new Form { Controls = { control } })
+                {
+                    drop.Show();
+                    ListView list = ((PositionCtrl)control).ListView;
+                    list.Items[1].Selected = true;
+                    typeof(ListView).GetMethod("OnItemActivate", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(list, new object[] { EventArgs.Empty });
+                }
+            }
         }
 
         [Fact]

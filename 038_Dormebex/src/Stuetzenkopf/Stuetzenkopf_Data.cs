@@ -165,6 +165,7 @@ namespace Dormebex.Stuetzenkopf
 
 		public void SetDataClass(AllDataBaseClass adc)
 		{
+			adc.FillPrivateArray();
 			baseDLG_Ctrl1.SetDataClass(adc, stuetzenkopf_data.stringTable);
 		}
 	}
