@@ -45,24 +45,21 @@ namespace Dormebex.Stuetzenkopf
             {
                 pal.stuetzenkopf_data.SelectedListItem = "ID_Stuetzenkopf_kein";
                 // Setting Selected here does not reach the change handler, which is only attached
-                // at the end of this method, so each branch draws the held head's picture itself.
+                // at the end of this method.
                 this.lstViewItems.Items[0].Selected = true;
                 pal.stuetzenkopf_data.SelectedListItemText = this.lstViewItems.Items[0].Text;
-                pal.BaseDLG_Ctrl1.ActiveGraphicControl.DrawPictureInGraphic("STUETZENKOPF_KEIN", "");
             }
             else if (k.GetType() == typeof(Kopf_1))
             {
                 pal.stuetzenkopf_data.SelectedListItem = "ID_Stuetzenkopf_1";
                 this.lstViewItems.Items[1].Selected = true;
                 pal.stuetzenkopf_data.SelectedListItemText = this.lstViewItems.Items[1].Text;
-                pal.BaseDLG_Ctrl1.ActiveGraphicControl.DrawPictureInGraphic("STUETZENKOPF_1", "");
             }
             else if (k.GetType() == typeof(Kopf_2))
             {
                 pal.stuetzenkopf_data.SelectedListItem = "ID_Stuetzenkopf_2";
                 this.lstViewItems.Items[2].Selected = true;
                 pal.stuetzenkopf_data.SelectedListItemText = this.lstViewItems.Items[2].Text;
-                pal.BaseDLG_Ctrl1.ActiveGraphicControl.DrawPictureInGraphic("STUETZENKOPF_2", "");
             }
             pal.SetDataClass(pal.stuetzenkopf_data.Stuetzenkopf_adbc);
             // Attached last so the selection made above does not rebuild the Kopf; calling

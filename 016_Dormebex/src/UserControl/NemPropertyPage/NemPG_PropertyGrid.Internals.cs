@@ -54,6 +54,19 @@ namespace Dormebex.UserControl.NemPropertyPage
         }
 
         /// <summary>
+        /// A grid given its objects before it had its window (a dialog's, bound before it is shown)
+        /// tells of its first row on Mono when the window is made.
+        /// </summary>
+        protected override void OnHandleCreated(EventArgs e)
+        {
+            base.OnHandleCreated(e);
+            if (typeof(System.Windows.Forms.PropertyGrid).GetField("gridView", BindingFlags.Instance | BindingFlags.NonPublic) == null && SelectedGridItem != null)
+            {
+                OnSelectedGridItemChanged(new SelectedGridItemChangedEventArgs(null, SelectedGridItem));
+            }
+        }
+
+        /// <summary>
         /// Every reflective call into the framework's grid goes through here. Where the framework has
         /// the member (.NET), it is invoked as it is. Mono's PropertyGrid keeps other internals: the
         /// grid view property_grid_view, whose grid_textbox holds the edit box and both buttons, the
