@@ -41,26 +41,25 @@ namespace Dormebex.UserControl.NemPropertyPage
 
         /// <summary>
         /// .NET's grid tells of the row it selects in newly shown objects (SelectedGridItemChanged);
-        /// Mono's selects it silently. There the change of a shown grid is told here, so the data
-        /// class and its graphic learn of the first row as they do on .NET.
+        /// Mono's selects it silently. There the change of a shown grid is told here, and that of a
+        /// grid given its objects before it had its window (a dialog's) when the window is made, so
+        /// the data class and its graphic learn of the first row as they do on .NET.
         /// </summary>
         protected override void OnSelectedObjectsChanged(EventArgs e)
         {
             base.OnSelectedObjectsChanged(e);
-            if (typeof(System.Windows.Forms.PropertyGrid).GetField("gridView", BindingFlags.Instance | BindingFlags.NonPublic) == null && IsHandleCreated && SelectedGridItem != null)
-            {
-                OnSelectedGridItemChanged(new SelectedGridItemChangedEventArgs(null, SelectedGridItem));
-            }
+            TellFirstRowOnMono();
         }
 
-        /// <summary>
-        /// A grid given its objects before it had its window (a dialog's, bound before it is shown)
-        /// tells of its first row on Mono when the window is made.
-        /// </summary>
         protected override void OnHandleCreated(EventArgs e)
         {
             base.OnHandleCreated(e);
-            if (typeof(System.Windows.Forms.PropertyGrid).GetField("gridView", BindingFlags.Instance | BindingFlags.NonPublic) == null && SelectedGridItem != null)
+            TellFirstRowOnMono();
+        }
+
+        private void TellFirstRowOnMono()
+        {
+            if (typeof(System.Windows.Forms.PropertyGrid).GetField("gridView", BindingFlags.Instance | BindingFlags.NonPublic) == null && IsHandleCreated && SelectedGridItem != null)
             {
                 OnSelectedGridItemChanged(new SelectedGridItemChangedEventArgs(null, SelectedGridItem));
             }
