@@ -359,6 +359,10 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
           }
         }
 
+      // The grid was bound in the constructor, before the host's values set its rows' visibility;
+      // Mono's grid builds its rows on binding, so they are built again here.
+      this.steelProfilePG_Ctrl1.PropGrid.Refresh();
+
       this.btnOK.Text = STR_TABLE.GetString("IDS_OK");
       this.btnCancel.Text = STR_TABLE.GetString("IDS_CANCEL");
       

@@ -126,6 +126,21 @@ public unsafe class GridInputTests
     }
 
     [Fact]
+    public void A_hand_placed_steel_profile_opens_on_its_option_rows_and_hands_back_tilt_and_double()
+    {
+        var manu = new SteelProfile::NmFtSteelprofileManu { m_Kippen = (int)NmFtProfileKippen.Kippen_links };
+        manu.m_Steelprofil.Eintrag = 3;
+        var p = Parameter();
+        List<string> messages = null;
+        var answer = DialogDriver.Answer<SteelprofileParamDlg>(d => messages = Type(Grid(d), "TurnProfile", "Kippen rechts").Concat(Type(Grid(d), "DoubleProfiles", "true")).ToList(), DialogResult.OK);
+        SteelProfile::Module1.CallSteelProfileParametersDlg_Manu(&p, &manu);
+        answer.Wait();
+        Assert.Empty(messages);
+        Assert.Equal((int)NmFtProfileKippen.Kippen_rechts, manu.m_Kippen);
+        Assert.Equal(1, manu.m_Doppelt);
+    }
+
+    [Fact]
     public void A_bar_count_typed_in_reaches_the_host()
     {
         var era = new SteelProfile::NmFtFFBauteilParam { m_G_Durchmesser = 12, m_G_Anzahl = 2, m_B1_Durchmesser = 12, m_B1_Anzahl = 2, m_B2_Durchmesser = 8, m_B2_Abstand = 150, m_B3_Durchmesser = 10, m_B3_Anzahl = 2 };
