@@ -6,14 +6,18 @@ global using ElsatraGUIParameter = NemGUIParameter;
 using System.Runtime.InteropServices;
 
 /// <summary>One built-in part of a wall panel: active flag, catalogue address (at 8), rotations (24-40), position (48-64).</summary>
-[StructLayout(LayoutKind.Sequential, Size = 72)]
+[StructLayout(LayoutKind.Explicit, Size = 72)]
 public struct NmFtWallInsert_WaTa
 {
-    public int m_Reserved;
-    public int m_Aktiv;
-    public NmBtAddress m_Einbauteil;
-    public double m_DrehungX, m_DrehungY, m_DrehungZ;
-    public double m_X, m_Y, m_Z;
+    [FieldOffset(0)] public int m_Reserved;
+    [FieldOffset(4)] public int m_Aktiv;
+    [FieldOffset(8)] public NmBtAddress m_Einbauteil;
+    [FieldOffset(24)] public double m_DrehungX;
+    [FieldOffset(32)] public double m_DrehungY;
+    [FieldOffset(40)] public double m_DrehungZ;
+    [FieldOffset(48)] public double m_X;
+    [FieldOffset(56)] public double m_Y;
+    [FieldOffset(64)] public double m_Z;
 }
 
 /// <summary>The built-in parts of a wall panel (standard, plinth and facing element; wall and column side), 2096 bytes.</summary>

@@ -114,6 +114,31 @@ public unsafe class WallPanelTests
     }
 
     [Fact]
+    public void A_built_in_part_shows_and_hands_back_its_position_and_rotation_in_their_own_fields()
+    {
+        var design = new WallPanel::NmFtWallDesignAttributes { m_TypStandardelement = 60 };
+        var inserts = new WallPanel::NmFtWallInsertsCalcRules_WaTa();
+        WallPanel::NmFtWallInsert_WaTa* anchor = (WallPanel::NmFtWallInsert_WaTa*)((byte*)&inserts + 8);
+        anchor->m_X = 250; anchor->m_Z = 100; anchor->m_DrehungZ = 30;
+        var p = new SteelProfile::NemGUIParameter { m_right = 1000, m_bottom = 800 };
+        double x = 0, rz = 0;
+        var answer = DialogDriver.Answer<WallPanelDLGNew>(d =>
+        {
+            var lage = d.m_wallParamDlg_Data.GlobalEBT_Data.LowerAnchorStdEle_Wall.Lage;
+            x = lage.X; rz = lage.RotationZ;
+            lage.Y = 300; lage.RotationX = 45;
+        }, DialogResult.OK);
+        WallPanel::Module1.CallWallPanelDlg(&p, (int)WallPanelDialogType.ElementParameter, (int)ElementType.ELSATRA_FT_WALLPLATE, (int)FertigteilType.MT_Wandtafel, 0,
+            &design, null, null, null, null, null, null, &inserts, null, null);
+        answer.Wait();
+        Assert.Equal(250, x);
+        Assert.Equal(30, rz);
+        Assert.Equal(300, anchor->m_Y);
+        Assert.Equal(45, anchor->m_DrehungX);
+        Assert.Equal(100, anchor->m_Z);
+    }
+
+    [Fact]
     public void Element_data_change_opens_on_its_element_type_and_hands_back_edits()
     {
         var dlg = new WallChangeParamDlg(NmFtElementType.WallPanelSandwich);
