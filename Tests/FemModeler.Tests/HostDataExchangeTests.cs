@@ -1,6 +1,8 @@
 // 011's FEM slab palette as 012's view exchanges an element's data with it.
 using System;
 using System.IO;
+using System.Windows.Forms;
+using Dormebex.DordaVik.UserControls;
 using Dormebex.NemAll_FemPlatte;
 using Xunit;
 
@@ -20,8 +22,7 @@ namespace FemModeler.Tests
 
     public class HostDataExchangeTests
     {
-        [Fact]
-        public void A_wall_handed_in_by_the_host_reads_back_with_its_values()
+        public HostDataExchangeTests()
         {
             Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
             for (DirectoryInfo d = new DirectoryInfo(Path.GetDirectoryName(typeof(HostDataExchangeTests).Assembly.Location)); d != null; d = d.Parent)
@@ -30,6 +31,11 @@ namespace FemModeler.Tests
                     Environment.CurrentDirectory = Path.Combine(d.FullName, "data", "ETC");
                     break;
                 }
+        }
+
+        [Fact]
+        public void A_wall_handed_in_by_the_host_reads_back_with_its_values()
+        {
             using (var uc = new FemUC())
             {
                 uc.Select(42);
@@ -44,6 +50,46 @@ namespace FemModeler.Tests
                 Assert.Equal(new[] { 300.0, 5.0 }, new[] { dicke, z });
                 Assert.True(zugfeder);
                 Assert.Equal(300.0, ((Wand_Data)uc.DataClass).Allgemein[0].Dicke);
+            }
+        }
+
+        [Fact]
+        public void A_favourite_of_the_mesh_loads_its_values_over_the_last_state()
+        {
+            string favorit = (Path.GetTempPath() + "FemNetz_" + Guid.NewGuid().ToString("N") + ".femplt_net").Replace('/', '\\');
+            string last = Palette_UserControl.GetStaticLastStateFileName(new FENetz_Data());
+            try
+            {
+                // Saved as a favourite at 400, closed at 600.
+                using (var uc = new FemUC())
+                {
+                    uc.Select(12);
+                    ((FENetz_Data)uc.DataClass).Allgemein.Durch = 400;
+                    Favorit_ReadWrite.FavoritFileWrite(uc.DataClass, favorit);
+                    ((FENetz_Data)uc.DataClass).Allgemein.Durch = 600;
+                    uc.Write_LastState();
+                }
+                // Started again on the last state, the favourite chosen in the favourites list.
+                using (var uc = new FemUC())
+                {
+                    uc.Select(12);
+                    ComboBox favorits = uc.ComboFavoritsNames;
+                    ToolTip tip = new ToolTip();
+                    Favorit_ReadWrite.AddFavoritFileToCombo(ref uc.favorit_files, ref favorits, ref tip, favorit, false);
+                    favorits.SelectedIndex = uc.favorit_files.IndexOf(favorit);
+
+                    double durch = 0, mindest = 0;
+                    int art = 0, erg = 0;
+                    bool schub = false;
+                    uc.GetNetzAllPGData(ref durch, ref mindest, ref art, ref erg, ref schub);
+                    Assert.Equal(400.0, durch);
+                    Assert.Same(uc.DataClass, uc.DLG_Ctrl.DataClass);
+                }
+            }
+            finally
+            {
+                File.Delete(favorit);
+                File.Delete(last);
             }
         }
     }

@@ -3117,7 +3117,8 @@ namespace Dormebex.NemAll_FemPlatte
                     break;
                 case 12:  // Netz
                     m_fenetz = (FENetz_Data)dc;
-                    DataClass = m_fenetz;
+                    // The mesh keeps a last state (code 12): the DataClass setter would read it over the favourite.
+                    RefreshDataClass(m_fenetz);
                     m_fenetz.Allgemein.PGDataChangedEvent += new PGDataChangedDelegate(PGDataChangedNetz);
                     PGDataChangedNetz();
                     break;
