@@ -1,5 +1,8 @@
 using System.Collections.Generic;
 using System.ComponentModel;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
 using Dormebex.KoFeRaster;
 using Dormebex.KoFeRaster.PG_Data;
 using Dormebex.Resource;
@@ -29,6 +32,63 @@ namespace Palettes.Tests
             TypeDescriptor.GetProperties(region)["RasterPitchNumber"].SetValue(region, 4);
 
             Assert.Equal(new[] { "1x3200", "4x3200" }, seen);
+        }
+
+        /// <summary>The palette on the axis grid, as the host's view picks it.</summary>
+        class Palette : NP_KoFeRaster_UC
+        {
+            public Palette() { m_selectedListItem = "ID_Raster"; SetActualSelectedItemToUC(); }
+        }
+
+        static GridItem Row(GridItem parent, string name)
+        {
+            foreach (GridItem item in parent.GridItems)
+            {
+                GridItem found = item.PropertyDescriptor != null && item.PropertyDescriptor.Name == name ? item : Row(item, name);
+                if (found != null)
+                    return found;
+            }
+            return null;
+        }
+
+        [Fact]
+        public void A_refused_pitch_count_goes_back_to_the_checks_default_with_the_refusal_alone()
+        {
+            Palette uc = new Palette { Dock = DockStyle.Fill };
+            using (Form form = new Form())
+            {
+                form.Controls.Add(uc);
+                form.Show();
+                // The host's palette window shows the entry's settings (ShowPalette).
+                uc.DLG_Ctrl.ItemIndex = 1;
+                Application.DoEvents();
+                CRegionProperty region = ((KoFeRaster_Data_Raster)uc.DataClass).PagesInput.PagesItem_X.RasterRegionProperty;
+                region.RasterPitchNumber = 3;
+                GridItem root = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.SelectedGridItem;
+                while (root.Parent != null)
+                    root = root.Parent;
+                GridItem row = Row(root, "RasterPitchNumber");
+                // The region opened and its rows drawn, as before a user types into one.
+                row.Parent.Expanded = true;
+                Application.DoEvents();
+                // What Mono's grid does with the text typed into the row (TrySetEntry), its message boxes answered.
+                var shown = new List<string>();
+                Timer timer = new Timer { Interval = 50 };
+                timer.Tick += (s, e) =>
+                {
+                    foreach (Form box in Application.OpenForms.Cast<Form>().Where(f => f.GetType().Name == "MessageBoxForm").ToArray())
+                    {
+                        shown.Add((string)box.GetType().GetField("msgbox_text", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(box));
+                        box.Close();
+                    }
+                };
+                timer.Start();
+                row.GetType().GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(row, new object[] { "0", null });
+                timer.Dispose();
+
+                Assert.Equal(new[] { "Der Bereich liegt außerhalb der vorhandenen Bereiche." }, shown);
+                Assert.Equal(1, region.RasterPitchNumber);
+            }
         }
     }
 }

@@ -254,7 +254,7 @@ namespace Dormebex.KoFeRaster.PG_Data
             // The default values given here are what the validation command reports through
             // DefaultValue.
             this.PropertyValidationCommands.Add(new ValueValidation_RegionProperty("RasterPitchNumber", 1, this));
-            this.PropertyValidationCommands.Add(new ValueValidation_RegionProperty("RasterPitchWidth", 2500, this));
+            this.PropertyValidationCommands.Add(new ValueValidation_RegionProperty("RasterPitchWidth", 2500.0, this));
             this.PropertyValidationCommands.Add(new ValueValidation_RegionProperty("RasterRegionIndex", 1, this));
         }
 
@@ -280,10 +280,10 @@ namespace Dormebex.KoFeRaster.PG_Data
     /// </summary>
     internal class ValueValidation_RegionProperty : Dormebex.PropertyGrid.Commands.CValidationCommand, Dormebex.PropertyGrid.Commands.IValidationCommand
     {
-        private double _defaultValue;
+        private object _defaultValue;
         private CRegionProperty _dataclass;
 
-        public ValueValidation_RegionProperty(string name, double defaultValue, CRegionProperty dataclass) : base(name)
+        public ValueValidation_RegionProperty(string name, object defaultValue, CRegionProperty dataclass) : base(name)
         {
             _defaultValue = defaultValue;
             _dataclass = dataclass;
