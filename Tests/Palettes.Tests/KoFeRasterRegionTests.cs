@@ -40,17 +40,6 @@ namespace Palettes.Tests
             public Palette() { m_selectedListItem = "ID_Raster"; SetActualSelectedItemToUC(); }
         }
 
-        static GridItem Row(GridItem parent, string name)
-        {
-            foreach (GridItem item in parent.GridItems)
-            {
-                GridItem found = item.PropertyDescriptor != null && item.PropertyDescriptor.Name == name ? item : Row(item, name);
-                if (found != null)
-                    return found;
-            }
-            return null;
-        }
-
         [Fact]
         public void A_refused_pitch_count_goes_back_to_the_checks_default_with_the_refusal_alone()
         {
@@ -67,7 +56,7 @@ namespace Palettes.Tests
                 GridItem root = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.SelectedGridItem;
                 while (root.Parent != null)
                     root = root.Parent;
-                GridItem row = Row(root, "RasterPitchNumber");
+                GridItem row = root.GridItems[0].GridItems["Bereich"].GridItems["Anzahl Felder"];
                 // The region opened and its rows drawn, as before a user types into one.
                 row.Parent.Expanded = true;
                 Application.DoEvents();
