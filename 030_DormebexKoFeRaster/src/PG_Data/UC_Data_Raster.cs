@@ -7,9 +7,9 @@ namespace Dormebex.KoFeRaster.PG_Data
 	#region ValueValidation_Raster
 	class ValueValidation_Raster : PropertyGrid.Commands.CValidationCommand, PropertyGrid.Commands.IValidationCommand
 	{
-		private double _defaultValue;
+		private object _defaultValue;
 		KoFeRaster_Item_Raster _dataclass;
-		public ValueValidation_Raster(string name, double defaultValue, KoFeRaster_Item_Raster dataclass) : base(name)
+		public ValueValidation_Raster(string name, object defaultValue, KoFeRaster_Item_Raster dataclass) : base(name)
 		{
 			this._defaultValue = defaultValue;
 			_dataclass = dataclass;
