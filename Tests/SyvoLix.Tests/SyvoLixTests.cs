@@ -1,9 +1,11 @@
 using System;
 using System.ComponentModel;
+using System.Windows.Forms;
 using Dormebex.Interfaces;
 using Dormebex.SyvoLix;
 using Dormebex.SyvoLix.Converters;
 using Dormebex.SyvoLix.Descriptor;
+using Dormebex.SyvoLix.Forms;
 using Dormebex.SyvoLix.PG_Data;
 using Xunit;
 
@@ -60,6 +62,35 @@ namespace SyvoLix.Tests
             Assert.Equal(Math.Ceiling(15.0 * 135.0 * Math.PI / 180.0 + 60.0), b.Hakenlaenge);
             hook.SetValue(b, false);
             Assert.Equal(0.0, b.Hakenlaenge);
+        }
+
+        [Fact]
+        public void BendingShapeDialog_OpensOnTheTypeHandedInAndOkReturnsIt()
+        {
+            // As the host opens it (DormerioHost BendingDefDlg 3 haken) at its first start: no layout
+            // kept, so it covers its owner's window; modal.
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(NemAll_Reg.NSYST_GetResRegBaseStr() + @"\IxsaVex\BendingDef", false);
+            using (Form host = new Form { Width = 1000, Height = 760 })
+            {
+                host.Show();
+                BendingDefDlg dlg = new BendingDefDlg();
+                dlg.Owner = host;
+                dlg.pg_Bending_Data.Typ = NmBwBiegeformTyp.Stirrup;
+                dlg.pg_Bending_Data.Laenge_a = 300; dlg.pg_Bending_Data.Laenge_b = 500;
+                dlg.pg_Bending_Data.Hathaken = true;
+                dlg.SetPG();
+                string picture = null;
+                dlg.Shown += (s, e) =>
+                {
+                    picture = ((Dormebex.Nem_AktiveGrafik.AktiveGrafik.AktiveGrafik_UC)dlg.Controls.Find("aktiveGrafik_UC1", true)[0]).AktiveName;
+                    ((Button)dlg.Controls.Find("btnOK", true)[0]).PerformClick();
+                };
+
+                Assert.Equal(DialogResult.OK, dlg.ShowDialog(host));
+                Assert.Equal("BF_03", picture);
+                PG_Bending_Data b = dlg.pg_Bending_Data;
+                Assert.Equal(new object[] { NmBwBiegeformTyp.Stirrup, 300.0, 500.0, true, 96.0 }, new object[] { b.Typ, b.Laenge_a, b.Laenge_b, b.Hathaken, b.Hakenlaenge });
+            }
         }
 
         [Fact]

@@ -42,19 +42,27 @@ namespace Dormebex.UserControl.NemPropertyPage
         /// <summary>
         /// .NET's grid tells of the row it selects in newly shown objects (SelectedGridItemChanged);
         /// Mono's selects it silently. There the change of a shown grid is told here, and that of a
-        /// grid given its objects before it had its window (a dialog's) when the window is made, so
-        /// the data class and its graphic learn of the first row as they do on .NET.
+        /// grid given its objects before it had its window (a dialog's) when it first takes the focus,
+        /// as .NET's does, after the form's Load; so the data class and its graphic learn of the
+        /// first row as they do on .NET.
         /// </summary>
         protected override void OnSelectedObjectsChanged(EventArgs e)
         {
             base.OnSelectedObjectsChanged(e);
+            m_FirstRowUntold = !IsHandleCreated;
             TellFirstRowOnMono();
         }
 
-        protected override void OnHandleCreated(EventArgs e)
+        private bool m_FirstRowUntold;
+
+        protected override void OnEnter(EventArgs e)
         {
-            base.OnHandleCreated(e);
-            TellFirstRowOnMono();
+            base.OnEnter(e);
+            if (m_FirstRowUntold)
+            {
+                m_FirstRowUntold = false;
+                TellFirstRowOnMono();
+            }
         }
 
         private void TellFirstRowOnMono()
