@@ -71,6 +71,20 @@ namespace DordaVik.Tests
         }
 
         [Fact]
+        public void AGridDroppedWhileEditingNoLongerActsOnAPress()
+        {
+            WandDlg dlg = Open(new WandDaten());
+            Dormebex.UserControl.NemPropertyPage.NemPG_PropertyGrid grid = dlg.Frame.PGTab_Panel.SelectedPGCtrl().PropGrid;
+            grid.GridViewEdit.Focus();
+            // The program shows the entry anew while the edit box has the focus: the frame drops this grid.
+            dlg.Frame.ItemIndex = 0;
+            Message press = Message.Create(dlg.Handle, 0x201, IntPtr.Zero, IntPtr.Zero);
+
+            Assert.False(Application.FilterMessage(ref press));
+            dlg.Close();
+        }
+
+        [Fact]
         public void ClosingKeepsTheSelectedEntryForTheNextOpening()
         {
             WandDlg dlg = Open(new WandDaten());

@@ -391,13 +391,15 @@ namespace Dormebex.DordaVik.UserControls
 			pgNeu.ExistFunctionToolbar              += new EventHandler(newPG_ExistFunctionToolbar);
 			pgNeu.ChangeVisibilityFunctionToolbar   += new EventHandler(newPG_ChangeVisibilityFunctionToolbar);
 
-			// In tab mode a single grid left from single mode is detached and removed first, and
-			// the TabControl is put back when the panel is empty.
+			// In tab mode a single grid left from single mode is detached, disposed (on Mono a grid
+			// keeps its message filter until disposed) and removed first, and the TabControl is put
+			// back when the panel is empty.
 			if (tabcontrol)//TabControl
 			{
 				if (panel1.Controls.Count ==1 && panel1.Controls[0].GetType() == typeof(BasePG_Ctrl))
 				{
 					((BasePG_Ctrl)panel1.Controls[0]).PropGrid.NemPG_SelectedObject = null;
+					((BasePG_Ctrl)panel1.Controls[0]).PropGrid.Dispose();
 					panel1.Controls.Clear();
 				}
 				
@@ -418,8 +420,10 @@ namespace Dormebex.DordaVik.UserControls
 			} //if (tabcontrol)//TabControl
 			else
 			{
-				// In single mode the panel holds exactly one grid, so any earlier grid or the
-				// TabControl is removed without clearing its selected object.
+				// In single mode the panel holds exactly one grid, so any earlier grid (disposed) or
+				// the TabControl is removed without clearing its selected object.
+				if (panel1.Controls.Count == 1 && panel1.Controls[0] is BasePG_Ctrl)
+					((BasePG_Ctrl)panel1.Controls[0]).PropGrid.Dispose();
 				panel1.Controls.Clear();
 				TabPagesCreated = false;
 				panel1.Controls.Add(pgNeu);
@@ -579,8 +583,8 @@ namespace Dormebex.DordaVik.UserControls
 			if (TabPagesCreated)
 			{    //Tabs wurden angelegt.
 
-				// Selected objects are released on every grid before any page is cleared, so no
-				// grid keeps a data object once its page is gone.
+				// Selected objects are released, and the grids disposed, before any page is cleared,
+				// so no grid keeps a data object (or on Mono its message filter) once its page is gone.
 				for (int i = 0; i <tab_PGControl.TabPages.Count; i++)
 				{
 					if (tab_PGControl.TabPages[i].Controls.Count >0)
@@ -588,6 +592,7 @@ namespace Dormebex.DordaVik.UserControls
 						if (tab_PGControl.TabPages[i].Controls[0].GetType() == typeof(BasePG_Ctrl))
 						{
 							((BasePG_Ctrl)(tab_PGControl.TabPages[i].Controls[0])).PropGrid.NemPG_SelectedObject = null;
+							((BasePG_Ctrl)(tab_PGControl.TabPages[i].Controls[0])).PropGrid.Dispose();
 						}
 					}
 				}
