@@ -21,7 +21,7 @@ namespace QualeTraDlg.Tests
     public class HostJoinTests
     {
         /// <summary>Outside the host, as the host stand-in runs: the working folder at data/ETC.</summary>
-        static void ToDataEtc()
+        internal static void ToDataEtc()
         {
             Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
             for (DirectoryInfo d = new DirectoryInfo(Path.GetDirectoryName(typeof(HostJoinTests).Assembly.Location)); d != null; d = d.Parent)

@@ -1,4 +1,7 @@
 using System;
+using System.Linq;
+using System.Windows.Forms;
+using Dormebex.QualeTraDlg;
 using Dormebex.QualeTraDlg.RVerlegung_Modif;
 using Xunit;
 
@@ -42,6 +45,34 @@ namespace QualeTraDlg.Tests
 
             Assert.Equal(4u, general.StabAnzahl);
             Assert.Equal(200, general.StabAbstand, 6);
+        }
+
+        [Fact]
+        public void A_count_typed_on_the_rotation_tab_spreads_the_placement_angle_and_reaches_the_host()
+        {
+            HostJoinTests.ToDataEtc();
+            var uc = new NP_RVerlegungUC { Dock = DockStyle.Fill };
+            using (Form form = new Form())
+            {
+                form.Controls.Add(uc);
+                form.Show();
+                // As 033's view: the item picks the tab, the first rotation row gets the placement angle, its updates are heard.
+                uc.SelectedListItem = "rotation";
+                RVerlModif_Rotation rotation = ((RVerl_Modif_Dlg_Data)uc.DLG_Ctrl.DataClass).Data_ModifRotation[0];
+                rotation.InitPlacementAngle(90);
+                int updates = 0;
+                rotation.UpdateBarsLinearPlacement_DlgData += (s, e) => updates++;
+                rotation.SetIsInitialisiert(true);
+                Application.DoEvents();
+                GridItem row = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.SelectedGridItem.Parent.GridItems.Cast<GridItem>().Single(r => r.PropertyDescriptor.Name == "StabAnzahl");
+
+                // The text typed into the row, as Mono's grid sets it (PropertyGridView.TrySetEntry).
+                object[] typed = { "4", null };
+                row.GetType().GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(row, typed);
+
+                Assert.Equal(30, rotation.DeltaWinkel, 6);
+                Assert.Equal(1, updates);
+            }
         }
 
         [Fact]

@@ -973,7 +973,7 @@ namespace Dormebex.DordaVik.UserControls
 					object value = dpd.GetValue(pg);
 					if (!String.IsNullOrEmpty(dpd.TextActiv_svgID) && !dpd.TextActiv_ManualControl)
 					{
-						string text = (value == null) ? String.Empty : dpd.Converter.ConvertToString(value);
+						string text = (value == null) ? String.Empty : dpd.Converter.ConvertToString(new RowContext(pg, dpd), value);
 						activeGraphic.UpdateTextInActiveGraphic(dpd.TextActiv_svgID, dpd.TextActiv_TextID, text, dpd.SvgID);
 					}
 					if (!String.IsNullOrEmpty(dpd.CheckBox_svgID))
@@ -985,6 +985,18 @@ namespace Dormebex.DordaVik.UserControls
 					}
 				}
 			}
+		}
+
+		/// <summary>The context the grid hands a row's converter: the row's object and descriptor.</summary>
+		class RowContext : ITypeDescriptorContext
+		{
+			public RowContext(object instance, PropertyDescriptor pd) { Instance = instance; PropertyDescriptor = pd; }
+			public IContainer Container { get { return null; } }
+			public object Instance { get; private set; }
+			public PropertyDescriptor PropertyDescriptor { get; private set; }
+			public void OnComponentChanged() { }
+			public bool OnComponentChanging() { return true; }
+			public object GetService(Type serviceType) { return null; }
 		}
 
 		/// <summary>Draws the picture of the current tab page, otherwise that of the entry.</summary>
