@@ -6,7 +6,7 @@
 //   Satteldach [bottom height135 height246 slopeLeft slopeRight] [seconds]
 //   EisendarstModif [round: true|false] [seconds]
 //   VerlegedarstModif [placements] [seconds]
-//   RVerlegung [general|rotation] [placement length] [seconds]
+//   RVerlegung [general|rotation] [placement length (general) or angle (rotation)] [seconds]
 //   FFBauteil [Stuetze3|Randeinf] [placement from] [placement to] [seconds]
 // With [seconds] the form closes itself after that time (for runs without a user).
 using System;
@@ -98,6 +98,15 @@ namespace DormerioHost
                     g.UpdateInputNextLinearPlacement_DlgData += (s, e) => Console.WriteLine("UpdateInputNextLinearPlacement");
                     g.InitPlacementLength(double.Parse(Arg(args, 1) ?? "3000"));
                     g.SetIsInitialisiert(true);
+                }
+                // 033's view hands the first rotation row the placement's angle in degrees (bvx) and reads the rotation rows.
+                data.Data_ModifRotation[0].InitPlacementAngle(double.Parse(Arg(args, 1) ?? "90"));
+                foreach (RVerlModif_Rotation r in data.Data_ModifRotation)
+                {
+                    r.UpdateBarsLinearPlacement_DlgData += (s, e) => Console.WriteLine("UpdateBarsLinearPlacement: Anzahl = " + r.StabAnzahl + ", Winkel = " + r.DeltaWinkel
+                        + ", Randwinkel = " + r.RandWinkelAnfang + " / " + r.RandWinkelEnde + ", As = " + r.AsAmGrad);
+                    r.UpdateInputNextLinearPlacement_DlgData += (s, e) => Console.WriteLine("UpdateInputNextLinearPlacement");
+                    r.SetIsInitialisiert(true);
                 }
                 uc.Palette_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.Refresh();
             }, () => PrintValues(uc.DataClass));
