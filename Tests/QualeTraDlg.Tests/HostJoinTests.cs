@@ -59,7 +59,7 @@ namespace QualeTraDlg.Tests
                 uc.SetActualSelectedItemToUC();
                 var data = new Dormebex.QualeTraDlg.Verlegedarst_Modif.PG_VerlegedarstModif();
                 data.Realloc_VerlegedarstModif_Data(2);
-                uc.DataClass = data;
+                uc.RefreshDataClass(data);
 
                 Assert.Equal("Verlegedarstellung", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
                 Assert.NotEmpty(uc.DLG_Ctrl.ActiveGraphicControl.AgView.Document.GetBaseArray());
@@ -98,36 +98,40 @@ namespace QualeTraDlg.Tests
         }
 
         [Fact]
-        public void A_click_on_a_mode_sets_it_in_every_placement_handed_in()
+        public void At_every_start_a_click_on_a_mode_sets_it_in_every_placement_handed_in()
         {
             ToDataEtc();
-            var uc = new NP_VerlegedarstModif_UC { Dock = DockStyle.Fill };
-            using (Form form = new Form())
+            foreach (int placements in new[] { 3, 2 })
             {
-                form.Controls.Add(uc);
-                form.Show();
-                uc.Palette_UserControl_Load(false);
-                uc.SetActualSelectedItemToUC();
-                File.Delete(uc.GetLastStateFileName(null));
-                var data = new PG_VerlegedarstModif();
-                data.Realloc_VerlegedarstModif_Data(3);
-                uc.DataClass = data;
-                var events = new List<PG_Verlegedarst_Modif>();
-                foreach (PG_Verlegedarst_Modif v in data.Verlege)
-                    v.ChangeToBeliebige += (s, e) => events.Add((PG_Verlegedarst_Modif)s);
-                Application.DoEvents();
-                NemPG_PropertyGrid grid = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid;
-                GridItem root = grid.SelectedGridItem;
-                while (root.Parent != null)
-                    root = root.Parent;
-                grid.SelectedGridItem = root.GridItems[0].GridItems.Cast<GridItem>().Single(row => row.PropertyDescriptor.Name == "Type_Beliebige");
+                var uc = new NP_VerlegedarstModif_UC { Dock = DockStyle.Fill };
+                using (Form form = new Form())
+                {
+                    form.Controls.Add(uc);
+                    form.Show();
+                    // As the host's view starts it (the second start reads the state the first kept), then hands in its own placements.
+                    uc.Palette_UserControl_Load(false);
+                    uc.SetActualSelectedItemToUC();
+                    var data = new PG_VerlegedarstModif();
+                    data.Realloc_VerlegedarstModif_Data(placements);
+                    var events = new List<PG_Verlegedarst_Modif>();
+                    foreach (PG_Verlegedarst_Modif v in data.Verlege)
+                        v.ChangeToBeliebige += (s, e) => events.Add((PG_Verlegedarst_Modif)s);
+                    uc.RefreshDataClass(data);
+                    Application.DoEvents();
+                    NemPG_PropertyGrid grid = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid;
+                    GridItem root = grid.SelectedGridItem;
+                    while (root.Parent != null)
+                        root = root.Parent;
+                    grid.SelectedGridItem = root.GridItems[0].GridItems.Cast<GridItem>().Single(row => row.PropertyDescriptor.Name == "Type_Beliebige");
 
-                // A click in the row's check box, as the grid's edit box hands it on.
-                typeof(NemPG_PropertyGrid).GetMethod("GridViewEdit_MouseDown", BindingFlags.Instance | BindingFlags.NonPublic)
-                    .Invoke(grid, new object[] { grid, new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0) });
+                    // A click in the row's check box, as the grid's edit box hands it on.
+                    typeof(NemPG_PropertyGrid).GetMethod("GridViewEdit_MouseDown", BindingFlags.Instance | BindingFlags.NonPublic)
+                        .Invoke(grid, new object[] { grid, new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0) });
 
-                Assert.All(data.Verlege, v => Assert.True(v.Type_Beliebige));
-                Assert.Equal(data.Verlege, events);
+                    Assert.All(data.Verlege, v => Assert.True(v.Type_Beliebige));
+                    Assert.Equal(data.Verlege, events);
+                    uc.Palette_UserControl_Close();
+                }
             }
         }
     }

@@ -78,7 +78,8 @@ namespace DormerioHost
                     v.ChangeToBeliebige += (s, e) => Console.WriteLine("ChangeToBeliebige");
                     v.ChangeToGeklappt += (s, e) => Console.WriteLine("ChangeToGeklappt");
                 }
-                uc.DataClass = data;
+                // The host's own data, not read over by the last state (whose lock setters would lock the rows).
+                uc.RefreshDataClass(data);
             }, () => PrintValues(uc.DataClass));
         }
 
