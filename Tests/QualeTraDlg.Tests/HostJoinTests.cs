@@ -50,6 +50,32 @@ namespace QualeTraDlg.Tests
             }
         }
 
+        /// <summary>The bar display as the host starts it (start, item, last state), joins its redraw and hands in its display (without one, the palette's own).</summary>
+        static NP_EisendarstModif_UC StartBarDisplay(bool? round)
+        {
+            var uc = new NP_EisendarstModif_UC();
+            uc.Palette_UserControl_Load(false);
+            uc.SetActualSelectedItemToUC();
+            uc.Read_LastState();
+            var data = (PG_EisendarstModif)uc.DataClass;
+            data.Eisen[0].ChangeSvgFileEvent += (s, svg) => uc.DLG_Ctrl.RefreshPictureByActualTabItem();
+            data.Eisen[0].RundEckig = round ?? data.Eisen[0].RundEckig;
+            return uc;
+        }
+
+        [Fact]
+        public void Started_again_without_a_display_the_graphic_draws_the_one_the_palette_starts_with()
+        {
+            ToDataEtc();
+            StartBarDisplay(false).Palette_UserControl_Close();
+
+            using (NP_EisendarstModif_UC uc = StartBarDisplay(null))
+            {
+                Assert.False(((PG_EisendarstModif)uc.DataClass).Eisen[0].RundEckig);
+                Assert.Equal("Eckig", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
+            }
+        }
+
         [Fact]
         public void The_placement_display_handed_its_placements_keeps_the_graphic_it_loaded()
         {

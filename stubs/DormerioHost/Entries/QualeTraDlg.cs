@@ -60,7 +60,9 @@ namespace DormerioHost
                 data.Eisen[0].ChangeSvgFileEvent += (s, svg) => Console.WriteLine("ChangeSvgFileEvent: " + svg);
                 // The data class has set the entry's drawing: the host redraws the graphic with it.
                 data.Eisen[0].ChangeSvgFileEvent += (s, svg) => uc.DLG_Ctrl.RefreshPictureByActualTabItem();
-                if (Arg(args, 0) != null) data.Eisen[0].RundEckig = bool.Parse(args[0]);
+                // As the host's views, its value is handed in once the events are joined; without an argument
+                // the display the palette starts with (its last state, read before the join), so it is drawn.
+                data.Eisen[0].RundEckig = Arg(args, 0) != null ? bool.Parse(args[0]) : data.Eisen[0].RundEckig;
             }, () => PrintValues(uc.DataClass));
         }
 
