@@ -18,35 +18,21 @@ namespace Dormebex.Tests
         public double Abstand { get; set; }
     }
 
-    /// <summary>
-    /// The grid's context for one property of one object.
-    /// </summary>
-    class GridContext : ITypeDescriptorContext
-    {
-        public GridContext(object instance, PropertyDescriptor pd) { Instance = instance; PropertyDescriptor = pd; }
-        public IContainer Container { get { return null; } }
-        public object Instance { get; private set; }
-        public PropertyDescriptor PropertyDescriptor { get; private set; }
-        public void OnComponentChanged() { }
-        public bool OnComponentChanging() { return true; }
-        public object GetService(Type serviceType) { return null; }
-    }
-
     public class ConverterTests
     {
         public ConverterTests() { HostOff.Init(); }
 
-        static GridContext WinkelContext()
+        static RowContext WinkelContext()
         {
             Bar bar = new Bar();
-            return new GridContext(bar, bar.GetProperties(new Attribute[0])["Winkel"]);
+            return new RowContext(bar, bar.GetProperties(new Attribute[0])["Winkel"]);
         }
 
         [Fact]
         public void AngleIsShownInGonAndTypedGonIsStoredInDegrees()
         {
             Converter_Angle gon = new Converter_Angle(3);
-            GridContext ctx = WinkelContext();
+            RowContext ctx = WinkelContext();
 
             Assert.Equal("100.00", gon.ConvertTo(ctx, null, 90.0, typeof(string)));
             Assert.Equal(45.0, (double)gon.ConvertFrom(ctx, null, "50"), 9);
@@ -65,7 +51,7 @@ namespace Dormebex.Tests
         public void RadianRoundTrip()
         {
             Converter_Angle rad = new Converter_Angle(2);
-            GridContext ctx = WinkelContext();
+            RowContext ctx = WinkelContext();
             Assert.Equal("3.14", rad.ConvertTo(ctx, null, 180.0, typeof(string)));
             Assert.Equal(90.0, (double)rad.ConvertFrom(ctx, null, (Math.PI / 2).ToString("R")), 9);
         }
@@ -74,7 +60,7 @@ namespace Dormebex.Tests
         public void LengthInMetresKeepsItsMillimetres()
         {
             Bar bar = new Bar();
-            GridContext ctx = new GridContext(bar, bar.GetProperties(new Attribute[0])["Abstand"]);
+            RowContext ctx = new RowContext(bar, bar.GetProperties(new Attribute[0])["Abstand"]);
             // The host's unit without a host is the metre.
             Assert.Equal("0.150", new Converter_Dimension().ConvertTo(ctx, null, 150.0, typeof(string)));
         }

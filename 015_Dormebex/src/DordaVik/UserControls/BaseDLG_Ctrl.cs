@@ -987,18 +987,6 @@ namespace Dormebex.DordaVik.UserControls
 			}
 		}
 
-		/// <summary>The context the grid hands a row's converter: the row's object and descriptor.</summary>
-		class RowContext : ITypeDescriptorContext
-		{
-			public RowContext(object instance, PropertyDescriptor pd) { Instance = instance; PropertyDescriptor = pd; }
-			public IContainer Container { get { return null; } }
-			public object Instance { get; private set; }
-			public PropertyDescriptor PropertyDescriptor { get; private set; }
-			public void OnComponentChanged() { }
-			public bool OnComponentChanging() { return true; }
-			public object GetService(Type serviceType) { return null; }
-		}
-
 		/// <summary>Draws the picture of the current tab page, otherwise that of the entry.</summary>
 		public void RefreshPictureByActualTabItem()
 		{
