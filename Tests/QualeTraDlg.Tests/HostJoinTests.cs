@@ -21,7 +21,7 @@ namespace QualeTraDlg.Tests
     public class HostJoinTests
     {
         /// <summary>Outside the host, as the host stand-in runs: the working folder at data/ETC.</summary>
-        static void ToDataEtc()
+        internal static void ToDataEtc()
         {
             Dormebex.Interfaces.mallpl.InitialiseWithoutDormerio();
             for (DirectoryInfo d = new DirectoryInfo(Path.GetDirectoryName(typeof(HostJoinTests).Assembly.Location)); d != null; d = d.Parent)
@@ -50,6 +50,32 @@ namespace QualeTraDlg.Tests
             }
         }
 
+        /// <summary>The bar display as the host starts it (start, item, last state), joins its redraw and hands in its display (without one, the palette's own).</summary>
+        static NP_EisendarstModif_UC StartBarDisplay(bool? round)
+        {
+            var uc = new NP_EisendarstModif_UC();
+            uc.Palette_UserControl_Load(false);
+            uc.SetActualSelectedItemToUC();
+            uc.Read_LastState();
+            var data = (PG_EisendarstModif)uc.DataClass;
+            data.Eisen[0].ChangeSvgFileEvent += (s, svg) => uc.DLG_Ctrl.RefreshPictureByActualTabItem();
+            data.Eisen[0].RundEckig = round ?? data.Eisen[0].RundEckig;
+            return uc;
+        }
+
+        [Fact]
+        public void Started_again_without_a_display_the_graphic_draws_the_one_the_palette_starts_with()
+        {
+            ToDataEtc();
+            StartBarDisplay(false).Palette_UserControl_Close();
+
+            using (NP_EisendarstModif_UC uc = StartBarDisplay(null))
+            {
+                Assert.False(((PG_EisendarstModif)uc.DataClass).Eisen[0].RundEckig);
+                Assert.Equal("Eckig", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
+            }
+        }
+
         [Fact]
         public void The_placement_display_handed_its_placements_keeps_the_graphic_it_loaded()
         {
@@ -59,7 +85,7 @@ namespace QualeTraDlg.Tests
                 uc.SetActualSelectedItemToUC();
                 var data = new Dormebex.QualeTraDlg.Verlegedarst_Modif.PG_VerlegedarstModif();
                 data.Realloc_VerlegedarstModif_Data(2);
-                uc.DataClass = data;
+                uc.RefreshDataClass(data);
 
                 Assert.Equal("Verlegedarstellung", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
                 Assert.NotEmpty(uc.DLG_Ctrl.ActiveGraphicControl.AgView.Document.GetBaseArray());
@@ -98,36 +124,40 @@ namespace QualeTraDlg.Tests
         }
 
         [Fact]
-        public void A_click_on_a_mode_sets_it_in_every_placement_handed_in()
+        public void At_every_start_a_click_on_a_mode_sets_it_in_every_placement_handed_in()
         {
             ToDataEtc();
-            var uc = new NP_VerlegedarstModif_UC { Dock = DockStyle.Fill };
-            using (Form form = new Form())
+            foreach (int placements in new[] { 3, 2 })
             {
-                form.Controls.Add(uc);
-                form.Show();
-                uc.Palette_UserControl_Load(false);
-                uc.SetActualSelectedItemToUC();
-                File.Delete(uc.GetLastStateFileName(null));
-                var data = new PG_VerlegedarstModif();
-                data.Realloc_VerlegedarstModif_Data(3);
-                uc.DataClass = data;
-                var events = new List<PG_Verlegedarst_Modif>();
-                foreach (PG_Verlegedarst_Modif v in data.Verlege)
-                    v.ChangeToBeliebige += (s, e) => events.Add((PG_Verlegedarst_Modif)s);
-                Application.DoEvents();
-                NemPG_PropertyGrid grid = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid;
-                GridItem root = grid.SelectedGridItem;
-                while (root.Parent != null)
-                    root = root.Parent;
-                grid.SelectedGridItem = root.GridItems[0].GridItems.Cast<GridItem>().Single(row => row.PropertyDescriptor.Name == "Type_Beliebige");
+                var uc = new NP_VerlegedarstModif_UC { Dock = DockStyle.Fill };
+                using (Form form = new Form())
+                {
+                    form.Controls.Add(uc);
+                    form.Show();
+                    // As the host's view starts it (the second start reads the state the first kept), then hands in its own placements.
+                    uc.Palette_UserControl_Load(false);
+                    uc.SetActualSelectedItemToUC();
+                    var data = new PG_VerlegedarstModif();
+                    data.Realloc_VerlegedarstModif_Data(placements);
+                    var events = new List<PG_Verlegedarst_Modif>();
+                    foreach (PG_Verlegedarst_Modif v in data.Verlege)
+                        v.ChangeToBeliebige += (s, e) => events.Add((PG_Verlegedarst_Modif)s);
+                    uc.RefreshDataClass(data);
+                    Application.DoEvents();
+                    NemPG_PropertyGrid grid = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid;
+                    GridItem root = grid.SelectedGridItem;
+                    while (root.Parent != null)
+                        root = root.Parent;
+                    grid.SelectedGridItem = root.GridItems[0].GridItems.Cast<GridItem>().Single(row => row.PropertyDescriptor.Name == "Type_Beliebige");
 
-                // A click in the row's check box, as the grid's edit box hands it on.
-                typeof(NemPG_PropertyGrid).GetMethod("GridViewEdit_MouseDown", BindingFlags.Instance | BindingFlags.NonPublic)
-                    .Invoke(grid, new object[] { grid, new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0) });
+                    // A click in the row's check box, as the grid's edit box hands it on.
+                    typeof(NemPG_PropertyGrid).GetMethod("GridViewEdit_MouseDown", BindingFlags.Instance | BindingFlags.NonPublic)
+                        .Invoke(grid, new object[] { grid, new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0) });
 
-                Assert.All(data.Verlege, v => Assert.True(v.Type_Beliebige));
-                Assert.Equal(data.Verlege, events);
+                    Assert.All(data.Verlege, v => Assert.True(v.Type_Beliebige));
+                    Assert.Equal(data.Verlege, events);
+                    uc.Palette_UserControl_Close();
+                }
             }
         }
     }

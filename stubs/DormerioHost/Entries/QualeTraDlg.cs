@@ -6,7 +6,7 @@
 //   Satteldach [bottom height135 height246 slopeLeft slopeRight] [seconds]
 //   EisendarstModif [round: true|false] [seconds]
 //   VerlegedarstModif [placements] [seconds]
-//   RVerlegung [general|rotation] [placement length] [seconds]
+//   RVerlegung [general|rotation] [placement length (general) or angle (rotation)] [seconds]
 //   FFBauteil [Stuetze3|Randeinf] [placement from] [placement to] [seconds]
 // With [seconds] the form closes itself after that time (for runs without a user).
 using System;
@@ -60,7 +60,9 @@ namespace DormerioHost
                 data.Eisen[0].ChangeSvgFileEvent += (s, svg) => Console.WriteLine("ChangeSvgFileEvent: " + svg);
                 // The data class has set the entry's drawing: the host redraws the graphic with it.
                 data.Eisen[0].ChangeSvgFileEvent += (s, svg) => uc.DLG_Ctrl.RefreshPictureByActualTabItem();
-                if (Arg(args, 0) != null) data.Eisen[0].RundEckig = bool.Parse(args[0]);
+                // As the host's views, its value is handed in once the events are joined; without an argument
+                // the display the palette starts with (its last state, read before the join), so it is drawn.
+                data.Eisen[0].RundEckig = Arg(args, 0) != null ? bool.Parse(args[0]) : data.Eisen[0].RundEckig;
             }, () => PrintValues(uc.DataClass));
         }
 
@@ -78,7 +80,8 @@ namespace DormerioHost
                     v.ChangeToBeliebige += (s, e) => Console.WriteLine("ChangeToBeliebige");
                     v.ChangeToGeklappt += (s, e) => Console.WriteLine("ChangeToGeklappt");
                 }
-                uc.DataClass = data;
+                // The host's own data, not read over by the last state (whose lock setters would lock the rows).
+                uc.RefreshDataClass(data);
             }, () => PrintValues(uc.DataClass));
         }
 
@@ -98,6 +101,15 @@ namespace DormerioHost
                     g.UpdateInputNextLinearPlacement_DlgData += (s, e) => Console.WriteLine("UpdateInputNextLinearPlacement");
                     g.InitPlacementLength(double.Parse(Arg(args, 1) ?? "3000"));
                     g.SetIsInitialisiert(true);
+                }
+                // 033's view hands the first rotation row the placement's angle in degrees (bvx) and reads the rotation rows.
+                data.Data_ModifRotation[0].InitPlacementAngle(double.Parse(Arg(args, 1) ?? "90"));
+                foreach (RVerlModif_Rotation r in data.Data_ModifRotation)
+                {
+                    r.UpdateBarsLinearPlacement_DlgData += (s, e) => Console.WriteLine("UpdateBarsLinearPlacement: Anzahl = " + r.StabAnzahl + ", Winkel = " + r.DeltaWinkel
+                        + ", Randwinkel = " + r.RandWinkelAnfang + " / " + r.RandWinkelEnde + ", As = " + r.AsAmGrad);
+                    r.UpdateInputNextLinearPlacement_DlgData += (s, e) => Console.WriteLine("UpdateInputNextLinearPlacement");
+                    r.SetIsInitialisiert(true);
                 }
                 uc.Palette_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.Refresh();
             }, () => PrintValues(uc.DataClass));

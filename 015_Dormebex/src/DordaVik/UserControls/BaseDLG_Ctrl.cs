@@ -973,7 +973,7 @@ namespace Dormebex.DordaVik.UserControls
 					object value = dpd.GetValue(pg);
 					if (!String.IsNullOrEmpty(dpd.TextActiv_svgID) && !dpd.TextActiv_ManualControl)
 					{
-						string text = (value == null) ? String.Empty : dpd.Converter.ConvertToString(value);
+						string text = (value == null) ? String.Empty : dpd.Converter.ConvertToString(new RowContext(pg, dpd), value);
 						activeGraphic.UpdateTextInActiveGraphic(dpd.TextActiv_svgID, dpd.TextActiv_TextID, text, dpd.SvgID);
 					}
 					if (!String.IsNullOrEmpty(dpd.CheckBox_svgID))
