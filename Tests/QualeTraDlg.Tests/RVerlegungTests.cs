@@ -1,6 +1,8 @@
 using System;
 using System.Linq;
 using System.Windows.Forms;
+using Dormebex.NBase.Objects;
+using Dormebex.Nem_AktiveGrafik.Objects;
 using Dormebex.QualeTraDlg;
 using Dormebex.QualeTraDlg.RVerlegung_Modif;
 using Xunit;
@@ -72,6 +74,9 @@ namespace QualeTraDlg.Tests
 
                 Assert.Equal(30, rotation.DeltaWinkel, 6);
                 Assert.Equal(1, updates);
+                // The angle row's active text in the graphic shows the new angle.
+                GroupObject angle = uc.DLG_Ctrl.ActiveGraphicControl.AgView.Document.GetBaseArray().OfType<GroupObject>().First(g => g.Mlname == "VMG1");
+                Assert.EndsWith("30.000", angle.GroupObjectArray.OfType<Text>().Single().AktText);
             }
         }
 

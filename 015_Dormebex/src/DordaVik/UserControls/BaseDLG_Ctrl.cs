@@ -960,7 +960,7 @@ namespace Dormebex.DordaVik.UserControls
 			RefreshPictureByActualTabItem();
 		}
 
-		/// <summary>Writes the values of all properties with an active text or check box into the graphic.</summary>
+		/// <summary>Writes the values of all properties with an active text or check box into the graphic, and redraws it.</summary>
 		public void InitAllActiveValueInGraphic()
 		{
 			foreach (PG_BaseClass pg in AllPGObjects())
@@ -985,6 +985,8 @@ namespace Dormebex.DordaVik.UserControls
 					}
 				}
 			}
+			activeGraphic.AgView.DeselectAll(true);
+			activeGraphic.AgView.Refresh();
 		}
 
 		/// <summary>Draws the picture of the current tab page, otherwise that of the entry.</summary>
