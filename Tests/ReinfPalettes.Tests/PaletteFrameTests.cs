@@ -29,10 +29,10 @@ namespace ReinfPalettes.Tests
         }
 
         /// <summary>
-        /// Enter pressed in the grid's edit box, as Mono's message loop hands the key on (the
+        /// A key (Enter, Tab) pressed in the grid's edit box, as Mono's message loop hands the key on (the
         /// application's message filters, then the control); the texts of the message boxes shown, each answered.
         /// </summary>
-        static List<string> Enter(Control edit)
+        static List<string> Press(Control edit, Keys pressed)
         {
             List<string> shown = new List<string>();
             Timer timer = new Timer { Interval = 50 };
@@ -45,7 +45,7 @@ namespace ReinfPalettes.Tests
                 }
             };
             timer.Start();
-            Message key = Message.Create(edit.Handle, 0x100, (IntPtr)Keys.Return, IntPtr.Zero);
+            Message key = Message.Create(edit.Handle, 0x100, (IntPtr)pressed, IntPtr.Zero);
             if (!Application.FilterMessage(ref key))
                 edit.PreProcessMessage(ref key);
             timer.Dispose();
@@ -115,8 +115,57 @@ namespace ReinfPalettes.Tests
                 Row(Root(uc), "HakenLaengeAnf").Select();
                 grid.GridViewEdit.Focus();
                 grid.GridViewEdit.Text = "0.1";
-                Assert.Equal(new[] { "Bitte einen Wert zwischen 0.16800 und 10.00000 eingeben." }, Enter(grid.GridViewEdit));
+                Assert.Equal(new[] { "Bitte einen Wert zwischen 0.16800 und 10.00000 eingeben." }, Press(grid.GridViewEdit, Keys.Return));
                 Assert.Equal(200.0, free.HakenLaengeAnf);
+            }
+        }
+
+        /// <summary>The palette on the first bending shape in the form, its mark-number row's edit box focused for typing.</summary>
+        static NemPG_PropertyGrid MarkNumberRow(Form form, out PG_BewExpForm_Data bar)
+        {
+            Palette uc = new Palette("Stabform_Form1") { Dock = DockStyle.Fill };
+            form.Controls.Add(uc);
+            form.Show();
+            uc.DLG_Ctrl.ItemIndex = 1;
+            Application.DoEvents();
+            bar = (PG_BewExpForm_Data)((PG_FFBew2000_Data)uc.DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0];
+            Row(Root(uc), "Positionsnummer").Select();
+            NemPG_PropertyGrid grid = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid;
+            grid.GridViewEdit.Focus();
+            return grid;
+        }
+
+        [Fact]
+        public void TabCommitsTheTypedTextOrShowsItsRefusal()
+        {
+            using (Form form = new Form())
+            {
+                PG_BewExpForm_Data bar;
+                Control edit = MarkNumberRow(form, out bar).GridViewEdit;
+                edit.Text = "x";
+                Assert.StartsWith("x is not a valid value for Int32.", Assert.Single(Press(edit, Keys.Tab)));
+                Assert.Equal(1, bar.Positionsnummer);
+                edit.Text = "5";
+                Assert.Empty(Press(edit, Keys.Tab));
+                Assert.Equal(5, bar.Positionsnummer);
+            }
+        }
+
+        [Fact]
+        public void AfterAMarkNumberInUseTheNextOneTypedIsShownAndCommitted()
+        {
+            using (Form form = new Form())
+            {
+                PG_BewExpForm_Data bar;
+                Control edit = MarkNumberRow(form, out bar).GridViewEdit;
+                // As the host answers (028): mark number 2 is in use.
+                bar.InfoIfMarkNumberExist_DlgData += (s, e) => e.MarkNumberExist = e.MarkNumber == 2;
+                edit.Text = "2";
+                Assert.Equal(new[] { "Diese Positionsnummer ist bereits vergeben." }, Press(edit, Keys.Return));
+                Assert.True(edit.Visible && edit.Focused);
+                edit.Text = "7";
+                Press(edit, Keys.Return);
+                Assert.Equal(7, bar.Positionsnummer);
             }
         }
     }

@@ -19,24 +19,34 @@ namespace Dormebex.UserControl.NemPropertyPage
         /// grid shows it through the grid's IUIService. On Mono this filter, registered before the one
         /// the edit box adds on taking the focus, checks a changed text first, as the grid does at
         /// Enter's key-up: a refusal is shown through ShowInvalidMessage, the key or press goes no
-        /// further, and the value is kept.
+        /// further, and the value is kept. A valid text is committed here on Enter, and on Tab, which
+        /// .NET's grid commits on leaving the row and Mono's not, through Mono's own commit
+        /// (TrySetEntry); Tab moves on once the value is set. The change handlers, and a message box
+        /// a setter shows, rebuild the rows (Refresh), after which Mono's grid hides the edit box of
+        /// the row it committed; the box is shown again on the selected row and keeps the focus, so
+        /// the next text typed shows, as on .NET.
         /// </summary>
         bool IMessageFilter.PreFilterMessage(ref Message m)
         {
             // WM_KEYDOWN; WM_LBUTTONDOWN, WM_RBUTTONDOWN, WM_MBUTTONDOWN and those on a frame.
-            bool commits = m.Msg == WM_KEYDOWN ? (Keys)(int)m.WParam == Keys.Return : Array.IndexOf(new[] { 0x201, 0x204, 0x207, 0xA1, 0xA4, 0xA7 }, m.Msg) >= 0;
+            bool commits = m.Msg == WM_KEYDOWN ? (Keys)(int)m.WParam == Keys.Return || (Keys)(int)m.WParam == Keys.Tab : Array.IndexOf(new[] { 0x201, 0x204, 0x207, 0xA1, 0xA4, 0xA7 }, m.Msg) >= 0;
             if (!commits || !GridViewEdit.Focused || m.Msg != WM_KEYDOWN && m.HWnd == GridViewEdit.Handle || GridViewEdit.Text == (string)MonoMember(SelectedGridItem, "ValueText"))
                 return false;
             try
             {
                 ValidateSelectedGridItemText(GridViewEdit.Text);
-                return false;
             }
             catch (Exception ex)
             {
                 ShowInvalidMessage("", null, ex);
                 return true;
             }
+            if (m.Msg != WM_KEYDOWN)
+                return false;
+            bool set = (bool)MonoMember(propertyGridView, "TrySetEntry", SelectedGridItem, GridViewEdit.Text);
+            MonoMember(propertyGridView, "UpdateItem", SelectedGridItem);
+            SelectTextBoxInGridEntry(false);
+            return !set || (Keys)(int)m.WParam == Keys.Return;
         }
 
         /// <summary>
