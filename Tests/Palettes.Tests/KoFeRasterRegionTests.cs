@@ -61,19 +61,8 @@ namespace Palettes.Tests
                 row.Parent.Expanded = true;
                 Application.DoEvents();
                 // What Mono's grid does with the text typed into the row (TrySetEntry), its message boxes answered.
-                var shown = new List<string>();
-                Timer timer = new Timer { Interval = 50 };
-                timer.Tick += (s, e) =>
-                {
-                    foreach (Form box in Application.OpenForms.Cast<Form>().Where(f => f.GetType().Name == "MessageBoxForm").ToArray())
-                    {
-                        shown.Add((string)box.GetType().GetField("msgbox_text", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(box));
-                        box.Close();
-                    }
-                };
-                timer.Start();
-                row.GetType().GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(row, new object[] { "0", null });
-                timer.Dispose();
+                List<string> shown = MessageBoxes.AnsweredDuring(() =>
+                    row.GetType().GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(row, new object[] { "0", null }));
 
                 Assert.Equal(new[] { "Der Bereich liegt außerhalb der vorhandenen Bereiche." }, shown);
                 Assert.Equal(1, region.RasterPitchNumber);

@@ -53,20 +53,8 @@ public unsafe class GridInputTests
         while (root.Parent != null)
             root = root.Parent;
         GridItem row = Row(root, name);
-        List<string> messages = new List<string>();
-        System.Windows.Forms.Timer timer = new System.Windows.Forms.Timer { Interval = 50 };
-        timer.Tick += (s, e) =>
-        {
-            foreach (Form box in Application.OpenForms.Cast<Form>().Where(f => f.GetType().Name == "MessageBoxForm").ToArray())
-            {
-                messages.Add((string)box.GetType().GetField("msgbox_text", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(box));
-                box.Close();
-            }
-        };
-        timer.Start();
-        row.GetType().GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(row, new object[] { text, null });
-        timer.Dispose();
-        return messages;
+        return MessageBoxes.AnsweredDuring(() =>
+            row.GetType().GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(row, new object[] { text, null }));
     }
 
     /// <summary>Waits until a dialog of type T shows its grid (it fills it in Load).</summary>

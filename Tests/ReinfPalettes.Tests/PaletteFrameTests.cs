@@ -34,22 +34,12 @@ namespace ReinfPalettes.Tests
         /// </summary>
         static List<string> Press(Control edit, Keys pressed)
         {
-            List<string> shown = new List<string>();
-            Timer timer = new Timer { Interval = 50 };
-            timer.Tick += (s, e) =>
+            return MessageBoxes.AnsweredDuring(() =>
             {
-                foreach (Form box in Application.OpenForms.Cast<Form>().Where(f => f.GetType().Name == "MessageBoxForm").ToArray())
-                {
-                    shown.Add((string)box.GetType().GetField("msgbox_text", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(box));
-                    box.Close();
-                }
-            };
-            timer.Start();
-            Message key = Message.Create(edit.Handle, 0x100, (IntPtr)pressed, IntPtr.Zero);
-            if (!Application.FilterMessage(ref key))
-                edit.PreProcessMessage(ref key);
-            timer.Dispose();
-            return shown;
+                Message key = Message.Create(edit.Handle, 0x100, (IntPtr)pressed, IntPtr.Zero);
+                if (!Application.FilterMessage(ref key))
+                    edit.PreProcessMessage(ref key);
+            });
         }
 
         static GridItem Root(Palette uc)
