@@ -131,13 +131,47 @@ namespace ReinfPalettes.Tests
             using (Form form = new Form())
             {
                 PG_BewExpForm_Data bar;
-                Control edit = MarkNumberRow(form, out bar).GridViewEdit;
+                NemPG_PropertyGrid grid = MarkNumberRow(form, out bar);
+                Control edit = grid.GridViewEdit;
                 edit.Text = "x";
                 Assert.StartsWith("x is not a valid value for Int32.", Assert.Single(Press(edit, Keys.Tab)));
                 Assert.Equal(1, bar.Positionsnummer);
                 edit.Text = "5";
                 Assert.Empty(Press(edit, Keys.Tab));
                 Assert.Equal(5, bar.Positionsnummer);
+                // On from Stahlgüte, the last row of "Allgemein", over the category row "Geometrie" to its first row.
+                Assert.Empty(Press(edit, Keys.Tab));
+                Assert.Equal(GridItemType.Category, grid.SelectedGridItem.GridItemType);
+                Assert.Empty(Press(edit, Keys.Tab));
+                Assert.Equal("Anfangsschenkel", grid.SelectedGridItem.PropertyDescriptor.Name);
+            }
+        }
+
+        /// <summary>A pick from a row's drop-down list: its button clicked, an item taken from Mono's list.</summary>
+        static void Pick(NemPG_PropertyGrid grid, string item)
+        {
+            grid.BeginInvoke((Action)(() =>
+            {
+                ListBox list = (ListBox)grid.PropertyGridView.GetType().GetField("dropdown_list", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(grid.PropertyGridView);
+                list.SelectedItem = item;
+                typeof(Control).GetMethod("OnMouseUp", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(list, new object[] { new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0) });
+            }));
+            grid.GridViewEdit.Parent.Controls.OfType<Button>().First(b => b.Visible).PerformClick();
+        }
+
+        [Fact]
+        public void AfterAPickFromTheListTheRowShowsItsButtonForTheNextPick()
+        {
+            using (Form form = new Form())
+            {
+                PG_BewExpForm_Data bar;
+                NemPG_PropertyGrid grid = MarkNumberRow(form, out bar);
+                Row(grid.SelectedGridItem.Parent, "Durchmesser").Select();
+                Pick(grid, "20");
+                Assert.Equal(20.0, bar.Durchmesser);
+                Assert.True(grid.IsPGButtonVisible());
+                Pick(grid, "16");
+                Assert.Equal(16.0, bar.Durchmesser);
             }
         }
 

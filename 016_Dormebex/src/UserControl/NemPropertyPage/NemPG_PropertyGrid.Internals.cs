@@ -24,13 +24,14 @@ namespace Dormebex.UserControl.NemPropertyPage
         /// (TrySetEntry); Tab moves on once the value is set. The change handlers, and a message box
         /// a setter shows, rebuild the rows (Refresh), after which Mono's grid hides the edit box of
         /// the row it committed; the box is shown again on the selected row and keeps the focus, so
-        /// the next text typed shows, as on .NET.
+        /// the next text typed shows, as on .NET. A category row, which Tab selects with the hidden box
+        /// still focused, has no text to check.
         /// </summary>
         bool IMessageFilter.PreFilterMessage(ref Message m)
         {
             // WM_KEYDOWN; WM_LBUTTONDOWN, WM_RBUTTONDOWN, WM_MBUTTONDOWN and those on a frame.
             bool commits = m.Msg == WM_KEYDOWN ? (Keys)(int)m.WParam == Keys.Return || (Keys)(int)m.WParam == Keys.Tab : Array.IndexOf(new[] { 0x201, 0x204, 0x207, 0xA1, 0xA4, 0xA7 }, m.Msg) >= 0;
-            if (!commits || !GridViewEdit.Focused || m.Msg != WM_KEYDOWN && m.HWnd == GridViewEdit.Handle || GridViewEdit.Text == (string)MonoMember(SelectedGridItem, "ValueText"))
+            if (!commits || !GridViewEdit.Focused || m.Msg != WM_KEYDOWN && m.HWnd == GridViewEdit.Handle || SelectedGridItem.GridItemType == GridItemType.Category || GridViewEdit.Text == (string)MonoMember(SelectedGridItem, "ValueText"))
                 return false;
             try
             {

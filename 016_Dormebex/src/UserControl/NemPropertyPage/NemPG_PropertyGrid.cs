@@ -115,6 +115,10 @@ namespace Dormebex.UserControl.NemPropertyPage
             dropDownButton.FlatAppearance.BorderColor = System.Drawing.SystemColors.ControlDark; 
             dropDownButton.FlatAppearance.CheckedBackColor = System.Drawing.SystemColors.ControlLightLight; 
             dropDownButton.FlatStyle = System.Windows.Forms.FlatStyle.Flat; 
+            // Mono (fi null): a pick from the list is committed before the button's click returns, and the rows its
+            // change handlers rebuild leave the edit box hidden; it is shown again on the selected row, as after Enter.
+            if (fi == null)
+                dropDownButton.Click += delegate { MonoMember(propertyGridView, "UpdateItem", SelectedGridItem); SelectTextBoxInGridEntry(false); };
 
             dialogButton = (Button) InvokeInternal(propertyGridView.GetType(), "DialogButton", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetProperty, null, propertyGridView, null); 
             InvokeInternal(dialogButton.GetType(), "UseComboBoxTheme", BindingFlags.Instance | BindingFlags.Public | BindingFlags.SetProperty, null, dialogButton, new object[]{false}); 
