@@ -286,7 +286,9 @@ namespace Dormebex.PrecastUnits.Catalog.Layout
 
 		public override bool GetCreateInstanceSupported(ITypeDescriptorContext context)
 		{
-			return true;
+			// The grid sets the rows on the text itself: Mono's grid keeps the rows read-only under a
+			// row that is made anew, since this row takes no text.
+			return false;
 		}
 		public override object CreateInstance(ITypeDescriptorContext context, IDictionary propertyValues)
 		{

@@ -2,7 +2,10 @@
 // host stores them, through the stand-in of LayoutSettingsVw.dll (stubs/clLayout).
 using System;
 using System.ComponentModel;
+using System.Linq;
+using System.Windows.Forms;
 using Dormebex.PrecastUnits.Catalog.Layout;
+using Dormebex.UserControl.NemPropertyPage;
 using Microsoft.Win32;
 using Xunit;
 
@@ -43,6 +46,39 @@ public class LayoutSettingsTests
         text.PanelTextAttr = "";
         Assert.Equal(2.5, text.PanelText.Height);
         Assert.Equal("", text.PanelTextAttr);
+    }
+
+    [Fact]
+    public void TableCellTextAttributesAreTypedInTheGridRowsUnderThem()
+    {
+        TableCellEntry entry = new TableCellEntry();
+        using (Form view = new Form())
+        using (SettingsEditor editor = new SettingsEditor("Software\\Dormebex\\Dormerio\\2008.0\\LayoutSettingsVw\\Test") { Dock = DockStyle.Fill })
+        {
+            view.Controls.Add(editor);
+            view.Show();
+            editor.setObject(entry);
+            GridItem root = Grid(editor).SelectedGridItem;
+            while (root.Parent != null)
+                root = root.Parent;
+            GridItem text = Rows(root).Single(row => row.PropertyDescriptor != null && row.PropertyDescriptor.Name == "TextAttributes");
+            // What Mono's grid does with the text typed into a row (GridEntry.SetValue): the row itself takes none.
+            Func<GridItem, string, bool> type = (row, value) => (bool)row.GetType()
+                .GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(row, new object[] { value, null });
+            Assert.False(type(text, "H=3"));
+            Assert.True(type(text.GridItems.Cast<GridItem>().Single(row => row.PropertyDescriptor.Name == "Height"), "3.5"));
+        }
+        Assert.Equal("H=3.5", entry.General.TextAttr);
+    }
+
+    static NemPG_PropertyGrid Grid(Control parent)
+    {
+        return parent.Controls.OfType<NemPG_PropertyGrid>().FirstOrDefault() ?? parent.Controls.Cast<Control>().Select(Grid).FirstOrDefault(grid => grid != null);
+    }
+
+    static System.Collections.Generic.IEnumerable<GridItem> Rows(GridItem parent)
+    {
+        return parent.GridItems.Cast<GridItem>().SelectMany(row => new[] { row }.Concat(Rows(row)));
     }
 
     [Fact]
