@@ -65,8 +65,13 @@ namespace QualeTraDlg.Tests
                 int updates = 0;
                 rotation.UpdateBarsLinearPlacement_DlgData += (s, e) => updates++;
                 rotation.SetIsInitialisiert(true);
+                // As 033's view after handing its data in, then the angle row picked: its active text shows the angle handed in.
+                uc.DLG_Ctrl.InitAllActiveValueInGraphic();
                 Application.DoEvents();
                 GridItem row = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.SelectedGridItem.Parent.GridItems.Cast<GridItem>().Single(r => r.PropertyDescriptor.Name == "StabAnzahl");
+                row.Parent.GridItems.Cast<GridItem>().Single(r => r.PropertyDescriptor.Name == "DeltaWinkel").Select();
+                GroupObject angle = uc.DLG_Ctrl.ActiveGraphicControl.AgView.Document.GetBaseArray().OfType<GroupObject>().First(g => g.Mlname == "VMG1");
+                Assert.EndsWith("90.000", angle.GroupObjectArray.OfType<Text>().Single().AktText);
 
                 // The text typed into the row, as Mono's grid sets it (PropertyGridView.TrySetEntry).
                 object[] typed = { "4", null };
@@ -75,7 +80,6 @@ namespace QualeTraDlg.Tests
                 Assert.Equal(30, rotation.DeltaWinkel, 6);
                 Assert.Equal(1, updates);
                 // The angle row's active text in the graphic shows the new angle.
-                GroupObject angle = uc.DLG_Ctrl.ActiveGraphicControl.AgView.Document.GetBaseArray().OfType<GroupObject>().First(g => g.Mlname == "VMG1");
                 Assert.EndsWith("30.000", angle.GroupObjectArray.OfType<Text>().Single().AktText);
             }
         }

@@ -112,6 +112,8 @@ namespace DormerioHost
                     r.SetIsInitialisiert(true);
                 }
                 uc.Palette_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.Refresh();
+                // As 033's view after handing its data in: the values are written into the graphic.
+                uc.DLG_Ctrl.InitAllActiveValueInGraphic();
             }, () => PrintValues(uc.DataClass));
         }
 
