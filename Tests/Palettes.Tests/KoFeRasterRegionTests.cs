@@ -64,7 +64,7 @@ namespace Palettes.Tests
                 List<string> shown = MessageBoxes.AnsweredDuring(() =>
                     row.GetType().GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(row, new object[] { "0", null }));
 
-                Assert.Equal(new[] { "Der Bereich liegt außerhalb der vorhandenen Bereiche." }, shown);
+                Assert.Equal(new[] { "Der Wert liegt außerhalb des zulässigen Bereichs." }, shown);
                 Assert.Equal(1, region.RasterPitchNumber);
             }
         }
