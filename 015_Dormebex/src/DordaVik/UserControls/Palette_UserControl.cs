@@ -152,6 +152,7 @@ namespace Dormebex.DordaVik.UserControls
       String m_configNET = string.Empty; 
       String m_BaseRegistryKey = string.Empty;
       NemStringTable m_StringTable = null;
+      String m_StringTableName = null;
       #endregion // Private-Variable
 
       #region Protected Member-Variable
@@ -270,12 +271,14 @@ namespace Dormebex.DordaVik.UserControls
       {
          get
          {
-            if (m_StringTable == null)
+            if (m_StringTable == null || m_StringTableName != SetStringTableName())
             {
-               // The thread language is set before the table is created. The table is built once,
-               // so a later language change does not reload it.
+               // The thread language is set before the table is created. The table is built again
+               // only for another name (011 names one per element), so a later language change
+               // does not reload it.
                NemAll_UtilityLanguage.SetLanguageForThread();
-               m_StringTable = new NemStringTable(SetAssemblyWithStringTable(), SetStringTableName());
+               m_StringTableName = SetStringTableName();
+               m_StringTable = new NemStringTable(SetAssemblyWithStringTable(), m_StringTableName);
             }
             return m_StringTable;
          }
