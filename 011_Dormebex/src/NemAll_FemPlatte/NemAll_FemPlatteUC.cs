@@ -494,6 +494,9 @@ namespace Dormebex.NemAll_FemPlatte
             // even for them.
             SuspendLayout();
             Palette_Ctrl.Show();
+            // Mono anchors no hidden control: the frame, hidden since the constructor, takes its
+            // panel's width again and follows it from here.
+            Palette_Ctrl.Width = palettePanel.ClientSize.Width;
             ToolBarFunctionsControl.Show();
             ResumeLayout(false);
         }
