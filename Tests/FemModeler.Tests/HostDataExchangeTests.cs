@@ -54,6 +54,48 @@ namespace FemModeler.Tests
         }
 
         [Fact]
+        public void A_parapet_chosen_after_the_start_shows_its_own_title_across_its_window()
+        {
+            using (var form = new Form { ClientSize = new System.Drawing.Size(330, 700) })
+            using (var uc = new FemUC { Dock = DockStyle.Fill })
+            {
+                form.Controls.Add(uc);
+                form.Show();
+                // The host's start (on the slab), then the element, shown past its quick input.
+                uc.Palette_UserControl_Load(false);
+                uc.Select(45);
+                uc.DLG_Ctrl.ItemIndex = 1;
+
+                Assert.Equal("Eigenschaften", uc.DLG_Ctrl.PG_Tab_Control.TitleLabel.TitleBoxName);
+                Assert.Equal(330, uc.DLG_Ctrl.Width);
+                form.ClientSize = new System.Drawing.Size(500, 700);
+                Assert.Equal(500, uc.DLG_Ctrl.Width);
+            }
+        }
+
+        [Fact]
+        public void The_host_materials_handed_in_at_each_start_are_listed_once()
+        {
+            string last = Palette_UserControl.GetStaticLastStateFileName(new Allgemein_Data());
+            try
+            {
+                for (int start = 0; start < 3; start++)
+                    using (var uc = new FemUC())
+                    {
+                        uc.DeleteMaterialList();
+                        uc.AddMaterialDataToList(2, "Mauerwerk", (int)NA_FP_Material_Type_Enum.Mauerwerk, 0, 0, false, false, 0, 0, 0,
+                            0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0);
+                        uc.Closing();
+                    }
+                Assert.Equal("Mauerwerk", ((Dormebex.NemAll_FemPlatte.Console)Assert.Single(CommonData.Material_Collection.Collection)).Name);
+            }
+            finally
+            {
+                File.Delete(last);
+            }
+        }
+
+        [Fact]
         public void A_favourite_of_the_mesh_loads_its_values_over_the_last_state()
         {
             string favorit = (Path.GetTempPath() + "FemNetz_" + Guid.NewGuid().ToString("N") + ".femplt_net").Replace('/', '\\');

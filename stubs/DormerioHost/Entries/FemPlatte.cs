@@ -26,9 +26,13 @@ namespace DormerioHost
             return ShowPalette(uc, "FEM-Platte - " + (NA_FP_Element_Type_Enum)element, Arg(args, 1), () =>
             {
                 uc.AddLastfallDataToList(2, "Nutzlast", true, false, 1, 0, 0, 0, 0, 1);
-                uc.AddMaterialDataToList(0, "Mauerwerk", (int)NA_FP_Material_Type_Enum.Mauerwerk, 0, 0, false, false, 0, 0, 0,
+                // 012's view: the host's materials, with its ids, replace the palette's list (kept in its last state).
+                uc.DeleteMaterialList();
+                uc.AddMaterialDataToList(1, "Stahlbeton", (int)NA_FP_Material_Type_Enum.Stahlbeton, (int)NA_FP_Material_Beton_Enum.C_25_30, (int)NA_FP_Material_Betonstahl_Enum.Bst_500_SA,
+                    false, false, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0);
+                uc.AddMaterialDataToList(2, "Mauerwerk", (int)NA_FP_Material_Type_Enum.Mauerwerk, 0, 0, false, false, 0, 0, 0,
                     0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0);
-                CommonData.SetNewIDsForMaterials();
+                uc.SetMaterial_LastID(2);
                 uc.Select(element == 12 ? 12 : 40 + element);
                 uc.Read_LastState();
                 // 012's OnMaterialChanged: a changed material goes to the host's material buttons.
