@@ -227,7 +227,6 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
       // 
       // SteelprofileParamDlg
       // 
-      this.AutoScaleBaseSize = new System.Drawing.Size(5, 13);
       this.ClientSize = new System.Drawing.Size(492, 528);
       this.Controls.Add(this.panel_Pic);
       this.Controls.Add(this.splitter1);

@@ -116,13 +116,21 @@ public unsafe class GridInputTests
     [Fact]
     public void A_hand_placed_steel_profile_opens_on_its_option_rows_and_hands_back_tilt_and_double()
     {
+        // At the first start (no layout kept) the rows with their buttons lie inside the grid.
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(NemAll_Reg.NSYST_GetResRegBaseStr() + @"\SteelProfileGUI\SteelProfileManu_Dlg", false);
         var manu = new SteelProfile::NmFtSteelprofileManu { m_Kippen = (int)NmFtProfileKippen.Kippen_links };
         manu.m_Steelprofil.Eintrag = 3;
         var p = Parameter();
         List<string> messages = null;
-        var answer = DialogDriver.Answer<SteelprofileParamDlg>(d => messages = Type(Grid(d), "TurnProfile", "Kippen rechts").Concat(Type(Grid(d), "DoubleProfiles", "true")).ToList(), DialogResult.OK);
+        int rows = 0, grid = 0;
+        var answer = DialogDriver.Answer<SteelprofileParamDlg>(d =>
+        {
+            rows = Grid(d).PropertyGridView.Right; grid = Grid(d).Width;
+            messages = Type(Grid(d), "TurnProfile", "Kippen rechts").Concat(Type(Grid(d), "DoubleProfiles", "true")).ToList();
+        }, DialogResult.OK);
         SteelProfile::Module1.CallSteelProfileParametersDlg_Manu(&p, &manu);
         answer.Wait();
+        Assert.InRange(rows, 1, grid);
         Assert.Empty(messages);
         Assert.Equal((int)NmFtProfileKippen.Kippen_rechts, manu.m_Kippen);
         Assert.Equal(1, manu.m_Doppelt);
