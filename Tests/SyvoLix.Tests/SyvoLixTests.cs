@@ -94,6 +94,27 @@ namespace SyvoLix.Tests
         }
 
         [Fact]
+        public void ReferencePoint_KeepsTheLastValidCoordinateWhileTheTextDoesNotConvert()
+        {
+            // As the host opens it (DormerioHost RefPoint_UC): an outline and a point at 300 / 100.
+            RefPoint_Data rp = new RefPoint_Data { Coord_X = 300, Coord_Y = 100 };
+            rp.m_drawPoints.Add(new Dormebex.Geometry.Point3D(0, 0, 0));
+            rp.m_drawPoints.Add(new Dormebex.Geometry.Point3D(600, 450, 0));
+            RefPoint_UC dlg = new RefPoint_UC(rp);
+            double cleared = 0, letter = 0;
+            dlg.Shown += (s, e) =>
+            {
+                TextBox x = (TextBox)dlg.Controls.Find("TextBox_X", true)[0];
+                x.Text = ""; cleared = rp.Coord_X;
+                x.Text = "a"; letter = rp.Coord_X;
+                x.Text = "0.45";
+                ((Button)dlg.Controls.Find("btnOK", true)[0]).PerformClick();
+            };
+            Assert.Equal(DialogResult.OK, dlg.ShowDialog());
+            Assert.Equal(new[] { 300.0, 300.0, 450.0, 100.0 }, new[] { cleared, letter, rp.Coord_X, rp.Coord_Y });
+        }
+
+        [Fact]
         public void AnchorageLength_ZeroWithoutDiameterOrKnownGrade()
         {
             Assert.Equal(0, new PG_IngBauAnchoringLength_Data(0, 30, 0).calculate_length);

@@ -262,7 +262,9 @@ namespace Dormebex.SyvoLix.Forms
 		private void TextBox_X_TextChanged(object sender, System.EventArgs e)
 		{
 			TextBox tb = (TextBox) sender;
-			this.refpoint_data.Coord_X = (double)this.converter_Dimension.ConvertFrom(tb.Text);
+			// A text that does not convert (empty, a letter) keeps the last valid coordinate.
+			try { this.refpoint_data.Coord_X = (double)this.converter_Dimension.ConvertFrom(tb.Text); }
+			catch (Exception) { }
 			this.Refresh();
 				
 		}
@@ -270,7 +272,8 @@ namespace Dormebex.SyvoLix.Forms
 		private void TextBox_Y_TextChanged(object sender, System.EventArgs e)
 		{
 			TextBox tb = (TextBox) sender;
-			this.refpoint_data.Coord_Y = (double)this.converter_Dimension.ConvertFrom(tb.Text);
+			try { this.refpoint_data.Coord_Y = (double)this.converter_Dimension.ConvertFrom(tb.Text); }
+			catch (Exception) { }
 			this.Refresh();
 		}
 
