@@ -271,14 +271,15 @@ namespace Dormebex.DordaVik.UserControls
       {
          get
          {
-            if (m_StringTable == null || m_StringTableName != SetStringTableName())
+            String name = SetStringTableName();
+            if (m_StringTable == null || m_StringTableName != name)
             {
                // The thread language is set before the table is created. The table is built again
                // only for another name (011 names one per element), so a later language change
                // does not reload it.
                NemAll_UtilityLanguage.SetLanguageForThread();
-               m_StringTableName = SetStringTableName();
-               m_StringTable = new NemStringTable(SetAssemblyWithStringTable(), m_StringTableName);
+               m_StringTableName = name;
+               m_StringTable = new NemStringTable(SetAssemblyWithStringTable(), name);
             }
             return m_StringTable;
          }
