@@ -54,6 +54,28 @@ namespace FemModeler.Tests
         }
 
         [Fact]
+        public void A_parapet_handed_in_with_the_host_material_id_shows_that_material_and_gives_the_id_back()
+        {
+            using (var uc = new FemUC())
+            {
+                uc.DeleteMaterialList();
+                uc.AddMaterialDataToList(1, "Stahlbeton", (int)NA_FP_Material_Type_Enum.Stahlbeton, 0, 0, false, false, 0, 0, 0,
+                    0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0);
+                uc.AddMaterialDataToList(2, "Mauerwerk", (int)NA_FP_Material_Type_Enum.Mauerwerk, 0, 0, false, false, 0, 0, 0,
+                    0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0);
+                uc.Select(45);
+
+                Assert.Equal(0, uc.SetBruestungAllPGData(1, 200, 1000, 200, 800, 0.3, 1, 40, 40, 2));
+
+                int art = 0, mat = 0;
+                double bo = 0, d0 = 0, bm = 0, d1 = 0, lt = 0, lb = 0, oben = 0, unten = 0;
+                uc.GetBruestungAllPGData(ref art, ref bo, ref d0, ref bm, ref d1, ref lt, ref lb, ref oben, ref unten, ref mat);
+                Assert.Equal("Mauerwerk", ((Bruestung_Data)uc.DataClass).Abmessungen[0].MaterialList);
+                Assert.Equal(2, mat);
+            }
+        }
+
+        [Fact]
         public void A_parapet_chosen_after_the_start_shows_its_own_title_across_its_window()
         {
             using (var form = new Form { ClientSize = new System.Drawing.Size(330, 700) })

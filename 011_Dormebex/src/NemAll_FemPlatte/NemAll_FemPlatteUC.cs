@@ -1397,7 +1397,7 @@ namespace Dormebex.NemAll_FemPlatte
                     Art++;
             }
 
-            MatID       = m_bruestung.Abmessungen[ielem].Actual_Material;
+            MatID       = ((Console)CommonData.Material_Collection.Collection[m_bruestung.Abmessungen[ielem].Actual_Material]).MatID;
             Bo          = m_bruestung.Abmessungen[ielem].Bo;
             D0          = m_bruestung.Abmessungen[ielem].D0;
             Bm          = m_bruestung.Abmessungen[ielem].Bm;
@@ -1440,7 +1440,7 @@ namespace Dormebex.NemAll_FemPlatte
                 }
 
                 m_bruestung.Abmessungen[ielem].Art = (NA_FP_Bruestung_Art_Enum)Art;
-                m_bruestung.Abmessungen[ielem].Actual_Material = MatID;
+                m_bruestung.Abmessungen[ielem].Actual_Material = CommonData.Material_Collection.GetMaterialIndexFromID(MatID);
                 m_bruestung.Abmessungen[ielem].Bo = Bo;
                 m_bruestung.Abmessungen[ielem].D0 = D0;
                 m_bruestung.Abmessungen[ielem].Bm = Bm;
