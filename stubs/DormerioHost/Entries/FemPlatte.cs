@@ -4,7 +4,7 @@
 // load cases when the form closes; the palette keeps its last state per element (*.dat). As 012's view,
 // it hands the element's data in with 011's Set<element>AllPGData (name=value arguments change the
 // element's values, e.g. Dicke=300) and reads it back with Get<element>AllPGData, printing both.
-//   FemPlatte [element 1-17 | name] [seconds] [name=value ...]   elements: 1 Platte 2 Wand 3 Stuetze 4 Unterzug
+//   FemPlatte [element 1-10, 12, 14-17 | name] [seconds] [name=value ...]   elements: 1 Platte 2 Wand 3 Stuetze 4 Unterzug
 //   5 Bruestung 6 Aussparung 7 Dickenb 8 Bettungsb 9 Bewehrung 10 Tragrichtung 12 Netz 14 Punktlast
 //   15 Linienlast 16 Flaechenlast 17 Templast
 // The host's input functions (Allg2000FC, a native DLL) are not stood in: a call to one is printed.
