@@ -260,7 +260,9 @@ namespace Dormebex.PrecastUnits.Catalog.Layout
 
         public override bool GetCreateInstanceSupported(ITypeDescriptorContext context)
         {
-            return true;
+            // The grid sets the rows on the dimensions themselves: Mono's grid keeps the rows
+            // read-only under a row that is made anew, since this row takes no text.
+            return false;
         }
 
         public override object CreateInstance

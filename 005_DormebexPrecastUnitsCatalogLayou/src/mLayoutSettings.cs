@@ -177,7 +177,9 @@ namespace Dormebex.PrecastUnits.Catalog.Layout
 
 		public override bool GetCreateInstanceSupported(ITypeDescriptorContext context)
 		{
-			return true;
+			// The grid sets the rows on the line itself: Mono's grid keeps the rows read-only under a
+			// row that is made anew, since this row takes no text.
+			return false;
 		} /* public override bool GetCreateInstanceSupported() */
 
 		/// <summary>

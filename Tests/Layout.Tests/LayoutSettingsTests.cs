@@ -4,6 +4,7 @@ using System;
 using System.ComponentModel;
 using System.Linq;
 using System.Windows.Forms;
+using Dormebex.DordaVik.UserControls;
 using Dormebex.PrecastUnits.Catalog.Layout;
 using Dormebex.UserControl.NemPropertyPage;
 using Microsoft.Win32;
@@ -58,17 +59,53 @@ public class LayoutSettingsTests
             view.Controls.Add(editor);
             view.Show();
             editor.setObject(entry);
-            GridItem root = Grid(editor).SelectedGridItem;
-            while (root.Parent != null)
-                root = root.Parent;
-            GridItem text = Rows(root).Single(row => row.PropertyDescriptor != null && row.PropertyDescriptor.Name == "TextAttributes");
-            // What Mono's grid does with the text typed into a row (GridEntry.SetValue): the row itself takes none.
-            Func<GridItem, string, bool> type = (row, value) => (bool)row.GetType()
-                .GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(row, new object[] { value, null });
-            Assert.False(type(text, "H=3"));
-            Assert.True(type(text.GridItems.Cast<GridItem>().Single(row => row.PropertyDescriptor.Name == "Height"), "3.5"));
+            GridItem text = Row(editor, "TextAttributes");
+            // The row itself takes no text.
+            Assert.False(Type(text, "H=3"));
+            Assert.True(Type(Row(text, "Height"), "3.5"));
         }
         Assert.Equal("H=3.5", entry.General.TextAttr);
+    }
+
+    [Fact]
+    public void ViewLineAndPatternAttributesAreTypedInTheGridRowsUnderThem()
+    {
+        ViewCellEntry entry = new ViewCellEntry(PrecastType.Slab);
+        using (Form view = new Form())
+        using (SettingsEditor editor = new SettingsEditor("Software\\Dormebex\\Dormerio\\2008.0\\LayoutSettingsVw\\Test") { Dock = DockStyle.Fill })
+        {
+            view.Controls.Add(editor);
+            view.Show();
+            editor.setObject(entry);
+            BaseDLG_Ctrl frame = editor.Controls.OfType<BaseDLG_Ctrl>().Single();
+            frame.SelectedItemTreeCtrl = 6; // Maßlinien
+            GridItem line = Row(editor, "DimLineAttribute");
+            Assert.False(Type(line, "C=7"));
+            Assert.True(Type(Row(line, "Color"), "7"));
+            frame.SelectedItemTreeCtrl = 5; // Symbole
+            Assert.True(Type(Row(Row(editor, "SpecialFormworkPatternAttributes"), "Width"), "4.5"));
+        }
+        Assert.Equal("C=7", entry.DimLines.LineAttr);
+        Assert.Equal("H=3, B=4.5", entry.Symbol.SpecialFormworkPatternDimensions);
+    }
+
+    // What Mono's grid does with the text typed into a row (GridEntry.SetValue).
+    static bool Type(GridItem row, string value)
+    {
+        return (bool)row.GetType().GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(row, new object[] { value, null });
+    }
+
+    static GridItem Row(Control editor, string name)
+    {
+        GridItem root = Grid(editor).SelectedGridItem;
+        while (root.Parent != null)
+            root = root.Parent;
+        return Rows(root).Single(row => row.PropertyDescriptor != null && row.PropertyDescriptor.Name == name);
+    }
+
+    static GridItem Row(GridItem parent, string name)
+    {
+        return parent.GridItems.Cast<GridItem>().Single(row => row.PropertyDescriptor.Name == name);
     }
 
     static NemPG_PropertyGrid Grid(Control parent)
