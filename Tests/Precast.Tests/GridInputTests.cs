@@ -6,6 +6,7 @@ using System.Reflection;
 using System.Threading;
 using System.Threading.Tasks;
 using System.Windows.Forms;
+using System.Windows.Forms.Design;
 using Dormebex.FertigteileGUI.Forms;
 using Dormebex.FertigteileGUI.SteelProfileGUI;
 using Dormebex.Interfaces;
@@ -136,22 +137,48 @@ public unsafe class GridInputTests
         Assert.Equal(1, manu.m_Doppelt);
     }
 
+    /// <summary>The grid's drop-down, where the user clicks the third entry of the list.</summary>
+    class ListPick : IWindowsFormsEditorService
+    {
+        public string[] Texts;
+        public void CloseDropDown() { }
+        public DialogResult ShowDialog(Form dialog) { return DialogResult.None; }
+        public void DropDownControl(Control control)
+        {
+            ListBox list = (ListBox)control;
+            Texts = list.Items.Cast<object>().Select(list.GetItemText).ToArray();
+            list.SelectedIndex = 2;
+        }
+    }
+
     [Fact]
-    public void A_bar_count_typed_in_reaches_the_host()
+    public void A_bar_count_typed_in_and_a_stirrup_type_picked_reach_the_host()
     {
         var era = new SteelProfile::NmFtFFBauteilParam { m_G_Durchmesser = 12, m_G_Anzahl = 2, m_B1_Durchmesser = 12, m_B1_Anzahl = 2, m_B2_Durchmesser = 8, m_B2_Abstand = 150, m_B3_Durchmesser = 10, m_B3_Anzahl = 2 };
         List<string> messages = null;
+        var pick = new ListPick();
         // The dialog covers its owner, the host's window.
         using (Form host = new Form())
         {
             host.Show();
             var p = new SteelProfile::NemGUIParameter { m_hWnd = (int)host.Handle, m_right = 1000, m_bottom = 800 };
-            var answer = Filled<BewRandReinfDlg>().ContinueWith(t => DialogDriver.Answer<BewRandReinfDlg>(d => messages = Type(Grid(d), "G_anzahl", "3"), DialogResult.OK).Wait());
+            var answer = Filled<BewRandReinfDlg>().ContinueWith(t => DialogDriver.Answer<BewRandReinfDlg>(d =>
+            {
+                messages = Type(Grid(d), "G_anzahl", "3");
+                // What the grid's ▼ does: the row's editor on the row, its pick set as the row's value.
+                GridItem row = Grid(d).SelectedGridItem;
+                while (row.Parent != null)
+                    row = row.Parent;
+                row = Row(row, "B2_typ");
+                row.GetType().GetMethod("EditValue").Invoke(row, new object[] { pick });
+            }, DialogResult.OK).Wait());
             SteelProfile::Module1.CallBewRandReinfAttribsDlg(&p, &era);
             answer.Wait();
         }
         Assert.Empty(messages);
         Assert.Equal(3u, era.m_G_Anzahl);
         Assert.Equal(3u, era.m_B1_Anzahl);
+        Assert.Equal(new[] { "rechts, links, oben, unten", "beliebig", "Rechteck", "übersteigend" }, pick.Texts);
+        Assert.Equal(2, era.m_B2_Typ);
     }
 }

@@ -88,6 +88,7 @@ namespace Dormebex.SyvoLix.Editors
 			TypeConverter converter = (context != null && context.PropertyDescriptor != null) ? context.PropertyDescriptor.Converter : TypeDescriptor.GetConverter(value);
 			ListBox list = new ListBox();
 			list.BorderStyle = BorderStyle.None;
+			list.FormattingEnabled = true;
 			list.Format += (s, e) => e.Value = converter.ConvertToString(context, e.ListItem);
 			foreach (object item in Enum.GetValues(value.GetType()))
 				if (!list.Items.Contains(item))
