@@ -824,6 +824,7 @@ namespace Dormebex.FertigteileGUI.WallPanelGUI
 		{
 			// Matches Tags at the top level and one level of children; deeper nodes are not
 			// searched. A matching top-level node with children selects its first child instead.
+			// Without a match (a page of the other wall type) the first node is selected.
 			// Every Tag has to be an int.
 			if (WallPanelTreeCtrl.MyTreeView != null)
 			{
@@ -857,6 +858,9 @@ namespace Dormebex.FertigteileGUI.WallPanelGUI
 						}
 					}
 				}
+				// nicht gefunden: den ersten Eintrag selektieren
+				if (WallPanelTreeCtrl.MyTreeView.SelectedNode == null)
+					WallPanelTreeCtrl.MyTreeView.SelectedNode = WallPanelTreeCtrl.MyTreeView.Nodes[0];
 			}
 		}
 		#endregion

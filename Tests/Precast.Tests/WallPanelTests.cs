@@ -141,6 +141,7 @@ public unsafe class WallPanelTests
     [Fact]
     public void Element_data_change_opens_on_its_element_type_and_hands_back_edits()
     {
+        BaseFormDlg.SetDormerioRect(0, 1000, 0, 800);   // as the host does before it opens the dialog
         var dlg = new WallChangeParamDlg(NmFtElementType.WallPanelSandwich);
         int page = -1;
         var answer = DialogDriver.Answer<WallChangeParamDlg>(d =>
@@ -178,5 +179,29 @@ public unsafe class WallPanelTests
         Assert.DoesNotContain(WallPanelDlg.STR_TABLE.GetString("IDS_PG_WANDTAFEL_MASSIV"), pages);
         Assert.Equal(800, height);
         Assert.Equal(120, dlg.pg_LayerAttrib_Data_sandwich_daemm.ThicknessOfLayer);
+    }
+
+    [Fact]
+    public void Element_dialog_after_the_other_wall_type_opens_on_a_page_and_closes()
+    {
+        WallPanelDlg.DlgType = WallPanelDialogType.DlgType_Element;
+        WallPanelDlg.dormerioRect = new System.Drawing.Rectangle(0, 0, 1000, 800);
+        WallPanelDLGNew.DlgType = WallPanelDialogType.NmFT_DIALOG_WALLPANEL_STD;
+        WallPanelDLGNew.fertigteiltype = FertigteilType.MT_Wandtafel;
+        string page = null;
+        foreach (var type in new[] { NmFtElementType.NmGT_SANDWICH_WALL_ELEMENT, NmFtElementType.NmGT_SOLID_WALL_ELEMENT })
+        {
+            var dlg = new WallPanelDlg();
+            dlg.pg_WallDesignAttribData.TypeStdEle = type;
+            var answer = DialogDriver.Answer<WallPanelDlg>(d =>
+            {
+                TreeView tree = d.Controls.Find("treeView1", true).OfType<TreeView>().First();
+                page = tree.SelectedNode?.Text;
+                tree.SelectedNode = tree.Nodes[1].LastNode ?? tree.Nodes[1];   // the sandwich's hidden shell, kept on close
+            }, DialogResult.OK);
+            Assert.Equal(DialogResult.OK, dlg.ShowDialog());
+            answer.Wait();
+        }
+        Assert.Equal(WallPanelDlg.STR_TABLE.GetString("IDS_PG_ALLGEMEIN"), page);
     }
 }
