@@ -858,7 +858,6 @@ namespace Dormebex.FertigteileGUI.WallPanelGUI
 						}
 					}
 				}
-				// nicht gefunden: den ersten Eintrag selektieren
 				if (WallPanelTreeCtrl.MyTreeView.SelectedNode == null)
 					WallPanelTreeCtrl.MyTreeView.SelectedNode = WallPanelTreeCtrl.MyTreeView.Nodes[0];
 			}
