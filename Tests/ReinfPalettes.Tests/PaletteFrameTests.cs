@@ -42,6 +42,12 @@ namespace ReinfPalettes.Tests
             });
         }
 
+        /// <summary>A key let go in the grid's edit box, as Mono's message loop hands it to the box; the texts of the message boxes shown.</summary>
+        static List<string> Release(Control edit, Keys released)
+        {
+            return MessageBoxes.AnsweredDuring(() => typeof(Control).GetMethod("WndProc", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(edit, new object[] { Message.Create(edit.Handle, 0x101, (IntPtr)released, IntPtr.Zero) }));
+        }
+
         static GridItem Root(Palette uc)
         {
             GridItem root = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.SelectedGridItem;
@@ -142,21 +148,31 @@ namespace ReinfPalettes.Tests
                 // On from Stahlgüte, the last row of "Allgemein", over the category row "Geometrie" to its first row.
                 Assert.Empty(Press(edit, Keys.Tab));
                 Assert.Equal(GridItemType.Category, grid.SelectedGridItem.GridItemType);
+                Assert.Empty(Release(edit, Keys.Return));
                 Assert.Empty(Press(edit, Keys.Tab));
                 Assert.Equal("Anfangsschenkel", grid.SelectedGridItem.PropertyDescriptor.Name);
             }
         }
 
-        /// <summary>A pick from a row's drop-down list: its button clicked, an item taken from Mono's list.</summary>
-        static void Pick(NemPG_PropertyGrid grid, string item)
+        /// <summary>
+        /// A pick from a row's drop-down list: its button clicked, an item taken from Mono's list with the mouse;
+        /// or with the keys: Alt+Down in the edit box, Return in the list.
+        /// </summary>
+        static void Pick(NemPG_PropertyGrid grid, string item, bool keys = false)
         {
             grid.BeginInvoke((Action)(() =>
             {
                 ListBox list = (ListBox)grid.PropertyGridView.GetType().GetField("dropdown_list", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(grid.PropertyGridView);
                 list.SelectedItem = item;
-                typeof(Control).GetMethod("OnMouseUp", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(list, new object[] { new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0) });
+                if (keys)
+                    typeof(Control).GetMethod("OnKeyDown", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(list, new object[] { new KeyEventArgs(Keys.Return) });
+                else
+                    typeof(Control).GetMethod("OnMouseUp", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(list, new object[] { new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0) });
             }));
-            grid.GridViewEdit.Parent.Controls.OfType<Button>().First(b => b.Visible).PerformClick();
+            if (keys)
+                typeof(Control).GetMethod("OnKeyDown", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(grid.GridViewEdit, new object[] { new KeyEventArgs(Keys.Alt | Keys.Down) });
+            else
+                grid.GridViewEdit.Parent.Controls.OfType<Button>().First(b => b.Visible).PerformClick();
         }
 
         [Fact]
@@ -167,11 +183,14 @@ namespace ReinfPalettes.Tests
                 PG_BewExpForm_Data bar;
                 NemPG_PropertyGrid grid = MarkNumberRow(form, out bar);
                 Row(grid.SelectedGridItem.Parent, "Durchmesser").Select();
-                Pick(grid, "20");
+                Pick(grid, "20", true);
                 Assert.Equal(20.0, bar.Durchmesser);
                 Assert.True(grid.IsPGButtonVisible());
                 Pick(grid, "16");
                 Assert.Equal(16.0, bar.Durchmesser);
+                Assert.True(grid.IsPGButtonVisible());
+                Pick(grid, "12", true);
+                Assert.Equal(12.0, bar.Durchmesser);
             }
         }
 

@@ -115,10 +115,15 @@ namespace Dormebex.UserControl.NemPropertyPage
             dropDownButton.FlatAppearance.BorderColor = System.Drawing.SystemColors.ControlDark; 
             dropDownButton.FlatAppearance.CheckedBackColor = System.Drawing.SystemColors.ControlLightLight; 
             dropDownButton.FlatStyle = System.Windows.Forms.FlatStyle.Flat; 
-            // Mono (fi null): a pick from the list is committed before the button's click returns, and the rows its
-            // change handlers rebuild leave the edit box hidden; it is shown again on the selected row, as after Enter.
+            // Mono (fi null): a pick from the list is committed before the button's click returns, or the edit box's
+            // Alt+Down (its key handlers joined before this one open the list), and the rows its change handlers
+            // rebuild leave the edit box hidden; it is shown again on the selected row, as after Enter.
             if (fi == null)
-                dropDownButton.Click += delegate { MonoMember(propertyGridView, "UpdateItem", SelectedGridItem); SelectTextBoxInGridEntry(false); };
+            {
+                EventHandler reshow = delegate { MonoMember(propertyGridView, "UpdateItem", SelectedGridItem); SelectTextBoxInGridEntry(false); };
+                dropDownButton.Click += reshow;
+                ((Control)MonoMember(MonoMember(propertyGridView, "grid_textbox"), "textbox")).KeyDown += delegate(object s, KeyEventArgs e) { if (e.Alt && e.KeyCode == Keys.Down) reshow(s, e); };
+            }
 
             dialogButton = (Button) InvokeInternal(propertyGridView.GetType(), "DialogButton", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetProperty, null, propertyGridView, null); 
             InvokeInternal(dialogButton.GetType(), "UseComboBoxTheme", BindingFlags.Instance | BindingFlags.Public | BindingFlags.SetProperty, null, dialogButton, new object[]{false}); 
@@ -1038,14 +1043,16 @@ namespace Dormebex.UserControl.NemPropertyPage
             }
 
             // Enter is acted on at key-up. Invalid text shows the error, keeps the text selected
-            // for correction, and consumes the key before any navigation runs.
+            // for correction, and consumes the key before any navigation runs. A category row has
+            // no text to check.
             if (m.Msg == WM_KEYUP)
             {
                 if ((key_data & Keys.KeyCode) == Keys.Return)
                 {
                     try
                     {
-                        ValidateSelectedGridItemText(GridViewEdit.Text);
+                        if (SelectedGridItem.GridItemType != GridItemType.Category)
+                            ValidateSelectedGridItemText(GridViewEdit.Text);
                     }
                     catch (Exception ex)
                     {
