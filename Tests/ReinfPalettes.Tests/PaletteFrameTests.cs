@@ -182,6 +182,12 @@ namespace ReinfPalettes.Tests
             {
                 PG_BewExpForm_Data bar;
                 NemPG_PropertyGrid grid = MarkNumberRow(form, out bar);
+                // The mark-number row has no list: Alt+Down opens nothing and leaves the text typed, which Return takes.
+                grid.GridViewEdit.Text = "5";
+                typeof(Control).GetMethod("OnKeyDown", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(grid.GridViewEdit, new object[] { new KeyEventArgs(Keys.Alt | Keys.Down) });
+                Assert.Equal("5", grid.GridViewEdit.Text);
+                Press(grid.GridViewEdit, Keys.Return);
+                Assert.Equal(5, bar.Positionsnummer);
                 Row(grid.SelectedGridItem.Parent, "Durchmesser").Select();
                 Pick(grid, "20", true);
                 Assert.Equal(20.0, bar.Durchmesser);

@@ -116,13 +116,14 @@ namespace Dormebex.UserControl.NemPropertyPage
             dropDownButton.FlatAppearance.CheckedBackColor = System.Drawing.SystemColors.ControlLightLight; 
             dropDownButton.FlatStyle = System.Windows.Forms.FlatStyle.Flat; 
             // Mono (fi null): a pick from the list is committed before the button's click returns, or the edit box's
-            // Alt+Down (its key handlers joined before this one open the list), and the rows its change handlers
-            // rebuild leave the edit box hidden; it is shown again on the selected row, as after Enter.
+            // Alt+Down (its key handlers joined before this one open the list, or the editor, where the row has one),
+            // and the rows its change handlers rebuild leave the edit box hidden; it is shown again on the selected
+            // row, as after Enter. On a row without either, Alt+Down opens nothing and leaves the typed text.
             if (fi == null)
             {
                 EventHandler reshow = delegate { MonoMember(propertyGridView, "UpdateItem", SelectedGridItem); SelectTextBoxInGridEntry(false); };
                 dropDownButton.Click += reshow;
-                ((Control)MonoMember(MonoMember(propertyGridView, "grid_textbox"), "textbox")).KeyDown += delegate(object s, KeyEventArgs e) { if (e.Alt && e.KeyCode == Keys.Down) reshow(s, e); };
+                ((Control)MonoMember(MonoMember(propertyGridView, "grid_textbox"), "textbox")).KeyDown += delegate(object s, KeyEventArgs e) { if (e.Alt && e.KeyCode == Keys.Down && (MonoMember(SelectedGridItem, "AcceptedValues") != null || (bool)MonoMember(SelectedGridItem, "HasCustomEditor"))) reshow(s, e); };
             }
 
             dialogButton = (Button) InvokeInternal(propertyGridView.GetType(), "DialogButton", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.GetProperty, null, propertyGridView, null); 
