@@ -1,6 +1,8 @@
 // 011's FEM slab palette as 012's view exchanges an element's data with it.
 using System;
+using System.ComponentModel;
 using System.IO;
+using System.Linq;
 using System.Windows.Forms;
 using Dormebex.DordaVik.UserControls;
 using Dormebex.NemAll_FemPlatte;
@@ -65,13 +67,15 @@ namespace FemModeler.Tests
                     0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0);
                 uc.Select(45);
 
-                Assert.Equal(0, uc.SetBruestungAllPGData(1, 200, 1000, 200, 800, 0.3, 1, 40, 40, 2));
+                // 3: hung in front (vorgehängt) without UK, as GetBruestungAllPGData gives it.
+                Assert.Equal(0, uc.SetBruestungAllPGData(3, 200, 1000, 200, 800, 0.3, 1, 40, 40, 2));
 
                 int art = 0, mat = 0;
                 double bo = 0, d0 = 0, bm = 0, d1 = 0, lt = 0, lb = 0, oben = 0, unten = 0;
                 uc.GetBruestungAllPGData(ref art, ref bo, ref d0, ref bm, ref d1, ref lt, ref lb, ref oben, ref unten, ref mat);
                 Assert.Equal("Mauerwerk", ((Bruestung_Data)uc.DataClass).Abmessungen[0].MaterialList);
                 Assert.Equal(2, mat);
+                Assert.Equal(3, art);
             }
         }
 
@@ -92,6 +96,60 @@ namespace FemModeler.Tests
                 Assert.Equal(330, uc.DLG_Ctrl.Width);
                 form.ClientSize = new System.Drawing.Size(500, 700);
                 Assert.Equal(500, uc.DLG_Ctrl.Width);
+            }
+        }
+
+        [Fact]
+        public void A_column_s_form_and_bearing_show_the_string_table_s_texts_and_a_picked_text_comes_back_as_its_value()
+        {
+            using (var form = new Form { ClientSize = new System.Drawing.Size(330, 700) })
+            using (var uc = new FemUC { Dock = DockStyle.Fill })
+            {
+                form.Controls.Add(uc);
+                form.Show();
+                uc.Palette_UserControl_Load(false);
+                uc.Select(43);
+                uc.DLG_Ctrl.ItemIndex = 1;
+                uc.SetStuetzeAllPGData((int)NA_FP_Stuetze_Form_Enum.Hohl_Kreis, 300, 300, 0, 0, 0, 1, false, (int)NA_FP_Lagerb_Count_Enum.Starr, -1, 1, -1, 1, -1);
+
+                GridItem row = Row("Stuetze_Form");
+                Assert.Equal("Hohlkreis", Shown(row, row.Value));
+                Assert.Equal(new[] { "Hohlkreis", "Hohlrechteck", "Kreis", "Rechteck" },
+                    row.PropertyDescriptor.Converter.GetStandardValues((ITypeDescriptorContext)row).Cast<object>().Select(v => Shown(row, v)).OrderBy(t => t));
+                row = Row("Zricht_Count");
+                Assert.Equal("starr", Shown(row, row.Value));
+
+                // A pick from the list, as Mono's grid hands the picked text to the row (GridEntry.SetValue).
+                Pick("Stuetze_Form", "Hohlrechteck");
+                Assert.Equal(NA_FP_Stuetze_Form_Enum.Hohl_Rechteck, ((Stuetze_Data)uc.DataClass).Abmessungen[0].Stuetze_Form);
+                Assert.NotNull(Row("Bi"));
+                Pick("Stuetze_Form", "Rechteck");
+                Assert.Equal(NA_FP_Stuetze_Form_Enum.Rechteck, ((Stuetze_Data)uc.DataClass).Abmessungen[0].Stuetze_Form);
+                Assert.Null(Row("Bi"));
+
+                string Shown(GridItem shown, object value) => shown.PropertyDescriptor.Converter.ConvertToString((ITypeDescriptorContext)shown, value);
+                GridItem Row(string name)
+                {
+                    GridItem root = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.SelectedGridItem;
+                    while (root.Parent != null)
+                        root = root.Parent;
+                    return Find(root, name);
+                }
+                GridItem Find(GridItem parent, string name)
+                {
+                    foreach (GridItem item in parent.GridItems)
+                    {
+                        GridItem found = item.PropertyDescriptor != null && item.PropertyDescriptor.Name == name ? item : Find(item, name);
+                        if (found != null)
+                            return found;
+                    }
+                    return null;
+                }
+                void Pick(string name, string text)
+                {
+                    GridItem picked = Row(name);
+                    picked.GetType().GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(picked, new object[] { text, null });
+                }
             }
         }
 

@@ -1,5 +1,7 @@
 // Enums the FEM slab palette uses and no file holds; members as the code names them, values in
 // the order of its lists (the host passes them as int).
+using System.ComponentModel;
+
 namespace Dormebex.NemAll_FemPlatte
 {
     public enum NA_FP_Norm_Enum { DIN_1045, DIN_1045_1, B_4700, EC2 }
@@ -31,16 +33,23 @@ namespace Dormebex.NemAll_FemPlatte
     /// <summary>Property_Edit_EventArgs.m_ButtonPart of the point-index buttons: 1 up, 2 down.</summary>
     public enum ButtonPart { UP = 1, DOWN = 2 }
 
+    [TypeConverter(typeof(NA_FP_Stuetze_Form_Converter))]
     public enum NA_FP_Stuetze_Form_Enum { Kreis, Rechteck, Hohl_Rechteck, Hohl_Kreis }
     public enum NA_FP_Unterzug_Art_Enum { Unterzug, Ueberzug }
-    public enum NA_FP_Bruestung_Art_Enum { Vorgehangt, Tragent, Aufgesetzt }
+    [TypeConverter(typeof(NA_FP_Bruestung_Art_Converter))]
+    public enum NA_FP_Bruestung_Art_Enum { Tragent, Aufgesetzt, Vorgehangt }
+    [TypeConverter(typeof(NA_FP_Bewehrung_Lage_Converter))]
     public enum NA_FP_Bewehrung_Lage_Enum { Unten, Oben }
+    [TypeConverter(typeof(NA_FP_Bewehrung_Art_Converter))]
     public enum NA_FP_Bewehrung_Art_Enum { Matte, Stabstahl }
+    [TypeConverter(typeof(NA_FP_Netz_Erg_Converter))]
     public enum NA_FP_Netz_Erg_Enum { Mittelp, Knoten }
 
     /// <summary>Bearing kinds: free, rigid, computed, given spring value.</summary>
+    [TypeConverter(typeof(NA_FP_Lagerb_Count_Converter))]
     public enum NA_FP_Lagerb_Count_Enum { Frei, Starr, Berechnen, Manual }
     /// <summary>As NA_FP_Lagerb_Count_Enum without Berechnen; the same numbers.</summary>
+    [TypeConverter(typeof(NA_FP_Lagerb_Count_Converter_NoCompute))]
     public enum NA_FP_Lagerb_Count_Enum_NoCompute { Frei = 0, Starr = 1, Manual = 3 }
 
     public enum NA_FP_Material_Type_Enum { Stahlbeton, Mauerwerk, Stahl, Holz }
