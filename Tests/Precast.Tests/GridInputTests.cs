@@ -75,7 +75,7 @@ public unsafe class GridInputTests
 
     private static SteelProfile::NemGUIParameter Parameter()
     {
-        return new SteelProfile::NemGUIParameter { m_right = 1000, m_bottom = 800 };
+        return new SteelProfile::NemGUIParameter { m_right = 1000, m_bottom = 700 };
     }
 
     [Fact]

@@ -18,7 +18,7 @@ public unsafe class WallPanelTests
 
     private static int Call(int dlgType, WallPanel::NmFtWallDesignAttributes* design, WallPanel::ELSATRA_HUELSEN_ABSTURZ_PARAM* huelsen, System.Action<WallPanelDLGNew> change, DialogResult result)
     {
-        var p = new SteelProfile::NemGUIParameter { m_right = 1000, m_bottom = 800 };
+        var p = new SteelProfile::NemGUIParameter { m_right = 1000, m_bottom = 700 };   // the host window's size: the dialogs keep theirs in the registry
         var answer = DialogDriver.Answer(change, result);
         int ret = WallPanel::Module1.CallWallPanelDlg(&p, dlgType, (int)ElementType.ELSATRA_FT_WALLPLATE, (int)FertigteilType.MT_Wandtafel, 0,
             design, null, null, null, null, null, null, null, huelsen, null);
@@ -48,7 +48,7 @@ public unsafe class WallPanelTests
         var huelsen = new WallPanel::ELSATRA_HUELSEN_ABSTURZ_PARAM();
         int height = 0;
         Call((int)WallPanelDialogType.WallAbsturzHuelsen, null, &huelsen, d => height = d.Height, DialogResult.Cancel);
-        Assert.Equal(800 * 70 / 100, height);
+        Assert.Equal(700 * 70 / 100, height);
     }
 
     [Fact]
@@ -95,7 +95,7 @@ public unsafe class WallPanelTests
         WallPanel::NmFtWallInsert_WaTa* anchor = (WallPanel::NmFtWallInsert_WaTa*)((byte*)&inserts + 8);
         anchor->m_Einbauteil.Datei = 1; anchor->m_Einbauteil.Eintrag = 1;
         *((int*)&inserts + 3) = 1;
-        var p = new SteelProfile::NemGUIParameter { m_right = 1000, m_bottom = 800 };
+        var p = new SteelProfile::NemGUIParameter { m_right = 1000, m_bottom = 700 };
         string[] solid = null, plinth = null;
         var answer = DialogDriver.Answer<WallPanelDLGNew>(d =>
         {
@@ -120,7 +120,7 @@ public unsafe class WallPanelTests
         var inserts = new WallPanel::NmFtWallInsertsCalcRules_WaTa();
         WallPanel::NmFtWallInsert_WaTa* anchor = (WallPanel::NmFtWallInsert_WaTa*)((byte*)&inserts + 8);
         anchor->m_X = 250; anchor->m_Z = 100; anchor->m_DrehungZ = 30;
-        var p = new SteelProfile::NemGUIParameter { m_right = 1000, m_bottom = 800 };
+        var p = new SteelProfile::NemGUIParameter { m_right = 1000, m_bottom = 700 };
         double x = 0, rz = 0;
         var answer = DialogDriver.Answer<WallPanelDLGNew>(d =>
         {
@@ -141,7 +141,7 @@ public unsafe class WallPanelTests
     [Fact]
     public void Element_data_change_opens_on_its_element_type_and_hands_back_edits()
     {
-        BaseFormDlg.SetDormerioRect(0, 1000, 0, 800);   // as the host does before it opens the dialog
+        BaseFormDlg.SetDormerioRect(0, 1000, 0, 700);   // as the host does before it opens the dialog
         var dlg = new WallChangeParamDlg(NmFtElementType.WallPanelSandwich);
         int page = -1;
         var answer = DialogDriver.Answer<WallChangeParamDlg>(d =>
@@ -160,7 +160,7 @@ public unsafe class WallPanelTests
     {
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(NemAll_Reg.NSYST_GetResRegBaseStr() + "\\WallPanelGUI\\ElementParameter", false);
         WallPanelDlg.DlgType = WallPanelDialogType.DlgType_Element;
-        WallPanelDlg.dormerioRect = new System.Drawing.Rectangle(0, 0, 1000, 800);
+        WallPanelDlg.dormerioRect = new System.Drawing.Rectangle(0, 0, 1000, 700);
         WallPanelDLGNew.DlgType = WallPanelDialogType.NmFT_DIALOG_WALLPANEL_STD;
         WallPanelDLGNew.fertigteiltype = FertigteilType.MT_Wandtafel;
         var dlg = new WallPanelDlg();
@@ -177,7 +177,7 @@ public unsafe class WallPanelTests
         answer.Wait();
         Assert.Contains(WallPanelDlg.STR_TABLE.GetString("IDS_PG_WANDTAFEL_SANDWICH"), pages);
         Assert.DoesNotContain(WallPanelDlg.STR_TABLE.GetString("IDS_PG_WANDTAFEL_MASSIV"), pages);
-        Assert.Equal(800, height);
+        Assert.Equal(700, height);
         Assert.Equal(120, dlg.pg_LayerAttrib_Data_sandwich_daemm.ThicknessOfLayer);
     }
 
@@ -185,7 +185,7 @@ public unsafe class WallPanelTests
     public void Element_dialog_after_the_other_wall_type_opens_on_a_page_and_closes()
     {
         WallPanelDlg.DlgType = WallPanelDialogType.DlgType_Element;
-        WallPanelDlg.dormerioRect = new System.Drawing.Rectangle(0, 0, 1000, 800);
+        WallPanelDlg.dormerioRect = new System.Drawing.Rectangle(0, 0, 1000, 700);
         WallPanelDLGNew.DlgType = WallPanelDialogType.NmFT_DIALOG_WALLPANEL_STD;
         WallPanelDLGNew.fertigteiltype = FertigteilType.MT_Wandtafel;
         string page = null;
