@@ -115,6 +115,21 @@ public unsafe class SteelProfileTests
     }
 
     [Fact]
+    public void Edge_profile_diameter_is_shown_and_a_changed_one_comes_back_on_OK()
+    {
+        var rules = new SteelProfile::NmGbAddBaseReinfCalcRules();
+        rules.m_BSK_SteelprofileEdge_Diameter.Eintrag = 10;
+        var p = Parameter();
+        uint seen = 0;
+        var answer = DialogDriver.Answer<SteelProfileDlg>(d => { seen = d.pg_AddBaseReinfData.CircularBeamSteelprofileEdgeDiameter; d.pg_AddBaseReinfData.CircularBeamSteelprofileEdgeDiameter = 16; }, DialogResult.OK);
+        int ret = SteelProfile::Module1.CallAddBaseReinfCalcRulesDlg(&p, (int)FertigteilType.MT_Elementdecke, &rules);
+        answer.Wait();
+        Assert.Equal((int)DialogResult.OK, ret);
+        Assert.Equal(10u, seen);
+        Assert.Equal(16u, rules.m_BSK_SteelprofileEdge_Diameter.Eintrag);
+    }
+
+    [Fact]
     public void Manual_trimmer_limits_set_in_the_dialog_come_back_on_OK()
     {
         var massiv = new SteelProfile::NmFtWallLayerAttributes { m_AuswechslungErzeugen = 1, m_GrenzabstandOben = 300 };

@@ -80,7 +80,7 @@ namespace DormerioHost
             SteelProfile::NmFtFloorAnchorsCalcRules floorAnchors = new SteelProfile::NmFtFloorAnchorsCalcRules { m_DistanceForConstruction = 300, m_MinimalUfKantenabstand = 150 };
             floorAnchors.m_Ankerelement.Datei = 1; floorAnchors.m_Ankerelement.Eintrag = 1; floorAnchors.m_AngleForConstruction.m_Angle = Math.PI / 4;
             SteelProfile::NmGbAddBaseReinfCalcRules baseReinf = new SteelProfile::NmGbAddBaseReinfCalcRules { m_BSK_SteelprofileEdge_MinLenght = 400, m_BSK_SteelprofileInside_minMinLength = 600 };
-            baseReinf.m_BSK_SteelprofileEdge_Diameter.Eintrag = 2;
+            baseReinf.m_BSK_SteelprofileEdge_Diameter.Eintrag = 10; // 10 mm, a key of the diameter list
             SteelProfile::NmFtWallLayerAttributes auss = new SteelProfile::NmFtWallLayerAttributes { m_Nummer = 1, m_Dicke = 70 }, prof = new SteelProfile::NmFtWallLayerAttributes { m_Nummer = 2, m_Dicke = 100 }, inn = new SteelProfile::NmFtWallLayerAttributes { m_Nummer = 3, m_Dicke = 70 };
             SteelProfile::NmFtSteelprofileManu manu = new SteelProfile::NmFtSteelprofileManu { m_Kippen = 1 };
             manu.m_Steelprofil.Eintrag = 3;
