@@ -158,7 +158,7 @@ public unsafe class GridInputTests
         List<string> messages = null;
         var pick = new ListPick();
         // The dialog covers its owner, the host's window.
-        using (Form host = new Form())
+        using (Form host = new Form { ClientSize = new System.Drawing.Size(1000, 700) })
         {
             host.Show();
             var p = new SteelProfile::NemGUIParameter { m_hWnd = (int)host.Handle, m_right = 1000, m_bottom = 800 };

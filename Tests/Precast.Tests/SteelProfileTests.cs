@@ -17,7 +17,7 @@ public unsafe class SteelProfileTests
 
     private static SteelProfile::NemGUIParameter Parameter()
     {
-        return new SteelProfile::NemGUIParameter { m_right = 1000, m_bottom = 800 };
+        return new SteelProfile::NemGUIParameter { m_right = 1000, m_bottom = 700 };   // the host window's size: the dialogs keep theirs
     }
 
     [Fact]
@@ -102,7 +102,7 @@ public unsafe class SteelProfileTests
         var era = new SteelProfile::NmFtFFBauteilParam { m_G_Durchmesser = 12, m_B1_Durchmesser = 12, m_B3_Durchmesser = 10 };
         era.m_Betonguete.Eintrag = 4; era.m_Stahlguete.Eintrag = 1;
         // At its first use the dialog covers its owner, the host's window.
-        using var host = new Form();
+        using var host = new Form { ClientSize = new System.Drawing.Size(1000, 700) };
         host.Show();
         var p = Parameter();
         p.m_hWnd = (int)host.Handle;

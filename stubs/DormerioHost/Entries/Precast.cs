@@ -85,7 +85,7 @@ namespace DormerioHost
             SteelProfile::NmFtSteelprofileManu manu = new SteelProfile::NmFtSteelprofileManu { m_Kippen = 1 };
             manu.m_Steelprofil.Eintrag = 3;
             SteelProfile::NmFtFFBauteilParam era = new SteelProfile::NmFtFFBauteilParam { m_G_Durchmesser = 12, m_G_Anzahl = 2, m_B1_Durchmesser = 12, m_B1_Anzahl = 2, m_B2_Durchmesser = 8, m_B2_Abstand = 150, m_B3_Durchmesser = 10, m_B3_Anzahl = 2 };
-            era.m_Betonguete.Eintrag = 4; era.m_Stahlguete.Eintrag = 1; // C30/37, B500
+            era.m_Betonguete.Eintrag = 4; era.m_Stahlguete.Eintrag = 1; // C35/45, BSt 500 S
             // Manual trimmer: a solid wall's layer (trimmer on) and a sandwich wall's visible and hidden shells.
             SteelProfile::NmFtWallLayerAttributes massiv = new SteelProfile::NmFtWallLayerAttributes { m_AuswechslungErzeugen = 1, m_GrenzabstandOben = 300, m_GrenzabstandUnten = 200, m_GrenzabstandSeite = 250 },
                 sicht = new SteelProfile::NmFtWallLayerAttributes { m_GrenzabstandOben = 150, m_GrenzabstandUnten = 150, m_GrenzabstandSeite = 150 }, unsicht = sicht;
