@@ -90,8 +90,11 @@ namespace FemModeler.Tests
                 // The host's start (on the slab), then the element, shown past its quick input.
                 uc.Palette_UserControl_Load(false);
                 uc.Select(45);
+                // Hung in front without UK, as the host hands it back.
+                uc.SetBruestungAllPGData(3, 200, 1000, 200, 800, 0.3, 1, 40, 40, 1);
                 uc.DLG_Ctrl.ItemIndex = 1;
 
+                Assert.Equal("Bruestung_OU", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
                 Assert.Equal("Eigenschaften", uc.DLG_Ctrl.PG_Tab_Control.TitleLabel.TitleBoxName);
                 Assert.Equal(330, uc.DLG_Ctrl.Width);
                 form.ClientSize = new System.Drawing.Size(500, 700);
@@ -122,9 +125,11 @@ namespace FemModeler.Tests
                 // A pick from the list, as Mono's grid hands the picked text to the row (GridEntry.SetValue).
                 Pick("Stuetze_Form", "Hohlrechteck");
                 Assert.Equal(NA_FP_Stuetze_Form_Enum.Hohl_Rechteck, ((Stuetze_Data)uc.DataClass).Abmessungen[0].Stuetze_Form);
+                Assert.Equal("Stuetze_HR", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
                 Assert.NotNull(Row("Bi"));
                 Pick("Stuetze_Form", "Rechteck");
                 Assert.Equal(NA_FP_Stuetze_Form_Enum.Rechteck, ((Stuetze_Data)uc.DataClass).Abmessungen[0].Stuetze_Form);
+                Assert.Equal("Stuetze_R", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
                 Assert.Null(Row("Bi"));
 
                 string Shown(GridItem shown, object value) => shown.PropertyDescriptor.Converter.ConvertToString((ITypeDescriptorContext)shown, value);
@@ -150,6 +155,28 @@ namespace FemModeler.Tests
                     GridItem picked = Row(name);
                     picked.GetType().GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(picked, new object[] { text, null });
                 }
+            }
+        }
+
+        [Fact]
+        public void A_bar_steel_reinforcement_handed_back_by_the_host_reads_back_with_its_layer_s_text()
+        {
+            using (var uc = new FemUC())
+            {
+                uc.Select(49);
+                int lage = 0, art = 0, matten = 0;
+                double winkel = 0, du1 = 0, du2 = 0, as1 = 0, as2 = 0;
+                string strLage = null, strMatte = null;
+
+                // Stabstahl with mat 0, as GetBewehrungAllPGData gives it after the pick.
+                Assert.Equal(0, uc.SetBewehrungAllPGData(0, 0, 30, 35, 1, 0, 2.5, 2.5));
+                uc.GetBewehrungAllPGData(ref lage, ref winkel, ref du1, ref du2, ref art, ref matten, ref as1, ref as2, ref strLage, ref strMatte);
+                Assert.Equal(1, art);
+                Assert.Equal("unten", strLage);
+
+                uc.SetBewehrungAllPGData(1, 0, 30, 35, 0, 2, 2.57, 2.57);
+                uc.GetBewehrungAllPGData(ref lage, ref winkel, ref du1, ref du2, ref art, ref matten, ref as1, ref as2, ref strLage, ref strMatte);
+                Assert.Equal(new object[] { 0, 2, "Q257A", "oben" }, new object[] { art, matten, strMatte, strLage });
             }
         }
 

@@ -42,7 +42,8 @@ namespace Dormebex.NemAll_FemPlatte
                 for (int i = 0; i < this.dataobjects.Count; ++i)
                 {
                     DataBaseClass dataObject = (DataBaseClass)this.dataobjects[i];
-                    if (dataObject.DataBaseClass_Datobject is Unterzug_Abmessungen)
+                    if (dataObject.DataBaseClass_Datobject is Unterzug_Abmessungen ||
+                        dataObject.DataBaseClass_Datobject is Unterzug_Abmessungen[])
                         dataObject.DataBaseClass_SvgFile = svg_file;
                 }
             }

@@ -456,7 +456,7 @@ namespace Dormebex.NemAll_FemPlatte
                     case NA_FP_Bewehrung_Art_Enum.Matte:
                         return m_matte_list;
                     case NA_FP_Bewehrung_Art_Enum.Stabstahl:
-                        return null; 
+                        return new string[0];
                 }
 
                 return null;

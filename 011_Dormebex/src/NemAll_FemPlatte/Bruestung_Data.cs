@@ -46,11 +46,13 @@ namespace Dormebex.NemAll_FemPlatte
             if (sender is Bruestung_Abmessungen)
             {
                 // The loop walks every data object in the base collection, not only the sender, so
-                // one entry's request switches the image of all matching entries.
+                // one entry's request switches the image of all matching entries, whether they show
+                // one parapet or the whole array.
                 for (int i = 0; i < this.dataobjects.Count; ++i)
                 {
                     DataBaseClass dataObject = (DataBaseClass)this.dataobjects[i];
-                    if (dataObject.DataBaseClass_Datobject is Bruestung_Abmessungen)
+                    if (dataObject.DataBaseClass_Datobject is Bruestung_Abmessungen ||
+                        dataObject.DataBaseClass_Datobject is Bruestung_Abmessungen[])
                         dataObject.DataBaseClass_SvgFile = svg_file;
                 }
             }

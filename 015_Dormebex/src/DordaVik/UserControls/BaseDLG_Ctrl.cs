@@ -128,6 +128,8 @@ namespace Dormebex.DordaVik.UserControls
 		private int m_LastNormalItem = 0;
 		private bool m_Filling = false;
 		private string m_ActiveSvgID = String.Empty;
+		// The entry's picture that RefreshPictureByActualTabItem drew last.
+		private string m_EntrySvg = String.Empty;
 		private System.Windows.Forms.ToolBar m_tbFunctions = null;
 
 		/// <summary>Minimum height of the grid area that the graphic must leave.</summary>
@@ -994,6 +996,21 @@ namespace Dormebex.DordaVik.UserControls
 		{
 			if (!activeGraphic.ZeichnungenFuerAktiveGrafikDefiniert())
 				return;
+			string svg = EntrySvgFile();
+			m_EntrySvg = svg;
+			if (String.IsNullOrEmpty(svg))
+			{
+				// Without a picture of its own the current one stays; at the start, that of the configuration.
+				if (activeGraphic.AktiveName != String.Empty)
+					return;
+				svg = activeGraphic.InitName;
+			}
+			DrawSvg(svg);
+		}
+
+		/// <summary>The picture that the data class keeps for the current tab page, otherwise for the entry.</summary>
+		private string EntrySvgFile()
+		{
 			string svg = String.Empty;
 			DataBaseClass dbc = ItemAt(m_SelectedItem);
 			if (dbc != null)
@@ -1008,14 +1025,7 @@ namespace Dormebex.DordaVik.UserControls
 						svg = pagesvg;
 				}
 			}
-			if (String.IsNullOrEmpty(svg))
-			{
-				// Without a picture of its own the current one stays; at the start, that of the configuration.
-				if (activeGraphic.AktiveName != String.Empty)
-					return;
-				svg = activeGraphic.InitName;
-			}
-			DrawSvg(svg);
+			return svg;
 		}
 
 		private void DrawSvg(string svg)
@@ -1157,6 +1167,9 @@ namespace Dormebex.DordaVik.UserControls
 		/// <summary>A value changed in the grid: the host writes all active values into the graphic, without a host the frame does.</summary>
 		private void PGTab_Panel_AGUpdateAllObjects()
 		{
+			// A type picked in the grid switches the entry's picture (the data class's ChangeSvgFile): it is drawn.
+			if (EntrySvgFile() != m_EntrySvg)
+				RefreshPictureByActualTabItem();
 			if (UpdateAllActiveElementInGraphic_DlgData != null)
 				UpdateAllActiveElementInGraphic_DlgData(this, EventArgs.Empty);
 			else
