@@ -115,6 +115,26 @@ public unsafe class SteelProfileTests
     }
 
     [Fact]
+    public void A_vertical_edge_and_its_cover_are_shown_and_come_back_unchanged_on_OK()
+    {
+        var era = new SteelProfile::NmFtFFBauteilParam { m_Typ = 1, m_G_Betondeckung = 25, m_G_Durchmesser = 12, m_B1_Durchmesser = 12, m_B3_Durchmesser = 10 };
+        using var host = new Form { ClientSize = new System.Drawing.Size(1000, 700) };
+        host.Show();
+        var p = Parameter();
+        p.m_hWnd = (int)host.Handle;
+        Dormebex.SyvoLix.EraTyp typ = 0;
+        double cover = 0;
+        var answer = DialogDriver.Answer<Dormebex.FertigteileGUI.Forms.BewRandReinfDlg>(d => { typ = d.m_BewRandEinf_Data.PGBewRandEinf_Data.Typ; cover = d.m_BewRandEinf_Data.PGBewRandEinf_Data.G_betondeckung; }, DialogResult.OK);
+        int ret = SteelProfile::Module1.CallBewRandReinfAttribsDlg(&p, &era);
+        answer.Wait();
+        Assert.Equal((int)DialogResult.OK, ret);
+        Assert.Equal(Dormebex.SyvoLix.EraTyp.eEra_Vert, typ);
+        Assert.Equal(25, cover);
+        Assert.Equal(1, era.m_Typ);
+        Assert.Equal(25, era.m_G_Betondeckung);
+    }
+
+    [Fact]
     public void Edge_profile_diameter_is_shown_and_a_changed_one_comes_back_on_OK()
     {
         var rules = new SteelProfile::NmGbAddBaseReinfCalcRules();

@@ -159,7 +159,7 @@ namespace SteelProfileExports
         {
             try
             {
-                BewRandEinf_Data data = new BewRandEinf_Data();
+                BewRandEinf_Data data = new BewRandEinf_Data((Dormebex.SyvoLix.EraTyp)m_ffBauteilData->m_Typ); // the host's orientation: its labels and picture
                 data.PGBewRandEinf_Data.DialogUpdate = true; // the host's diameters and grades reach the lengths, as the dialog's own edits do
                 FFBauteilParamDataExchange(data, 0);
                 BewRandReinfDlg pDlg = new BewRandReinfDlg(data);
@@ -293,6 +293,7 @@ namespace SteelProfileExports
                 d.SteelGradeCatAddress = p->m_Stahlguete.Eintrag;
                 d.G_durchmesser = p->m_G_Durchmesser;
                 d.G_anzahl = p->m_G_Anzahl;
+                d.G_betondeckung = p->m_G_Betondeckung;
                 d.B1_durchmesser = p->m_B1_Durchmesser;
                 d.B1_anzahl = p->m_B1_Anzahl;
                 d.B2_typ = (Dormebex.SyvoLix.BuegelTyp)p->m_B2_Typ;

@@ -2,7 +2,7 @@
 // host shows its window, fills the native structs as it would, calls the export over its window
 // and prints the struct values after the dialog (the exports write them back on OK only).
 //   StatusLock [status] [locking]     018: status and locking of a precast unit
-//   SteelProfile <dialog>             019: one of its 15 entry points (no dialog: the list)
+//   SteelProfile <dialog>             019: one of its 15 entry points (no dialog: the list); bewrand [vertical]: the edge's orientation
 //   WallPanel <design|sleeves|element> 022: design, fall-protection sleeves or element parameters
 //   WallPanel <change|tree> [massiv|sandwich]  042's WallChangeParamDlg and WallPanelDlg for a solid or sandwich panel
 extern alias StatusLock;
@@ -86,6 +86,9 @@ namespace DormerioHost
             manu.m_Steelprofil.Eintrag = 3;
             SteelProfile::NmFtFFBauteilParam era = new SteelProfile::NmFtFFBauteilParam { m_G_Durchmesser = 12, m_G_Anzahl = 2, m_B1_Durchmesser = 12, m_B1_Anzahl = 2, m_B2_Durchmesser = 8, m_B2_Abstand = 150, m_B3_Durchmesser = 10, m_B3_Anzahl = 2 };
             era.m_Betonguete.Eintrag = 4; era.m_Stahlguete.Eintrag = 1; // C35/45, BSt 500 S
+            // The opening's edge: horizontal with a cover of 35 mm, or vertical (bewrand vertical, m_Typ 1) with 25 mm, in each table too.
+            era.m_Typ = dialog == "bewrand" && args.Length > 1 && args[1] == "vertical" ? 1 : 0; era.m_G_Betondeckung = era.m_Typ == 1 ? 25 : 35;
+            for (int i = 0; i < 5; i++) { if (i < 3) era.m_Betondeckung_Buegel[i] = era.m_G_Betondeckung; era.m_Betondeckung_Eisen[i] = era.m_G_Betondeckung; }
             // Manual trimmer: a solid wall's layer (trimmer on) and a sandwich wall's visible and hidden shells.
             SteelProfile::NmFtWallLayerAttributes massiv = new SteelProfile::NmFtWallLayerAttributes { m_AuswechslungErzeugen = 1, m_GrenzabstandOben = 300, m_GrenzabstandUnten = 200, m_GrenzabstandSeite = 250 },
                 sicht = new SteelProfile::NmFtWallLayerAttributes { m_GrenzabstandOben = 150, m_GrenzabstandUnten = 150, m_GrenzabstandSeite = 150 }, unsicht = sicht;
