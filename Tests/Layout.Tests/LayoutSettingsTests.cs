@@ -5,6 +5,7 @@ using System.ComponentModel;
 using System.Linq;
 using System.Windows.Forms;
 using Dormebex.DordaVik.UserControls;
+using Dormebex.Nem_AktiveGrafik.AktiveGrafik;
 using Dormebex.PrecastUnits.Catalog.Layout;
 using Dormebex.UserControl.NemPropertyPage;
 using Microsoft.Win32;
@@ -87,6 +88,30 @@ public class LayoutSettingsTests
         }
         Assert.Equal("C=7", entry.DimLines.LineAttr);
         Assert.Equal("H=3, B=4.5", entry.Symbol.SpecialFormworkPatternDimensions);
+    }
+
+    [Fact]
+    public void ViewCellGraphicShowsItsSightLineAndItsArrowsSetIt()
+    {
+        // The graphic's configuration lies under the host's ETC folder, as the installer's registry gives it.
+        ViewCellEntry entry = new ViewCellEntry(PrecastType.Wall);
+        entry.General.SightLine = LocatedCellProjection.ESightLine.direction_5;
+        using (Form view = new Form())
+        using (SettingsEditor editor = new SettingsEditor("Software\\Dormebex\\Dormerio\\2008.0\\LayoutSettingsVw\\Test") { Dock = DockStyle.Fill })
+        {
+            view.Controls.Add(editor);
+            view.Show();
+            editor.setObject(entry);
+            AktiveGrafik_UC graphic = editor.Controls.OfType<BaseDLG_Ctrl>().Single().ActiveGraphicControl;
+            Assert.Equal("VIEW_DIRECTION_5", graphic.AktiveName);
+
+            // Clicks on arrows, as the graphic's view hands them on.
+            graphic.AktGewSatzInPG("Y-NEGATIVE");
+            Assert.Equal(LocatedCellProjection.ESightLine.direction_4, entry.General.SightLine);
+            Assert.Equal("VIEW_DIRECTION_4", graphic.AktiveName);
+            graphic.AktGewSatzInPG("CLOCKWISE");
+            Assert.Equal(LocatedCellProjection.ESightRotation.rotation_cw_90, entry.General.Rotation);
+        }
     }
 
     // What Mono's grid does with the text typed into a row (GridEntry.SetValue).

@@ -1,14 +1,16 @@
 /* Stand-in for the CAD host's native LayoutSettingsVw.dll (not the real library): the calls that
    005's catalogue layout settings (SettingsEditor and its property-grid data) make. It has no text
-   catalogue, so every catalogue text falls back to the German default the caller passes; it knows
-   no ETC folder; it answers the view's data-exchange questions with "nothing aligned, every sight
-   direction and rotation selectable"; it lists a small sample of label-style and symbol files.
+   catalogue, so every catalogue text falls back to the German default the caller passes; it answers
+   the host's ETC folder as the installer's registry gives it (stubs/DormerioSetup); it answers the
+   view's data-exchange questions with "nothing aligned, every sight direction and rotation
+   selectable"; it lists a small sample of label-style and symbol files.
    Built by clLayout.targets with gcc into a shared library named LayoutSettingsVw.dll. The
    callers ask for the host's decorated names, which an ELF library cannot export:
    Dormebex.PrecastUnits.Catalog.Layout.dll.config maps them (Mono dllentry) onto the plain names
    below. */
 #include <string.h>
 #include <stdio.h>
+#include <stdlib.h>
 
 static int copy(char *dst, int max, const char *src)
 {
@@ -23,8 +25,42 @@ static int copy(char *dst, int max, const char *src)
 int getCatalogText(int textNr, int lineNr, char *text, int max, const char *def) { return 0; }
 int getCatalogTextEx(int textNr, int lineNr, char *text, int max, const char *def) { return 0; }
 
-/* 0: no ETC folder known. */
-int getPathETC(char *path, int max) { return 0; }
+/* Appends to dst the text of the value named name in a key's values.xml (nothing if it is empty). */
+static void appendValue(const char *xml, const char *name, char *dst, int max)
+{
+    char pattern[64];
+    const char *p;
+    int len = (int)strlen(dst);
+    snprintf(pattern, sizeof pattern, "name=\"%s\"", name);
+    p = strstr(xml, pattern);
+    if (p == 0 || (p = strchr(p, '>')) == 0 || p[-1] == '/')
+        return;
+    for (p++; *p && *p != '<' && len + 1 < max; p++)
+        dst[len++] = *p;
+    dst[len] = 0;
+}
+
+/* <DataDrive><DataPath>\ETC from the installer's key InstallRoot in HKLM; under Mono the registry
+   is a file tree (MONO_REGISTRY_PATH, else /etc/mono/registry), key names in lower case, each key's
+   values in its values.xml. 0: no such key. */
+int getPathETC(char *path, int max)
+{
+    const char *store = getenv("MONO_REGISTRY_PATH");
+    char file[1024], xml[4096];
+    size_t n;
+    FILE *f;
+    snprintf(file, sizeof file, "%s/LocalMachine/software/dormebex/dormerio/2008.0/installroot/values.xml", store ? store : "/etc/mono/registry");
+    if (max <= 0 || (f = fopen(file, "r")) == 0)
+        return 0;
+    n = fread(xml, 1, sizeof xml - 1, f);
+    fclose(f);
+    xml[n] = 0;
+    path[0] = 0;
+    appendValue(xml, "DataDrive", path, max);
+    appendValue(xml, "DataPath", path, max);
+    strncat(path, "\\ETC", max - 1 - strlen(path));
+    return (int)strlen(path);
+}
 
 int getSettingsEditorRegistryPath(char *path, int max)
 {
