@@ -27,16 +27,17 @@ namespace Dormebex.SyvoLix
     }
 
     /// <summary>
-    /// Kind of a bar
+    /// Kind of a bar; the bar types of the bending-shape palette's list items (029's SaveBendingFormToUC)
+    /// are the kinds its shapes give (PG_BewBaseForm_Data.EisenTyp)
     /// </summary>
     public enum EisenTyp
     {
-        GeradesEisen = 0,
-        LangesEisen,
-        Stabform,
-        Frei,
-        Bewehrungsbuegel,
-        BUEGEL,
+        GeradesEisen = UBuegel,
+        LangesEisen = 1,
+        Stabform = Frei,
+        Frei = 3,
+        Bewehrungsbuegel = GeschlossenerBuegel,
+        BUEGEL = 5,
         GeschlossenerBuegel,
         UBuegel,
         UBuegelKApF,
@@ -45,16 +46,16 @@ namespace Dormebex.SyvoLix
         Halbrund,
         KreisUndHeliX,
         EisenMantel,
-        Querbewehrung,
-        UmlaufendeBewehrung,
-        Flaechenausdehnung,
-        Flaechenbewehrung,
-        MAT,
-        AnkerplattenBewehrung,
-        Abstandhalter,
-        Wandabstandhalter,
-        Foerderanker,
-        MoniSeil,
+        Querbewehrung = UBuegelWendel,
+        UmlaufendeBewehrung = KreisUndHeliX,
+        Flaechenausdehnung = 16,
+        Flaechenbewehrung = Flaechenausdehnung,
+        MAT = 18,
+        AnkerplattenBewehrung = UBuegelKApF,
+        Abstandhalter = LangesEisen,
+        Wandabstandhalter = UBuegelUndRechteck,
+        Foerderanker = Halbrund,
+        MoniSeil = 23,
         TStahl
     }
 

@@ -201,6 +201,34 @@ namespace ReinfPalettes.Tests
         }
 
         [Fact]
+        public void AFormPickedInItsRowSwitchesTheFormAndBack()
+        {
+            Palette uc = new Palette("Stabform_Form1") { Dock = DockStyle.Fill };
+            using (Form form = new Form())
+            {
+                form.Controls.Add(uc);
+                form.Show();
+                // The item as the host hands it in, once the palette's Load has read each item's last form.
+                uc.SelectedListItem = "Stabform_Form1";
+                uc.DLG_Ctrl.ItemIndex = 1;
+                Application.DoEvents();
+                var handedOn = new List<object>();
+                uc.SetBendingformToInputFunktion += (s, e) => handedOn.Add(s);
+                // From the item's first form, the rectangle, to the overlap at the side and back; each pick rebuilds
+                // the data class and the grid's rows.
+                foreach (string[] pick in new[] { new[] { "ExpForm24e", "Übergreifungslänge", "Stabform_Form1_F07" }, new[] { "ExpForm13", "Anfangsschenkel", "Stabform_Form1_F01" } })
+                {
+                    Row(Root(uc), "FFBewehrung").Select();
+                    Pick(uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid, pick[0]);
+                    Assert.Equal(pick[0], ((PG_FFBew2000_Data)uc.DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0].FFBewehrung);
+                    Assert.Equal(pick[1], Row(Root(uc), "Anfangsschenkel").Label);
+                    Assert.Equal(pick[2], uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
+                }
+                Assert.Equal(new object[] { "ExpForm24e", "ExpForm13" }, handedOn);
+            }
+        }
+
+        [Fact]
         public void AfterAMarkNumberInUseTheNextOneTypedIsShownAndCommitted()
         {
             using (Form form = new Form())

@@ -118,10 +118,11 @@ namespace Dormebex.UserControl.NemPropertyPage
             // Mono (fi null): a pick from the list is committed before the button's click returns, or the edit box's
             // Alt+Down (its key handlers joined before this one open the list, or the editor, where the row has one),
             // and the rows its change handlers rebuild leave the edit box hidden; it is shown again on the selected
-            // row, as after Enter. On a row without either, Alt+Down opens nothing and leaves the typed text.
+            // row, as after Enter (none is left selected where the pick gave the grid new objects, e.g. another form).
+            // On a row without either, Alt+Down opens nothing and leaves the typed text.
             if (fi == null)
             {
-                EventHandler reshow = delegate { MonoMember(propertyGridView, "UpdateItem", SelectedGridItem); SelectTextBoxInGridEntry(false); };
+                EventHandler reshow = delegate { if (SelectedGridItem != null) MonoMember(propertyGridView, "UpdateItem", SelectedGridItem); SelectTextBoxInGridEntry(false); };
                 dropDownButton.Click += reshow;
                 ((Control)MonoMember(MonoMember(propertyGridView, "grid_textbox"), "textbox")).KeyDown += delegate(object s, KeyEventArgs e) { if (e.Alt && e.KeyCode == Keys.Down && (MonoMember(SelectedGridItem, "AcceptedValues") != null || (bool)MonoMember(SelectedGridItem, "HasCustomEditor"))) reshow(s, e); };
             }
