@@ -229,6 +229,28 @@ namespace ReinfPalettes.Tests
         }
 
         [Fact]
+        public void TheOptionsButtonJoinedBeforeTheLoadIsOnAndAClickIsHandedOn()
+        {
+            using (Form form = new Form())
+            {
+                NP_FFBew2000_UC uc = new NP_FFBew2000_UC { Dock = DockStyle.Fill };
+                int pushed = 0;
+                // As 028's RegisterDialogEvents joins it, before the view's start loads the palette.
+                uc.OptionenButtonPush += (s, e) => pushed++;
+                form.Controls.Add(uc);
+                form.Show();
+                uc.Palette_UserControl_Load(false);
+                ToolBarButton options = (ToolBarButton)typeof(Dormebex.DordaVik.UserControls.Palette_UserControl).GetField("tbbOptions", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(uc);
+                Assert.True(options.Enabled);
+                // A press and release of the left button on it.
+                MouseEventArgs at = new MouseEventArgs(MouseButtons.Left, 1, options.Rectangle.X + 4, options.Rectangle.Y + 4, 0);
+                typeof(Control).GetMethod("OnMouseDown", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(options.Parent, new object[] { at });
+                typeof(Control).GetMethod("OnMouseUp", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(options.Parent, new object[] { at });
+                Assert.Equal(1, pushed);
+            }
+        }
+
+        [Fact]
         public void AfterAMarkNumberInUseTheNextOneTypedIsShownAndCommitted()
         {
             using (Form form = new Form())

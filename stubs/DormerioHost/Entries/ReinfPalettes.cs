@@ -77,6 +77,8 @@ namespace DormerioHost
             var used = new System.Collections.Generic.List<int>();
             foreach (string n in (Arg(args, 1) ?? "").Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries)) used.Add(int.Parse(n));
             var uc = new Dormebex.NP_FFBew2000.NP_FFBew2000_UC();
+            // RegisterDialogEvents' join of the options button, before the palette's load, which enables the button only then.
+            uc.OptionenButtonPush += (s, e) => Console.WriteLine("OptionenButtonPush");
             return ShowPalette(uc, "Biegeform", Arg(args, 2), () =>
             {
                 PickItem(uc, Arg(args, 0), s => uc.SelectedListItem = s);
@@ -86,7 +88,6 @@ namespace DormerioHost
                 uc.DLG_Ctrl.UpdateAllActiveElementInGraphic_DlgData += (s, e) => uc.DLG_Ctrl.InitAllActiveValueInGraphic();
                 uc.DLG_Ctrl.UpdateNOIObject_DlgData += (s, e) => Console.WriteLine("UpdateNOIObject_DlgData");
                 uc.MainSelectionChanged += (s, e) => Console.WriteLine("MainSelectionChanged");
-                uc.OptionenButtonPush += (s, e) => Console.WriteLine("OptionenButtonPush");
                 var data = (Dormebex.NP_FFBew2000.PG_FFBew2000_Data)uc.DLG_Ctrl.DataClass;
                 Dormebex.NP_FFBew2000.PG_FFBew2000Tabs tabs = data.FFBew2000Tabs;
                 for (int i = 0; i < tabs.Position.Length; i++)
