@@ -555,7 +555,7 @@ namespace Dormebex.NP_FFBew2000
         [Browsable(true)]
         [GlobalizedProperty(CategoryId = "IDS_GEOMETRIE", DisplayNameId = "IDS_BUGELTYP", DescriptionId = "IDS_BUGELTYP_DESC")]
         [PropertySvg(ActiveSvgFile = "Stabform_Activ", SvgEditable = false, SvgId = "GBT")]
-        [TypeConverter(typeof(Converter_FFBewehrung))]
+        [TypeConverter(typeof(Converter_BiegeFormTyp))]
         [Editor(typeof(Editor_PaintBitmap), typeof(System.Drawing.Design.UITypeEditor))]
         [PropertyOrder(60)]
         public string FFBewehrung

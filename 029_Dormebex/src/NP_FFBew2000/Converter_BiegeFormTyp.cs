@@ -9,9 +9,10 @@ namespace Dormebex.NP_FFBew2000
     /// The position's form (FFBewehrung) as a list of the forms of its list item, each shown with its
     /// text ("IDS_FORM_" + form). The forms of an item are those its graphic offers
     /// (NP_FFBew2000_UC.ObjectInGraphicIsClicked), grouped as NP_FFBew2000_UC.GetStabformTyp groups them;
-    /// a pick sets FFBewehrung, which switches the form (BendingFormIsChanged).
+    /// a pick sets FFBewehrung, which switches the form (BendingFormIsChanged). The row names it from its own
+    /// namespace; 017's Dormebex.SyvoLix.Converter_BiegeFormTyp lists the bending dialog's types.
     /// </summary>
-    public class Converter_FFBewehrung : StringConverter
+    public class Converter_BiegeFormTyp : StringConverter
     {
         static NemStringTable m_strTable = new NemStringTable(System.Reflection.Assembly.GetExecutingAssembly(), "NP_FFBew2000StringTable");
 
