@@ -60,6 +60,7 @@ namespace Dormebex.CircAreaReinf
 
 			// Initializes the Microsoft-C#-designer-generated components.
 			InitializeComponent();
+			(this.Palette_Ctrl).PGTab_Panel.SelectedTabChanged += new BasePGTab_Ctrl.SelectedTabChangedDelegate(this.PGTab_Panel_SelectedTabChanged);
 		}
 
 		/// <summary>
@@ -511,6 +512,30 @@ namespace Dormebex.CircAreaReinf
 
 			if (SvgIDv != String.Empty)
 				(this.Palette_Ctrl).ActiveGraphicControl.GroupObjectSuchenUndAktivieren(SvgIDv);
+		}
+
+		/// <summary>
+		/// The data of the tab page shown sends its drawing for the state again: the pages name only
+		/// the alias Active_Grafic, which still holds the drawing of the page shown before.
+		/// </summary>
+		private void PGTab_Panel_SelectedTabChanged(int tab_index)
+		{
+			if (DataClass is NP_CircAreaProp_Data)
+			{
+				if (tab_index == 0)
+					GetCircAreaCrossSectionDataObject().SetSvgFile();
+				else if (tab_index == 1)
+					GetCircAreaPlacementDataObject().SetSvgFile();
+				else
+					GetCircAreaExtendedDataObject().SetSvgFile();
+			}
+			else if (DataClass is NP_SpiralProp_Data)
+			{
+				if (tab_index == 0)
+					GetSpiralCrossSectionDataObject().SetSvgFile(GetSpiralCrossSectionDataObject().SvgIDValue);
+				else
+					GetSpiralExtendedDataObject().SetSvgFile();
+			}
 		}
 
 		/// <summary>

@@ -786,6 +786,8 @@ namespace Dormebex.CircAreaReinf
             this.m_SteelQuality = Convert.ToInt32(NemAll_DataResource.getaktuelleStahlguete());
             this.m_BarDiameter = NemAll_DataResource.rrstwg_C_(40);
 			this.m_EqualCCCoverage = true;
+			// The drawing for equal cover, shown at once when the spiral is picked, before any selection.
+			this.m_SvgFile = "WB_Querschnitt_06";
 			this.m_ConcreteCoverageOverall = 100.0;
 			this.m_ConcreteCoverageStart = 30.0;
 			this.m_ConcreteCoverageEnd = 30.0;

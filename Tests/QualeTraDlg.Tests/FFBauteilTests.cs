@@ -1,4 +1,6 @@
 using System.Collections.Generic;
+using System.Windows.Forms;
+using Dormebex.QualeTraDlg;
 using Dormebex.QualeTraDlg.BewRandEinf;
 using Dormebex.QualeTraDlg.Bt_Stuetze3;
 using Dormebex.SyvoLix;
@@ -96,6 +98,50 @@ namespace QualeTraDlg.Tests
             rand.tb_eisen.BetDeckungen[4] = 50.0;
             rand.ReplaceDataByGlobalData(new PG_GlobalErsetzen_Data { BetondeckungAlt = 35, BetondeckungNeu = 40 });
             Assert.Equal("40 / 40 / 40 / 40 / 50", rand.tb_eisen.ToString());
+        }
+
+        /// <summary>The column's palette in a form, as 026's view picks its item, on tab Längsbewehrung and back on tab Betondeckung.</summary>
+        static NP_FFBauteilUC ColumnBackOnTheCoverTab(Form form, bool equalCover)
+        {
+            HostJoinTests.ToDataEtc();
+            var uc = new NP_FFBauteilUC { Dock = DockStyle.Fill };
+            form.Controls.Add(uc);
+            form.Show();
+            uc.SelectedListItem = "Stuetze3";
+            ((Bt_Stuetze3_Dlg_Data)uc.DataClass).Eigensch_Dlg_BLage.Params_Dlg_BetDeckung.BetonDeckungGleich = equalCover;
+            uc.DLG_Ctrl.SelectedTabItemIndex = 2;
+            Application.DoEvents();
+            uc.DLG_Ctrl.SelectedTabItemIndex = 0;
+            Application.DoEvents();
+            return uc;
+        }
+
+        [Fact]
+        public void A_selection_in_the_hidden_page_keeps_the_drawing_of_the_page_shown()
+        {
+            using (var form = new Form())
+            {
+                NP_FFBauteilUC uc = ColumnBackOnTheCoverTab(form, true);
+                Assert.Equal("BT_STUETZE3_BETONDECKUNG_1", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
+
+                // The hidden Längsbewehrung grid moves its selection (as Mono's grid does when a refused input's message takes the focus).
+                GridItem row = uc.DLG_Ctrl.PGTab_Panel.Get_pgNummer_PGCtrl(2).PropGrid.SelectedGridItem;
+                while (row.Parent != null)
+                    row = row.Parent;
+                row.GridItems[1].GridItems[0].Select();
+
+                Assert.Equal("BT_STUETZE3_BETONDECKUNG_1", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
+            }
+        }
+
+        [Fact]
+        public void Back_on_the_cover_tab_the_drawing_of_each_side_shows_without_equal_cover()
+        {
+            using (var form = new Form())
+            {
+                NP_FFBauteilUC uc = ColumnBackOnTheCoverTab(form, false);
+                Assert.Equal("BT_STUETZE3_BETONDECKUNG_2", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
+            }
         }
 
         [Fact]

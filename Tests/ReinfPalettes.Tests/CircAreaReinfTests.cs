@@ -1,4 +1,5 @@
 using System.Collections.Generic;
+using System.Windows.Forms;
 using Dormebex.CircAreaReinf;
 using Dormebex.PropertyGrid.Commands;
 using Xunit;
@@ -85,6 +86,57 @@ namespace ReinfPalettes.Tests
             Assert.Equal(3, events.Count);
             Assert.True(uc.CircAreaActive);
             uc.Dispose();
+        }
+
+        [Fact]
+        public void BackOnTheCrossSectionTabOnlyItsDrawingShows()
+        {
+            var uc = new CircAreaUC { Dock = DockStyle.Fill };
+            using (var form = new Form())
+            {
+                form.Controls.Add(uc);
+                form.Show();
+                uc.Select("NP_CircAreaReinf_Item1");
+                uc.GetCircAreaCrossSectionDataObject().EqualCCCoverage = false;
+                Application.DoEvents();
+                Assert.Equal("KB_Querschnitt_03", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
+
+                // Tab Erweitert: its data sends its drawing, as on its grid's first selection.
+                uc.DLG_Ctrl.SelectedTabItemIndex = 2;
+                uc.GetCircAreaExtendedDataObject().SetSvgFile();
+                Application.DoEvents();
+                Assert.Equal("KB_Erweitert_01", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
+                uc.DLG_Ctrl.SelectedTabItemIndex = 0;
+                Application.DoEvents();
+                Assert.Equal("KB_Querschnitt_03", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
+
+                // The hidden Verlegung grid moves its selection into another section (as Mono's grid does when a
+                // refused input's message takes the focus): only the page shown draws.
+                GridItem root = uc.DLG_Ctrl.PGTab_Panel.Get_pgNummer_PGCtrl(1).PropGrid.SelectedGridItem;
+                while (root.Parent != null)
+                    root = root.Parent;
+                foreach (GridItem category in root.GridItems)
+                    foreach (GridItem row in category.GridItems)
+                        if (row.PropertyDescriptor.Name == "FirstLength")
+                            row.Select();
+                Assert.Equal("KB_Querschnitt_03", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
+            }
+        }
+
+        [Fact]
+        public void TheSpiralPickedShowsItsCrossSectionAtOnce()
+        {
+            var uc = new CircAreaUC { Dock = DockStyle.Fill };
+            using (var form = new Form())
+            {
+                form.Controls.Add(uc);
+                form.Show();
+                uc.Select("NP_CircAreaReinf_Item1");
+                Application.DoEvents();
+
+                uc.Select("NP_Spiral_Item1");
+                Assert.Equal("WB_Querschnitt_06", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
+            }
         }
     }
 }

@@ -84,6 +84,16 @@ namespace Dormebex.QualeTraDlg.Bt_Stuetze3
         }
 
         /// <summary>
+        /// The cover page draws the drawing of its cover mode (all sides or each side), as its row
+        /// "Gleiche Betondeckung" does, not always that of all sides.
+        /// </summary>
+        public override void FillPrivateArray()
+        {
+            base.FillPrivateArray();
+            ((NemPalUC_Data.DataBaseClass)dataobjects[0]).SvgCommand = params_Dlg_BetDeckung.SvgCommands["BetonDeckungGleich"];
+        }
+
+        /// <summary>
         /// Connects the parts to each other: cover changes recalculate the cover and anchoring
         /// length in the longitudinal data, and stirrup changes pass between the transverse and
         /// longitudinal reinforcement in both directions. Calling this twice would subscribe every

@@ -1138,10 +1138,10 @@ namespace Dormebex.DordaVik.UserControls
 			return m_GrafikVisible;
 		}
 
-		/// <summary>Property selected in the grid: draw its picture and activate its element.</summary>
+		/// <summary>Property selected in the grid of the page shown: draw its picture and activate its element (a hidden page's grid draws nothing).</summary>
 		private void PGTab_Panel_PGSelectedtemChange(object sender, string svg_id, string activesvgfile)
 		{
-			if (!activeGraphic.ZeichnungenFuerAktiveGrafikDefiniert())
+			if (!activeGraphic.ZeichnungenFuerAktiveGrafikDefiniert() || sender != pgTab_Ctrl.SelectedPGCtrl())
 				return;
 			if (!String.IsNullOrEmpty(activesvgfile) && activesvgfile != activeGraphic.AktiveName)
 				DrawSvg(activesvgfile);
@@ -1181,11 +1181,11 @@ namespace Dormebex.DordaVik.UserControls
 			return activeGraphic.GrafikArrayCount();
 		}
 
-		/// <summary>The selection in the grid reaches the data class: PG_BaseClass.SelectedItemChanged.</summary>
+		/// <summary>The selection in the grid of the page shown reaches the data class: PG_BaseClass.SelectedItemChanged.</summary>
 		private void PGTab_Panel_SelectedGIChanged(object sender, SelectedGridItemChangedEventArgs e)
 		{
 			System.Windows.Forms.PropertyGrid grid = sender as System.Windows.Forms.PropertyGrid;
-			if (grid == null || grid.SelectedObjects == null)
+			if (grid == null || grid.SelectedObjects == null || grid.Parent != pgTab_Ctrl.SelectedPGCtrl())
 				return;
 			foreach (object obj in grid.SelectedObjects)
 			{
