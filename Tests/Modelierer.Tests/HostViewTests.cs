@@ -150,5 +150,27 @@ namespace Modelierer.Tests
                 Assert.Equal("Pic:1", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
             }
         }
+
+        [Fact]
+        public void The_function_toolbar_stays_on_the_page_with_the_lock_boxes()
+        {
+            using (Form form = new Form { ClientSize = new System.Drawing.Size(330, 700) })
+            {
+                var uc = new NPModeliererUC { Dock = DockStyle.Fill };
+                form.Controls.Add(uc);
+                form.Show();
+                uc.SelectedListItem = "ID_RectangleColumn";
+                // The part's pages (the entry after the quick input); their added attributes: a grid
+                // whose rows have lock boxes (AlowChangeReadOnly).
+                uc.DLG_Ctrl.ItemIndex = 1;
+                uc.DLG_Ctrl.SelectedTabItemIndex = 3;
+                Dormebex.DordaVik.UserControls.BasePG_Ctrl pg = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl();
+
+                Assert.True(pg.AlowChangeReadOnly);
+                Assert.Same(pg, pg.TableLPanel.Parent);
+                Assert.Same(pg.TableLPanel, uc.ToolBarFunctionsControl.Parent);
+                Assert.True(pg.TableLPanel.Visible);
+            }
+        }
     }
 }

@@ -1,6 +1,8 @@
 using System;
 using System.Collections;
+using System.Drawing;
 using System.IO;
+using System.Reflection;
 using System.Windows.Forms;
 using Dormebex.DordaVik.UserControls;
 using Dormebex.KoFeRaster;
@@ -95,6 +97,44 @@ namespace Palettes.Tests
             ((KoFeRaster_Data_Raster)uc.DLG_Ctrl.DataClass).PagesInput.PagesItem_X.RasterAxOverhang = 900;
             uc.Palette_UserControl_Close();
             Assert.Equal(900.0, ((KoFeRaster_Data_Raster)Start().DataClass).PagesInput.PagesItem_X.RasterAxOverhang);
+        }
+
+        [Fact]
+        public void FunctionToolbar_ShowsBelowTheGridOnEveryTab_AndItsResetPutsTheValuesBack()
+        {
+            m_RegistryKey = new NP_KoFeRaster_UC().MainRegistryKey;
+            Dispose();
+            NP_KoFeRaster_UC uc = new NP_KoFeRaster_UC { Dock = DockStyle.Fill };
+            // The host's answer to "Eingabeparameter zurücksetzen": the item's values put back.
+            uc.ReloadFromKataloge += (s, e) => uc.RefreshDataClass(new KoFeRaster_Data_Raster());
+            using (Form form = new Form { ClientSize = new Size(330, 700) })
+            {
+                form.Controls.Add(uc);
+                form.Show();
+                uc.Palette_UserControl_Load(false);
+                uc.SetActualSelectedItemToUC();
+                ToolBar bar = uc.ToolBarFunctionsControl;
+                foreach (int tab in new[] { 0, 1 })
+                {
+                    uc.DLG_Ctrl.SelectedTabItemIndex = tab;
+                    Application.DoEvents();
+                    BasePG_Ctrl pg = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl();
+                    // On the page's grid control, below the grid, above the favourites; its button can be seen.
+                    Assert.Same(pg.TableLPanel, bar.Parent);
+                    Assert.True(pg.TableLPanel.Visible);
+                    Assert.InRange(pg.TableLPanel.Top, pg.PropGrid.Bottom, pg.ClientSize.Height - pg.TableLPanel.Height);
+                    Assert.True(pg.RectangleToScreen(pg.ClientRectangle).Bottom <= uc.ToolBarFavoritsControl.RectangleToScreen(Rectangle.Empty).Top);
+                    Assert.False(bar.Buttons[0].Rectangle.IsEmpty);
+                }
+
+                ((KoFeRaster_Data_Raster)uc.DataClass).PagesInput.PagesItem_Y.RasterAxOverhang = 800;
+                // A click on the button, as the mouse gives it.
+                Rectangle button = bar.Buttons[0].Rectangle;
+                MouseEventArgs at = new MouseEventArgs(MouseButtons.Left, 1, button.X + button.Width / 2, button.Y + button.Height / 2, 0);
+                typeof(Control).GetMethod("OnMouseDown", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(bar, new object[] { at });
+                typeof(Control).GetMethod("OnMouseUp", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(bar, new object[] { at });
+                Assert.Equal(500.0, ((KoFeRaster_Data_Raster)uc.DataClass).PagesInput.PagesItem_Y.RasterAxOverhang);
+            }
         }
     }
 }

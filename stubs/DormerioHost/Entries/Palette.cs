@@ -73,6 +73,16 @@ namespace DormerioHost
             else handIn(item);
         }
 
+        /// <summary>The host's answer to the palette's "Eingabeparameter zurücksetzen" (ReloadFromKataloge): the item's
+        /// input values put back, a new data class of the item handed in as the host's own data (no last state
+        /// read over it); prints them.</summary>
+        static void ResetItem(Palette_UserControl uc)
+        {
+            Console.WriteLine("ReloadFromKataloge");
+            uc.RefreshDataClass((AllDataBaseClass)Activator.CreateInstance(uc.DataClass.GetType()));
+            PrintValues(uc.DataClass);
+        }
+
         /// <summary>Prints every browsable value of the data class, one line a value, by its path.</summary>
         static void PrintValues(object data, string path = "")
         {

@@ -49,7 +49,7 @@ namespace DormerioHost
         {
             HostOff();
             var uc = new Dormebex.KoFeRaster.NP_KoFeRaster_UC();
-            uc.ReloadFromKataloge += (s, e) => Console.WriteLine("ReloadFromKataloge");
+            uc.ReloadFromKataloge += (s, e) => ResetItem(uc);
             return ShowPalette(uc, "Achsraster", Arg(args, 1), () =>
             {
                 PickItem(uc, Arg(args, 0), uc.SetModifySelectedItemToUC);
@@ -90,7 +90,7 @@ namespace DormerioHost
         {
             HostOff();
             var uc = new Dormebex.PrefabConnection.TalmeNex();
-            uc.ReloadFromKataloge += (s, e) => Console.WriteLine("ReloadFromKataloge");
+            uc.ReloadFromKataloge += (s, e) => ResetItem(uc);
             return ShowPalette(uc, "Fertigteilverbindung", Arg(args, 1), () => PickItem(uc, Arg(args, 0), uc.SetModifySelectedItemToUC),
                 () => PrintValues(uc.DataClass));
         }

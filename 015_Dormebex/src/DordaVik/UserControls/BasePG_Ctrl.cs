@@ -249,16 +249,13 @@ namespace Dormebex.DordaVik.UserControls
             {
                 bAlowChangeReadOnly = value;
                 // Checkbox mode reserves a column one row height wide on the left for the lock
-                // boxes. The grid and the bottom panel are moved right by that width.
+                // boxes. The grid is moved right by that width; the bottom panel is docked (29 high).
                 if (bAlowChangeReadOnly)
                 {
                     propertyGrid1.Location = new System.Drawing.Point(0, 0);
                     int h = propertyGrid1.RowHeight();
                     propertyGrid1.Location = new System.Drawing.Point(h, 0);
                     propertyGrid1.Size = new System.Drawing.Size(this.Size.Width - h, this.Size.Height);
-                    // The panel is placed 28 pixels above the bottom and is 29 high, so it
-                    // overlaps the last pixel row.
-                    tableLayoutPanel1.Location = new System.Drawing.Point(h, this.Height - 28);
                     tableLayoutPanel1.Size = new System.Drawing.Size(this.Width - h, 29);
                 }
                 else
@@ -266,7 +263,6 @@ namespace Dormebex.DordaVik.UserControls
                     propertyGrid1.Location = new System.Drawing.Point(0, 0);
                     propertyGrid1.Width = this.Width;
                     propertyGrid1.Height = this.Height;
-                    tableLayoutPanel1.Location = new System.Drawing.Point(0, this.Height - 28);
                     tableLayoutPanel1.Size = new System.Drawing.Size(this.Width, 29);
                 }
                 // The context menu depends on the quick-input state, so it is chosen again
@@ -984,8 +980,8 @@ namespace Dormebex.DordaVik.UserControls
             propertyGrid1.SuspendLayout();
 
             // Clearing the controls drops the old checkboxes from the control. That is why the
-            // command buttons and the grid are added back at the end, in that order, so the
-            // buttons sit above the grid in z-order.
+            // command buttons, the grid and the toolbar panel are added back at the end, in that
+            // order, so the buttons sit above the grid in z-order.
             this.Controls.Clear();
 
             // This guard works like the one in the scroll update. Setting Checked on a new box
@@ -1049,6 +1045,7 @@ namespace Dormebex.DordaVik.UserControls
                 this.Controls.Add(btnFunktion[i]);
             }
             this.Controls.Add(propertyGrid1);
+            this.Controls.Add(tableLayoutPanel1);
 
             propertyGrid1.ResumeLayout();
             this.ResumeLayout();

@@ -1024,9 +1024,17 @@ namespace Dormebex.DordaVik.UserControls
             if (h != IntPtr.Zero)
             {
                ilToolBar.Images.Add(Image.FromHbitmap(h));
-               // Image.FromHbitmap makes its own copy, so the GDI handle is freed right after. If
-               // the handle is zero, the button is added without an image.
+               // Image.FromHbitmap makes its own copy, so the GDI handle is freed right after.
                gdi32.DeleteObject(h);
+               tbb.ImageIndex = imgListIndex;
+            }
+            else
+            {
+               // Without the host's bitmap (zero handle) a blank placeholder, so the button can be seen.
+               Bitmap blank = new Bitmap(16, 16);
+               using (Graphics g = Graphics.FromImage(blank))
+                  g.Clear(Color.White);
+               ilToolBar.Images.Add(blank);
                tbb.ImageIndex = imgListIndex;
             }
          }
@@ -1049,6 +1057,9 @@ namespace Dormebex.DordaVik.UserControls
       {
          if (!this.tbFunctions.Buttons.Contains(tbb))
          {
+            // Mono's Insert gives the button no toolbar (it stays 0x0, never drawn); Add gives it one.
+            this.tbFunctions.Buttons.Add(tbb);
+            this.tbFunctions.Buttons.Remove(tbb);
             this.tbFunctions.Buttons.Insert(insertAt, tbb);
 
             // Every button, separators included, widens the toolbar by 22 pixels. A button already
@@ -1329,16 +1340,8 @@ namespace Dormebex.DordaVik.UserControls
 
          this.tbFunctions.Visible = this.VisibletbFunctions;
 
-         if ( Palette_Ctrl.PG_Tab_Control.TabPagesCreated)
-         {
-            // With the favourites toolbar at y 578, the height is 558 once tab pages exist and 578
-            // before.
-            this.Palette_Ctrl.Size = new Size(this.Palette_Ctrl.Size.Width, this.tbFavorits.Location.Y - 20);
-         }
-         else
-         {
-            this.Palette_Ctrl.Size = new Size(this.Palette_Ctrl.Size.Width, this.tbFavorits.Location.Y);
-         }
+         // The frame ends where the favourites toolbar begins (y 578: 556 below the selection row, 578 without it).
+         this.Palette_Ctrl.Size = new Size(this.Palette_Ctrl.Size.Width, this.tbFavorits.Location.Y - this.Palette_Ctrl.Location.Y);
          this.Palette_Ctrl.TBFunctionVisible = this.m_bVisibletbFunctions;
 
          Boolean b = m_bVisibletbFunctions;
