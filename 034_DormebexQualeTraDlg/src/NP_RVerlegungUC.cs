@@ -103,7 +103,7 @@ namespace Dormebex.QualeTraDlg
 		/// </summary>
 		private void RunGlobalSetzenDlg()
 		{
-			Dormebex.SyvoLix.EB kannSetzenErsetzen = this.RelevantDataBaseClass.KannSetzenErsetzen;
+			Dormebex.SyvoLix.EB kannSetzenErsetzen = this.RelevantDataBaseClass == null ? 0 : this.RelevantDataBaseClass.KannSetzenErsetzen;
 
 			if(kannSetzenErsetzen != 0)
 			{
@@ -125,7 +125,7 @@ namespace Dormebex.QualeTraDlg
 		/// </summary>
 		private void RunGlobalErsetzenDlg()
 		{
-			Dormebex.SyvoLix.EB kannSetzenErsetzen = this.RelevantDataBaseClass.KannSetzenErsetzen;
+			Dormebex.SyvoLix.EB kannSetzenErsetzen = this.RelevantDataBaseClass == null ? 0 : this.RelevantDataBaseClass.KannSetzenErsetzen;
 
 			if(kannSetzenErsetzen != 0)
 			{
@@ -146,7 +146,7 @@ namespace Dormebex.QualeTraDlg
 		/// <summary>
 		/// Resolves the descriptor behind the selected tree item; for a tab page collection it goes
 		/// one level deeper, to the selected tab. The result is null when the object is not this
-		/// descriptor type, and the callers then fail on KannSetzenErsetzen.
+		/// descriptor type (this palette's pages are plain PG_BaseClass), which reports nothing to set or replace.
 		/// </summary>
 		private Dormebex.SyvoLix.Descriptor.BewBauteilDynamicTypeDescriptor RelevantDataBaseClass
 		{

@@ -50,6 +50,28 @@ namespace QualeTraDlg.Tests
             }
         }
 
+        [Fact]
+        public void A_function_button_the_host_adds_is_seen_and_its_click_is_handed_on_with_its_event()
+        {
+            ToDataEtc();
+            var uc = new NP_EisendarstModif_UC { Dock = DockStyle.Fill };
+            uc.AddToolBarButtonFromEvent(0, 7, 0, 0);
+            object pushed = null;
+            uc.EventButtonPush += (s, e) => pushed = ((ToolBarButton)s).Tag;
+            using (Form form = new Form { ClientSize = new Size(330, 700) })
+            {
+                form.Controls.Add(uc);
+                form.Show();
+                uc.Palette_UserControl_Load(false);
+                Application.DoEvents();
+                Rectangle button = uc.ToolBarFunctionsControl.Buttons[0].Rectangle;
+                var at = new MouseEventArgs(MouseButtons.Left, 1, button.X + button.Width / 2, button.Y + button.Height / 2, 0);
+                typeof(Control).GetMethod("OnMouseDown", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(uc.ToolBarFunctionsControl, new object[] { at });
+                typeof(Control).GetMethod("OnMouseUp", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(uc.ToolBarFunctionsControl, new object[] { at });
+                Assert.Equal(7u, pushed);
+            }
+        }
+
         /// <summary>The bar display as the host starts it (start, item, last state), joins its redraw and hands in its display (without one, the palette's own).</summary>
         static NP_EisendarstModif_UC StartBarDisplay(bool? round)
         {

@@ -1,5 +1,6 @@
 using System;
 using System.Linq;
+using System.Reflection;
 using System.Windows.Forms;
 using Dormebex.NBase.Objects;
 using Dormebex.Nem_AktiveGrafik.Objects;
@@ -90,6 +91,30 @@ namespace QualeTraDlg.Tests
             Assert.True(new RVerl_Modif_Dlg_Data("rotation").Dlg_Modif_RotationAktiv);
             Assert.False(new RVerl_Modif_Dlg_Data("rotation").Dlg_Modif_GeneralAktiv);
             Assert.True(new RVerl_Modif_Dlg_Data("general").Dlg_Modif_GeneralAktiv);
+        }
+
+        [Fact]
+        public void Global_set_and_replace_find_nothing_to_set_on_the_placement_pages_and_the_palette_stays()
+        {
+            HostJoinTests.ToDataEtc();
+            var uc = new NP_RVerlegungUC { Dock = DockStyle.Fill };
+            using (Form form = new Form { ClientSize = new System.Drawing.Size(330, 700) })
+            {
+                form.Controls.Add(uc);
+                form.Show();
+                uc.SelectedListItem = "general";
+                Application.DoEvents();
+                object data = uc.DLG_Ctrl.DataClass;
+                // A click on each of the two buttons, as the mouse gives it: the pages are no reinforcement descriptors.
+                foreach (ToolBarButton button in uc.ToolBarFunctionsControl.Buttons)
+                {
+                    var at = new MouseEventArgs(MouseButtons.Left, 1, button.Rectangle.X + 4, button.Rectangle.Y + 4, 0);
+                    typeof(Control).GetMethod("OnMouseDown", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(uc.ToolBarFunctionsControl, new object[] { at });
+                    typeof(Control).GetMethod("OnMouseUp", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(uc.ToolBarFunctionsControl, new object[] { at });
+                }
+                Assert.Equal(2, uc.ToolBarFunctionsControl.Buttons.Count);
+                Assert.Same(data, uc.DLG_Ctrl.DataClass);
+            }
         }
     }
 }

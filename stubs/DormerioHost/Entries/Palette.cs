@@ -83,6 +83,14 @@ namespace DormerioHost
             PrintValues(uc.DataClass);
         }
 
+        /// <summary>The host's own function button on the palette's toolbar (event 1; outside the host no text or
+        /// bitmap): the palette hands its click on (tbFunctions_ButtonClick, EventButtonPush), printed with its event.</summary>
+        static void HostFunctionButton(Palette_UserControl uc)
+        {
+            uc.AddToolBarButtonFromEvent(0, 1, 0, 0);
+            uc.EventButtonPush += (s, e) => Console.WriteLine("EventButtonPush " + ((ToolBarButton)s).Tag);
+        }
+
         /// <summary>Prints every browsable value of the data class, one line a value, by its path.</summary>
         static void PrintValues(object data, string path = "")
         {

@@ -27,6 +27,7 @@ namespace DormerioHost
         {
             HostOff();
             var uc = new NP_Satteldach_UC();
+            HostFunctionButton(uc);
             Action print = () => Console.WriteLine("Unterkante = " + uc.GetBottomHeight() + "\nHoehe135 = " + uc.GetHeight135()
                 + "\nHoehe246 = " + uc.GetHeight246() + "\nNeigung_links = " + uc.GetLeftSlope() + "\nNeigung_rechts = " + uc.GetRightSlope()
                 + "\nFirsthoehe = " + uc.GetIndividualHeight());
@@ -54,6 +55,7 @@ namespace DormerioHost
         {
             HostOff();
             var uc = new NP_EisendarstModif_UC();
+            HostFunctionButton(uc);
             return ShowPalette(uc, "Eisendarstellung", Arg(args, 1), () =>
             {
                 var data = (PG_EisendarstModif)uc.DataClass;
