@@ -83,6 +83,9 @@ namespace Dormebex.UserControl.NemPropertyPage
 
             // Call designer generated code
             InitializeComponent();
+            // .NET's grid has no menu of its own, so a right click in it opens its parent's (the frame's);
+            // Mono's grid has its own (Reset, Description), which is taken off here.
+            ContextMenu = null;
 
             m_ServiceProxy      = new NemPropertyGridServiceProxy( this );
 
