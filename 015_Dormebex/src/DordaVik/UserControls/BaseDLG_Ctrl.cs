@@ -118,6 +118,7 @@ namespace Dormebex.DordaVik.UserControls
 		private bool m_TreeVisible = true;
 		private bool m_LabelVisible = false;
 		private bool m_TBFunctionVisible = true;
+		private bool m_HelpVisible = true;
 		private ButtonSide m_TabButtons_Side = ButtonSide.Left;
 		private DesignOfSelection m_DesignOfTopSelection = DesignOfSelection.Tree;
 		private DesignOfTree m_DesignOfTreeItems = DesignOfTree.Tree_One_Level;
@@ -165,6 +166,7 @@ namespace Dormebex.DordaVik.UserControls
 			pgTab_Ctrl.QuickInput += new BasePG_Ctrl.SwitchToQuickInput(PGTab_Panel_QuickInput);
 			pgTab_Ctrl.ExistFunctionToolbar += new EventHandler(PGTab_Panel_ExistFunctionToolbar);
 			pgTab_Ctrl.ChangeVisibilityFunctionToolbar += new EventHandler(PGTab_Panel_ChangeVisibilityFunctionToolbar);
+			pgTab_Ctrl.PGHelpVisibilityChanged += new BasePGTab_Ctrl.PGHelpVisibilityChangedDelegate(PGTab_Panel_PGHelpVisibilityChanged);
 
 			// Graphic -> grid
 			activeGraphic.AktivierenGewSatzInPG += new AktiveGrafik_UC.WindowStateDelegate(ActiveGraphic_AktivierenGewSatzInPG);
@@ -761,6 +763,8 @@ namespace Dormebex.DordaVik.UserControls
 				pgTab_Ctrl.SetTheName(ItemName(dbc));
 			}
 			pgTab_Ctrl.Update_End();
+			// The new pages show the help pane as it was left ("Beschreibung", or kept from the last start).
+			pgTab_Ctrl.SetHelpVisibility(m_HelpVisible);
 			// The new pages tell of their first tab (m_SelectedTab 0): the tab asked for is selected.
 			pgTab_Ctrl.SelectTab(tab);
 			// Update_End resumes without a layout; Mono would leave the new grid at its first size.
@@ -896,7 +900,8 @@ namespace Dormebex.DordaVik.UserControls
 			// Only a graphic that the dialog shows can have been hidden by the user.
 			if (m_GrafikVisible)
 				GrafikVisible = (int)key.GetValue("BaseDLG_GrafikVisible", 1) != 0;
-			pgTab_Ctrl.SetHelpVisibility((int)key.GetValue("BaseDLG_HelpVisible", 1) != 0);
+			m_HelpVisible = (int)key.GetValue("BaseDLG_HelpVisible", 1) != 0;
+			pgTab_Ctrl.SetHelpVisibility(m_HelpVisible);
 		}
 
 		public void recordSegments(RegistryKey key)
@@ -1204,6 +1209,11 @@ namespace Dormebex.DordaVik.UserControls
 		{
 			if (ChangeVisibilityFunctionToolbar != null)
 				ChangeVisibilityFunctionToolbar(sender, e);
+		}
+
+		private void PGTab_Panel_PGHelpVisibilityChanged(bool visible)
+		{
+			m_HelpVisible = visible;
 		}
 
 		private bool ReturnDesignMode()
