@@ -6,6 +6,7 @@ using System.Linq;
 using System.Windows.Forms;
 using Dormebex.DordaVik.UserControls;
 using Dormebex.NemAll_FemPlatte;
+using Dormebex.UserControl.NemPropertyPage;
 using Xunit;
 
 namespace FemModeler.Tests
@@ -199,6 +200,79 @@ namespace FemModeler.Tests
             finally
             {
                 File.Delete(last);
+            }
+        }
+
+        [Fact]
+        public void Rows_put_in_the_quick_input_by_the_grid_s_right_click_menu_are_edited_there_for_the_host_and_kept()
+        {
+            string quickInput = new Platte_Data().InitNQIFileName();
+            File.Delete(quickInput);
+            try
+            {
+                using (var form = new Form { ClientSize = new System.Drawing.Size(330, 700) })
+                using (var uc = new FemUC { Dock = DockStyle.Fill })
+                {
+                    form.Controls.Add(uc);
+                    form.Show();
+                    uc.Select(41);
+                    uc.DLG_Ctrl.ItemIndex = 1;
+                    Assert.Equal(new[] { "Zur Schnelleingabe hinzufügen", "Zur Schnelleingabe wechseln", "-", "✓ Aktive Grafik", "✓ Beschreibung" },
+                        GridMenus.RightClick(Grid(uc), Row(uc, "Dicke"), "Zur Schnelleingabe hinzufügen"));
+                    GridMenus.RightClick(Grid(uc), Row(uc, "Rand_Oben_X"), "Zur Schnelleingabe hinzufügen");
+                    GridMenus.RightClick(Grid(uc), Row(uc, "Dicke"), "Zur Schnelleingabe wechseln");
+
+                    Assert.Equal(new[] { "Dicke 0.200", "Rand Oben X 0.030" }, new[] { "Dicke", "Rand_Oben_X" }.Select(n => Row(uc, n).Label + " " + Row(uc, n).PropertyDescriptor.Converter.ConvertToString((ITypeDescriptorContext)Row(uc, n), Row(uc, n).Value)));
+                    // Typed in the quick input, as Mono's grid hands the text to the row (GridEntry.SetValue).
+                    GridItem dicke = Row(uc, "Dicke");
+                    dicke.GetType().GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(dicke, new object[] { "0.25", null });
+                    string name = null, platte = null, beton = null;
+                    int geschoss = 0, mat = 0;
+                    double hoehe = 0, oberkante = 0, d = 0, ox = 0, ux = 0, oy = 0, uy = 0, g1 = 0, p1 = 0, faktor = 0, ziffer = 0;
+                    bool boden = false, zugfeder = false;
+                    uc.GetPlatteAllPGData(ref name, ref geschoss, ref hoehe, ref oberkante, ref d, ref ox, ref ux, ref oy, ref uy, ref g1, ref p1, ref mat, ref boden, ref faktor, ref ziffer, ref zugfeder, ref platte, ref beton);
+                    Assert.Equal(250.0, d);
+                }
+                // The next start: the rows are there again; one removed, back to the normal input.
+                using (var form = new Form { ClientSize = new System.Drawing.Size(330, 700) })
+                using (var uc = new FemUC { Dock = DockStyle.Fill })
+                {
+                    form.Controls.Add(uc);
+                    form.Show();
+                    uc.Select(41);
+                    uc.DLG_Ctrl.ItemIndex = 1;
+                    GridMenus.RightClick(Grid(uc), Row(uc, "Dicke"), "Zur Schnelleingabe wechseln");
+                    Assert.NotNull(Row(uc, "Dicke"));
+                    Assert.Equal(new[] { "Aus der Schnelleingabe entfernen", "Zur normalen Eingabe wechseln", "-", "✓ Aktive Grafik", "✓ Beschreibung" },
+                        GridMenus.RightClick(Grid(uc), Row(uc, "Rand_Oben_X"), "Aus der Schnelleingabe entfernen"));
+                    Assert.Null(Row(uc, "Rand_Oben_X"));
+                    GridMenus.RightClick(Grid(uc), Row(uc, "Dicke"), "Zur normalen Eingabe wechseln");
+                    Assert.NotNull(Row(uc, "Rand_Oben_X"));
+                    Assert.Equal("Eigenschaften", uc.DLG_Ctrl.PG_Tab_Control.TitleLabel.TitleBoxName);
+                }
+            }
+            finally
+            {
+                File.Delete(quickInput);
+            }
+
+            NemPG_PropertyGrid Grid(FemUC uc) => uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid;
+            GridItem Row(FemUC uc, string name)
+            {
+                GridItem root = Grid(uc).SelectedGridItem;
+                while (root.Parent != null)
+                    root = root.Parent;
+                return Find(root, name);
+            }
+            GridItem Find(GridItem parent, string name)
+            {
+                foreach (GridItem item in parent.GridItems)
+                {
+                    GridItem found = item.PropertyDescriptor != null && item.PropertyDescriptor.Name == name ? item : Find(item, name);
+                    if (found != null)
+                        return found;
+                }
+                return null;
             }
         }
 
