@@ -116,44 +116,27 @@ namespace FemModeler.Tests
                 uc.DLG_Ctrl.ItemIndex = 1;
                 uc.SetStuetzeAllPGData((int)NA_FP_Stuetze_Form_Enum.Hohl_Kreis, 300, 300, 0, 0, 0, 1, false, (int)NA_FP_Lagerb_Count_Enum.Starr, -1, 1, -1, 1, -1);
 
-                GridItem row = Row("Stuetze_Form");
+                GridItem row = Row(uc, "Stuetze_Form");
                 Assert.Equal("Hohlkreis", Shown(row, row.Value));
                 Assert.Equal(new[] { "Hohlkreis", "Hohlrechteck", "Kreis", "Rechteck" },
                     row.PropertyDescriptor.Converter.GetStandardValues((ITypeDescriptorContext)row).Cast<object>().Select(v => Shown(row, v)).OrderBy(t => t));
-                row = Row("Zricht_Count");
+                row = Row(uc, "Zricht_Count");
                 Assert.Equal("starr", Shown(row, row.Value));
 
                 // A pick from the list, as Mono's grid hands the picked text to the row (GridEntry.SetValue).
                 Pick("Stuetze_Form", "Hohlrechteck");
                 Assert.Equal(NA_FP_Stuetze_Form_Enum.Hohl_Rechteck, ((Stuetze_Data)uc.DataClass).Abmessungen[0].Stuetze_Form);
                 Assert.Equal("Stuetze_HR", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
-                Assert.NotNull(Row("Bi"));
+                Assert.NotNull(Row(uc, "Bi"));
                 Pick("Stuetze_Form", "Rechteck");
                 Assert.Equal(NA_FP_Stuetze_Form_Enum.Rechteck, ((Stuetze_Data)uc.DataClass).Abmessungen[0].Stuetze_Form);
                 Assert.Equal("Stuetze_R", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
-                Assert.Null(Row("Bi"));
+                Assert.Null(Row(uc, "Bi"));
 
                 string Shown(GridItem shown, object value) => shown.PropertyDescriptor.Converter.ConvertToString((ITypeDescriptorContext)shown, value);
-                GridItem Row(string name)
-                {
-                    GridItem root = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.SelectedGridItem;
-                    while (root.Parent != null)
-                        root = root.Parent;
-                    return Find(root, name);
-                }
-                GridItem Find(GridItem parent, string name)
-                {
-                    foreach (GridItem item in parent.GridItems)
-                    {
-                        GridItem found = item.PropertyDescriptor != null && item.PropertyDescriptor.Name == name ? item : Find(item, name);
-                        if (found != null)
-                            return found;
-                    }
-                    return null;
-                }
                 void Pick(string name, string text)
                 {
-                    GridItem picked = Row(name);
+                    GridItem picked = Row(uc, name);
                     picked.GetType().GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(picked, new object[] { text, null });
                 }
             }
@@ -255,25 +238,28 @@ namespace FemModeler.Tests
             {
                 File.Delete(quickInput);
             }
+        }
 
-            NemPG_PropertyGrid Grid(FemUC uc) => uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid;
-            GridItem Row(FemUC uc, string name)
+        static NemPG_PropertyGrid Grid(FemUC uc) => uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid;
+
+        /// <summary>The row of the property named, on the page shown.</summary>
+        static GridItem Row(FemUC uc, string name)
+        {
+            GridItem root = Grid(uc).SelectedGridItem;
+            while (root.Parent != null)
+                root = root.Parent;
+            return Find(root, name);
+        }
+
+        static GridItem Find(GridItem parent, string name)
+        {
+            foreach (GridItem item in parent.GridItems)
             {
-                GridItem root = Grid(uc).SelectedGridItem;
-                while (root.Parent != null)
-                    root = root.Parent;
-                return Find(root, name);
+                GridItem found = item.PropertyDescriptor != null && item.PropertyDescriptor.Name == name ? item : Find(item, name);
+                if (found != null)
+                    return found;
             }
-            GridItem Find(GridItem parent, string name)
-            {
-                foreach (GridItem item in parent.GridItems)
-                {
-                    GridItem found = item.PropertyDescriptor != null && item.PropertyDescriptor.Name == name ? item : Find(item, name);
-                    if (found != null)
-                        return found;
-                }
-                return null;
-            }
+            return null;
         }
 
         [Fact]

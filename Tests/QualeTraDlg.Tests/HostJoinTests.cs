@@ -64,12 +64,17 @@ namespace QualeTraDlg.Tests
                 form.Show();
                 uc.Palette_UserControl_Load(false);
                 Application.DoEvents();
-                Rectangle button = uc.ToolBarFunctionsControl.Buttons[0].Rectangle;
-                var at = new MouseEventArgs(MouseButtons.Left, 1, button.X + button.Width / 2, button.Y + button.Height / 2, 0);
-                typeof(Control).GetMethod("OnMouseDown", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(uc.ToolBarFunctionsControl, new object[] { at });
-                typeof(Control).GetMethod("OnMouseUp", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(uc.ToolBarFunctionsControl, new object[] { at });
+                Click(uc.ToolBarFunctionsControl, uc.ToolBarFunctionsControl.Buttons[0]);
                 Assert.Equal(7u, pushed);
             }
+        }
+
+        /// <summary>A click on a toolbar button, as the mouse gives it.</summary>
+        internal static void Click(ToolBar bar, ToolBarButton button)
+        {
+            var at = new MouseEventArgs(MouseButtons.Left, 1, button.Rectangle.X + button.Rectangle.Width / 2, button.Rectangle.Y + button.Rectangle.Height / 2, 0);
+            typeof(Control).GetMethod("OnMouseDown", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(bar, new object[] { at });
+            typeof(Control).GetMethod("OnMouseUp", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(bar, new object[] { at });
         }
 
         /// <summary>The bar display as the host starts it (start, item, last state), joins its redraw and hands in its display (without one, the palette's own).</summary>

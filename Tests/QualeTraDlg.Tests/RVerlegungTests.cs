@@ -1,6 +1,5 @@
 using System;
 using System.Linq;
-using System.Reflection;
 using System.Windows.Forms;
 using Dormebex.NBase.Objects;
 using Dormebex.Nem_AktiveGrafik.Objects;
@@ -107,11 +106,7 @@ namespace QualeTraDlg.Tests
                 object data = uc.DLG_Ctrl.DataClass;
                 // A click on each of the two buttons, as the mouse gives it: the pages are no reinforcement descriptors.
                 foreach (ToolBarButton button in uc.ToolBarFunctionsControl.Buttons)
-                {
-                    var at = new MouseEventArgs(MouseButtons.Left, 1, button.Rectangle.X + 4, button.Rectangle.Y + 4, 0);
-                    typeof(Control).GetMethod("OnMouseDown", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(uc.ToolBarFunctionsControl, new object[] { at });
-                    typeof(Control).GetMethod("OnMouseUp", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(uc.ToolBarFunctionsControl, new object[] { at });
-                }
+                    HostJoinTests.Click(uc.ToolBarFunctionsControl, button);
                 Assert.Equal(2, uc.ToolBarFunctionsControl.Buttons.Count);
                 Assert.Same(data, uc.DLG_Ctrl.DataClass);
             }
