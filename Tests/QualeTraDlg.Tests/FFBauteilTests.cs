@@ -1,9 +1,13 @@
+using System;
 using System.Collections.Generic;
+using System.Drawing;
+using System.Linq;
 using System.Windows.Forms;
 using Dormebex.QualeTraDlg;
 using Dormebex.QualeTraDlg.BewRandEinf;
 using Dormebex.QualeTraDlg.Bt_Stuetze3;
 using Dormebex.SyvoLix;
+using Dormebex.SyvoLix.Forms;
 using Dormebex.SyvoLix.PG_Data;
 using Xunit;
 
@@ -141,6 +145,53 @@ namespace QualeTraDlg.Tests
             {
                 NP_FFBauteilUC uc = ColumnBackOnTheCoverTab(form, false);
                 Assert.Equal("BT_STUETZE3_BETONDECKUNG_2", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
+            }
+        }
+
+        /// <summary>A click on the palette's toolbar button, the dialog it opens given its input and answered by a click on its button <paramref name="answer"/>; whether both of its buttons lay whole inside the dialog.</summary>
+        static bool AnsweredWithBothButtonsInside(NP_FFBauteilUC uc, int toolbarButton, Action<PG_DataDlg> input, string answer)
+        {
+            bool inside = false;
+            var timer = new Timer { Interval = 50 };
+            timer.Tick += (s, e) =>
+            {
+                PG_DataDlg dlg = Application.OpenForms.OfType<PG_DataDlg>().FirstOrDefault(f => f.Visible);
+                if (dlg == null)
+                    return;
+                timer.Stop();
+                inside = new[] { "btnOK", "btnCancel" }.Select(name => dlg.Controls.Find(name, true)[0])
+                    .All(b => dlg.ClientRectangle.Contains(dlg.RectangleToClient(b.RectangleToScreen(b.ClientRectangle))));
+                input(dlg);
+                ((Button)dlg.Controls.Find(answer, true)[0]).PerformClick();
+            };
+            timer.Start();
+            try { HostJoinTests.Click(uc.ToolBarFunctionsControl, uc.ToolBarFunctionsControl.Buttons[toolbarButton]); }
+            finally { timer.Dispose(); }
+            return inside;
+        }
+
+        [Fact]
+        public void Global_set_and_replace_show_both_buttons_Abbrechen_keeps_the_column_and_OK_changes_it()
+        {
+            using (var form = new Form { ClientSize = new Size(330, 700) })
+            {
+                NP_FFBauteilUC uc = ColumnBackOnTheCoverTab(form, true);
+                uc.DLG_Ctrl.SelectedTabItemIndex = 2;
+                Application.DoEvents();
+                Bt_St3_LaengBewehrung laengs = ((Bt_Stuetze3_Dlg_Data)uc.DataClass).Eigensch_Dlg_BLage.Params_Dlg_LaengBew;
+                Func<double[]> bars = () => new[] { laengs.Durchmesser_Eckeisen, laengs.Durchmesser_Zwischeneisen, laengs.Anzahl_X, laengs.Anzahl_Y };
+                Action<PG_DataDlg> set = d => { ((GlobalSetzenDlg)d).Data.Durchmesser = 25; ((GlobalSetzenDlg)d).Data.Eisenanzahl = 3; };
+                Action<PG_DataDlg> replace = d => { ((GlobalErsetzenDlg)d).Data.DurchmesserAlt = 25; ((GlobalErsetzenDlg)d).Data.DurchmesserNeu = 16; };
+
+                double[] before = bars();
+                Assert.True(AnsweredWithBothButtonsInside(uc, 0, set, "btnCancel"));
+                Assert.Equal(before, bars());
+                Assert.True(AnsweredWithBothButtonsInside(uc, 0, set, "btnOK"));
+                Assert.Equal(new[] { 25.0, 25, 3, 3 }, bars());
+                Assert.True(AnsweredWithBothButtonsInside(uc, 1, replace, "btnCancel"));
+                Assert.Equal(new[] { 25.0, 25, 3, 3 }, bars());
+                Assert.True(AnsweredWithBothButtonsInside(uc, 1, replace, "btnOK"));
+                Assert.Equal(new[] { 16.0, 16, 3, 3 }, bars());
             }
         }
 

@@ -39,7 +39,7 @@ namespace Dormebex.SyvoLix.Forms
 			this.propertyGrid.Name = "propertyGrid";
 			// panelButtons
 			this.panelButtons.Dock = DockStyle.Bottom;
-			this.panelButtons.Height = 36;
+			this.panelButtons.Size = new Size(312, 36);
 			this.panelButtons.Controls.Add(this.btnOK);
 			this.panelButtons.Controls.Add(this.btnCancel);
 			// btnOK
