@@ -159,7 +159,7 @@ namespace Dormebex.QualeTraDlg
         #endregion
 
         /// <summary>
-        /// Only wraps a layout suspend and resume; no buttons are added here.
+        /// Adds the global set and replace buttons to the function toolbar.
         /// </summary>
         private void InitializeNewToolBarButtons()
         {
