@@ -48,7 +48,7 @@ namespace ReinfPalettes.Tests
             return MessageBoxes.AnsweredDuring(() => typeof(Control).GetMethod("WndProc", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(edit, new object[] { Message.Create(edit.Handle, 0x101, (IntPtr)released, IntPtr.Zero) }));
         }
 
-        static GridItem Root(Palette uc)
+        static GridItem Root(NP_FFBew2000_UC uc)
         {
             GridItem root = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.SelectedGridItem;
             while (root.Parent != null)
@@ -226,6 +226,49 @@ namespace ReinfPalettes.Tests
                 }
                 Assert.Equal(new object[] { "ExpForm24e", "ExpForm13" }, handedOn);
             }
+        }
+
+        [Fact]
+        public void AnEditAfterAFormSwitchReachesTheHostOnce()
+        {
+            // The host stand-in's entry starts the palette and joins it as the host's view (028) does, in a domain
+            // based in this folder, where the entry finds the host's data above it.
+            AppDomain host = AppDomain.CreateDomain("host", null, new AppDomainSetup { ApplicationBase = System.IO.Path.GetDirectoryName(typeof(HostData).Assembly.Location) });
+            host.DoCallBack(EditAfterAFormSwitchInTheHost);
+            string handedOn = (string)host.GetData("handedOn");
+            AppDomain.Unload(host);
+
+            Assert.Equal(new[] { "ChangeValueInPG Betondeckung = 35", "ChangeValueInPG Betondeckung = 40" },
+                handedOn.Split(new[] { Environment.NewLine }, StringSplitOptions.None).Where(l => l.StartsWith("ChangeValueInPG")));
+        }
+
+        /// <summary>The forms picked in the row, then the cover edited; what the host printed for the edits (its form closes at 30 s at the latest).</summary>
+        static void EditAfterAFormSwitchInTheHost()
+        {
+            var printed = new System.IO.StringWriter();
+            Console.SetOut(printed);
+            EventHandler edit = null;
+            edit = (s, e) =>
+            {
+                // Once the entry's start has handed every value on.
+                if (!printed.ToString().Contains("ChangeValueInPG"))
+                    return;
+                Application.Idle -= edit;
+                NP_FFBew2000_UC uc = Application.OpenForms[0].Controls.OfType<NP_FFBew2000_UC>().First();
+                foreach (string form in new[] { "ExpForm24e", "ExpForm13" })
+                {
+                    Row(Root(uc), "FFBewehrung").Select();
+                    Pick(uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid, form);
+                }
+                int before = printed.ToString().Length;
+                // Two values, so that each differs from the one before (the grid sets no value equal to the row's).
+                Type(Row(Root(uc), "Betondeckung"), "0.035");
+                Type(Row(Root(uc), "Betondeckung"), "0.04");
+                AppDomain.CurrentDomain.SetData("handedOn", printed.ToString().Substring(before));
+                uc.FindForm().Close();
+            };
+            Application.Idle += edit;
+            System.Type.GetType("DormerioHost.Entries, DormerioHost").GetMethod("FFBew2000").Invoke(null, new object[] { new[] { "Stabform_Form1", "", "30" } });
         }
 
         [Fact]

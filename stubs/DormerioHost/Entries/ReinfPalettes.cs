@@ -89,39 +89,57 @@ namespace DormerioHost
                 uc.DLG_Ctrl.UpdateNOIObject_DlgData += (s, e) => Console.WriteLine("UpdateNOIObject_DlgData");
                 uc.MainSelectionChanged += (s, e) => Console.WriteLine("MainSelectionChanged");
                 var data = (Dormebex.NP_FFBew2000.PG_FFBew2000_Data)uc.DLG_Ctrl.DataClass;
-                Dormebex.NP_FFBew2000.PG_FFBew2000Tabs tabs = data.FFBew2000Tabs;
-                for (int i = 0; i < tabs.Position.Length; i++)
+                Dormebex.Delegates.InfoIfMarkNumberExist_DlgData_Delegate markExists = (s, e) =>
                 {
-                    Join(tabs.Position[i]);
-                    Join(tabs.PositionExtended[i]);
-                    var free = tabs.Position[i] as Dormebex.NP_FFBew2000.PG_BewFreieForm_Data;
-                    var exp = tabs.Position[i] as Dormebex.NP_FFBew2000.PG_BewExpForm_Data;
-                    Dormebex.Delegates.InfoIfMarkNumberExist_DlgData_Delegate markExists = (s, e) =>
+                    e.MarkNumberExist = used.Contains(e.MarkNumber);
+                    Console.WriteLine("InfoIfMarkNumberExist " + e.MarkNumber + " -> " + e.MarkNumberExist);
+                };
+                Dormebex.NP_FFBew2000.InitializeForSchenkel_Delegate initLeg = (s, e) => Console.WriteLine("InitializeAufbiegungDlg leg " + e.index);
+                Dormebex.NP_FFBew2000.AufbiegungDlgForSchenkel_Delegate bentLeg = (s, e) => Console.WriteLine("AufbiegungDlgForSchenkel leg " + e.index + " length " + e.laenge + " height " + e.hoehe);
+                // RegisterPositionEvents, at the start and again for the positions a form or item switch builds;
+                // each handler is removed before it is added: one subscription per event.
+                Action joinPositions = () =>
+                {
+                    Dormebex.NP_FFBew2000.PG_FFBew2000Tabs tabs = ((Dormebex.NP_FFBew2000.PG_FFBew2000_Data)uc.DLG_Ctrl.DataClass).FFBew2000Tabs;
+                    for (int i = 0; i < tabs.Position.Length; i++)
                     {
-                        e.MarkNumberExist = used.Contains(e.MarkNumber);
-                        Console.WriteLine("InfoIfMarkNumberExist " + e.MarkNumber + " -> " + e.MarkNumberExist);
-                    };
-                    if (exp != null) exp.InfoIfMarkNumberExist_DlgData += markExists;
-                    if (free != null)
-                    {
-                        free.InfoIfMarkNumberExist_DlgData += markExists;
-                        Join(free.Schenkel);
-                        Join(free.Ecke);
-                        free.Schenkel.InitializeAufbiegungDlgEvent += (s, e) => Console.WriteLine("InitializeAufbiegungDlg leg " + e.index);
-                        free.Schenkel.AufbiegungDlgForSchenkelEvent += (s, e) => Console.WriteLine("AufbiegungDlgForSchenkel leg " + e.index + " length " + e.laenge + " height " + e.hoehe);
+                        Join(tabs.Position[i]);
+                        Join(tabs.PositionExtended[i]);
+                        var free = tabs.Position[i] as Dormebex.NP_FFBew2000.PG_BewFreieForm_Data;
+                        var exp = tabs.Position[i] as Dormebex.NP_FFBew2000.PG_BewExpForm_Data;
+                        if (exp != null) { exp.InfoIfMarkNumberExist_DlgData -= markExists; exp.InfoIfMarkNumberExist_DlgData += markExists; }
+                        if (free != null)
+                        {
+                            free.InfoIfMarkNumberExist_DlgData -= markExists;
+                            free.InfoIfMarkNumberExist_DlgData += markExists;
+                            Join(free.Schenkel);
+                            Join(free.Ecke);
+                            free.Schenkel.InitializeAufbiegungDlgEvent -= initLeg;
+                            free.Schenkel.InitializeAufbiegungDlgEvent += initLeg;
+                            free.Schenkel.AufbiegungDlgForSchenkelEvent -= bentLeg;
+                            free.Schenkel.AufbiegungDlgForSchenkelEvent += bentLeg;
+                        }
                     }
-                }
+                };
+                joinPositions();
+                uc.SetBendingformToInputFunktion += (s, e) => joinPositions();
+                uc.ComboBox_Selection.SelectedIndexChanged += (s, e) => joinPositions();
                 // The view's first update: every value goes to the host once.
                 data.SendAllValuesToDormerio();
             }, () => PrintValues(uc.DataClass));
         }
 
-        /// <summary>The host's ChangeValueInPG: prints each value handed on and accepts it (0).</summary>
+        /// <summary>The host's ChangeValueInPG: prints each value handed on and accepts it (0); removed before it is added.</summary>
         static void Join(Dormebex.DordaVik.PG_Data.PG_DynamicBaseClass data)
         {
             if (data != null)
-                data.ChangeValueInPG += (s, e) => Console.WriteLine("ChangeValueInPG " + e.PropertyName + " = " + e.sValue);
+            {
+                data.ChangeValueInPG -= Changed;
+                data.ChangeValueInPG += Changed;
+            }
         }
+
+        static void Changed(object s, ChangeValueInPGEventArgs e) { Console.WriteLine("ChangeValueInPG " + e.PropertyName + " = " + e.sValue); }
 
         static void PrintCircAreaGeometry(NP_CircAreaPropUC uc)
         {
