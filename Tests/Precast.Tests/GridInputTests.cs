@@ -50,12 +50,30 @@ public unsafe class GridInputTests
     /// </summary>
     static List<string> Type(NemPG_PropertyGrid grid, string name, string text)
     {
+        GridItem row = Row(grid, name);
+        return MessageBoxes.AnsweredDuring(() =>
+            row.GetType().GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(row, new object[] { text, null }));
+    }
+
+    static GridItem Row(NemPG_PropertyGrid grid, string name)
+    {
         GridItem root = grid.SelectedGridItem;
         while (root.Parent != null)
             root = root.Parent;
-        GridItem row = Row(root, name);
-        return MessageBoxes.AnsweredDuring(() =>
-            row.GetType().GetMethod("SetValue", new[] { typeof(object), typeof(string).MakeByRefType() }).Invoke(row, new object[] { text, null }));
+        return Row(root, name);
+    }
+
+    /// <summary>
+    /// Text typed into a row's edit box and Return pressed, as Mono's message loop hands the key to the
+    /// grid's filter; returns the texts of the message boxes shown.
+    /// </summary>
+    static List<string> Enter(NemPG_PropertyGrid grid, string name, string text)
+    {
+        Row(grid, name).Select();
+        grid.GridViewEdit.Focus();
+        grid.GridViewEdit.Text = text;
+        Message key = Message.Create(grid.GridViewEdit.Handle, 0x100, (IntPtr)Keys.Return, IntPtr.Zero);
+        return MessageBoxes.AnsweredDuring(() => Application.FilterMessage(ref key));
     }
 
     /// <summary>Waits until a dialog of type T shows its grid (it fills it in Load).</summary>
@@ -180,5 +198,34 @@ public unsafe class GridInputTests
         Assert.Equal(3u, era.m_B1_Anzahl);
         Assert.Equal(new[] { "rechts, links, oben, unten", "beliebig", "Rechteck", "übersteigend" }, pick.Texts);
         Assert.Equal(2, era.m_B2_Typ);
+    }
+
+    [Fact]
+    public void Hook_lengths_typed_in_are_taken_and_one_out_of_the_rows_range_is_refused()
+    {
+        var era = new SteelProfile::NmFtFFBauteilParam { m_Typ = 1, m_G_Durchmesser = 12, m_G_Anzahl = 2, m_B1_Durchmesser = 12, m_B1_Anzahl = 2, m_B2_Durchmesser = 8, m_B2_Abstand = 150, m_B3_Durchmesser = 10, m_B3_Anzahl = 2 };
+        List<string> taken = null, refused = null;
+        Dormebex.FertigteileGUI.IxsaVex.PG_BewRandEinf_Data data = null;
+        double b3 = 0;
+        using (Form host = new Form { ClientSize = new System.Drawing.Size(1000, 700) })
+        {
+            host.Show();
+            var p = new SteelProfile::NemGUIParameter { m_hWnd = (int)host.Handle, m_right = 1000, m_bottom = 800 };
+            var answer = Filled<BewRandReinfDlg>().ContinueWith(t => DialogDriver.Answer<BewRandReinfDlg>(d =>
+            {
+                data = d.m_BewRandEinf_Data.PGBewRandEinf_Data;
+                b3 = data.B3_schenkellaenge_H3.lb_value;
+                // The vertical edge's B1 "Hakenlänge oben" and "unten", then 200 m into one of B3's.
+                taken = Enter(Grid(d), "B1_schenkellaenge_H2", "0.35").Concat(Enter(Grid(d), "B1_schenkellaenge_H1", "0.28")).ToList();
+                refused = Enter(Grid(d), "B3_schenkellaenge_H3", "200");
+            }, DialogResult.OK).Wait());
+            SteelProfile::Module1.CallBewRandReinfAttribsDlg(&p, &era);
+            answer.Wait();
+        }
+        Assert.Empty(taken);
+        Assert.Equal(350, data.B1_schenkellaenge_H2.lb_value, 6);
+        Assert.Equal(280, data.B1_schenkellaenge_H1.lb_value, 6);
+        Assert.Equal(new[] { "Bitte einen Wert zwischen 0 und 100000 eingeben." }, refused);
+        Assert.Equal(b3, data.B3_schenkellaenge_H3.lb_value);
     }
 }

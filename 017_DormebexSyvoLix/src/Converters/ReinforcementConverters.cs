@@ -285,7 +285,7 @@ namespace Dormebex.SyvoLix.Converters
 
 				if (current is PG_VerAnkLanR_Data || typeof(PG_VerAnkLanR_Data).IsAssignableFrom(type))
 				{
-					PG_VerAnkLanR_Data v = (current as PG_VerAnkLanR_Data) ?? (PG_VerAnkLanR_Data)Activator.CreateInstance(type);
+					PG_VerAnkLanR_Data v = (PG_VerAnkLanR_Data)((current is PG_VerAnkLanR_Data) ? Activator.CreateInstance(current.GetType(), new object[] { current }) : Activator.CreateInstance(type));
 					v.lb_value = laenge;
 					return v;
 				}

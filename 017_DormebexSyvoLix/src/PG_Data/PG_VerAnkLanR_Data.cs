@@ -11,9 +11,10 @@ namespace Dormebex.SyvoLix.PG_Data
 	/// <summary>
 	/// Leg length of an edge or stirrup bar (lb_value), preset with the anchorage length of its
 	/// diameter and grades (catalogue addresses). Until lb_value is typed, it follows a change of
-	/// diameter or grade.
+	/// diameter or grade. A range put on a row of this type checks lb_value, its default property.
 	/// </summary>
 	[GlobalizedType(BaseName = "ValHlpStringTable")]
+	[DefaultProperty("lb_value")]
 	public class PG_VerAnkLanR_Data : PG_BaseClass
 	{
 		protected double m_Durchmesser;
@@ -43,6 +44,15 @@ namespace Dormebex.SyvoLix.PG_Data
 			PropertyCommands.Add(new PropertyCommand("lb_value", true, false));
 			PropertyCommands.Add(new PropertyCommand("lb_calc", true, true));
 			PropertyValidationCommands.Add(new PropertyValidationCommand("lb_value", 0, 100000));
+		}
+
+		public PG_VerAnkLanR_Data(PG_VerAnkLanR_Data orig) : this(orig.m_Durchmesser, orig.m_lb_typ)
+		{
+			m_Betonguete = orig.m_Betonguete;
+			m_Stahlguete = orig.m_Stahlguete;
+			m_lb_calc = orig.m_lb_calc;
+			m_lb_value = orig.m_lb_value;
+			m_bModified = orig.m_bModified;
 		}
 
 		[Browsable(false)]
@@ -114,6 +124,10 @@ namespace Dormebex.SyvoLix.PG_Data
 		}
 
 		public PG_UeberGreifLanR_Data(double durchmesser) : base(durchmesser, Val_LaengeTyp.UEBERGREIFUNG)
+		{
+		}
+
+		public PG_UeberGreifLanR_Data(PG_UeberGreifLanR_Data orig) : base(orig)
 		{
 		}
 	}

@@ -1,4 +1,5 @@
 using System.Windows.Forms;
+using System.ComponentModel;
 using System.ComponentModel.Design;
 using System.ComponentModel.Design.Serialization;
 
@@ -144,7 +145,9 @@ namespace Dormebex.PropertyGrid.Commands
 		#region IValidationCommand Members
 		/// <summary>
 		/// Only boxed double, int or uint (counts) values are checked, by exact type, so float, long
-		/// or decimal fail with "Invalid cast!". A null value throws before args is touched.
+		/// or decimal fail with "Invalid cast!"; a data object (e.g. a length with its calculated
+		/// one) is checked by the value of its default property. A null value throws before args is
+		/// touched.
 		/// </summary>
 		public virtual bool isValid(object value, FailureArgs args)
 		{
@@ -159,6 +162,10 @@ namespace Dormebex.PropertyGrid.Commands
 			else if (value.GetType() == typeof(uint)) 
 			{
 				return isValidDouble((uint)value, args);
+			}
+			else if (TypeDescriptor.GetDefaultProperty(value) != null) 
+			{
+				return isValid(TypeDescriptor.GetDefaultProperty(value).GetValue(value), args);
 			}
 			else 
 			{
