@@ -99,6 +99,26 @@ namespace Palettes.Tests
         }
 
         [Fact]
+        public void Description_AfterAStartInTheModificationMode_IsKeptAsTheUserLeftIt()
+        {
+            foreach (bool shown in new[] { true, false })
+            {
+                Palette_UserControl uc = Start(new NP_KoFeRaster_UC());
+                if (!shown)
+                    Menu(uc, "Beschreibung");
+                uc.Palette_UserControl_Close();
+
+                // Closed without any input, as the host starts the modification mode.
+                uc = Start(new NP_KoFeRaster_UC());
+                ((NP_KoFeRaster_UC)uc).SetModifySelectedItemToUC("ID_Modify");
+                Application.DoEvents();
+                uc.Palette_UserControl_Close();
+
+                Assert.Equal(shown, Grid(Start(new NP_KoFeRaster_UC())).HelpVisible);
+            }
+        }
+
+        [Fact]
         public void FunctionToolbar_IsHiddenAndShown_ItsCheckMarkFollowing()
         {
             Palette_UserControl uc = Start(new NP_KoFeRaster_UC());

@@ -888,9 +888,7 @@ namespace Dormebex.DordaVik.UserControls
 			recordSegments(key);
 			recordPosition(key);
 			key.SetValue("BaseDLG_GrafikVisible", m_GrafikVisible ? 1 : 0);
-			BasePG_Ctrl pg = pgTab_Ctrl.SelectedPGCtrl();
-			if (pg != null)
-				key.SetValue("BaseDLG_HelpVisible", pg.PropGrid.HelpVisible ? 1 : 0);
+			key.SetValue("BaseDLG_HelpVisible", m_HelpVisible ? 1 : 0);
 		}
 
 		public void restoreMode(RegistryKey key)
