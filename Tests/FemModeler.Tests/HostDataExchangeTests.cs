@@ -7,6 +7,7 @@ using System.Windows.Forms;
 using Dormebex.DordaVik.UserControls;
 using Dormebex.NemAll_FemPlatte;
 using Dormebex.UserControl.NemPropertyPage;
+using Microsoft.Win32;
 using Xunit;
 
 namespace FemModeler.Tests
@@ -237,6 +238,43 @@ namespace FemModeler.Tests
             finally
             {
                 File.Delete(quickInput);
+            }
+        }
+
+        [Fact]
+        public void Each_element_starts_with_the_help_pane_and_the_graphic_as_left_at_its_last_close()
+        {
+            string kept = Dormebex.Interfaces.NemAll_Reg.NSYST_GetResRegBaseStr() + @"\NET_Palette\FemPlatte";
+            Registry.CurrentUser.DeleteSubKeyTree(kept, false);
+            try
+            {
+                // The reinforcement left without its help pane, the column without its graphic.
+                Start(49, uc => GridMenus.RightClick(Grid(uc), Grid(uc).SelectedGridItem, "Beschreibung"));
+                Start(43, uc => GridMenus.RightClick(Grid(uc), Grid(uc).SelectedGridItem, "Aktive Grafik"));
+                Start(49, uc => Assert.Equal(new[] { false, true }, new[] { Grid(uc).HelpVisible, uc.DLG_Ctrl.GrafikVisible }));
+                Start(43, uc => Assert.Equal(new[] { true, false }, new[] { Grid(uc).HelpVisible, uc.DLG_Ctrl.GrafikVisible }));
+            }
+            finally
+            {
+                Registry.CurrentUser.DeleteSubKeyTree(kept, false);
+            }
+
+            // As 012's view: the element handed in, then the palette's start (the layout kept under the element's key),
+            // the element shown past its quick input; closed as the view closes it.
+            void Start(int code, Action<FemUC> use)
+            {
+                using (var form = new Form { ClientSize = new System.Drawing.Size(330, 700) })
+                using (var uc = new FemUC { Dock = DockStyle.Fill })
+                {
+                    form.Controls.Add(uc);
+                    form.Show();
+                    uc.Select(code);
+                    uc.Palette_UserControl_Load(false);
+                    uc.Select(code);
+                    uc.DLG_Ctrl.ItemIndex = 1;
+                    use(uc);
+                    uc.Palette_UserControl_Close();
+                }
             }
         }
 

@@ -23,6 +23,9 @@ namespace DormerioHost
             string arg = Arg(args, 0) ?? "1";
             int element = int.TryParse(arg, out int n) ? n : (int)Enum.Parse(typeof(NA_FP_Element_Type_Enum), arg, true);
             var uc = new HostFemPlatteUC();
+            // The host's view hands the element in before the palette's start, which reads the layout kept under the
+            // element's key (the start then sets the empty item: the element is handed in again below).
+            uc.Select(element == 12 ? 12 : 40 + element);
             return ShowPalette(uc, "FEM-Platte - " + (NA_FP_Element_Type_Enum)element, Arg(args, 1), () =>
             {
                 uc.AddLastfallDataToList(2, "Nutzlast", true, false, 1, 0, 0, 0, 0, 1);
