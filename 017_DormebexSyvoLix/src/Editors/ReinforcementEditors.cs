@@ -81,18 +81,8 @@ namespace Dormebex.SyvoLix.Editors
 	{
 		protected override object Copy(object value)
 		{
-			if (value is PG_AnchoringLength_Data)
+			if (value is PG_AnchoringLength_Data || value is PG_VerAnkLanR_Data)
 				return Activator.CreateInstance(value.GetType(), new object[] { value });
-			if (value is PG_VerAnkLanR_Data)
-			{
-				PG_VerAnkLanR_Data orig = (PG_VerAnkLanR_Data)value;
-				PG_VerAnkLanR_Data copy = (PG_VerAnkLanR_Data)Activator.CreateInstance(value.GetType());
-				copy.Durchmesser = orig.Durchmesser;
-				copy.Betonguete = orig.Betonguete;
-				copy.Stahlguete = orig.Stahlguete;
-				copy.lb_value = orig.lb_value;
-				return copy;
-			}
 			return value;
 		}
 	}

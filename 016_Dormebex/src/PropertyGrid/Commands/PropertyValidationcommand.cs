@@ -163,9 +163,9 @@ namespace Dormebex.PropertyGrid.Commands
 			{
 				return isValidDouble((uint)value, args);
 			}
-			else if (TypeDescriptor.GetDefaultProperty(value) != null) 
+			else if (TypeDescriptor.GetDefaultProperty(value) is PropertyDescriptor defaultProperty) 
 			{
-				return isValid(TypeDescriptor.GetDefaultProperty(value).GetValue(value), args);
+				return isValid(defaultProperty.GetValue(value), args);
 			}
 			else 
 			{
