@@ -196,6 +196,42 @@ namespace QualeTraDlg.Tests
         }
 
         [Fact]
+        public void Global_set_refuses_a_bar_count_with_the_codes_own_message_and_keeps_row_and_value()
+        {
+            using (var form = new Form { ClientSize = new Size(330, 700) })
+            {
+                NP_FFBauteilUC uc = ColumnBackOnTheCoverTab(form, true);
+                uc.DLG_Ctrl.SelectedTabItemIndex = 2;
+                Application.DoEvents();
+                List<string> shown = null;
+                string selected = null;
+                uint count = 0;
+                AnsweredWithBothButtonsInside(uc, 0, d =>
+                {
+                    // "abc" typed into Eisenanzahl and Return pressed, as Mono's message loop hands the key on.
+                    var grid = (System.Windows.Forms.PropertyGrid)d.Controls.Find("propertyGrid", true)[0];
+                    grid.SelectedGridItem.Parent.GridItems.Cast<GridItem>().First(g => g.Label == "Eisenanzahl").Select();
+                    Func<Control, IEnumerable<Control>> all = null;
+                    all = c => c.Controls.Cast<Control>().SelectMany(k => new[] { k }.Concat(all(k)));
+                    TextBox edit = all(grid).OfType<TextBox>().First();
+                    edit.Focus();
+                    edit.Text = "abc";
+                    shown = MessageBoxes.AnsweredDuring(() =>
+                    {
+                        Message key = Message.Create(edit.Handle, 0x100, (IntPtr)Keys.Return, IntPtr.Zero);
+                        if (!Application.FilterMessage(ref key))
+                            edit.PreProcessMessage(ref key);
+                    });
+                    selected = grid.SelectedGridItem.Label;
+                    count = ((GlobalSetzenDlg)d).Data.Eisenanzahl;
+                }, "btnCancel");
+                Assert.Equal(new[] { "\"abc\" ist keine gültige Eisenanzahl." }, shown);
+                Assert.Equal("Eisenanzahl", selected);
+                Assert.Equal(1u, count);
+            }
+        }
+
+        [Fact]
         public void A_cover_text_with_the_wrong_count_or_a_negative_value_is_refused()
         {
             var converter = new Dormebex.SyvoLix.Converters.Converter_Betondeckung_3();

@@ -12,7 +12,7 @@ namespace Dormebex.SyvoLix.Forms
 	/// </summary>
 	public class PG_DataDlg : Form
 	{
-		protected System.Windows.Forms.PropertyGrid propertyGrid;
+		protected Dormebex.UserControl.NemPropertyPage.NemPG_PropertyGrid propertyGrid;
 		protected Button btnOK;
 		protected Button btnCancel;
 		private Panel panelButtons;
@@ -26,7 +26,7 @@ namespace Dormebex.SyvoLix.Forms
 
 		private void InitializeComponent()
 		{
-			this.propertyGrid = new System.Windows.Forms.PropertyGrid();
+			this.propertyGrid = new Dormebex.UserControl.NemPropertyPage.NemPG_PropertyGrid();
 			this.btnOK = new Button();
 			this.btnCancel = new Button();
 			this.panelButtons = new Panel();
