@@ -152,6 +152,33 @@ namespace Modelierer.Tests
         }
 
         [Fact]
+        public void A_refused_width_after_the_lock_box_page_was_shown_gives_one_message_and_keeps_the_width()
+        {
+            using (Form form = new Form { ClientSize = new System.Drawing.Size(330, 700) })
+            {
+                var uc = new NPModeliererUC { Dock = DockStyle.Fill };
+                form.Controls.Add(uc);
+                form.Show();
+                uc.SelectedListItem = "ID_RectangleColumn";
+                uc.DLG_Ctrl.ItemIndex = 1;
+                uc.DLG_Ctrl.SelectedTabItemIndex = 3;
+                uc.DLG_Ctrl.SelectedTabItemIndex = 0;
+                Dormebex.UserControl.NemPropertyPage.NemPG_PropertyGrid grid = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid;
+                ColumnBauteil column = (ColumnBauteil)((Bauteil_Data)uc.DataClass).PagesInput.BauteilInput;
+                double width = column.B;
+                // "abc" typed into Breite and Return, as Mono's message loop hands the key to the grid's filter;
+                // the message box disables the form, and with it the lock-box page's grid.
+                grid.GetGridEntryCollection().Cast<GridItem>().First(i => i.Label == "Breite").Select();
+                grid.GridViewEdit.Focus();
+                grid.GridViewEdit.Text = "abc";
+                Message key = Message.Create(grid.GridViewEdit.Handle, 0x100, (IntPtr)Keys.Return, IntPtr.Zero);
+
+                Assert.Equal(new[] { "Die Eingabe hat kein gültiges Zahlenformat." }, MessageBoxes.AnsweredDuring(() => Application.FilterMessage(ref key)));
+                Assert.Equal(width, column.B);
+            }
+        }
+
+        [Fact]
         public void The_function_toolbar_stays_on_the_page_with_the_lock_boxes()
         {
             using (Form form = new Form { ClientSize = new System.Drawing.Size(330, 700) })

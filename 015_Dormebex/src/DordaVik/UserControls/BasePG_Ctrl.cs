@@ -979,10 +979,14 @@ namespace Dormebex.DordaVik.UserControls
             this.SuspendLayout();
             propertyGrid1.SuspendLayout();
 
-            // Clearing the controls drops the old checkboxes from the control. That is why the
-            // command buttons, the grid and the toolbar panel are added back at the end, in that
-            // order, so the buttons sit above the grid in z-order.
-            this.Controls.Clear();
+            // Only the old checkboxes are dropped from the control. The grid stays in it: taken out
+            // of a disabled form (a message box is up) and put back, it would change its Enabled,
+            // whose refresh on Mono sets its objects again and comes back here. The command
+            // buttons, the grid and the toolbar panel, added again at the end, keep that order,
+            // so the buttons sit above the grid in z-order.
+            if (checkBox != null)
+                foreach (CheckBox cb in checkBox)
+                    this.Controls.Remove(cb);
 
             // This guard works like the one in the scroll update. Setting Checked on a new box
             // must not fire the handler before the box is wired and placed.
