@@ -172,5 +172,33 @@ namespace Modelierer.Tests
                 Assert.True(pg.TableLPanel.Visible);
             }
         }
+
+        [Fact]
+        public void Each_extra_attribute_has_its_own_row_and_lock_box()
+        {
+            using (Form form = new Form { ClientSize = new System.Drawing.Size(330, 700) })
+            {
+                var uc = new NPModeliererUC { Dock = DockStyle.Fill };
+                form.Controls.Add(uc);
+                form.Show();
+                uc.SelectedListItem = "ID_RectangleColumn";
+                // The host hands the part's extra attributes in: one valid, one not.
+                FTWZusatzAttribute_Data attributes = ((Bauteil_Data)uc.DataClass).PagesInput.ZusatzAttrInput;
+                attributes.InitializeFTWZusatzAttributeArray(2);
+                attributes.SetAttribute(0, new FTWZusatzAttribute(501, "Hersteller", "Werk Nord", true));
+                attributes.SetAttribute(1, new FTWZusatzAttribute(502, "Prüfzeichen", "Z-15", false));
+                uc.DLG_Ctrl.ItemIndex = 1;
+                uc.DLG_Ctrl.SelectedTabItemIndex = 3;
+                Dormebex.DordaVik.UserControls.BasePG_Ctrl pg = uc.DLG_Ctrl.PGTab_Panel.SelectedPGCtrl();
+
+                Assert.Equal(new object[] { "Werk Nord", "Z-15" }, pg.PropGrid.GetGridEntryCollection().Cast<GridItem>().Select(g => g.Value));
+                // The lock boxes (the function buttons carry their number as tag).
+                CheckBox[] boxes = pg.Controls.OfType<CheckBox>().Where(b => b.Tag is string).OrderBy(b => b.Top).ToArray();
+                Assert.Equal(new[] { true, false }, boxes.Select(b => b.Checked));
+                Assert.True(boxes[0].Top < boxes[1].Top);
+                boxes[1].CheckState = CheckState.Checked;
+                Assert.True(attributes.GetAttribute(1).Attribut_Valid);
+            }
+        }
     }
 }

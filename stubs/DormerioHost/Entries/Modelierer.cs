@@ -1,7 +1,9 @@
 // Host entry of 038 (precast modeller palettes): shows NPModeliererUC for one part as the host's
 // view opens it (the part's list id), joins the pages' events (modified object, input functions,
-// masses, position number, concrete grade, billing connection) and prints each call, and prints
-// the part's values and its outline (GetGeometryPoints) when the form closes.
+// masses, position number, concrete grade, billing connection) and prints each call, hands the
+// part's extra attributes in (InitializeFTWZusatzAttributeArray, SetAttribute; one valid, one not)
+// and prints each attribute's change, and prints the part's values, its outline (GetGeometryPoints)
+// and its extra attributes when the form closes.
 //   Modelierer [item | modify-item] [seconds]   items: ID_RectangleColumn ID_RectangleFoundation ID_6EdgesFoundation
 //   ID_TieBeam1 ID_Girder1 ID_Board1 ID_Wall1 ID_Column ID_Foundation ID_TieBeam ID_Girder ID_Stairs ID_Wall ID_Board
 // Price positions come from <TBP>Local.vpos (data/TBP, when the installer's key points at data).
@@ -36,6 +38,13 @@ namespace DormerioHost
                 pages.Abrechnung.UpdateModifiedNOIObject += (s, e) => Console.WriteLine("UpdateModifiedNOIObject " + s.GetType().Name + " " + e.m_type);
                 pages.Abrechnung.SetBetonguete += (s, e) => Console.WriteLine("SetBetonguete " + e.i_nr + " " + e.strBetonGuete2);
                 pages.Abrechnung.SetBillingConnectionState += (s, e) => Console.WriteLine("SetBillingConnectionState " + e.i_pos_id);
+                // The part's extra attributes, as the host hands them in: number, name, value, valid.
+                pages.ZusatzAttrInput.InitializeFTWZusatzAttributeArray(2);
+                pages.ZusatzAttrInput.SetAttribute(0, new FTWZusatzAttribute(501, "Hersteller", "Werk Nord", true));
+                pages.ZusatzAttrInput.SetAttribute(1, new FTWZusatzAttribute(502, "Prüfzeichen", "Z-15.1-100", false));
+                for (int i = 0; i < 2; i++)
+                    pages.ZusatzAttrInput.GetAttribute(i).UpdateModifiedNOIObject += (s, e) => Console.WriteLine("UpdateModifiedNOIObject " + s.GetType().Name + " " + ((FTWZusatzAttribute)s).Attribut_Nr + "=" + ((FTWZusatzAttribute)s).Attribut + " " + e.m_type);
+                uc.DLG_Ctrl.RefreshTreeAndTabPages(uc.DLG_Ctrl.SelectedTabItemIndex); // the page shown at the start, too
                 Console.WriteLine("Preispositionen: " + string.Join(" | ", Verrechnungs_Data_Instance.FTW_Verrechnungs_Data.GetKurztextComboStrings()));
             }, () =>
             {
@@ -43,6 +52,11 @@ namespace DormerioHost
                 PrintValues(pages.BauteilInput, "Geometrie.");
                 foreach (System.Drawing.Point p in pages.BauteilInput.GetGeometryPoints())
                     Console.WriteLine("Punkt " + p.X + " " + p.Y);
+                for (int i = 0; i < 2; i++)
+                {
+                    FTWZusatzAttribute a = pages.ZusatzAttrInput.GetAttribute(i);
+                    Console.WriteLine("Zusatzattribut " + a.Attribut_Nr + " " + a.Attribut_Name + "=" + a.Attribut_Value + " valid=" + a.Attribut_Valid);
+                }
             });
         }
     }

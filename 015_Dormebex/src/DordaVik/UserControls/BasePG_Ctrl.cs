@@ -1005,7 +1005,7 @@ namespace Dormebex.DordaVik.UserControls
                         DynamicPropertyDescriptor pdyn = propertyGrid1.GetDynamicPropertyDescriptor(gi);
                         if (pdyn != null)
                         {
-                            if (pdyn.Instance.PropertyCommands[pdyn.Name] != null && pdyn.Instance.PropertyCommands[pdyn.Name].ShowCheckBox)
+                            if (pdyn.Instance.PropertyCommands[pdyn.PropertyName] != null && pdyn.Instance.PropertyCommands[pdyn.PropertyName].ShowCheckBox)
                             {
                                 checkBox[i] = new CheckBox();
 
@@ -1074,9 +1074,9 @@ namespace Dormebex.DordaVik.UserControls
                             {
                                 // The checkbox is the lock. Unchecking makes the property
                                 // read-only. Listeners get the new read-only state.
-                                pdyn.Instance.PropertyCommands[pdyn.Name].ReadOnly = cb.Checked ? false : true;
+                                pdyn.Instance.PropertyCommands[pdyn.PropertyName].ReadOnly = cb.Checked ? false : true;
                                 if (CheckBoxStateChanged != null)
-                                    CheckBoxStateChanged.Invoke(lName, pdyn.Instance.PropertyCommands[pdyn.Name].ReadOnly);
+                                    CheckBoxStateChanged.Invoke(lName, pdyn.Instance.PropertyCommands[pdyn.PropertyName].ReadOnly);
 
                                 propertyGrid1.PropertyGridFullRefresh();
 

@@ -647,6 +647,16 @@ namespace Dormebex.PropertyGrid.Descriptor
         }
 
         /// <summary>
+        /// The property's own name, also where Name gives the display name (DynamicName): the key
+        /// of its commands.
+        /// </summary>
+        public string PropertyName {
+            get {
+                return base.Name;
+            }
+        }
+
+        /// <summary>
         /// Methode gibt an, ob als Name der DisplayName verwendet wird.
         /// </summary>
         /// <returns>DynamicName</returns>

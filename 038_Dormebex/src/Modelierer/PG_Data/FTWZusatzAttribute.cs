@@ -4,6 +4,7 @@ using System.ComponentModel;
 
 using Dormebex.PropertyGrid.Descriptor;
 using Dormebex.PropertyGrid.Commands;
+using Dormebex.PropertyGrid.Attribut;
 
 namespace Dormebex.Modelierer.PG_Data
 {
@@ -51,6 +52,9 @@ namespace Dormebex.Modelierer.PG_Data
 		#endregion
 		#region public attributes
 		[Browsable(true)]
+		// With an order each attribute's row is named by its caption (PG_DynamicBaseClass), so the grid
+		// tells the attributes apart.
+		[PropertyOrder(0)]
 		public string Attribut
 		{
 			set
