@@ -776,6 +776,10 @@ namespace Dormebex.DordaVik.UserControls
 
 			MarkSelection(index, m_SelectedTab);
 			RefreshPictureByActualTabItem();
+			// The palette refreshes its grid after setting a type in code (011's Set<element>AllPGData): it is drawn too.
+			for (int i = 0; i < (pgTab_Ctrl.TabPagesCreated ? pgTab_Ctrl.Tab_Control().TabPages.Count : 1); i++)
+				if (pgTab_Ctrl.Get_pgNummer_PGCtrl(i) != null)
+					pgTab_Ctrl.Get_pgNummer_PGCtrl(i).PropGrid.NemPG_Refresh += DrawSwitchedPicture;
 		}
 
 		private void Tree_SelectedItemChange(object sender, int parent_item, int item_index)
@@ -1167,12 +1171,17 @@ namespace Dormebex.DordaVik.UserControls
 				UpdateNOIObject_DlgData(this, EventArgs.Empty);
 		}
 
+		/// <summary>A type set in the grid or in code switches the entry's picture (the data class's ChangeSvgFile): it is drawn.</summary>
+		private void DrawSwitchedPicture()
+		{
+			if (EntrySvgFile() != m_EntrySvg)
+				RefreshPictureByActualTabItem();
+		}
+
 		/// <summary>A value changed in the grid: the host writes all active values into the graphic, without a host the frame does.</summary>
 		private void PGTab_Panel_AGUpdateAllObjects()
 		{
-			// A type picked in the grid switches the entry's picture (the data class's ChangeSvgFile): it is drawn.
-			if (EntrySvgFile() != m_EntrySvg)
-				RefreshPictureByActualTabItem();
+			DrawSwitchedPicture();
 			if (UpdateAllActiveElementInGraphic_DlgData != null)
 				UpdateAllActiveElementInGraphic_DlgData(this, EventArgs.Empty);
 			else
