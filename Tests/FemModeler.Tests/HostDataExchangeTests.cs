@@ -105,23 +105,6 @@ namespace FemModeler.Tests
         }
 
         [Fact]
-        public void A_type_handed_in_while_its_element_is_shown_draws_that_type_s_picture()
-        {
-            using (var form = new Form { ClientSize = new System.Drawing.Size(330, 700) })
-            using (var uc = new FemUC { Dock = DockStyle.Fill })
-            {
-                form.Controls.Add(uc);
-                form.Show();
-                uc.Palette_UserControl_Load(false);
-                // As at a later start: the element is shown (its kept layout) before 012's view hands its data in.
-                uc.Select(43);
-                uc.DLG_Ctrl.ItemIndex = 1;
-                uc.SetStuetzeAllPGData((int)NA_FP_Stuetze_Form_Enum.Hohl_Rechteck, 300, 300, 100, 100, 0, 1, false, 1, -1, 1, -1, 1, -1);
-                Assert.Equal("Stuetze_HR", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
-            }
-        }
-
-        [Fact]
         public void A_column_s_form_and_bearing_show_the_string_table_s_texts_and_a_picked_text_comes_back_as_its_value()
         {
             using (var form = new Form { ClientSize = new System.Drawing.Size(330, 700) })
@@ -133,6 +116,8 @@ namespace FemModeler.Tests
                 uc.Select(43);
                 uc.DLG_Ctrl.ItemIndex = 1;
                 uc.SetStuetzeAllPGData((int)NA_FP_Stuetze_Form_Enum.Hohl_Kreis, 300, 300, 0, 0, 0, 1, false, (int)NA_FP_Lagerb_Count_Enum.Starr, -1, 1, -1, 1, -1);
+                // The form handed in while its element is shown (as at a later start) is drawn.
+                Assert.Equal("Stuetze_HK", uc.DLG_Ctrl.ActiveGraphicControl.AktiveName);
 
                 GridItem row = Row(uc, "Stuetze_Form");
                 Assert.Equal("Hohlkreis", Shown(row, row.Value));

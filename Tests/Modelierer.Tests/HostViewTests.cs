@@ -151,15 +151,22 @@ namespace Modelierer.Tests
             }
         }
 
+        /// <summary>The palette shown in the form on the rectangular column, as the host's view opens it.</summary>
+        static NPModeliererUC ColumnShownIn(Form form)
+        {
+            var uc = new NPModeliererUC { Dock = DockStyle.Fill };
+            form.Controls.Add(uc);
+            form.Show();
+            uc.SelectedListItem = "ID_RectangleColumn";
+            return uc;
+        }
+
         [Fact]
         public void A_refused_width_after_the_lock_box_page_was_shown_gives_one_message_and_keeps_the_width()
         {
             using (Form form = new Form { ClientSize = new System.Drawing.Size(330, 700) })
             {
-                var uc = new NPModeliererUC { Dock = DockStyle.Fill };
-                form.Controls.Add(uc);
-                form.Show();
-                uc.SelectedListItem = "ID_RectangleColumn";
+                NPModeliererUC uc = ColumnShownIn(form);
                 uc.DLG_Ctrl.ItemIndex = 1;
                 uc.DLG_Ctrl.SelectedTabItemIndex = 3;
                 uc.DLG_Ctrl.SelectedTabItemIndex = 0;
@@ -183,10 +190,7 @@ namespace Modelierer.Tests
         {
             using (Form form = new Form { ClientSize = new System.Drawing.Size(330, 700) })
             {
-                var uc = new NPModeliererUC { Dock = DockStyle.Fill };
-                form.Controls.Add(uc);
-                form.Show();
-                uc.SelectedListItem = "ID_RectangleColumn";
+                NPModeliererUC uc = ColumnShownIn(form);
                 // The part's pages (the entry after the quick input); their added attributes: a grid
                 // whose rows have lock boxes (AlowChangeReadOnly).
                 uc.DLG_Ctrl.ItemIndex = 1;
@@ -205,10 +209,7 @@ namespace Modelierer.Tests
         {
             using (Form form = new Form { ClientSize = new System.Drawing.Size(330, 700) })
             {
-                var uc = new NPModeliererUC { Dock = DockStyle.Fill };
-                form.Controls.Add(uc);
-                form.Show();
-                uc.SelectedListItem = "ID_RectangleColumn";
+                NPModeliererUC uc = ColumnShownIn(form);
                 // The host hands the part's extra attributes in: one valid, one not.
                 FTWZusatzAttribute_Data attributes = ((Bauteil_Data)uc.DataClass).PagesInput.ZusatzAttrInput;
                 attributes.InitializeFTWZusatzAttributeArray(2);
