@@ -24,4 +24,16 @@ static class MessageBoxes
         finally { timer.Dispose(); }
         return shown;
     }
+
+    /// <summary>
+    /// Text typed into the grid's selected row and Return pressed, as Mono's message loop hands the key to the
+    /// grid's filter; returns the texts of the message boxes shown.
+    /// </summary>
+    public static List<string> AnsweredOnReturn(Dormebex.UserControl.NemPropertyPage.NemPG_PropertyGrid grid, string text)
+    {
+        grid.GridViewEdit.Focus();
+        grid.GridViewEdit.Text = text;
+        Message key = Message.Create(grid.GridViewEdit.Handle, 0x100, (IntPtr)Keys.Return, IntPtr.Zero);
+        return AnsweredDuring(() => Application.FilterMessage(ref key));
+    }
 }

@@ -176,11 +176,8 @@ namespace Modelierer.Tests
                 // "abc" typed into Breite and Return, as Mono's message loop hands the key to the grid's filter;
                 // the message box disables the form, and with it the lock-box page's grid.
                 grid.GetGridEntryCollection().Cast<GridItem>().First(i => i.Label == "Breite").Select();
-                grid.GridViewEdit.Focus();
-                grid.GridViewEdit.Text = "abc";
-                Message key = Message.Create(grid.GridViewEdit.Handle, 0x100, (IntPtr)Keys.Return, IntPtr.Zero);
 
-                Assert.Equal(new[] { "Die Eingabe hat kein gültiges Zahlenformat." }, MessageBoxes.AnsweredDuring(() => Application.FilterMessage(ref key)));
+                Assert.Equal(new[] { "Die Eingabe hat kein gültiges Zahlenformat." }, MessageBoxes.AnsweredOnReturn(grid, "abc"));
                 Assert.Equal(width, column.B);
             }
         }

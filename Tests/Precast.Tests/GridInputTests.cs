@@ -63,17 +63,11 @@ public unsafe class GridInputTests
         return Row(root, name);
     }
 
-    /// <summary>
-    /// Text typed into a row's edit box and Return pressed, as Mono's message loop hands the key to the
-    /// grid's filter; returns the texts of the message boxes shown.
-    /// </summary>
+    /// <summary>Text typed into a row and Return pressed; returns the texts of the message boxes shown.</summary>
     static List<string> Enter(NemPG_PropertyGrid grid, string name, string text)
     {
         Row(grid, name).Select();
-        grid.GridViewEdit.Focus();
-        grid.GridViewEdit.Text = text;
-        Message key = Message.Create(grid.GridViewEdit.Handle, 0x100, (IntPtr)Keys.Return, IntPtr.Zero);
-        return MessageBoxes.AnsweredDuring(() => Application.FilterMessage(ref key));
+        return MessageBoxes.AnsweredOnReturn(grid, text);
     }
 
     /// <summary>Waits until a dialog of type T shows its grid (it fills it in Load).</summary>

@@ -208,20 +208,10 @@ namespace QualeTraDlg.Tests
                 uint count = 0;
                 AnsweredWithBothButtonsInside(uc, 0, d =>
                 {
-                    // "abc" typed into Eisenanzahl and Return pressed, as Mono's message loop hands the key on.
-                    var grid = (System.Windows.Forms.PropertyGrid)d.Controls.Find("propertyGrid", true)[0];
+                    // "abc" typed into Eisenanzahl and Return pressed.
+                    var grid = (Dormebex.UserControl.NemPropertyPage.NemPG_PropertyGrid)d.Controls.Find("propertyGrid", true)[0];
                     grid.SelectedGridItem.Parent.GridItems.Cast<GridItem>().First(g => g.Label == "Eisenanzahl").Select();
-                    Func<Control, IEnumerable<Control>> all = null;
-                    all = c => c.Controls.Cast<Control>().SelectMany(k => new[] { k }.Concat(all(k)));
-                    TextBox edit = all(grid).OfType<TextBox>().First();
-                    edit.Focus();
-                    edit.Text = "abc";
-                    shown = MessageBoxes.AnsweredDuring(() =>
-                    {
-                        Message key = Message.Create(edit.Handle, 0x100, (IntPtr)Keys.Return, IntPtr.Zero);
-                        if (!Application.FilterMessage(ref key))
-                            edit.PreProcessMessage(ref key);
-                    });
+                    shown = MessageBoxes.AnsweredOnReturn(grid, "abc");
                     selected = grid.SelectedGridItem.Label;
                     count = ((GlobalSetzenDlg)d).Data.Eisenanzahl;
                 }, "btnCancel");
