@@ -199,7 +199,7 @@ namespace SysaVo.ChartFX.Data
 							{
 								// Null parts are left out of the joined heading, so rows with
 								// different nulls can give the same key.
-								if (obj == null) continue;
+								if (obj == null || obj == System.DBNull.Value) continue;
 								
 								if (sb.Length != 0 && m_sSeparator != null && m_sSeparator != "")
 								{
@@ -451,7 +451,8 @@ namespace SysaVo.ChartFX.Data
 		private void SetSeries(object val)
 		{
 			// Hashtable keys use Equals/GetHashCode, so equal boxed values share an index. A null
-			// key makes ContainsKey throw ArgumentNullException.
+			// key is stored as DBNull, since the Hashtable does not accept null keys.
+			if (val == null) val = System.DBNull.Value;
 			if (m_aHeadings.ContainsKey(val))
 			{
 				columnIndex = (int) m_aHeadings[val];

@@ -217,4 +217,26 @@ public class KostentachoTests : IDisposable
 		Exception e = Assert.Throws<Exception>(() => crosstab.Current);
 		Assert.Equal("RowHeading data is required", e.Message);
 	}
+
+	[Fact]
+	public void CrosstabLeavesOutAnEmptyPartOfAJoinedRowHeading()
+	{
+		// A second row heading column whose value is empty in one row: that part is left out.
+		DataTable table = new DataTable();
+		table.Columns.Add("Gewerk", typeof(string));
+		table.Columns.Add("Geschoss", typeof(int));
+		table.Columns.Add("Einheit", typeof(string));
+		table.Columns.Add("Menge", typeof(double));
+		table.Rows.Add("Rohbau", DBNull.Value, "m3", 10.0);
+		table.Rows.Add("Ausbau", 2, "m2", 30.0);
+		CrosstabDataProvider crosstab = new CrosstabDataProvider();
+		crosstab.DataSource = new DataTableProvider(table);
+		crosstab.DataType[0] = CrosstabDataType.RowHeading;
+		crosstab.DataType[1] = CrosstabDataType.RowHeading;
+		crosstab.DataType[2] = CrosstabDataType.ColumnHeading;
+		crosstab.DataType[3] = CrosstabDataType.Value;
+		Chart chart = new Chart();
+		chart.DataSourceSettings.DataSource = crosstab;
+		Assert.Equal(new[] { "Rohbau", "Ausbau2" }, new[] { chart.Legend[0], chart.Legend[1] });
+	}
 }
