@@ -87,9 +87,9 @@ namespace SysaVo.ChartFX.Data
 					if (list != null)
 					{
 						// The type defaults to the first item's type, then is replaced by the
-						// first non-null, non-DBNull item. If the first item is null, GetType
-						// throws.
-						Type type = list[0].GetType();
+						// first non-null, non-DBNull item. If there is no first item or it is
+						// null, the default is object.
+						Type type = (list.Count > 0 && list[0] != null) ? list[0].GetType() : typeof(object);
 						foreach (object objCurr in list)
 						{
 							if (objCurr != null && objCurr != System.DBNull.Value)

@@ -239,4 +239,20 @@ public class KostentachoTests : IDisposable
 		chart.DataSourceSettings.DataSource = crosstab;
 		Assert.Equal(new[] { "Rohbau", "Ausbau2" }, new[] { chart.Legend[0], chart.Legend[1] });
 	}
+
+	[Fact]
+	public void CrosstabOfListsTakesAMissingColumnHeading()
+	{
+		// Columns given as lists, the unit's first value missing: its series takes the null heading's text.
+		CrosstabDataProvider crosstab = new CrosstabDataProvider();
+		crosstab.DataSource = new ListProvider(new object[] { new[] { "Rohbau", "Ausbau" }, new[] { null, "m2" }, new[] { 10.0, 30.0 } });
+		crosstab.DataType[0] = CrosstabDataType.RowHeading;
+		crosstab.DataType[1] = CrosstabDataType.ColumnHeading;
+		crosstab.DataType[2] = CrosstabDataType.Value;
+		Chart chart = new Chart();
+		chart.DataSourceSettings.DataSource = crosstab;
+		Assert.Equal(new[] { "Other", "m2" }, new[] { chart.SerLeg[0], chart.SerLeg[1] });
+		Assert.Equal(10, chart.Value[0, 0]);
+		Assert.Equal(30, chart.Value[1, 1]);
+	}
 }
