@@ -857,9 +857,10 @@ namespace Dormebex.KostentachoGUI
 
 			if (File.Exists(fullname))
 			{
+				ResourceReader reader = null;
 				try
 				{
-					ResourceReader reader = new ResourceReader( fullname );
+					reader = new ResourceReader( fullname );
 					IDictionaryEnumerator e = reader.GetEnumerator();
 
 					while (e.MoveNext())
@@ -941,6 +942,10 @@ namespace Dormebex.KostentachoGUI
 				{
 					// A bad cast or an unreadable file discards the whole file, so the next start
 					// uses defaults. Settings already applied in this run stay.
+					if (reader != null)
+					{
+						reader.Close();
+					}
 					System.IO.File.Delete(fullname);
 				}
 			}
