@@ -202,17 +202,17 @@ namespace Dormebex.PrecastUnits.Catalog.Layout
 		/// The mangled entry names must match the exports of clLayout.dll exactly; each function
 		/// takes the text type number.
 		/// </summary>
-		[DllImport("clLayout.dll", EntryPoint = "?getDormerioTextDefaultWidth@@YANH@Z")]
+		[DllImport("clLayout.dll", EntryPoint = "?getDormerioTextDefaultWidth@@YANH@Z", CallingConvention = CallingConvention.Cdecl)]
 		protected extern static double getTextDefaultWidth(int Bft_Txt_Type);
-		[DllImport("clLayout.dll", EntryPoint = "?getDormerioTextDefaultHeight@@YANH@Z")]
+		[DllImport("clLayout.dll", EntryPoint = "?getDormerioTextDefaultHeight@@YANH@Z", CallingConvention = CallingConvention.Cdecl)]
 		protected extern static double getTextDefaultHeight(int Bft_Txt_Type);
-		[DllImport("clLayout.dll", EntryPoint = "?getDormerioTextDefaultAngle@@YANH@Z")]
+		[DllImport("clLayout.dll", EntryPoint = "?getDormerioTextDefaultAngle@@YANH@Z", CallingConvention = CallingConvention.Cdecl)]
 		protected extern static double getTextDefaultAngle(int Bft_Txt_Type);
-		[DllImport("clLayout.dll", EntryPoint = "?getDormerioTextDefaultFont@@YAHH@Z")]
+		[DllImport("clLayout.dll", EntryPoint = "?getDormerioTextDefaultFont@@YAHH@Z", CallingConvention = CallingConvention.Cdecl)]
 		protected extern static int getTextDefaultFont(int Bft_Txt_Type);
-		[DllImport("clLayout.dll", EntryPoint = "?getDormerioTextDefaultThickness@@YAHH@Z")]
+		[DllImport("clLayout.dll", EntryPoint = "?getDormerioTextDefaultThickness@@YAHH@Z", CallingConvention = CallingConvention.Cdecl)]
 		protected extern static int getTextDefaultThickness(int Bft_Txt_Type);
-		[DllImport("clLayout.dll", EntryPoint = "?getDormerioTextDefaultColor@@YAHH@Z")]
+		[DllImport("clLayout.dll", EntryPoint = "?getDormerioTextDefaultColor@@YAHH@Z", CallingConvention = CallingConvention.Cdecl)]
 		protected extern static int getTextDefaultColor(int Bft_Txt_Type);
 
 		private const string HEIGHT_SGN = "H=";
