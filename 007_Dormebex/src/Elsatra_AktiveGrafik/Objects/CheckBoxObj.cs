@@ -212,10 +212,10 @@ namespace Dormebex.Nem_AktiveGrafik.Objects
       CalcPolygon (0, m_inputpoint, m_flokalzoom);
       rect.X = (int)m_Points[0];
       rect.Y = (int)m_Points[1];
-      // Adding 0.5 rounds the local zoom to the nearest whole number. Zoom 2.3 and width 10 give
-      // 20.
-      rect.Width = m_nWidth * (int)(m_flokalzoom + 0.5);
-      rect.Height = m_nHeight * (int)(m_flokalzoom + 0.5);
+      // The size is scaled by the local zoom and truncated as in CalcPolygon. Zoom 2.3 and width 10
+      // give 23.
+      rect.Width = (int)(m_nWidth * m_flokalzoom);
+      rect.Height = (int)(m_nHeight * m_flokalzoom);
       }
 
     /// <summary>
@@ -252,9 +252,11 @@ namespace Dormebex.Nem_AktiveGrafik.Objects
       Bitmap bmpcbox = new Bitmap ((int)rectcb.Width, (int)rectcb.Height);
       Graphics gra = Graphics.FromImage (bmpcbox);
       ControlPaint.DrawCheckBox (gra, new Rectangle (0, 0, (int)rectcb.Width, (int)rectcb.Height), c_buttonstate);
+      gra.Dispose ();
       // This flip mirrors the bitmap vertically before it is drawn into the target rectangle.
       bmpcbox.RotateFlip (RotateFlipType.Rotate180FlipX);
       Graphics.DrawImage (bmpcbox, rectcb);
+      bmpcbox.Dispose ();
 
 
       if (!Selected) return;
@@ -277,6 +279,7 @@ namespace Dormebex.Nem_AktiveGrafik.Objects
         float y1 = (float)m_Points[i + 3];
         Graphics.DrawLine (pen, x, y, x1, y1);
         }
+      pen.Dispose ();
       #endregion
       }
 
