@@ -150,7 +150,7 @@ namespace Dormebex.Nem_AktiveGrafik.Objects
             // The font is rebuilt from the stored height times zoom in world units, so a height of
             // 20 at zoom 1.5 draws at 30.
             System.Drawing.Font font = new System.Drawing.Font(m_Font.FontFamily, m_Font.Height * fZoom,
-                GraphicsUnit.World);
+                m_Font.Style, GraphicsUnit.World);
 
             System.Drawing.Point point = new System.Drawing.Point((int)(m_Koor.X * fZoom), (int)(m_Koor.Y * fZoom));
             GraphicsState gState = Graphics.Save();
