@@ -99,11 +99,11 @@ namespace Dormebex.Nem_AktiveGrafik.View
                     rect1.Height -= 2 * Document.FreiRandBreite;
                     rect1.Offset(Document.FreiRandBreite, Document.FreiRandBreite);
 
-                    // The image is scaled by the initial zoom only; m_fZoom is expected to come
-                    // from the transform that PrepareWindow sets up.
+                    // The image is scaled by the same factor as the objects, zoom times initial
+                    // zoom.
                     Rectangle destRect = new Rectangle(
-                        (int)(rect1.Left * m_fInitZoom), (int)(rect1.Top * m_fInitZoom),
-                        (int)(rect1.Width * m_fInitZoom), (int)(rect1.Height * m_fInitZoom));
+                        (int)(rect1.Left * m_fZoom * m_fInitZoom), (int)(rect1.Top * m_fZoom * m_fInitZoom),
+                        (int)(rect1.Width * m_fZoom * m_fInitZoom), (int)(rect1.Height * m_fZoom * m_fInitZoom));
 
                     g.DrawImage(Document.BckImage, destRect);
 
