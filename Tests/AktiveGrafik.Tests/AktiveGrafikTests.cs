@@ -142,4 +142,24 @@ public class AktiveGrafikTests
         File.Delete(file);
         Assert.Empty(objects);
     }
+
+    [Fact]
+    public void CommentsInTheConfigurationAreSkippedAndAnotherDrawingFollowsOneWithAnAlias()
+    {
+        string file = Path.GetTempFileName();
+        File.WriteAllText(file,
+            "<configuration><!-- Grafik --><AktiveGrafik initname='Ansicht' initddname='' kontextmenu='1'><!-- Zeichnungen -->" +
+            "<Zeichnung idname='Ansicht' aliasidname='Bild' idstring='S' filename='Ansicht.svg' text='Ansicht' />" +
+            "<Zeichnung idname='Schnitt' idstring='S' filename='Schnitt.svg' text='Schnitt' /></AktiveGrafik></configuration>");
+        AktiveGrafik_UC uc = new AktiveGrafik_UC();
+        uc.LoadKonfigurationFuerAktiveGrafik(file, SampleDir());
+        File.Delete(file);
+        uc.InitialisierenAktiveGrafik();
+        Assert.Equal(2, uc.GrafikArrayCount());
+
+        uc.DrawPictureInGraphic("Ansicht", "");
+        Assert.Equal("Ansicht", uc.AktiveName);
+        uc.DrawPictureInGraphic("Schnitt", "");
+        Assert.Equal("Schnitt", uc.AktiveName);
+    }
 }

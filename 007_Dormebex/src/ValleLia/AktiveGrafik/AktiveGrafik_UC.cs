@@ -301,6 +301,9 @@ namespace Dormebex.Nem_AktiveGrafik.AktiveGrafik
 
 						for (int j = 0; j < AGNodeList.Count; j++)
 						{
+							if (AGNodeList[j].Attributes == null)
+								continue;
+
 							AG_Zeichnung agz = new AG_Zeichnung();
 
 							AGAttributenItem = AGNodeList[j].Attributes["idname"];
@@ -345,7 +348,7 @@ namespace Dormebex.Nem_AktiveGrafik.AktiveGrafik
 									for (int l = 0; l < ExtObjectNodeList.Count; l++)
 									{
 										XmlAttribute ExtObjectsItem;
-										ExtObjectsItem = ExtObjectNodeList[l].Attributes["eoname"];
+										ExtObjectsItem = ExtObjectNodeList[l].Attributes != null ? ExtObjectNodeList[l].Attributes["eoname"] : null;
 										if (ExtObjectsItem != null && agz.AG_IDName == ExtObjectsItem.Value.ToString())
 										{
 											XmlAttribute NewItem;
@@ -362,7 +365,7 @@ namespace Dormebex.Nem_AktiveGrafik.AktiveGrafik
 								{
 									//	sonst Eintraege fuer AG holen
 									XmlAttribute ExtAGsItem;
-									ExtAGsItem	= nodelist[k].Attributes["idname"];
+									ExtAGsItem	= nodelist[k].Attributes != null ? nodelist[k].Attributes["idname"] : null;
 									if (ExtAGsItem != null && agz.AG_IDName == ExtAGsItem.Value.ToString())
 									{
 										XmlAttribute NewItem;
@@ -644,9 +647,9 @@ namespace Dormebex.Nem_AktiveGrafik.AktiveGrafik
 			if (KnotFuerSchnelleingabeWert != null)
 				MaskEditierbar		= KnotFuerSchnelleingabeWert();
 
-			// The alias is looked up for the currently active name, not for the idname argument,
-			// and when found it replaces the requested idname.
-			string aliasname	=	FindAliasNameForKnownSVGID(m_sAktiveName);
+			// The alias is looked up for the requested idname, and when found it replaces the
+			// requested idname.
+			string aliasname	=	FindAliasNameForKnownSVGID(idname);
 			if (aliasname		!=	String.Empty)
 				idname			=	aliasname;
 
