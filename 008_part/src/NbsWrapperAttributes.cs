@@ -12,7 +12,9 @@ partial class NbsWrapperAttributes
 		// terminator. new string stops at the terminator.
 		char *pChar = (char*)Marshal.AllocHGlobal((NbsString_length(source) + 1) * 2).ToPointer();
 		NbsString_copyToBuffer(source, pChar);
-		return new string(pChar);
+		string result = new string(pChar);
+		Marshal.FreeHGlobal(new IntPtr(pChar));
+		return result;
 	}
 
 	/// <summary>
@@ -293,6 +295,7 @@ public unsafe void writeUserDefinedAttributes(Dormebex.BIMTypes.NBS_Attributes b
 					char *pChar = (char*)Marshal.AllocHGlobal((NbsString_length(pStr) + 1) * 2).ToPointer();
 					NbsString_copyToBuffer(pStr, pChar);
 					string sChar = new string(pChar);
+					Marshal.FreeHGlobal(new IntPtr(pChar));
 					userAttrib.Property[j].Name = sChar;
 				}
 			}
@@ -301,18 +304,21 @@ public unsafe void writeUserDefinedAttributes(Dormebex.BIMTypes.NBS_Attributes b
 			char *pCharUnit = (char*)Marshal.AllocHGlobal((NbsString_length(pStrUnit) + 1) * 2).ToPointer();
 			NbsString_copyToBuffer(pStrUnit, pCharUnit);
 			string sCharUnit = new string(pCharUnit);
+			Marshal.FreeHGlobal(new IntPtr(pCharUnit));
 			userAttrib.Unit = sCharUnit;
 
 			NbsString *pStrID = NbsNemAttribute_getID(pUserAttrib);
 			char *pCharID = (char*)Marshal.AllocHGlobal((NbsString_length(pStrID) + 1) * 2).ToPointer();
 			NbsString_copyToBuffer(pStrID, pCharID);
 			string sCharID = new string(pCharID);
+			Marshal.FreeHGlobal(new IntPtr(pCharID));
 			userAttrib.ID = sCharID;
 
 			NbsString *pStrName = NbsNemAttribute_getName(pUserAttrib);
 			char *pCharName = (char*)Marshal.AllocHGlobal((NbsString_length(pStrName) + 1) * 2).ToPointer();
 			NbsString_copyToBuffer(pStrName, pCharName);
 			string sCharName = new string(pCharName);
+			Marshal.FreeHGlobal(new IntPtr(pCharName));
 			userAttrib.Name = sCharName;
 
 			// The typed value (number, list, date, logical or text) comes from getAllplValue.
@@ -349,6 +355,7 @@ public unsafe void writeDormerioAttributes(Dormebex.BIMTypes.NBS_Attributes bimA
 					char *pChar = (char*)Marshal.AllocHGlobal((NbsString_length(pStr) + 1) * 2).ToPointer();
 					NbsString_copyToBuffer(pStr, pChar);
 					string sChar = new string(pChar);
+					Marshal.FreeHGlobal(new IntPtr(pChar));
 					allplAttrib.Property[j].Name = sChar;
 				}
 			}
@@ -387,6 +394,7 @@ public unsafe void writeInternalAttributes(Dormebex.BIMTypes.NBS_Attributes bimA
 					char *pChar = (char*)Marshal.AllocHGlobal((NbsString_length(pStr) + 1) * 2).ToPointer();
 					NbsString_copyToBuffer(pStr, pChar);
 					string sChar = new string(pChar);
+					Marshal.FreeHGlobal(new IntPtr(pChar));
 					internalAttrib.Property[j].Name = sChar;
 				}
 			}
@@ -397,6 +405,7 @@ public unsafe void writeInternalAttributes(Dormebex.BIMTypes.NBS_Attributes bimA
 			char *pCharID = (char*)Marshal.AllocHGlobal((NbsString_length(pStrKey) + 1) * 2).ToPointer();
 			NbsString_copyToBuffer(pStrKey, pCharID);
 			string sCharID = new string(pCharID);
+			Marshal.FreeHGlobal(new IntPtr(pCharID));
 			internalAttrib.Key = sCharID;
 
 			internalAttrib.Item = getAllplValue((NbsAttribute*)pInternalAttrib);
