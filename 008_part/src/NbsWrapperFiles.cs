@@ -71,6 +71,7 @@ partial class NbsWrapperFiles
 				NbsString_copyToBuffer(pStr, pChar);
 
 				string sChar = new string(pChar);
+				Marshal.FreeHGlobal(new System.IntPtr(pChar));
 				bimFiles.Document[i].Path = sChar;
 			}
 		}
@@ -81,6 +82,8 @@ partial class NbsWrapperFiles
 		// The buffer is sized for UTF-16 text plus a terminator: (length + 1) * 2 bytes.
 		char *pChar = (char*)Marshal.AllocHGlobal((NbsString_length(docName) + 1) * 2).ToPointer();
 		NbsString_copyToBuffer(docName, pChar);
-		return new string(pChar);
+		string sName = new string(pChar);
+		Marshal.FreeHGlobal(new System.IntPtr(pChar));
+		return sName;
 	}
 }
