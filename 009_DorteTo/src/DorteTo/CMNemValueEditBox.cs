@@ -57,13 +57,13 @@ namespace DorteTo
 		}
 
 		/// <summary>
-		/// Stores text only in this class's field. The base SetText() still shows the base field's
-		/// text.
+		/// Stores text in this class's field and passes it to the base so that it is
+		/// displayed.
 		/// </summary>
 		public new void SetText(string sText)
 		{
 			m_String = string.Copy(sText);
-			SetText();
+			base.SetText(sText);
 		}
 
 		[return: MarshalAs(UnmanagedType.U1)]
