@@ -1266,7 +1266,7 @@ namespace DorteTo
 		{
 			if (CanMoveFloorItem())
 			{
-				int itemIndex = listViewPlanes.Items.IndexOf(listViewPlanes.SelectedItems[0]) - 1;
+				int itemIndex = Math.Max(0, listViewPlanes.Items.IndexOf(listViewPlanes.SelectedItems[0]) - 1);
 				MoveFloorItemTo(itemIndex);
 			}
 		}
@@ -1416,7 +1416,7 @@ namespace DorteTo
 		}
 		
 		/// <summary>
-		/// The native structures are released only on the finalizer path, where disposing is false.
+		/// The native structures are released on both the disposing and the finalizer path.
 		/// The components are released only on the disposing path.
 		/// </summary>
 		protected override void Dispose([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)] bool disposing)
@@ -1429,7 +1429,14 @@ namespace DorteTo
 				}
 				finally
 				{
-					base.Dispose(true);
+					try
+					{
+						DisposeUnmanagedResources();
+					}
+					finally
+					{
+						base.Dispose(true);
+					}
 				}
 			}
 			else
