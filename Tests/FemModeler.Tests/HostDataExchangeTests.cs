@@ -164,6 +164,14 @@ namespace FemModeler.Tests
                 uc.SetBewehrungAllPGData(1, 0, 30, 35, 0, 2, 2.57, 2.57);
                 uc.GetBewehrungAllPGData(ref lage, ref winkel, ref du1, ref du2, ref art, ref matten, ref as1, ref as2, ref strLage, ref strMatte);
                 Assert.Equal(new object[] { 0, 2, "Q257A", "oben" }, new object[] { art, matten, strMatte, strLage });
+
+                // An R mat keeps its own number, the last one too.
+                foreach (int r in new[] { 7, 10 })
+                {
+                    uc.SetBewehrungAllPGData(1, 0, 30, 35, 0, r, 0, 0);
+                    uc.GetBewehrungAllPGData(ref lage, ref winkel, ref du1, ref du2, ref art, ref matten, ref as1, ref as2, ref strLage, ref strMatte);
+                    Assert.Equal(new object[] { r, r == 7 ? "R257A" : "R513A" }, new object[] { matten, strMatte });
+                }
             }
         }
 

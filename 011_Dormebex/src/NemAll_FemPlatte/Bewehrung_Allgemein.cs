@@ -319,31 +319,31 @@ namespace Dormebex.NemAll_FemPlatte
                     case "R188A":
                         As1 = 1.88;
                         As2 = 1.13;
-                        m_imatte = 1;
+                        m_imatte = 6;
                     break;
 
                     case "R257A":
                         As1 = 2.57;
                         As2 = 1.13;
-                        m_imatte = 2;
+                        m_imatte = 7;
                     break;
 
                     case "R335A":
                         As1 = 3.35;
                         As2 = 1.13;
-                        m_imatte = 3;
+                        m_imatte = 8;
                     break;
 
                     case "R377A":
                         As1 = 3.77;
                         As2 = 1.13;
-                        m_imatte = 4;
+                        m_imatte = 9;
                     break;
 
                     case "R513A":
                         As1 = 5.13;
                         As2 = 1.13;
-                        m_imatte = 5;
+                        m_imatte = 10;
                     break;
                     
                     case " ":

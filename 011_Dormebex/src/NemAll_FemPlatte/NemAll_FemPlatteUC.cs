@@ -1616,7 +1616,7 @@ namespace Dormebex.NemAll_FemPlatte
 
                 // A mat index is applied only when it lies inside Akt_Matte_List. Any other value
                 // keeps the mat that was set before, while the other fields are still written.
-                if (Matten > -1 && Matten < m_bewehrung.Allgemein[ielem].Akt_Matte_List.Length)
+                if (Matten > -1 && Matten <= m_bewehrung.Allgemein[ielem].Akt_Matte_List.Length)
                 {
                     m_bewehrung.Allgemein[ielem].Matten = Matten;
                 }
