@@ -354,7 +354,7 @@ namespace Dormebex.NemAll_FemPlatte
 
     public override bool Equals(Object obj)
     {
-      return false;
+      return base.Equals(obj);
     }
 
     public override int GetHashCode()
