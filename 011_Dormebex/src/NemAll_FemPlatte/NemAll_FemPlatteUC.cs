@@ -1427,19 +1427,19 @@ namespace Dormebex.NemAll_FemPlatte
         {
             for (int ielem = 0; ielem < m_bruestung.Abmessungen.Length; ielem++)
             {
-                if (Art == 2)
+                int iArt = Art;
+                if (iArt == 2)
                 {
                     m_bruestung.Abmessungen[ielem].UK = true;
                 }
 
-                // Art is a parameter, so after the first element the decremented value stays for
-                // all later elements.
-                if (Art == 3)
+                // A local copy is folded, so every element starts from the value the host passed.
+                if (iArt == 3)
                 {
-                    Art--;
+                    iArt--;
                 }
 
-                m_bruestung.Abmessungen[ielem].Art = (NA_FP_Bruestung_Art_Enum)Art;
+                m_bruestung.Abmessungen[ielem].Art = (NA_FP_Bruestung_Art_Enum)iArt;
                 m_bruestung.Abmessungen[ielem].Actual_Material = CommonData.Material_Collection.GetMaterialIndexFromID(MatID);
                 m_bruestung.Abmessungen[ielem].Bo = Bo;
                 m_bruestung.Abmessungen[ielem].D0 = D0;
