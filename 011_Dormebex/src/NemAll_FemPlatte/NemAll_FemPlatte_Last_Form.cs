@@ -754,6 +754,8 @@ namespace Dormebex.NemAll_FemPlatte
                 // Delete() removes it from Rows at once. That is why the selected indices are
                 // walked from the highest down: a lower index stays valid after a higher row is
                 // gone.
+                if((int)selectedrows[j] < SelectedLastfall) SelectedLastfall--;
+                else if((int)selectedrows[j] == SelectedLastfall) SelectedLastfall = -1;
                 LastfallDataTable.Rows[(int)selectedrows[j]].Delete();
                 CommonData.CommonDataChanged = true;
             }
@@ -916,7 +918,7 @@ namespace Dormebex.NemAll_FemPlatte
                 {
                     // Beim Verlassen des Lastfall muss geprueft werden, ob er sichtbar ist
                     // wenn er nicht sichtbar ist, wird seine Anzeige ausgeblendet
-                    if(LastfallDataTable.Rows[SelectedLastfall].RowState != DataRowState.Detached)
+                    if(SelectedLastfall >= 0 && SelectedLastfall < LastfallDataTable.Rows.Count && LastfallDataTable.Rows[SelectedLastfall].RowState != DataRowState.Detached)
                     {
                         if(Lastfalls.GetAt(i).ID == (int)LastfallDataTable.Rows[SelectedLastfall]["ID"])
                         {
@@ -937,7 +939,7 @@ namespace Dormebex.NemAll_FemPlatte
                     }
 
                     // Wenn ein Lastfall selektiert wird muss er angezeigt werden
-                    if(Lastfalls.GetAt(i).ID == (int)LastfallDataTable.Rows[LastfalldataGrid.CurrentCell.RowNumber]["ID"])
+                    if(LastfalldataGrid.CurrentCell.RowNumber < LastfallDataTable.Rows.Count && Lastfalls.GetAt(i).ID == (int)LastfallDataTable.Rows[LastfalldataGrid.CurrentCell.RowNumber]["ID"])
                     {
                         Lastfalls.Lastfall_Selected = i;
 
