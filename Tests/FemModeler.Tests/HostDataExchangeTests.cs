@@ -58,6 +58,20 @@ namespace FemModeler.Tests
         }
 
         [Fact]
+        public void A_material_id_the_list_no_longer_holds_reads_back_as_a_listed_one()
+        {
+            using (var uc = new FemUC())
+            {
+                uc.DeleteMaterialList();
+                uc.AddMaterialDataToList(1, "Stahlbeton", (int)NA_FP_Material_Type_Enum.Stahlbeton, 0, 0, false, false, 0, 0, 0,
+                    0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0);
+                uc.Select(41);
+                uc.SetPlatteAllPGData("Decke", 1, 3000, 0, 200, 30, 30, 30, 30, 0, 0, 7, false, 1, 0, false);
+                Assert.Equal(1, ((Platte_Data)uc.DataClass).Allgemein[0].MaterialID);
+            }
+        }
+
+        [Fact]
         public void A_parapet_handed_in_with_the_host_material_id_shows_that_material_and_gives_the_id_back()
         {
             using (var uc = new FemUC())

@@ -515,7 +515,12 @@ namespace Dormebex.NemAll_FemPlatte
       get { return ((Console)((Material_Data)CommonData.Material_Collection).Collection[m_actual_material]).MatID; }
       // Writes the field directly, bypassing the range check and the change event in
       // Actual_Material.
-      set { m_actual_material = ((Material_Data)CommonData.Material_Collection).GetMaterialIndexFromID(value); }
+      set
+      {
+        m_actual_material = ((Material_Data)CommonData.Material_Collection).GetMaterialIndexFromID(value);
+        if (m_actual_material == -1)
+          m_actual_material = GetFirstCorrectMaterial();
+      }
     }
 
     [ System.ComponentModel.Browsable( false ) ]
@@ -622,7 +627,8 @@ namespace Dormebex.NemAll_FemPlatte
 				  }
 				  else	// wenn in der Materialliste aber KEIN Stahlbeton
 				  {
-                      if ( ((Console)CommonData.Material_Collection.collection[Actual_Material]).MaterialType != NA_FP_Material_Type_Enum.Stahlbeton )
+                      if ( Actual_Material < 0 || Actual_Material >= CommonData.Material_Collection.collection.Count ||
+                           ((Console)CommonData.Material_Collection.collection[Actual_Material]).MaterialType != NA_FP_Material_Type_Enum.Stahlbeton )
 					  {
 						  if (MaterialChangedEvent != null)
 							  MaterialChangedEvent(GetFirstCorrectMaterial());
