@@ -73,6 +73,16 @@ namespace Dormebex.NemAll_FemPlatte
         {
             // Allocate the private generic array of this base class !
             base.FillPrivateArray();
+            if (m_abmessungen != null)
+            {
+                for (Int32 i = 0; i < m_abmessungen.Length; i++)
+                {
+                    m_abmessungen[i].ChangeSvgFileEvent -= new Stuetze_Abmessungen.ChangeSvgFileDelegate(this.ChangeSvgFile);
+                    m_abmessungen[i].ChangeSvgFileEvent += new Stuetze_Abmessungen.ChangeSvgFileDelegate(this.ChangeSvgFile);
+                    m_abmessungen[i].MaterialChangedEvent -= MaterialChanged;
+                    m_abmessungen[i].MaterialChangedEvent += MaterialChanged;
+                }
+            }
             // Returns the same instance, so the caller keeps working with the deserialized object.
             return this;
         }
