@@ -62,7 +62,7 @@ namespace Dormebex.NemAll_FemPlatte {
 			list_sort21=new int[]{7,8};
 			// Used for every sort when typ is nachEignung, so it must cover all classes any sort
 			// may take.
-			list_sort22=new int[]{2,3,4,5,6,7,8,10,11,12,13,14,15,16,17,18,19};
+			list_sort22=new int[]{1,2,3,4,5,6,7,8,9,10,11,12,13,14,15,16,17,18,19};
 			m_list = new Hashtable();
 			m_list.Add(NA_FP_Material_MwRohdichte_Enum.R_0_35,			CommonDataStrTable.GetString("R_0_35"));
 			m_list.Add(NA_FP_Material_MwRohdichte_Enum.R_0_4,			CommonDataStrTable.GetString("R_0_4"));
