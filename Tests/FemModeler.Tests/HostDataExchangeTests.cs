@@ -58,6 +58,24 @@ namespace FemModeler.Tests
         }
 
         [Fact]
+        public void A_new_wall_gives_its_material_s_modulus()
+        {
+            using (var uc = new FemUC())
+            {
+                uc.DeleteMaterialList();
+                uc.AddMaterialDataToList(1, "Stahlbeton", (int)NA_FP_Material_Type_Enum.Stahlbeton, 0, 0, false, false, 0, 0, 0,
+                    0, 0, 0, 0, 0, 0, 0, 0, 0, 31000, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0);
+                uc.Select(42);
+                double dicke = 0, z = 0, achse = 0, senkrecht = 0, emodul = 0;
+                int zCount = 0, achseCount = 0, senkrechtCount = 0, mat = 0;
+                bool zugfeder = false;
+                string wand = null, material = null;
+                uc.GetWandAllPGData(ref dicke, ref zCount, ref z, ref achseCount, ref achse, ref senkrechtCount, ref senkrecht, ref mat, ref zugfeder, ref emodul, ref wand, ref material);
+                Assert.Equal(31000.0, emodul);
+            }
+        }
+
+        [Fact]
         public void A_material_id_the_list_no_longer_holds_reads_back_as_a_listed_one()
         {
             using (var uc = new FemUC())

@@ -72,7 +72,10 @@ namespace Dormebex.NemAll_FemPlatte
 
 			Console cons = (Console)((Material_Data)CommonData.Material_Collection).collection[m_actual_material];
 			if (cons != null)
+			{
 				Mat_Type = CommonDataStrTable.GetString(cons.MaterialType.ToString());
+				Mat_Emodul = cons.Emodul1;
+			}
 
 
 
