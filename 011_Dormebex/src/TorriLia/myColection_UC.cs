@@ -105,7 +105,7 @@ namespace Dormebex.NemAll_FemPlatte
                 }
                 // Deleting every reinforced-concrete material is blocked: with 2 in the list and
                 // both selected, c_steel is 2 and Delete stays off.
-                if (c_steel >= GetCountOfBetonMaterials())
+                if (c_steel > 0 && c_steel >= GetCountOfBetonMaterials())
                     del = false;
                 
                 this.buttonDel.Enabled = del;
