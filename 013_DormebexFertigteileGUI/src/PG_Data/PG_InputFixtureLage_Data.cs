@@ -48,9 +48,10 @@ namespace Dormebex.FertigteileGUI.PG_Data
         public PG_InputFixtureLage_Data(PG_InputFixtureLage_Data orig_data)
             : base(orig_data.m_uiEinbauteilDatei, orig_data.m_uiEinbauteilEintrag)
         {
-            // The copy shares the same Lage object as the original, so editing one changes the
-            // other; SetTheEBT_Data copies the values instead.
-            m_Lage = orig_data.Lage;
+            // The copy gets its own Lage object holding the values of the original, so editing one
+            // does not change the other.
+            m_Lage = new PG_FixtureLage_Data();
+            m_Lage.SetTheLageData(orig_data.Lage);
         }
 
         // Die lokale Komponenten von Base Input Klasse werden zugewiesen
