@@ -207,7 +207,7 @@ namespace Dormebex.FertigteileGUI.UserControls
       {
          // The selected property picks the value the preview highlights; 1 to 3 are positions X,
          // Y, Z and 4 to 6 their rotations.
-         string propName = e.NewSelection.PropertyDescriptor.Name;            
+         string propName = e.NewSelection.PropertyDescriptor != null ? e.NewSelection.PropertyDescriptor.Name : string.Empty;            
 
          switch (propName)
          {
