@@ -16,10 +16,12 @@ namespace Dormebex.Interfaces
 		/// The entry points are C++ mangled names, so each one binds a specific native overload.
 		/// The signature must match exactly.
 		/// </summary>
-		[DllImport(Allg2000FC_DLL, EntryPoint = "?SendFunctionMessage@@YA_NW4eFunctionMessage@@J_NHNPAD@Z")] // SendFunctionMessage(FM_WIN_FORM_OK, 0, false, 0)
+		[DllImport(Allg2000FC_DLL, EntryPoint = "?SendFunctionMessage@@YA_NW4eFunctionMessage@@J_NHNPAD@Z", CallingConvention = CallingConvention.Cdecl)] // SendFunctionMessage(FM_WIN_FORM_OK, 0, false, 0)
+		[return: MarshalAs(UnmanagedType.I1)]
 		public static extern bool SendFunctionMessage(int eFunctionMessage, int idd, bool bWert, int iWert, double dWert, StringBuilder sWert);
 
-		[DllImport(Allg2000FC_DLL, EntryPoint = "?SendFunctionMessage@@YA_NW4eFunctionMessage@@J@Z")] // SendFunctionMessage(FM_DLG_OK)
+		[DllImport(Allg2000FC_DLL, EntryPoint = "?SendFunctionMessage@@YA_NW4eFunctionMessage@@J@Z", CallingConvention = CallingConvention.Cdecl)] // SendFunctionMessage(FM_DLG_OK)
+		[return: MarshalAs(UnmanagedType.I1)]
 		public static extern bool SendFunctionMessage_Ex(int eFunctionMessage, int idd); 
 		#endregion
 
