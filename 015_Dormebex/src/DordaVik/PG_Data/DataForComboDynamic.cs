@@ -123,7 +123,7 @@ namespace Dormebex.DordaVik.PG_Data
 
 			// Values come out in insertion order, e.g. ints 3, 7 give int[] {3, 7}, and their
 			// strings "3", "7" are filled as well.
-			for( int i = 0; i < m_sKeyList.Length; i++ )
+			for( int i = 0; m_sKeyList != null && i < m_sKeyList.Length; i++ )
 			{
 				object obj = m_htStringList[m_sKeyList[i]];
 
