@@ -70,6 +70,31 @@ namespace Dormebex.Tests
         }
 
         [Fact]
+        public void IntWithFractionalMultiplierIsLoadedAndSavedBack()
+        {
+            // A count kept in halves: the stored 4 is shown and saved unscaled.
+            string config = Config.Replace("</Balken>", "<add key=\"Anzahl\" typ=\"int\" nvalue=\"Balken;Anzahl\" multip=\"0.5\" /></Balken>");
+            DatenListBG daten = new DatenListBG();
+            XmlDocument attrs = new XmlDocument();
+            attrs.LoadXml("<Anzahl/>");
+            daten.NeueData(new EinzelneDatenDefinitionBG("4", "Dokument;Balken;Anzahl;", 0, attrs.DocumentElement.Attributes, "Anzahl"));
+
+            EigenschaftenBase eb = new EigenschaftenBase();
+            ParameterTableIOVariable table = Table(config, daten);
+            eb.LoadPropertyGridInhaltAusXML(table);
+            Assert.Equal(4, eb.GetAllPropertiesBase()["Anzahl"].GetValue(null));
+
+            string configFile = Path.Combine(m_Dir, "Balken.xml");
+            File.WriteAllText(configFile, config);
+            string dataFile = Path.Combine(m_Dir, "Position.xml");
+            eb.SaveInhaltInXMLDatei(table, null, dataFile, configFile, 0);
+
+            XmlDocument saved = new XmlDocument();
+            saved.Load(dataFile);
+            Assert.Equal("4", saved.SelectSingleNode("Dokument/Balken/Anzahl").InnerText);
+        }
+
+        [Fact]
         public void UnknownDropDownMenuStopsTheLoad()
         {
             string config = Config.Replace("typ=\"string\"", "typ=\"DropMenu\" ddname=\"Profile\"");

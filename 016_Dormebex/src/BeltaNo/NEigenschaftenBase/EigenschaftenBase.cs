@@ -605,7 +605,7 @@ namespace Dormebex.BeltaNo.NEigenschaftenBase
 
 
 		/// <summary>
-		/// Images are loaded from imagepath. Items without a file name add a null image, so the
+		/// Images are loaded from imagepath. Items without a file name add an empty image, so the
 		/// index positions stay aligned with imagenr in list views.
 		/// </summary>
 		public void LoadImageListAusXML(ParameterTableIOVariable eingparam,string imagepath)
@@ -653,6 +653,7 @@ namespace Dormebex.BeltaNo.NEigenschaftenBase
 										imagemapp=System.Drawing.Image.FromFile(s2);
 									}
 								}
+								if(imagemapp==null){imagemapp=new System.Drawing.Bitmap(w,h);}
 								ddbase.ImageListFeld.Images.Add(imagemapp);
 							}
 							this.illistmenu.NeueImageList(ddbase);
@@ -1479,10 +1480,10 @@ namespace Dormebex.BeltaNo.NEigenschaftenBase
 									eoei.EinfPDMenu(dbddlist.DDList);
 									int iind=eoei.SuchenPDIndex(sDvalue);
 									// A stored value that matches a list text is turned into its
-									// index first. Any other value is read as a number and has to
+									// 1-based number first. Any other value is read as a number and has to
 									// lie in 1..count; outside that range it falls back to entry
 									// 0.
-									if(iind>=0){sDvalue=iind.ToString();}
+									if(iind>=0){sDvalue=(iind+1).ToString();}
 									int w3=0;
 									try
 									{
@@ -1491,8 +1492,8 @@ namespace Dormebex.BeltaNo.NEigenschaftenBase
 									catch{}
 									if(w3>0 && w3<=dbddlist.AnzahlDDM())
 									{
-										eoei.EOWint=w3;
-										eoei.EOWstring=dbddlist.GetDDList(w3).ToString();
+										eoei.EOWint=w3-1;
+										eoei.EOWstring=dbddlist.GetDDList(w3-1).ToString();
 									}
 									else
 									{
@@ -1708,9 +1709,9 @@ namespace Dormebex.BeltaNo.NEigenschaftenBase
 					{
 						PropertyValidationCommands.Add(new PropertyValidationCommand(propName, bminwert,minwert,bmaxwert,maxwert));
 					}
-					// multip is cut to an int before the multiply, so a multip of 0.5 gives 0 and
-					// 2.7 gives 2.
-					DynamicProperty dyn1=new DynamicProperty(propName,w1*(int)(multip),propDesc,propCat,IDcat,IDddName,okcan,aktkart,parNameInTV,propType,flf1,isReadOnly,isExpandable,eTyp,ident,hilfsg,fdd,multip,scheing,savetonoi,propTypeDef,this);
+					// multip is rounded to a whole number before the multiply, as when saving; a
+					// multip of 0.5 or less in size leaves the value unscaled.
+					DynamicProperty dyn1=new DynamicProperty(propName,w1*(Math.Abs(multip)>0.5?(int)(multip+0.5):1),propDesc,propCat,IDcat,IDddName,okcan,aktkart,parNameInTV,propType,flf1,isReadOnly,isExpandable,eTyp,ident,hilfsg,fdd,multip,scheing,savetonoi,propTypeDef,this);
                     PropertyDescriptorCollection p1=(PropertyDescriptorCollection)PropCollectionList[0];
 					p1.Add(dyn1);
 					for(int i=1;i<Math.Max(this.PropCollectionList.Count,propCollection.Length+1);i++)
@@ -1951,13 +1952,14 @@ namespace Dormebex.BeltaNo.NEigenschaftenBase
 												for(int jj=0;jj<eaa.AnzahlEintrage();jj++)
 												{
 													ErwObjekte.ErwObjEintrag eoei=(ErwObjekte.ErwObjEintrag)eaa[jj];
+													double altDouble=eoei.EOWdouble;int altInt=eoei.EOWint;string altString=eoei.EOWstring;
 													if(eoei.EintrTyp=="double")
 													{
 														if(Math.Abs(eoei.Multip)>0.0001)
 														{
-															// EOWdouble is divided by Multip in place, so the
-															// object values are left in saved units after this
-															// call.
+															// EOWdouble is divided by Multip in place for
+															// writing; the object values are restored after
+															// the entry is written.
 															eoei.EOWdouble=eoei.EOWdouble/eoei.Multip;
 															eoei.EOWstring=eoei.EOWdouble.ToString();
 														}
@@ -2007,6 +2009,7 @@ namespace Dormebex.BeltaNo.NEigenschaftenBase
 															attribColl.Add(atri);
 														}
 													}
+													eoei.EOWdouble=altDouble;eoei.EOWint=altInt;eoei.EOWstring=altString;
 												}
 												XmlElement newElem;
 												addTextElement(xmlDoc,dataelem,nvalueN,normname,attribColl,out newElem);
