@@ -131,6 +131,7 @@ namespace Dormebex.Header
 
         protected override void OnTextChanged(EventArgs e)
 		{
+			base.OnTextChanged(e);
 			Invalidate(ClientRectangle, false);
 			// Repaints immediately instead of waiting for the next WM_PAINT.
 			Update();
