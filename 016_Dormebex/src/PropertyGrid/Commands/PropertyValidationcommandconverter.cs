@@ -29,12 +29,12 @@ namespace Dormebex.PropertyGrid.Commands
 		{
 			if(destType == typeof(System.ComponentModel.Design.Serialization.InstanceDescriptor))
 			{
-				// Only the name is emitted, so designer-generated code recreates the command with
-				// no active limits.
+				// The name is emitted as a constructor argument; the descriptor is marked incomplete
+				// so the remaining properties, including the limits, are serialized as well.
 				System.Reflection.ConstructorInfo constructorInfo = typeof(PropertyValidationCommand).GetConstructor(new Type[] {typeof(string)});
 
 				return new InstanceDescriptor(constructorInfo, 
-					new object[] {((PropertyValidationCommand)value).NameText});
+					new object[] {((PropertyValidationCommand)value).NameText}, false);
 
 			}
 			return base.ConvertTo (context, info, value, destType);
