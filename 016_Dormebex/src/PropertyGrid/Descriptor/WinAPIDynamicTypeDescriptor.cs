@@ -48,10 +48,9 @@ namespace Dormebex.PropertyGrid.Descriptor
 							{
 								break;
 							}
-							// A property whose value is null makes ToString throw here, so the
-							// whole getter fails.
+							// A property whose value is null is stored as an empty string.
 							object obj = descriptor2.GetValue(this);
-							htValues.Add(Key, obj.ToString( ) );
+							htValues.Add(Key, obj == null ? string.Empty : obj.ToString( ) );
 							break;
 						}
 					}
