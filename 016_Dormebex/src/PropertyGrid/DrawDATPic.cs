@@ -240,6 +240,7 @@ namespace Dormebex.PropertyGrid
             // Skalierung der gesamten Zeichnung und
             // Spiegelung (negative y-Werte oberhalb der x-Achse)
             gr.ScaleTransform(ratio, -ratio, MatrixOrder.Append);
+            gr.TranslateTransform(rectToDraw.X, rectToDraw.Y, MatrixOrder.Append);
         }
         
 		/// <summary>
