@@ -66,6 +66,19 @@ namespace Dormebex.Tests
         }
 
         [Fact]
+        public void WholeInchesAreReadAsShown()
+        {
+            Bar bar = new Bar();
+            RowContext ctx = new RowContext(bar, bar.GetProperties(new Attribute[0])["Abstand"]);
+            Converter_Dimension inch = new Converter_Dimension();
+            inch.DimFactor = 25.4;
+            Assert.Equal("3\"", inch.ConvertTo(ctx, null, 76.2, typeof(string)));
+            Assert.Equal(76.2, (double)inch.ConvertFrom(ctx, null, "3\""), 9);
+            inch.DimFactor = 304.8;
+            Assert.Equal(685.8, (double)inch.ConvertFrom(ctx, null, "2' 3\""), 9);
+        }
+
+        [Fact]
         public void TextThatIsNoNumberIsRejected()
         {
             Assert.Throws<FormatException>(() => new Converter_Angle(1).ConvertFrom(WinkelContext(), null, "abc"));

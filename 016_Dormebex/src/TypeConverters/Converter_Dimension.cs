@@ -227,8 +227,8 @@ namespace Dormebex.TypeConverters
 					source=source.Trim();
 				}
 			}
-			// Whole inches must be followed by a space. A plain "3" without a space or a fraction
-			// adds nothing and gives 0.
+			// Whole inches are followed by a space or by the inch mark. A plain "3" without a space
+			// or a fraction adds nothing and gives 0.
 			pos2 = source.IndexOf(" ");
 			if (pos2 != -1)
 			{
@@ -246,6 +246,11 @@ namespace Dormebex.TypeConverters
 				Zaehler = Double.Parse(source.Substring(0,pos1));
 				Nenner = Double.Parse(source.Substring(pos1+1, pos2-pos1-1) );
 				dwert += (Zaehler / Nenner) * 25.4;
+			}
+			else if ( pos1 == -1 && pos2 > 0 )
+			{
+				Zoll = Double.Parse(source.Substring(0,pos2));
+				dwert += Zoll * 25.4;
 			}
 			return dwert;
 		}
@@ -320,9 +325,8 @@ namespace Dormebex.TypeConverters
 			}
 			else 
 			{
-				// The cut stops one character before the unit to drop the separating space; input
-				// that starts with the unit text makes pos - 1 negative and Substring throws.
-				return source.Substring( 0, pos - 1);
+				// The cut stops at the unit and any separating space before it is dropped.
+				return source.Substring( 0, pos).TrimEnd();
 			}				
 		}
 
