@@ -104,8 +104,8 @@ namespace Dormebex.UITypeEditors
         [PermissionSetAttribute(SecurityAction.Demand, Name = "FullTrust")]
         public override bool GetPaintValueSupported(ITypeDescriptorContext context)
             {
-            // Returns false, so the grid does not call PaintValue through this editor.
-            return false;
+            // Returns true, so the grid calls PaintValue through this editor.
+            return true;
             }
         }
     }
