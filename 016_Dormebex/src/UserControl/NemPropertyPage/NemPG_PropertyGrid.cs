@@ -1242,7 +1242,7 @@ namespace Dormebex.UserControl.NemPropertyPage
 
             // The change event goes through this class's override, so validation commands run for
             // toggles as well.
-            OnPropertyValueChanged(new PropertyValueChangedEventArgs(gridItem, check_value == true ? false : true));
+            OnPropertyValueChanged(new PropertyValueChangedEventArgs(gridItem, check_value));
         }
 
         /// <summary>
