@@ -557,7 +557,8 @@ namespace Dormebex.PrecastUnit.Supplement.UI
             {
                 if (context != null && context.Instance is ElementPlanProperties)
                 {
-                    return base.IsValid(((ElementPlanProperties)context.Instance).Plan);
+                    resetStandardValues(((ElementPlanProperties)context.Instance).Plan);
+                    return base.IsValid(context, value);
                 }
                 resetStandardValues(context);
                 return base.IsValid(context, value);
