@@ -173,8 +173,8 @@ void setMarkNumber(int value) { markNumber = value; }
 void setMarkNumberElement(int value) { markNumberElement = value; }
 
 /* Slabs, walls, columns, beams and other structural units can be numbered here; foundations,
-   binders, stairs, walls and slabs of structural units cannot. The host returns a C++ bool; the
-   caller reads a 4-byte BOOL, so the answer is given as a whole int. */
+   binders, stairs, walls and slabs of structural units cannot. The host returns a C++ bool, which
+   the caller reads as one byte; the int given here holds the answer in that byte. */
 int isElementSelectable(int value)
 {
     switch (value)

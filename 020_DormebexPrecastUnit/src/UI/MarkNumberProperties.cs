@@ -66,6 +66,7 @@ namespace Dormebex.PrecastUnit.UI
             /// left out of the drop-down.
             /// </summary>
             [DllImport("clLayout2000.dll", EntryPoint = "?isElementSelectable@CMarkNumberEntry@@SA_NH@Z")]
+            [return: MarshalAs(UnmanagedType.I1)]
             static extern bool isElementSelectable(int value);
 
             EMarkNumberElementType[] m_SVC;
