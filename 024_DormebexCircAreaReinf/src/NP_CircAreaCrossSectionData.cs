@@ -800,8 +800,9 @@ namespace Dormebex.CircAreaReinf
 				{
 					// Bars laid by count: the free length is split into count - 1 equal gaps.
 					// Example: free length 930 with 5 bars gives spacing 232.5. A count of 1
-					// divides by zero, and the double result is then Infinity, not an exception.
-					m_PlacementDistance = noboundaries / (m_PlacementNumber - 1);
+					// has no gap, so the previous spacing is kept.
+					if (m_PlacementNumber > 1)
+						m_PlacementDistance = noboundaries / (m_PlacementNumber - 1);
 					// In count mode the leftover is zero, so the split is forced to code 0 and
 					// both offsets are zeroed and made read-only.
 					MarginOffsetDistributionValue = 0;

@@ -43,6 +43,10 @@ namespace ReinfPalettes.Tests
             Assert.Equal(232.5, cs.PlacementDistance, 6);
             Assert.Equal(0.0, cs.MarginOffsetEndValue);
             Assert.Equal(10 * 10 * System.Math.PI / 4 / 232.5 * 10, cs.PlacementReinfExtent, 6);
+            // one bar has no gap: the pitch and the extent stay as they were
+            cs.PlacementNumber = 1;
+            Assert.Equal(232.5, cs.PlacementDistance, 6);
+            Assert.Equal(10 * 10 * System.Math.PI / 4 / 232.5 * 10, cs.PlacementReinfExtent, 6);
         }
 
         [Fact]
