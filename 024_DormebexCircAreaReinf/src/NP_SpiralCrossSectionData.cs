@@ -890,10 +890,16 @@ namespace Dormebex.CircAreaReinf
 				}
 				return;
 			}
-			// Both names are looked up in m_SectionTable. Every property shown in the grid needs
-			// an entry there, or the unboxing cast throws.
-			PropertySection section2 = (PropertySection)this.m_SectionTable[e.OldSelection.PropertyDescriptor.Name];
-			PropertySection section3 = (PropertySection)this.m_SectionTable[e.NewSelection.PropertyDescriptor.Name];
+			// Both names are looked up in m_SectionTable. A new selection without an entry (or a
+			// category header) is ignored; an old one without an entry counts as Not_defined.
+			object oldEntry = (e.OldSelection.PropertyDescriptor != null) ? this.m_SectionTable[e.OldSelection.PropertyDescriptor.Name] : null;
+			object newEntry = (e.NewSelection != null && e.NewSelection.PropertyDescriptor != null) ? this.m_SectionTable[e.NewSelection.PropertyDescriptor.Name] : null;
+			if (newEntry == null)
+			{
+				return;
+			}
+			PropertySection section2 = (oldEntry != null) ? (PropertySection)oldEntry : PropertySection.Not_defined;
+			PropertySection section3 = (PropertySection)newEntry;
 			// Moving onto a None property keeps both the current section and the current graphic.
 			// Coming back to the same section afterwards is then treated as unchanged.
 			if (section3 == PropertySection.None)

@@ -128,6 +128,34 @@ namespace ReinfPalettes.Tests
         }
 
         [Fact]
+        public void ACategoryRowCanBeChosenAndLeft()
+        {
+            var uc = new CircAreaUC { Dock = DockStyle.Fill };
+            using (var form = new Form())
+            {
+                form.Controls.Add(uc);
+                form.Show();
+                foreach (string item in new[] { "NP_Spiral_Item1" })
+                {
+                    int page = item == "NP_Spiral_Item1" ? 0 : 1;   // the spiral's cross section, the area's placement
+                    uc.Select(item);
+                    uc.DLG_Ctrl.SelectedTabItemIndex = page;
+                    Application.DoEvents();
+                    PropertyGrid grid = uc.DLG_Ctrl.PGTab_Panel.Get_pgNummer_PGCtrl(page).PropGrid;
+                    GridItem root = grid.SelectedGridItem;
+                    while (root.Parent != null)
+                        root = root.Parent;
+                    foreach (GridItem category in root.GridItems)
+                    {
+                        category.Select();
+                        foreach (GridItem row in category.GridItems)
+                            row.Select();
+                    }
+                }
+            }
+        }
+
+        [Fact]
         public void TheSpiralPickedShowsItsCrossSectionAtOnce()
         {
             var uc = new CircAreaUC { Dock = DockStyle.Fill };
