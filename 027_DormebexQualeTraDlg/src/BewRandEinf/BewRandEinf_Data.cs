@@ -72,12 +72,14 @@ namespace Dormebex.QualeTraDlg.BewRandEinf
         }
 
         /// <summary>
-        /// This copy constructor only copies the insert settings and adds the property commands.
-        /// The base info and 3D placement stay unset here.
+        /// This copy constructor copies the insert settings and adds the property commands.
+        /// The base info and 3D placement are taken over from the original.
         /// </summary>
         public BewRandEinf_Data(BewRandEinf_Data orig_data)
         {
             m_PG_BewRandEinf_Data = new PG_BewRandEinf_Data(orig_data.PGBewRandEinf_Data);
+            m_PG_BaseInfo = orig_data.PG_BaseInfo;
+            m_PG_3DPlacement = orig_data.PG_3DPlacement;
             AddPropertyCommands();
         }
 
