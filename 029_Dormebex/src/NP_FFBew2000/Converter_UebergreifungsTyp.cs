@@ -46,10 +46,15 @@ namespace Dormebex.NP_FFBew2000
                     eiset = (val as PG_BewExpForm_Data).EisenTyp();
             }
 
-            if( !( eiset == EisenTyp.MoniSeil ) ) return;
+            if( !( eiset == EisenTyp.MoniSeil ) )
+            {
+                m_initialized = false;
+                m_comboCount = 0;
+                m_comboData = null;
+                return;
+            }
 
-            // Once set, the flag is never cleared, so the tables from the first MoniSeil context
-            // stay in use even for later calls.
+            // The flag and tables are reset whenever a context of another bar type is seen.
             m_initialized = true;
 
             m_comboCount = 3;
