@@ -609,9 +609,8 @@ namespace Dormebex.NP_FFBew2000
 			// ändern
 			bool changeFileNodes = false;
 			// The list from GetElementsByTagName is live, so renaming an element removes it from
-			// the list while the index still advances. With two old elements, the first rename
-			// shrinks Count to 1 and ii becomes 1, so the second is skipped on this pass.
-			for (int ii=0; ii<PGBewPosList.Count; ii++)
+			// the list. Walking it from the end keeps the indices of the remaining elements valid.
+			for (int ii=PGBewPosList.Count-1; ii>=0; ii--)
 			{
 				if (PGBewPosList[ii].GetType () == typeof (System.Xml.XmlElement))
 				{
