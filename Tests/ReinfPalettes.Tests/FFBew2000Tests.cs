@@ -64,6 +64,13 @@ namespace ReinfPalettes.Tests
             exp.Positionsnummer = 7;                   // the host already has mark 7
             Assert.Equal(3, exp.Positionsnummer);
             Assert.Single(messages);
+
+            // The host refuses a new diameter: the roller and hooks are those of the old one again.
+            exp.ChangeValueInPG += (s, e) => { if (e.PropertyName == "Durchmesser" && e.dValue == 20.0) e.ReturnValue = 1; };
+            exp.Durchmesser = 20;
+            Assert.Equal(12.0, exp.Durchmesser);
+            Assert.Equal(4.0, exp.BiegerolleAlsFaktor);
+            Assert.Equal(168.0, exp.HakenLaengeAnf);
         }
     }
 }

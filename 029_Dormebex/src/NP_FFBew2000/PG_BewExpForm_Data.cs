@@ -1401,6 +1401,7 @@ namespace Dormebex.NP_FFBew2000
         protected override void SetDurchmesser(double value)
         {
             double dDiameterBefore = m_Durchmesser;
+            double dFaktorBefore = m_BiegerolleAlsFaktor;
 
             // Einstellung muss gespeichert werden
             m_Durchmesser                   = value;
@@ -1429,7 +1430,21 @@ namespace Dormebex.NP_FFBew2000
                 int anret = SendValueToDormerio("Durchmesser", m_Durchmesser);
 
                 // Diameter value ungültig --> zurück setzen
-                if (anret == 1) m_Durchmesser = dDiameterBefore;
+                if (anret == 1)
+                {
+                    m_Durchmesser                   = dDiameterBefore;
+                    m_Anfangsschenkel.Durchmesser   = dDiameterBefore;
+                    m_Endschenkel.Durchmesser       = dDiameterBefore;
+
+                    nSaveUpdateDormerio = m_nUpdateDormerio;
+                    if (m_ActivityType == ActivityType.Modification)
+                        m_nUpdateDormerio = 0;
+
+                    BiegerolleAlsFaktor = dFaktorBefore;
+                    AnchorageLengthsUpdate();
+
+                    m_nUpdateDormerio = nSaveUpdateDormerio;
+                }
             }
         }
 
