@@ -259,6 +259,8 @@ namespace Dormebex.NP_FFBew2000
                 zuALoeschen++;
                 if (m_EckNummer > zuALoeschen)
                     m_EckNummer = zuALoeschen;
+                if (m_EckNummer > EckeData.Count)
+                    m_EckNummer = EckeData.Count;
             }
         }
 
