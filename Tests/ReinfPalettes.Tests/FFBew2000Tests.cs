@@ -72,5 +72,16 @@ namespace ReinfPalettes.Tests
             Assert.Equal(4.0, exp.BiegerolleAlsFaktor);
             Assert.Equal(168.0, exp.HakenLaengeAnf);
         }
+
+        [Fact]
+        public void DeletedPreviewLegLeavesTheLastLegAndCornerSelected()
+        {
+            var free = new PG_BewFreieForm_Data();
+            for (int i = 0; i < 3; i++)
+                free.SchenkelAddieren();
+            free.SchenkelLoeschen(true);
+            Assert.Equal(free.Schenkel.SchenkelData.Count, free.Schenkel.SchenkelNummer);
+            Assert.Equal(free.Ecke.EckeData.Count, free.Ecke.EckNummer);
+        }
     }
 }

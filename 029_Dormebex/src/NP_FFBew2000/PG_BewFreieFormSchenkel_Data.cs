@@ -462,8 +462,8 @@ namespace Dormebex.NP_FFBew2000
 				// becomes 2.
 				index++;
 				
-				if (m_SchenkelNummer > index)
-					m_SchenkelNummer = index;
+				if (m_SchenkelNummer > m_SchenkelData.Count)
+					m_SchenkelNummer = m_SchenkelData.Count;
 			}
             else if (index == -1)
             {
