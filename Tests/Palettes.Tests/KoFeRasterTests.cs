@@ -48,6 +48,12 @@ namespace Palettes.Tests
         }
 
         [Fact]
+        public void IntegerValue_TypedBeforeTheListIsFilled_IsTaken()
+        {
+            Assert.Equal(5, new Dormebex.KoFeRaster.Converters.Converter_IntegerValue().ConvertFrom(null, System.Globalization.CultureInfo.InvariantCulture, "5"));
+        }
+
+        [Fact]
         public void LabelText_IsTakenOnlyWhenTheHostAcceptsIt()
         {
             KoFeRaster_Item_Ax ax = new KoFeRaster_Item_Ax();

@@ -245,8 +245,8 @@ namespace Dormebex.KoFeRaster.Converters
 					// The loop returns the same value whether or not it finds a match, so values
 					// outside the list are still accepted. This fits GetStandardValuesExclusive
 					// returning false. If ConvertTo has not run yet, m_StandardData is null and
-					// this line throws.
-					for (int i=0; i<m_StandardData.Length; ++i) 
+					// the loop is skipped.
+					for (int i=0; m_StandardData != null && i<m_StandardData.Length; ++i) 
 					{
 						int item = m_StandardData[i]; 
 						if (item==retValue)  return (retValue);
