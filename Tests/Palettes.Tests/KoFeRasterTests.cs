@@ -48,6 +48,16 @@ namespace Palettes.Tests
         }
 
         [Fact]
+        public void AxisLineType_IsShownAgainWhenTheGridIsTurnedBackOn()
+        {
+            KoFeRaster_Item_Raster item = new KoFeRaster_Pages_Raster().PagesItem_X;
+            item.RasterCreate = false;
+            Assert.False(item.PropertyCommands["RasterAxLineType"].Visible);
+            item.RasterCreate = true;
+            Assert.True(item.PropertyCommands["RasterAxLineType"].Visible);
+        }
+
+        [Fact]
         public void IntegerValue_TypedBeforeTheListIsFilled_IsTaken()
         {
             Assert.Equal(5, new Dormebex.KoFeRaster.Converters.Converter_IntegerValue().ConvertFrom(null, System.Globalization.CultureInfo.InvariantCulture, "5"));

@@ -1187,6 +1187,7 @@ namespace Dormebex.KoFeRaster.PG_Data
                 }
 
                 // Is <AxLineType> editable
+                this.PropertyCommands["RasterAxLineType"].Visible = true;
                 if(m_AxLineTypeAccess == true)
                     this.PropertyCommands["RasterAxLineType"].ReadOnly = false;
                 else
