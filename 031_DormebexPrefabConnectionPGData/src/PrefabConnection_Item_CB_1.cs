@@ -942,7 +942,7 @@ namespace Dormebex.PrefabConnection.PG_Data
                 //Die Änderung des Achsabstands halbieren und je zur Hälfte auf die beiden Randabstände verteilen
                 //z.B.: alter Wert: 100 - neuer Wert: 150 --> 50/2 = 25 --> CanalDistanceToBeamEdge3 - 25 (ein Teil der Lücke);
                 //      alter Wert: 100 - neuer Wert: 70  --> 30/2 = 15 --> CanalDistanceToBeamEdge3 - (-15) (ein Teil der Lücke)
-                double diffAxisDistanceOfCnals = (this.m_CanalAxisDistance - value) / 2;
+                double diffAxisDistanceOfCnals = (value - this.m_CanalAxisDistance) / 2;
                 // Edge 3 must be shifted before edge 4 is computed from it. Edge 4 then takes the
                 // other half, so the sum with the beam width still holds. Example: width 300,
                 // 100/100/100, axis set to 150: edge 3 becomes 75 and edge 4 = 300 - 75 - 150 =
