@@ -441,10 +441,10 @@ namespace Dormebex.PrefabConnection.PG_Data
             {
                 // Keeps the two channels centred on the same midline: each edge distance moves by
                 // half the change in axis distance. Example: width 300, edges 100/100, axis 100 ->
-                // 160 gives a difference of -30, so Edge3 becomes 130 and Edge4 becomes 300 - 130
-                // - 160 = 10.
+                // 160 gives a difference of -30, so Edge3 becomes 70 and Edge4 becomes 300 - 70
+                // - 160 = 70.
                 double difference = (m_CanalAxisDistance - value) / 2;
-                m_CanalDistanceToBeamEdge3 = m_CanalDistanceToBeamEdge3 - difference;
+                m_CanalDistanceToBeamEdge3 = m_CanalDistanceToBeamEdge3 + difference;
                 // Edge4 is recomputed from the beam width rather than shifted by the same
                 // difference, so Edge3 + axis + Edge4 always equals BeamWidth after this setter,
                 // even if the sum had drifted before.
