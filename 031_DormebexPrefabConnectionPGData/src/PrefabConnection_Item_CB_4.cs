@@ -555,9 +555,9 @@ PropertyDecPlaces(DecimalPlaces = 3)]
                     {
                          // Half of the change moves edge 3, and edge 4 then takes whatever remains
                          // of the width. Example with width 300, edge 3 at 100 and the axis going
-                         // from 100 to 140: difference = -20, edge 3 becomes 120, edge 4 becomes
-                         // 300 - 120 - 140 = 40.
-                         double difference = (m_CanalAxisDistance - value) / 2;
+                         // from 100 to 140: difference = 20, edge 3 becomes 80, edge 4 becomes
+                         // 300 - 80 - 140 = 80.
+                         double difference = (value - m_CanalAxisDistance) / 2;
                          this.m_CanalDistanceToBeamEdge3 -= difference;
                          this.m_CanalDistanceToBeamEdge4 = m_BeamWidth - m_CanalDistanceToBeamEdge3 - value;
 
