@@ -455,11 +455,11 @@ namespace Dormebex.PrefabConnection.PG_Data
                         }
                         // Half the change in axis spacing is taken as a shift of edge distance 3,
                         // as if both channels moved symmetrically. For example, going from 100 to
-                        // 80 gives cad 10, so an edge distance of 50 becomes 40.
+                        // 80 gives cad 10, so an edge distance of 50 becomes 60.
                         double cad = (_dataclass.CanalAxisDistance - (double)value) / 2;
-                        double cdtbe = _dataclass.CanalDistanceToBeamEdge3 - cad;
+                        double cdtbe = _dataclass.CanalDistanceToBeamEdge3 + cad;
                         double temp7 = _dataclass.BeamWidth - cdtbe - (double)value;
-                        if (((double)value + temp7 + cdtbe) > _dataclass.BeamWidth + EPS)
+                        if (cdtbe < -EPS || temp7 < -EPS)
                         {
                             ErrorMessageKey = "ErrorMessage.10003";
                             isValid = false;
