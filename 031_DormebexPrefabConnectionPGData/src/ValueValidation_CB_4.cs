@@ -423,11 +423,11 @@ namespace Dormebex.PrefabConnection.PG_Data
             else
             {
               // Recomputes the edge distance as if the axis change were split evenly between both
-              // edges, e.g. old axis 200, new 240, edge 100 gives 120 for edge 3.
+              // edges, e.g. old axis 200, new 240, edge 100 gives 80 for edge 3.
               double _cd1 = ((double)_dataclass.CanalAxisDistance - (double)value) / 2;
-              double _cd2 = _dataclass.CanalDistanceToBeamEdge3 - _cd1;
+              double _cd2 = _dataclass.CanalDistanceToBeamEdge3 + _cd1;
               double _cd3 = _dataclass.BeamWidth - _cd2 - (double)value;
-              if ((double)value + _cd3 + _cd2 > _dataclass.BeamWidth + _eps)
+              if (_cd2 < -_eps || _cd3 < -_eps)
               {
                 _msg = "ErrorMessage.10003";
                 _ok = false;
