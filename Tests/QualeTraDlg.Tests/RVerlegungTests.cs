@@ -50,6 +50,22 @@ namespace QualeTraDlg.Tests
         }
 
         [Fact]
+        public void An_As_per_metre_too_small_for_two_bars_is_refused_and_the_bars_before_stay()
+        {
+            RVerlModif_General general = new RVerl_Modif_Dlg_Data("general").Data_ModifGeneral[0];
+            general.InitPlacementLength(600);
+            general.SetIsInitialisiert(true);
+            general.StabAnzahl = 4;
+            double asBefore = general.AsAmMeter;
+
+            general.AsAmMeter = 0.01;
+
+            Assert.Equal(4u, general.StabAnzahl);
+            Assert.Equal(200, general.StabAbstand, 6);
+            Assert.Equal(asBefore, general.AsAmMeter, 6);
+        }
+
+        [Fact]
         public void A_count_typed_on_the_rotation_tab_spreads_the_placement_angle_and_reaches_the_host()
         {
             HostJoinTests.ToDataEtc();

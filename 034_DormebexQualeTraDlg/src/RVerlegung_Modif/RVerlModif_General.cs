@@ -1173,9 +1173,20 @@ namespace Dormebex.QualeTraDlg.RVerlegung_Modif
                                 // nearest integer.
                                 this.m_dGesamtBewFlaeche = this.m_dAsAmMeter * this.m_dGesamtLaenge;
                                 this.m_nStabAnz = (uint) (0.5 + (this.m_dGesamtBewFlaeche / (((this.Lage * this.Schnittig) * 3.1415926535897931) * this.m_dStabDurchm * this.m_dStabDurchm / 4.0)));
-                                this.m_dStabAbstand = (this.m_dGesamtLaenge - this.m_nRandAbstAnf) - this.m_nRandAbstEnde;
-                                // If the rounded count comes out as 1, the divisor here is zero.
-                                this.m_dStabAbstand /= this.m_nStabAnz - 1;
+                                // A rounded count below two is rejected and the previous count and
+                                // As value are restored.
+                                if (this.m_nStabAnz < 2)
+                                {
+                                    this.m_nStabAnz = this.m_nOld_StabAnz;
+                                    this.m_dAsAmMeter = this.m_dOld_AsAmMeter;
+                                    this.m_dGesamtBewFlaeche = this.m_dAsAmMeter * this.m_dGesamtLaenge;
+                                }
+                                else
+                                {
+                                    this.m_dStabAbstand = (this.m_dGesamtLaenge - this.m_nRandAbstAnf) - this.m_nRandAbstEnde;
+                                    // The count is at least two here, so the divisor is never zero.
+                                    this.m_dStabAbstand /= this.m_nStabAnz - 1;
+                                }
                             }
                         }
                         break;
