@@ -66,6 +66,24 @@ namespace QualeTraDlg.Tests
         }
 
         [Fact]
+        public void A_rotation_count_or_As_per_degree_giving_fewer_than_two_bars_is_refused_and_later_counts_reach_the_host()
+        {
+            // A rotation row that was handed no angle, as 033's view hands it only to the first.
+            RVerlModif_Rotation rotation = new RVerl_Modif_Dlg_Data("rotation").Data_ModifRotation[0];
+            int updates = 0;
+            rotation.UpdateBarsLinearPlacement_DlgData += (s, e) => updates++;
+            rotation.SetIsInitialisiert(true);
+
+            rotation.StabAnzahl = 1;
+            Assert.Equal(2u, rotation.StabAnzahl);
+            rotation.StabAnzahl = 4;
+            Assert.Equal(2, updates);
+
+            rotation.AsAmGrad = 0.001;
+            Assert.Equal(4u, rotation.StabAnzahl);
+        }
+
+        [Fact]
         public void A_count_typed_on_the_rotation_tab_spreads_the_placement_angle_and_reaches_the_host()
         {
             HostJoinTests.ToDataEtc();

@@ -110,7 +110,7 @@ namespace  Dormebex.QualeTraDlg.RVerlegung_Modif
       {
         m_nStabAnz = value;
         // The recalculation runs before the drawing update. The update is suppressed while the
-        // internal-update flag is still set, including after a rejected count.
+        // internal-update flag is set.
         VerlegungWerteAktualisieren(1);
         AktualisierenObjekteInDormerio();
       }
@@ -488,11 +488,11 @@ namespace  Dormebex.QualeTraDlg.RVerlegung_Modif
     public void SetIsInitialisiert(bool bw)
     {
       m_bIsInitialisiert = bw;
-      if (bw)
-        UpdateOldDataValue();
-
       // The bar count is raised to at least 2 here even when initialisation is turned off.
       m_nStabAnz=Math.Max(2u,m_nStabAnz);
+
+      if (bw)
+        UpdateOldDataValue();
     }
 
 
@@ -850,12 +850,13 @@ namespace  Dormebex.QualeTraDlg.RVerlegung_Modif
       {
         case 1: // StabAnz
 
-          // Fewer than two bars would make the divisor (count - 1) zero. The old count is restored
-          // and the method returns early, so m_bIsAktualisiert stays true and no refresh is
-          // raised.
+          // Fewer than two bars would make the divisor (count - 1) zero. The old count is restored,
+          // m_bIsAktualisiert is cleared, the view is refreshed and the method returns early.
           if (m_nStabAnz < 2)
           {
             m_nStabAnz = m_nOld_StabAnz;
+            m_bIsAktualisiert = false;
+            PGViewRefresh();
             return;
           }
 
@@ -869,10 +870,12 @@ namespace  Dormebex.QualeTraDlg.RVerlegung_Modif
 
         case 2:  // dDeltaWinkel
           // Spacings below 0.01 are rejected, and the previous value is restored. As with the
-          // other early returns, the internal-update flag is left set.
+          // other early returns, the internal-update flag is cleared.
           if (m_dDeltaWinkel < 0.01)
           {
             m_dDeltaWinkel = m_dOld_DeltaWinkel;
+            m_bIsAktualisiert = false;
+            PGViewRefresh();
             return;
           }
 
@@ -890,6 +893,8 @@ namespace  Dormebex.QualeTraDlg.RVerlegung_Modif
           if ((m_dAsAmGrad < 0.000001) || (m_nStabAnz < 2))
           {
             m_dAsAmGrad = m_dOld_AsAmGrad;
+            m_bIsAktualisiert = false;
+            PGViewRefresh();
             return;
           }
 
@@ -898,8 +903,16 @@ namespace  Dormebex.QualeTraDlg.RVerlegung_Modif
           // The total steel area is divided by the area of one bar across all layers and sections,
           // then rounded to the nearest whole count by adding 0.5 before truncating.
           m_nStabAnz = (uint)(0.5 + m_dGesamtBewFlaeche / (Lage * Schnittig * Math.PI * m_dStabDurchm * m_dStabDurchm / 4.0));
-          // If the rounded count is 0 or 1, m_nStabAnz - 1 is 0 or wraps around as uint. The check
-          // above only looks at the count from before this recomputation.
+          // A rounded count of 0 or 1 is rejected, and the previous count and steel per degree
+          // are restored.
+          if (m_nStabAnz < 2)
+          {
+            m_nStabAnz = m_nOld_StabAnz;
+            m_dAsAmGrad = m_dOld_AsAmGrad;
+            m_bIsAktualisiert = false;
+            PGViewRefresh();
+            return;
+          }
           m_dDeltaWinkel = (m_dGesamtWinkel - m_nRandWinkelAnf - m_nRandWinkelEnde)  /  (m_nStabAnz - 1);
           break;
 
@@ -915,6 +928,8 @@ namespace  Dormebex.QualeTraDlg.RVerlegung_Modif
           if (m_nStabAnz < 2)
           {
             m_nRandWinkelAnf = m_nOld_RandWinkelAnf;
+            m_bIsAktualisiert = false;
+            PGViewRefresh();
             return;
           }
 
@@ -946,6 +961,8 @@ namespace  Dormebex.QualeTraDlg.RVerlegung_Modif
           if (m_nStabAnz < 2)
           {
             m_nRandWinkelEnde = m_nOld_RandWinkelEnde;
+            m_bIsAktualisiert = false;
+            PGViewRefresh();
             return;
           }
 
