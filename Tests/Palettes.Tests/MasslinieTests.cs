@@ -110,6 +110,20 @@ namespace Palettes.Tests
         }
 
         [Fact]
+        public void ReturnInADropDownWithoutASelectedRow_KeepsTheValue()
+        {
+            PlaceCtrl place = new PlaceCtrl();
+            ShowSymbolCtrl symbols = new ShowSymbolCtrl();
+            foreach (Control ctrl in new Control[] { place, symbols })
+            {
+                Message key = Message.Create(ctrl.Handle, 0x100, (IntPtr)Keys.Return, IntPtr.Zero);
+                Assert.True(ctrl.PreProcessMessage(ref key));
+            }
+            Assert.Equal(Places.Off, place.Place);
+            Assert.Equal(ShowSymbols.ShowSymbol_A, symbols.ShowSymbol);
+        }
+
+        [Fact]
         public void SettingsOfTypeD_AreStoredAndReadBackAsTheirBaseClass()
         {
             Masslinie_Data data = new Masslinie_Data("Masslinientyp_D");

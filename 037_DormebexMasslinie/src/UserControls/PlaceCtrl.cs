@@ -136,7 +136,11 @@ namespace Dormebex.Masslinie.UserControls
 		/// </summary>
 		private void listView_ItemActivate(object sender, System.EventArgs e)
 		{
-			if(this.listView.SelectedItems[0].Index.Equals(0))
+			if(this.listView.SelectedItems.Count == 0)
+			{
+				// No row is selected, so Place keeps its current value.
+			}
+			else if(this.listView.SelectedItems[0].Index.Equals(0))
 			{
 				this.Place = Places.Head;
 			}
