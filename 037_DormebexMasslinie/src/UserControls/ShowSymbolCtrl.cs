@@ -157,6 +157,7 @@ namespace Dormebex.Masslinie.UserControls
 		/// </summary>
 		private void listView_ItemActivate(object sender, System.EventArgs e)
 		{
+			if(this.listView.SelectedItems.Count == 0) { if(this.EditorService != null) this.EditorService.CloseDropDown(); return; }
 			if(this.listView.SelectedItems[0].Index.Equals(0))
 			{
 				this.ShowSymbol = ShowSymbols.ShowSymbol_A;
