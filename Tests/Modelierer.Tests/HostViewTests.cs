@@ -183,6 +183,34 @@ namespace Modelierer.Tests
         }
 
         [Fact]
+        public void Heights_relative_to_the_part_become_fixed_heights_at_the_top_and_the_bottom()
+        {
+            using (Form form = new Form { ClientSize = new System.Drawing.Size(330, 700) })
+            {
+                NPModeliererUC uc = ColumnShownIn(form);
+                BauteilBase part = ((Bauteil_Data)uc.DataClass).PagesInput.BauteilInput;
+                var height = new Dormebex.SyvoLix.PG_Data.Hoehenbezug_Data { Ober_Typ = Dormebex.SyvoLix.Converters.Ober_Typs.OberBauteil, Unter_Typ = Dormebex.SyvoLix.Converters.Unter_Typs.UnterBauteil };
+                // The user takes the height dialog with OK.
+                EventHandler user = null;
+                user = (s, e) =>
+                {
+                    Dormebex.SyvoLix.Forms.Hoehenbezug_UC dlg = Application.OpenForms.OfType<Dormebex.SyvoLix.Forms.Hoehenbezug_UC>().FirstOrDefault(f => f.Visible);
+                    if (dlg == null) return;
+                    Application.Idle -= user;
+                    dlg.DialogResult = DialogResult.OK;
+                };
+                Application.Idle += user;
+
+                uc.StartHoehenbezug_UC(height, 100, 3100);
+
+                Assert.Equal(Dormebex.SyvoLix.Converters.Ober_Typs.Eingabe, part.Hoehenbezug.Ober_Typ);
+                Assert.Equal(3100, part.Hoehenbezug.Ober_Kote);
+                Assert.Equal(Dormebex.SyvoLix.Converters.Unter_Typs.Eingabe, part.Hoehenbezug.Unter_Typ);
+                Assert.Equal(100, part.Hoehenbezug.Unter_Kote);
+            }
+        }
+
+        [Fact]
         public void The_function_toolbar_stays_on_the_page_with_the_lock_boxes()
         {
             using (Form form = new Form { ClientSize = new System.Drawing.Size(330, 700) })

@@ -267,9 +267,8 @@ namespace Dormebex.Modelierer
         public void StartHoehenbezug_UC(Dormebex.SyvoLix.PG_Data.Hoehenbezug_Data pg_data, double dMinZ, double dMaxZ)
         {
             // Component-relative heights are turned into fixed input heights before the dialog
-            // opens: OberBauteil takes dMaxZ, UnterBauteil takes dMinZ. Only the first matching
-            // branch runs, so when the upper reference is relative the lower one is left
-            // unchanged.
+            // opens: OberBauteil takes dMaxZ, UnterBauteil takes dMinZ. The upper and lower
+            // references are converted independently of each other.
             if (pg_data.Ober_Typ == Dormebex.SyvoLix.Converters.Ober_Typs.OberBauteil)
             {
                 pg_data.Ober_Kote = dMaxZ;
@@ -280,7 +279,7 @@ namespace Dormebex.Modelierer
                 pg_data.Ober_Kote = dMinZ;
                 pg_data.Ober_Typ = Dormebex.SyvoLix.Converters.Ober_Typs.Eingabe;
             }
-            else if (pg_data.Unter_Typ == Dormebex.SyvoLix.Converters.Unter_Typs.OberBauteil)
+            if (pg_data.Unter_Typ == Dormebex.SyvoLix.Converters.Unter_Typs.OberBauteil)
             {
                 pg_data.Unter_Kote = dMaxZ;
                 pg_data.Unter_Typ = Dormebex.SyvoLix.Converters.Unter_Typs.Eingabe;
