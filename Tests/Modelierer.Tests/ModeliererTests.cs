@@ -118,6 +118,14 @@ namespace Modelierer.Tests
         }
 
         [Fact]
+        public void GirderStartsWithItsWidthAndEdgeHeight()
+        {
+            GirderBauteil girder = (GirderBauteil)new Bauteil_Data("ID_Girder1").PagesInput.BauteilInput;
+            Assert.Equal(400, girder.B);
+            Assert.Equal(600, girder.HR);
+        }
+
+        [Fact]
         public void GeometryChangesReachTheHostOnlyWhileTheDialogUpdates()
         {
             Bauteil_Pages pages = new Bauteil_Data("ID_RectangleColumn").PagesInput;

@@ -29,7 +29,7 @@ namespace Dormebex.Modelierer.PG_Data
             // Default girder: L = 6000, B = 400 and HR = 600, with all other dimensions at 0. The
             // arguments follow the constructor order (L, LM, LA, LE, B, BU, HR, HF, HV), so
             // swapping two of them silently swaps dimensions.
-            m_cs = new Girder_Data(6000, 0, 0, 0, 600, 0, 400, 0, 0);
+            m_cs = new Girder_Data(6000, 0, 0, 0, 400, 0, 600, 0, 0);
             AddBtnForProperty();
         }
 
