@@ -94,9 +94,9 @@ namespace Dormebex.Schnittebene
 
     protected override void PGTab_Panel_PGSelectedtemValueChange(object sender, PropertyValueChangedEventArgs e)
     {
-      // The index is read before the count check, so this handler assumes a list entry is
-      // selected.
-      int index = listView1.SelectedIndices[0];
+      // The index is read before the count check; with no entry selected it falls back to 0, as
+      // in the constructor.
+      int index = listView1.SelectedIndices.Count > 0 ? listView1.SelectedIndices[0] : 0;
 
       int iCenterX = (baseDLG_Ctrl1.ActiveGraphicControl.Left + baseDLG_Ctrl1.ActiveGraphicControl.Right) / 2;
       int iCenterY = (baseDLG_Ctrl1.ActiveGraphicControl.Bottom + baseDLG_Ctrl1.ActiveGraphicControl.Top) / 2;
