@@ -99,7 +99,14 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
             get { return m_ConcretebarLowerEdge; }
             // The value must not be null, because SetVisibility reads its Datei and Eintrag at
             // once.
-            set{ m_ConcretebarLowerEdge = value; SetVisibility();}
+            set
+            {
+                if (m_ConcretebarLowerEdge != null)
+                    m_ConcretebarLowerEdge.Itemchanged -= new Input_Einbauteil_Nr3.OnItemchanged(SetVisibility);
+                m_ConcretebarLowerEdge = value;
+                m_ConcretebarLowerEdge.Itemchanged += new Input_Einbauteil_Nr3.OnItemchanged(SetVisibility);
+                SetVisibility();
+            }
         }
         private Input_Einbauteil_Nr3 m_ConcretebarLowerEdge;
 
@@ -152,7 +159,14 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
             get{return m_ConcreteblockLowerEdge;}
             // The value must not be null, because SetVisibility reads its Datei and Eintrag at
             // once.
-            set{m_ConcreteblockLowerEdge = value;SetVisibility();}
+            set
+            {
+                if (m_ConcreteblockLowerEdge != null)
+                    m_ConcreteblockLowerEdge.Itemchanged -= new Input_Einbauteil_Nr4.OnItemchanged(SetVisibility);
+                m_ConcreteblockLowerEdge = value;
+                m_ConcreteblockLowerEdge.Itemchanged += new Input_Einbauteil_Nr4.OnItemchanged(SetVisibility);
+                SetVisibility();
+            }
         }
         Input_Einbauteil_Nr4 m_ConcreteblockLowerEdge;
         
@@ -271,7 +285,14 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
             get { return m_ConcretebarUpperEdge; }
             // The value must not be null, because SetVisibility reads its Datei and Eintrag at
             // once.
-            set{ m_ConcretebarUpperEdge = value; SetVisibility();}
+            set
+            {
+                if (m_ConcretebarUpperEdge != null)
+                    m_ConcretebarUpperEdge.Itemchanged -= new Input_Einbauteil_Nr5.OnItemchanged(SetVisibility);
+                m_ConcretebarUpperEdge = value;
+                m_ConcretebarUpperEdge.Itemchanged += new Input_Einbauteil_Nr5.OnItemchanged(SetVisibility);
+                SetVisibility();
+            }
         }
         private Input_Einbauteil_Nr5 m_ConcretebarUpperEdge;
 
@@ -324,7 +345,14 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
             get{return m_ConcreteblockUpperEdge;}
             // The value must not be null, because SetVisibility reads its Datei and Eintrag at
             // once.
-            set{m_ConcreteblockUpperEdge = value;SetVisibility();}
+            set
+            {
+                if (m_ConcreteblockUpperEdge != null)
+                    m_ConcreteblockUpperEdge.Itemchanged -= new Input_Einbauteil_Nr6.OnItemchanged(SetVisibility);
+                m_ConcreteblockUpperEdge = value;
+                m_ConcreteblockUpperEdge.Itemchanged += new Input_Einbauteil_Nr6.OnItemchanged(SetVisibility);
+                SetVisibility();
+            }
         }
         Input_Einbauteil_Nr6 m_ConcreteblockUpperEdge;
         
