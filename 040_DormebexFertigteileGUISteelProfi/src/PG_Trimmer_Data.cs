@@ -92,9 +92,7 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
 			}
 			// Visibility is worked out again here because the trimmer type was changed after the
 			// chained constructor had already set it.
-			AddPropertyCommands();
 			Set_Visibility();
-			AddValidationCommands();
 		}
 
 		#region Eigenschaften + dazugehoerende Felder
@@ -642,6 +640,8 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
 				command = (PropertyCommand)PropertyCommands["LeftDisFromOpeningSpanDirection"];
 				command.Visible = true;
 				command = (PropertyCommand)PropertyCommands["RightDisFromOpeningSpanDirection"];
+				command.Visible = true;
+				command = (PropertyCommand)PropertyCommands["AnchorageToBorder"];
 				command.Visible = true;
 				command = (PropertyCommand)PropertyCommands["TrimmerForCrossDirection_A_GIT"];
 				command.Visible = true;

@@ -127,6 +127,18 @@ public unsafe class GridInputTests
     }
 
     [Fact]
+    public void A_lattice_girder_trimmer_opens_with_its_anchorage_row()
+    {
+        var rules = new SteelProfile::NmFtTrimmerCalcRules { m_TrimmerType = 3 };
+        var p = Parameter();
+        bool anchorage = false;
+        var answer = DialogDriver.Answer<SteelProfileDlg>(d => anchorage = Row(Grid(d), "AnchorageToBorder") != null, DialogResult.Cancel);
+        SteelProfile::Module1.CallTrimmerCalcRulesDlg(&p, (int)ElementType.FT_Floor, (int)FertigteilType.MT_Elementdecke, &rules);
+        answer.Wait();
+        Assert.True(anchorage);
+    }
+
+    [Fact]
     public void A_hand_placed_steel_profile_opens_on_its_option_rows_and_hands_back_tilt_and_double()
     {
         // At the first start (no layout kept) the rows with their buttons lie inside the grid.
