@@ -183,10 +183,10 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
             max_Y = Math.Max(max_Y,(int)tempY_array[i]);
           }
 
-          int min_ref_X = Math.Min((int)tempX_array[ref_index1 - 1],(int)tempX_array[ref_index2 - 1]);
-          int max_ref_X = Math.Max((int)tempX_array[ref_index1 - 1],(int)tempX_array[ref_index2 - 1]);
-          int min_ref_Y = Math.Min((int)tempY_array[ref_index1 - 1],(int)tempY_array[ref_index2 - 1]);
-          int max_ref_Y = Math.Max((int)tempY_array[ref_index1 - 1],(int)tempY_array[ref_index2 - 1]);
+          int min_ref_X = ref_avaiable ? Math.Min((int)tempX_array[ref_index1 - 1],(int)tempX_array[ref_index2 - 1]) : min_X;
+          int max_ref_X = ref_avaiable ? Math.Max((int)tempX_array[ref_index1 - 1],(int)tempX_array[ref_index2 - 1]) : max_X;
+          int min_ref_Y = ref_avaiable ? Math.Min((int)tempY_array[ref_index1 - 1],(int)tempY_array[ref_index2 - 1]) : min_Y;
+          int max_ref_Y = ref_avaiable ? Math.Max((int)tempY_array[ref_index1 - 1],(int)tempY_array[ref_index2 - 1]) : max_Y;
 
           // Stop rails get dashed boundary lines on each side where the profile goes past its
           // reference points. Each line is five dashes, each a tenth of the length long, with
@@ -274,11 +274,11 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
           // horizontal one.
           if ( kippen == NmFtProfileKippen.nichtKippen)
           {
-            Draw_GroupObject(min_X, max_X, min_Y, max_Y, (int)tempX_array[ref_index1 - 1], min_ref_Y, (int)tempX_array[ref_index2 - 1], max_ref_Y, 0);
+            Draw_GroupObject(min_X, max_X, min_Y, max_Y, ref_avaiable ? (int)tempX_array[ref_index1 - 1] : min_X, min_ref_Y, ref_avaiable ? (int)tempX_array[ref_index2 - 1] : max_X, max_ref_Y, 0);
           }
           else
           {
-            Draw_GroupObject(min_X, max_X, min_Y, max_Y, (int)tempX_array[ref_index1 - 1], min_ref_Y, (int)tempX_array[ref_index2 - 1], max_ref_Y, 1);
+            Draw_GroupObject(min_X, max_X, min_Y, max_Y, ref_avaiable ? (int)tempX_array[ref_index1 - 1] : min_X, min_ref_Y, ref_avaiable ? (int)tempX_array[ref_index2 - 1] : max_X, max_ref_Y, 1);
           }
         }
       }
