@@ -15,7 +15,7 @@ namespace Dormebex.PrecastUnits.Catalog.Layout {
 		/// The entry point is the decorated name of a static member of the native view class taking
 		/// two ints and returning int; renaming either side breaks the binding at first call.
 		/// </summary>
-		[DllImport("LayoutSettingsVw.dll", EntryPoint = "?doDataExchange@CSettingsEditorView@@SAHHH@Z")]
+		[DllImport("LayoutSettingsVw.dll", EntryPoint = "?doDataExchange@CSettingsEditorView@@SAHHH@Z", CallingConvention = CallingConvention.Cdecl)]
 		public static extern int doDataExchange(int iKey, int iDdxMode);
 
 		#endregion DLL-Import
