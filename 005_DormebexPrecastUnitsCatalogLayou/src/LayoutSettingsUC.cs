@@ -30,15 +30,15 @@ namespace Dormebex.PrecastUnits.Catalog.Layout
         /// The entry points are decorated native names, so they must match the exported symbols of
         /// the library exactly. The text arguments are marshalled as ANSI.
         /// </summary>
-        [DllImport("LayoutSettingsVw.dll", EntryPoint = "?getCatalogText@@YAHHHPADHPBD@Z", CharSet = CharSet.Ansi)]
+        [DllImport("LayoutSettingsVw.dll", EntryPoint = "?getCatalogText@@YAHHHPADHPBD@Z", CharSet = CharSet.Ansi, CallingConvention = CallingConvention.Cdecl)]
         private static extern int getCatalogText(int iTextNr, int iLineNr, StringBuilder lpString, int nMaxCount,
             [MarshalAs(UnmanagedType.LPStr)] string lpDefault);
 
-        [DllImport("LayoutSettingsVw.dll", EntryPoint = "?getCatalogTextEx@@YAHHHPADHPBD@Z", CharSet = CharSet.Ansi)]
+        [DllImport("LayoutSettingsVw.dll", EntryPoint = "?getCatalogTextEx@@YAHHHPADHPBD@Z", CharSet = CharSet.Ansi, CallingConvention = CallingConvention.Cdecl)]
         private static extern int getCatalogTextEx(int iTextNr, int iLineNr, StringBuilder lpString, int nMaxCount,
             [MarshalAs(UnmanagedType.LPStr)] string lpDefault);
 
-        [DllImport("LayoutSettingsVw.dll", EntryPoint = "?getPathETC@CLayoutSettingsVw_Resources@@SAHPADH@Z", CharSet = CharSet.Ansi)]
+        [DllImport("LayoutSettingsVw.dll", EntryPoint = "?getPathETC@CLayoutSettingsVw_Resources@@SAHPADH@Z", CharSet = CharSet.Ansi, CallingConvention = CallingConvention.Cdecl)]
         private static extern int getPathETC(StringBuilder lpString, int nMaxCount);
         /// <summary>
         /// Looks up line iLineNr of catalog text iTextKey through the extended native entry point.
