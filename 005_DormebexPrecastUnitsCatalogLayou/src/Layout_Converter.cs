@@ -212,16 +212,16 @@ namespace Dormebex.PrecastUnits.Catalog.Layout
         }
 
         #region Output
-        [System.Runtime.InteropServices.DllImport("LayoutSettingsVw.dll", EntryPoint="?getLabelStyleEnumeratorSize@@YAHH@Z")]
+        [System.Runtime.InteropServices.DllImport("LayoutSettingsVw.dll", EntryPoint="?getLabelStyleEnumeratorSize@@YAHH@Z", CallingConvention = System.Runtime.InteropServices.CallingConvention.Cdecl)]
         private static extern int getLabelStyleEnumeratorSize (
             int enumerator);
-        [System.Runtime.InteropServices.DllImport("LayoutSettingsVw.dll", EntryPoint="?getLabelStyleEnumeratorItem@@YAHHHPADH@Z")]
+        [System.Runtime.InteropServices.DllImport("LayoutSettingsVw.dll", EntryPoint="?getLabelStyleEnumeratorItem@@YAHHHPADH@Z", CallingConvention = System.Runtime.InteropServices.CallingConvention.Cdecl)]
         private static extern int getLabelStyleEnumeratorItem (
             int enumerator,
             int item,
             System.Text.StringBuilder lpString,
             int nMaxCount);
-        [System.Runtime.InteropServices.DllImport("LayoutSettingsVw.dll", EntryPoint="?releaseLabelStyleEnumerator@@YAXH@Z")]
+        [System.Runtime.InteropServices.DllImport("LayoutSettingsVw.dll", EntryPoint="?releaseLabelStyleEnumerator@@YAXH@Z", CallingConvention = System.Runtime.InteropServices.CallingConvention.Cdecl)]
         private static extern void releaseLabelStyleEnumerator (
             int enumerator);
         #endregion
@@ -274,7 +274,7 @@ namespace Dormebex.PrecastUnits.Catalog.Layout
         {}
  
         #region Output
-        [System.Runtime.InteropServices.DllImport("LayoutSettingsVw.dll", EntryPoint="?getLabelStyleEnumerator@@YAHHH@Z")]
+        [System.Runtime.InteropServices.DllImport("LayoutSettingsVw.dll", EntryPoint="?getLabelStyleEnumerator@@YAHHH@Z", CallingConvention = System.Runtime.InteropServices.CallingConvention.Cdecl)]
         private static extern int getLabelStyleEnumerator (
             int dormerioPath,
             int FileNr);
@@ -405,7 +405,7 @@ namespace Dormebex.PrecastUnits.Catalog.Layout
         { }
 
         #region Output
-        [System.Runtime.InteropServices.DllImport("LayoutSettingsVw.dll", EntryPoint = "?getSymbolEnumerator@@YAHH@Z")]
+        [System.Runtime.InteropServices.DllImport("LayoutSettingsVw.dll", EntryPoint = "?getSymbolEnumerator@@YAHH@Z", CallingConvention = System.Runtime.InteropServices.CallingConvention.Cdecl)]
         private static extern int getSymbolEnumerator(
             int FileNr);
         #endregion
