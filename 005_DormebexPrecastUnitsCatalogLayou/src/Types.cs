@@ -431,7 +431,7 @@ namespace Dormebex.PrecastUnits.Catalog.Layout
 
         #region Construction
 
-        [System.Runtime.InteropServices.DllImport("LayoutSettingsVw.dll", EntryPoint = "?getSettingsEditorRegistryPath@@YAHPADH@Z")]
+        [System.Runtime.InteropServices.DllImport("LayoutSettingsVw.dll", EntryPoint = "?getSettingsEditorRegistryPath@@YAHPADH@Z", CallingConvention = System.Runtime.InteropServices.CallingConvention.Cdecl)]
         private static extern int getSettingsEditorRegistryPath(
             System.Text.StringBuilder lpString, int nMaxCount);
 
