@@ -9,7 +9,7 @@ namespace Dormebex.Interfaces
         /// <summary>
         /// The export is bound by its mangled C++ name, and it takes one int document id.
         /// </summary>
-        [DllImport(NemAll_BasisDimension2000_DLL, EntryPoint = "?InitBasisDimLineDlg@CBasisDimLineDlg@@SAHH@Z")]
+        [DllImport(NemAll_BasisDimension2000_DLL, EntryPoint = "?InitBasisDimLineDlg@CBasisDimLineDlg@@SAHH@Z", CallingConvention = CallingConvention.Cdecl)]
         public static extern int InitBasisDimLineDlg(int DocID);
     }
 }
