@@ -86,6 +86,9 @@ namespace FemModeler.Tests
                 uc.Select(41);
                 uc.SetPlatteAllPGData("Decke", 1, 3000, 0, 200, 30, 30, 30, 30, 0, 0, 7, false, 1, 0, false);
                 Assert.Equal(1, ((Platte_Data)uc.DataClass).Allgemein[0].MaterialID);
+                uc.Select(42);
+                uc.SetWandAllPGData(300, 1, 5, 1, -1, 1, -1, 7, true);
+                Assert.Equal(1, ((Wand_Data)uc.DataClass).Allgemein[0].MaterialID);
             }
         }
 

@@ -866,7 +866,12 @@ namespace Dormebex.NemAll_FemPlatte
 			// This relies on m_actual_material being a valid index. It is not clamped here the way
 			// MaterialList clamps it.
 			get{ return ((Console)((Material_Data)CommonData.Material_Collection).Collection[m_actual_material]).MatID; }
-			set{ m_actual_material = ((Material_Data)CommonData.Material_Collection).GetMaterialIndexFromID(value); }
+			set
+			{
+				m_actual_material = ((Material_Data)CommonData.Material_Collection).GetMaterialIndexFromID(value);
+				if (m_actual_material == -1)
+					m_actual_material = GetFirstCorrectMaterial();
+			}
 		}
 
 		[Browsable( false )]
