@@ -89,6 +89,9 @@ namespace FemModeler.Tests
                 uc.Select(42);
                 uc.SetWandAllPGData(300, 1, 5, 1, -1, 1, -1, 7, true);
                 Assert.Equal(1, ((Wand_Data)uc.DataClass).Allgemein[0].MaterialID);
+                uc.Select(43);
+                uc.SetStuetzeAllPGData((int)NA_FP_Stuetze_Form_Enum.Rechteck, 300, 300, 0, 0, 0, 7, false, (int)NA_FP_Lagerb_Count_Enum.Starr, -1, 1, -1, 1, -1);
+                Assert.Equal(1, ((Stuetze_Data)uc.DataClass).Abmessungen[0].MaterialID);
             }
         }
 

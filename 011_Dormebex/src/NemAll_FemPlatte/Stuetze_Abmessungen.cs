@@ -889,6 +889,10 @@ namespace Dormebex.NemAll_FemPlatte
 				// This writes the field directly and skips the Actual_Material setter. As a
 				// result, Mat_Emodul and Mat_Type are not refreshed and no change event is raised.
 				this.m_actual_material = CommonData.Material_Collection.GetMaterialIndexFromID(value);
+				if (this.m_actual_material == -1)
+				{
+					this.m_actual_material = 0;
+				}
 			}
 		}
 
