@@ -72,6 +72,8 @@ namespace FemModeler.Tests
                 string wand = null, material = null;
                 uc.GetWandAllPGData(ref dicke, ref zCount, ref z, ref achseCount, ref achse, ref senkrechtCount, ref senkrecht, ref mat, ref zugfeder, ref emodul, ref wand, ref material);
                 Assert.Equal(31000.0, emodul);
+                uc.Select(43);
+                Assert.Equal(31000.0, ((Stuetze_Data)uc.DataClass).Abmessungen[0].Mat_Emodul);
             }
         }
 

@@ -83,13 +83,13 @@ namespace Dormebex.NemAll_FemPlatte
 
 			strStuetze = CommonDataStrTable.GetString("ColumnNameForLabels");
 
-			// m_actual_material is still 0 at this point, so the material type label comes from
-			// the first entry of the global collection. Mat_Emodul is only set later, through
-			// Actual_Material.
+			// m_actual_material is still 0 at this point, so the material type label and the
+			// modulus come from the first entry of the global collection.
 			Console material = (Console)CommonData.Material_Collection.collection[this.m_actual_material];
 			if (material != null)
 			{
 				Mat_Type = CommonDataStrTable.GetString(material.MaterialType.ToString());
+				Mat_Emodul = material.Emodul1;
 			}
 
 			// The inner dimensions are limited to the range 0 up to the outer dimension. The
@@ -856,9 +856,6 @@ namespace Dormebex.NemAll_FemPlatte
 					if (value >= 0 && value < CommonData.Material_Collection.collection.Count)
 					{
 						this.m_actual_material = value;
-						// Mat_Emodul is only set on this path. If the index passed in equals the
-						// current one, for example 0 right after construction, Mat_Emodul keeps
-						// its default value of 0.
 						this.Mat_Emodul = ((Console)CommonData.Material_Collection.Collection[m_actual_material]).Emodul1;
 						Mat_Type = CommonDataStrTable.GetString(((Console)CommonData.Material_Collection.Collection[m_actual_material]).MaterialType.ToString());
 						if (this.PGDataChangedEvent != null)
