@@ -38,6 +38,7 @@ namespace Dormebex.Tests
             Assert.Equal(45.0, (double)gon.ConvertFrom(ctx, null, "50"), 9);
             // A unit typed after the number is cut off, a decimal comma is read.
             Assert.Equal(22.5, (double)gon.ConvertFrom(ctx, null, "25,0 gon"), 9);
+            Assert.Equal(22.5, (double)gon.ConvertFrom(ctx, null, "25gon"), 9);
         }
 
         [Fact]

@@ -119,9 +119,8 @@ namespace Dormebex.TypeConverters
 			}
 			else 
 			{
-				// The unit is cut along with the character before it, assumed to be a space; unit
-				// text at the start throws.
-				return source.Substring( 0, pos - 1);
+				// The cut stops at the unit and any separating space before it is dropped.
+				return source.Substring( 0, pos).TrimEnd();
 			}				
 		}
 		/// <summary>
