@@ -76,8 +76,7 @@ namespace Dormebex.TypeConverters
 		/// <returns>Wert ohne Nachsatz</returns>
 		private string OhneEingDim(string source) 
 		{
-			// The unit is cut along with the one character before it, so "12cm2" reads as 1; unit
-			// text at position 0 throws.
+			// The cut stops at the unit and any separating space before it is dropped.
 			// Without a unit text (no host to name it) there is nothing to cut off.
 			int pos = m_eingabeDimension.Length == 0 ? -1 : source.IndexOf( m_eingabeDimension );
 			if ( pos == -1 )
@@ -86,7 +85,7 @@ namespace Dormebex.TypeConverters
 			}
 			else 
 			{
-				return source.Substring( 0, pos - 1);
+				return source.Substring( 0, pos).TrimEnd();
 			}
 				
 		}
