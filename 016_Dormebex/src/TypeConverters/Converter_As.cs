@@ -88,8 +88,7 @@ namespace Dormebex.TypeConverters
 		/// <returns>Zahl ohne Einheit</returns>
 		private string OhneEingDim(string source) 
 		{
-			// The cut drops the character before the unit, assumed to be a space; "5cm2/m" loses
-			// its last digit, and text that starts with the unit throws.
+			// The cut stops at the unit and any separating space before it is dropped.
 			// Without a unit text (no host to name it) there is nothing to cut off.
 			int pos = m_eingabeDimension.Length == 0 ? -1 : source.IndexOf( m_eingabeDimension );
 			if ( pos == -1 )
@@ -98,7 +97,7 @@ namespace Dormebex.TypeConverters
 			}
 			else 
 			{
-				return source.Substring( 0, pos - 1);
+				return source.Substring( 0, pos).TrimEnd();
 			}
 				
 		}
