@@ -672,15 +672,18 @@ namespace Dormebex.CircAreaReinf
 				return;
 			}
 
-			// Both lookups assume the row names are registered in m_SectionTable. An unknown name
-			// yields null, and unboxing null throws here.
-			PlacementSection InOldSelectionSection = (PlacementSection)m_SectionTable[e.OldSelection.PropertyDescriptor.Name];
-			PlacementSection InSelectedItemSection = (PlacementSection)m_SectionTable[e.NewSelection.PropertyDescriptor.Name];
+			// A category row (no descriptor) or a row missing from m_SectionTable has no section:
+			// choosing it changes nothing, and leaving it counts as a change of section.
+			object InOldEntry = (e.OldSelection.PropertyDescriptor != null) ? m_SectionTable[e.OldSelection.PropertyDescriptor.Name] : null;
+			object InNewEntry = (e.NewSelection != null && e.NewSelection.PropertyDescriptor != null) ? m_SectionTable[e.NewSelection.PropertyDescriptor.Name] : null;
+			if(InNewEntry == null)
+				return;
+			PlacementSection InSelectedItemSection = (PlacementSection)InNewEntry;
 		
 			if(InSelectedItemSection == PlacementSection.OptionsArea)
 				return;
 
-			if(InSelectedItemSection == InOldSelectionSection)
+			if(InOldEntry != null && InSelectedItemSection == (PlacementSection)InOldEntry)
 				return;
 			else
 			{

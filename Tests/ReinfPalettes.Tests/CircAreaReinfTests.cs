@@ -135,7 +135,7 @@ namespace ReinfPalettes.Tests
             {
                 form.Controls.Add(uc);
                 form.Show();
-                foreach (string item in new[] { "NP_Spiral_Item1" })
+                foreach (string item in new[] { "NP_Spiral_Item1", "NP_CircAreaReinf_Item1" })
                 {
                     int page = item == "NP_Spiral_Item1" ? 0 : 1;   // the spiral's cross section, the area's placement
                     uc.Select(item);
