@@ -372,16 +372,14 @@ namespace Dormebex.PrefabConnection.PG_Data
                             }
                             else
                             {
-                                // Half the change in axis distance is taken off the edge distance,
+                                // Half the change in axis distance is added to the edge distance,
                                 // keeping the pair centred: from 200 to 160 gives value1 = 20 and
-                                // edge 3 moves from 50 to 30.
+                                // edge 3 moves from 50 to 70.
                                 double value1 = (_dataclass.CanalAxisDistance - (double)value) / 2;
-                                double value2 = _dataclass.CanalDistanceToBeamEdge3 - value1;
+                                double value2 = _dataclass.CanalDistanceToBeamEdge3 + value1;
                                 double cotolerancetwo = _dataclass.BeamWidth - value2 - (double)value;
-                                // This sum is the beam width by construction, so the check can
-                                // fail only through rounding; the axis distance is in effect
-                                // limited to being non-negative.
-                                if ((double)value + cotolerancetwo + value2 > _dataclass.BeamWidth + Precision)
+                                // Neither edge distance may become negative.
+                                if (value2 < -Precision || cotolerancetwo < -Precision)
                                 {
                                     message = "ErrorMessage.10003";
                                     valid = false;

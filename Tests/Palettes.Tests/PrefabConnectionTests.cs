@@ -77,6 +77,18 @@ namespace Palettes.Tests
         }
 
         [Fact]
+        public void TwoCanals_CB_2_StayCentredWhenTheAxisDistanceGrows_AndMayNotLeaveTheBeam()
+        {
+            // Beam width 300, canals 100 / 100 / 100; the axis distance set to 150, then checked for 290 and 310.
+            PrefabConnection_Item_CB_2 item = new PrefabConnection_Data_CB_2_inner().PagesInput.PagesItem1;
+            item.CountOfCanals = eCountOfCanals.two;
+            item.CanalAxisDistance = 150.0;
+            Assert.Equal(new[] { 75.0, 75.0 }, new[] { item.CanalDistanceToBeamEdge3, item.CanalDistanceToBeamEdge4 });
+            Assert.Null(HostOff.Validate(item, "CanalAxisDistance", 290.0));
+            Assert.Equal("###Der Wert passt nicht zu den übrigen Abmessungen.", HostOff.Validate(item, "CanalAxisDistance", 310.0));
+        }
+
+        [Fact]
         public void ConnectionBarOverlap_MayNotPassTheCanalOverlap()
         {
             PrefabConnection_Pages_CF_CF pages = new PrefabConnection_Data_CF_CF().PagesInput;
