@@ -84,6 +84,15 @@ namespace QualeTraDlg.Tests
         }
 
         [Fact]
+        public void A_count_below_two_before_the_length_is_handed_in_falls_back_to_two_bars()
+        {
+            RVerlModif_General general = new RVerl_Modif_Dlg_Data("general").Data_ModifGeneral[0];
+            general.SetIsInitialisiert(true);
+            general.StabAnzahl = 1;
+            Assert.Equal(2u, general.StabAnzahl);
+        }
+
+        [Fact]
         public void A_count_typed_on_the_rotation_tab_spreads_the_placement_angle_and_reaches_the_host()
         {
             HostJoinTests.ToDataEtc();

@@ -510,10 +510,6 @@ namespace Dormebex.QualeTraDlg.RVerlegung_Modif
         public void SetIsInitialisiert(bool bw)
         {
             this.m_bIsInitialisiert = bw;
-            if (bw)
-            {
-                this.UpdateOldDataValue();
-            }
             if (this.m_nPlacementTyp == PG_PlacementDefinitionTyp.PG_PLACEMENT_FREI)
             {
                 this.m_nStabAnz = 1;
@@ -521,6 +517,10 @@ namespace Dormebex.QualeTraDlg.RVerlegung_Modif
             else
             {
                 this.m_nStabAnz = Math.Max(2, this.m_nStabAnz);
+            }
+            if (bw)
+            {
+                this.UpdateOldDataValue();
             }
             this.SetVisibility();
         }
