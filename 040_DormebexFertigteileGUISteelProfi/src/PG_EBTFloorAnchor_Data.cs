@@ -37,8 +37,6 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
             SetVisibility();
             AddValidationCommands();
 
-            // The handler is attached only to the element created here; an element assigned later
-            // through the setter does not get this handler.
             AnchorElement.Itemchanged += new Input_Einbauteil_Nr8.OnItemchanged(this.SetVisibility);
         }
 
@@ -102,9 +100,10 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
             get { return this.m_AnchorElement; }
             set
             {
+                if (this.m_AnchorElement != null)
+                    this.m_AnchorElement.Itemchanged -= new Input_Einbauteil_Nr8.OnItemchanged(this.SetVisibility);
                 this.m_AnchorElement = value;
-                // Replacing the element updates visibility right away, but no Itemchanged handler
-                // is attached to the new element.
+                this.m_AnchorElement.Itemchanged += new Input_Einbauteil_Nr8.OnItemchanged(this.SetVisibility);
                 SetVisibility();
             }
         }   //   AnchorElement
