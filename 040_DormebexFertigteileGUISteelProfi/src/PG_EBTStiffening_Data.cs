@@ -89,7 +89,13 @@ namespace Dormebex.FertigteileGUI.SteelProfileGUI
             get { return this.m_Stiffeningband; }
             // Unlike AnchorElement, this setter does not call SetVisibility, so assigning a new
             // band leaves the visibility unchanged until the next Itemchanged event.
-            set { this.m_Stiffeningband = value; }
+            set
+            {
+                if (this.m_Stiffeningband != null)
+                    this.m_Stiffeningband.Itemchanged -= new Input_Einbauteil_Nr7.OnItemchanged(this.SetVisibility);
+                this.m_Stiffeningband = value;
+                this.m_Stiffeningband.Itemchanged += new Input_Einbauteil_Nr7.OnItemchanged(this.SetVisibility);
+            }
         }   //   Stiffeningband
 
         [Dormebex.PropertyGrid.Attribut.PropertyOrderAttribute(1)]
