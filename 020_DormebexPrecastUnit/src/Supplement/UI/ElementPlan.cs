@@ -43,9 +43,9 @@ namespace Dormebex.PrecastUnit.Supplement.UI
         [DllImport("clLayout2000.dll", EntryPoint = "?getPlanCounts@@YAHXZ")]
         private static extern int getPlanCounts();
 
-        [DllImport("clLayout2000.dll", EntryPoint = "?getPlan@@YAHHHPADH@Z")]
+        [DllImport("clLayout2000.dll", EntryPoint = "?getPlan@@YAHHHPADH@Z", CallingConvention = CallingConvention.Cdecl)]
         private static extern int getPlan(int index, int filter, StringBuilder lpString, int nMaxCount);
-        [DllImport("clLayout2000.dll", EntryPoint = "?getPlan@@YAHHPADH@Z")]
+        [DllImport("clLayout2000.dll", EntryPoint = "?getPlan@@YAHHPADH@Z", CallingConvention = CallingConvention.Cdecl)]
         private static extern int getPlan(int planOffset, StringBuilder lpString, int nMaxCount);
 
         public Converter_ElementplanName()
@@ -351,15 +351,15 @@ namespace Dormebex.PrecastUnit.Supplement.UI
         private bool m_Automatic;
         private double m_Fixed;
 
-        [DllImport("clLayout2000.dll", EntryPoint = "?getPlanPageCount@@YAHH@Z")]
+        [DllImport("clLayout2000.dll", EntryPoint = "?getPlanPageCount@@YAHH@Z", CallingConvention = CallingConvention.Cdecl)]
         private static extern int getPlanPageCount(int planOffset);
-        [DllImport("clLayout2000.dll", EntryPoint = "?getPlanScaleFixed@@YANH@Z")]
+        [DllImport("clLayout2000.dll", EntryPoint = "?getPlanScaleFixed@@YANH@Z", CallingConvention = CallingConvention.Cdecl)]
         private static extern double getPlanScaleFixed(int planOffset);
-        [DllImport("clLayout2000.dll", EntryPoint = "?isPlanScaleAutomatic@@YAHH@Z")]
+        [DllImport("clLayout2000.dll", EntryPoint = "?isPlanScaleAutomatic@@YAHH@Z", CallingConvention = CallingConvention.Cdecl)]
         private static extern int isPlanScaleAutomatic(int planOffset);
-        [DllImport("clLayout2000.dll", EntryPoint = "?getPlanPage@@YAHHH@Z")]
+        [DllImport("clLayout2000.dll", EntryPoint = "?getPlanPage@@YAHHH@Z", CallingConvention = CallingConvention.Cdecl)]
         private static extern int getPlanPage(int planOffset, int pageIndex);
-        [DllImport("clLayout2000.dll", EntryPoint = "?getPlanPage@@YAHHHPADH@Z")]
+        [DllImport("clLayout2000.dll", EntryPoint = "?getPlanPage@@YAHHHPADH@Z", CallingConvention = CallingConvention.Cdecl)]
         private static extern int getPlanPage(int planOffset, int pageIndex, StringBuilder lpString, int nMaxCount);
         [DllImport("clLayout2000.dll", EntryPoint = "?getActiveCatalogueMode@@YAHXZ")]
         private static extern int getActiveCatalogueMode();
