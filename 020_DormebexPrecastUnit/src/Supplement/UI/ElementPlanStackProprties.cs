@@ -693,14 +693,14 @@ namespace Dormebex.PrecastUnit.Supplement.UI
 		/// The exported C++ names are matched literally, so changing the native signature breaks
 		/// these imports at their first call.
 		/// </summary>
-		[DllImport("clLayout2000.dll", EntryPoint = "?getStwId@@YAHH@Z")]
+		[DllImport("clLayout2000.dll", EntryPoint = "?getStwId@@YAHH@Z", CallingConvention = CallingConvention.Cdecl)]
 		private static extern int getStwId(int value);
 
 		/// <summary>
 		/// This returns nonzero when a folder was chosen and writes at most nMaxCount characters
 		/// into lpPath.
 		/// </summary>
-		[DllImport("clLayout2000.dll", EntryPoint = "?getSelectedFolder@@YAHPBD0PADH@Z")]
+		[DllImport("clLayout2000.dll", EntryPoint = "?getSelectedFolder@@YAHPBD0PADH@Z", CallingConvention = CallingConvention.Cdecl)]
 		private static extern int getSelectedFolder(
 				string lpcDefaultPath,
 				string lpcTitle,
@@ -710,7 +710,7 @@ namespace Dormebex.PrecastUnit.Supplement.UI
 		/// <summary>
 		/// This returns the configured-path bit mask that the constructor decodes.
 		/// </summary>
-		[DllImport("clLayout2000.dll", EntryPoint = "?getConfigPaths@@YAHPADH0H0H0H@Z")]
+		[DllImport("clLayout2000.dll", EntryPoint = "?getConfigPaths@@YAHPADH0H0H0H@Z", CallingConvention = CallingConvention.Cdecl)]
 		private static extern int getConfigPaths(
 				StringBuilder lpPathDWG, int nMaxCountDWG,
 				StringBuilder lpPathDXF, int nMaxCountDXF,
