@@ -12,7 +12,7 @@ namespace Dormebex.PrecastUnit.Supplement.UI
     /// </summary>
     public class Resources
     {
-        [DllImport("clLayout2000.dll", EntryPoint = "?getDormerioText@@YAHHHPADHPBD@Z")]
+        [DllImport("clLayout2000.dll", EntryPoint = "?getDormerioText@@YAHHHPADHPBD@Z", CallingConvention = CallingConvention.Cdecl)]
         static extern Int32 getDormerioText(Int32 iTextNr, Int32 iLineNr, StringBuilder lpString, Int32 nMaxCount, string lpDefault);
 
         static NTL.NemStringTable m_StringResource;
