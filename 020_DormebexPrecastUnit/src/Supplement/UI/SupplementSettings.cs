@@ -24,7 +24,7 @@ namespace Dormebex.PrecastUnit.Supplement.UI
 
         private System.ComponentModel.Container components;
 
-        [DllImport("clLayout2000.dll", EntryPoint = "?getActualRegistryPath@@YAHPADH@Z")]
+        [DllImport("clLayout2000.dll", EntryPoint = "?getActualRegistryPath@@YAHPADH@Z", CallingConvention = CallingConvention.Cdecl)]
         static extern Int32 getActualRegistryPath(StringBuilder lpString, Int32 nMaxCount);
             
         /// <summary>
