@@ -65,7 +65,7 @@ namespace Dormebex.PrecastUnit.UI
             /// Asks the native library whether an element type may be offered; types it rejects are
             /// left out of the drop-down.
             /// </summary>
-            [DllImport("clLayout2000.dll", EntryPoint = "?isElementSelectable@CMarkNumberEntry@@SA_NH@Z")]
+            [DllImport("clLayout2000.dll", EntryPoint = "?isElementSelectable@CMarkNumberEntry@@SA_NH@Z", CallingConvention = CallingConvention.Cdecl)]
             [return: MarshalAs(UnmanagedType.I1)]
             static extern bool isElementSelectable(int value);
 
@@ -211,16 +211,16 @@ namespace Dormebex.PrecastUnit.UI
         [DllImport("clLayout2000.dll", EntryPoint = "?getMarkNumberElement@CMarkNumberEntry@@SAHXZ")]
         private static extern int getMarkNumberElement();
 
-        [DllImport("clLayout2000.dll", EntryPoint = "?setMarkNumberArt@CMarkNumberEntry@@SAXH@Z")]
+        [DllImport("clLayout2000.dll", EntryPoint = "?setMarkNumberArt@CMarkNumberEntry@@SAXH@Z", CallingConvention = CallingConvention.Cdecl)]
         private static extern void setMarkNumberArt(int value);
 
-        [DllImport("clLayout2000.dll", EntryPoint = "?setMarkNumberModus@CMarkNumberEntry@@SAXH@Z")]
+        [DllImport("clLayout2000.dll", EntryPoint = "?setMarkNumberModus@CMarkNumberEntry@@SAXH@Z", CallingConvention = CallingConvention.Cdecl)]
         private static extern void setMarkNumberModus(int value);
 
-        [DllImport("clLayout2000.dll", EntryPoint = "?setMarkNumber@CMarkNumberEntry@@SAXH@Z")]
+        [DllImport("clLayout2000.dll", EntryPoint = "?setMarkNumber@CMarkNumberEntry@@SAXH@Z", CallingConvention = CallingConvention.Cdecl)]
         private static extern void setMarkNumber(int value);
 
-        [DllImport("clLayout2000.dll", EntryPoint = "?setMarkNumberElement@CMarkNumberEntry@@SAXH@Z")]
+        [DllImport("clLayout2000.dll", EntryPoint = "?setMarkNumberElement@CMarkNumberEntry@@SAXH@Z", CallingConvention = CallingConvention.Cdecl)]
         private static extern void setMarkNumberElement(int value);
         #endregion
     }
