@@ -1,3 +1,4 @@
+using System;
 using Dormebex.PrefabConnection;
 using Dormebex.PrefabConnection.PG_Data;
 using Dormebex.Resource;
@@ -53,39 +54,19 @@ namespace Palettes.Tests
         }
 
         [Fact]
-        public void TwoCanals_CB_1_StayCentredWhenTheAxisDistanceGrows_AndMayNotLeaveTheBeam()
+        public void TwoCanals_StayCentredWhenTheAxisDistanceGrows_AndMayNotLeaveTheBeam()
         {
             // Beam width 300, canals 100 / 100 / 100; the axis distance set to 150, then checked for 290 and 310.
-            PrefabConnection_Item_CB_1 item = new PrefabConnection_Data_CB_1_inner().PagesInput.PagesItem1;
-            item.CountOfCanals = eCountOfCanals.two;
-            item.CanalAxisDistance = 150.0;
-            Assert.Equal(new[] { 75.0, 75.0 }, new[] { item.CanalDistanceToBeamEdge3, item.CanalDistanceToBeamEdge4 });
-            Assert.Null(HostOff.Validate(item, "CanalAxisDistance", 290.0));
-            Assert.Equal("###Der Wert passt nicht zu den übrigen Abmessungen.", HostOff.Validate(item, "CanalAxisDistance", 310.0));
-        }
-
-        [Fact]
-        public void TwoCanals_CB_4_StayCentredWhenTheAxisDistanceGrows_AndMayNotLeaveTheBeam()
-        {
-            // Beam width 300, canals 100 / 100 / 100; the axis distance set to 150, then checked for 290 and 310.
-            PrefabConnection_Item_CB_4 item = new PrefabConnection_Data_CB_4().PagesItem;
-            item.CountOfCanals = eCountOfCanals.two;
-            item.CanalAxisDistance = 150.0;
-            Assert.Equal(new[] { 75.0, 75.0 }, new[] { item.CanalDistanceToBeamEdge3, item.CanalDistanceToBeamEdge4 });
-            Assert.Null(HostOff.Validate(item, "CanalAxisDistance", 290.0));
-            Assert.Equal("###Der Wert passt nicht zu den übrigen Abmessungen.", HostOff.Validate(item, "CanalAxisDistance", 310.0));
-        }
-
-        [Fact]
-        public void TwoCanals_CB_2_StayCentredWhenTheAxisDistanceGrows_AndMayNotLeaveTheBeam()
-        {
-            // Beam width 300, canals 100 / 100 / 100; the axis distance set to 150, then checked for 290 and 310.
-            PrefabConnection_Item_CB_2 item = new PrefabConnection_Data_CB_2_inner().PagesInput.PagesItem1;
-            item.CountOfCanals = eCountOfCanals.two;
-            item.CanalAxisDistance = 150.0;
-            Assert.Equal(new[] { 75.0, 75.0 }, new[] { item.CanalDistanceToBeamEdge3, item.CanalDistanceToBeamEdge4 });
-            Assert.Null(HostOff.Validate(item, "CanalAxisDistance", 290.0));
-            Assert.Equal("###Der Wert passt nicht zu den übrigen Abmessungen.", HostOff.Validate(item, "CanalAxisDistance", 310.0));
+            foreach (object item in new object[] { new PrefabConnection_Data_CB_1_inner().PagesInput.PagesItem1,
+                new PrefabConnection_Data_CB_2_inner().PagesInput.PagesItem1, new PrefabConnection_Data_CB_4().PagesItem })
+            {
+                Type type = item.GetType();
+                type.GetProperty("CountOfCanals").SetValue(item, eCountOfCanals.two);
+                type.GetProperty("CanalAxisDistance").SetValue(item, 150.0);
+                Assert.Equal(new object[] { 75.0, 75.0 }, new[] { type.GetProperty("CanalDistanceToBeamEdge3").GetValue(item), type.GetProperty("CanalDistanceToBeamEdge4").GetValue(item) });
+                Assert.Null(HostOff.Validate(item, "CanalAxisDistance", 290.0));
+                Assert.Equal("###Der Wert passt nicht zu den übrigen Abmessungen.", HostOff.Validate(item, "CanalAxisDistance", 310.0));
+            }
         }
 
         [Fact]
