@@ -1,4 +1,4 @@
-// The rest of Module1 that the dialogs call and Module1.cs and Module1.2.cs lack. The native entries
+// The rest of Module1 that the dialogs call and Module1.cs and Module1.Helpers.cs lack. The native entries
 // follow the form of Module1.cs (the building-structure library of the host, not rebuilt here).
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
