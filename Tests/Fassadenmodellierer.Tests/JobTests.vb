@@ -1,4 +1,4 @@
-' One test a job of the facade modeller (issue 4), each started behind the licence check (Start.vb).
+' One test a job of the facade modeller, each started behind the licence check (Start.vb).
 ' The stand-in host's drawing is a fresh file for every test.
 Imports FM = Fassadenmodellierer.Fassadenmodellierer
 
