@@ -423,7 +423,7 @@ namespace Dormebex.NemAll_FemPlatte
             }
             set
             {
-                // Bug 85201: activate the special loads if the selected loadcase is not visible
+                // Activate the special loads if the selected loadcase is not visible
 
                 int fc = 42;        //	Funktionscode an Dormerio
                 int Mess;
@@ -439,7 +439,7 @@ namespace Dormebex.NemAll_FemPlatte
                 // case, while m_name still keeps the unknown name.
                 Lastfalls.Lastfall_Selected = Lastfalls.GetLastfallIndex(value);
                 this.m_name = value;
-                // Wenn kein Lastfall aktiv war, dann wird der erste Lastfall aktiviert (for the Bug 9116)
+                // Wenn kein Lastfall aktiv war, dann wird der erste Lastfall aktiviert
                 if (Lastfalls.Lastfall_Selected == -1)
                 {
                     Lastfalls.Lastfall_Selected = 0;
