@@ -132,7 +132,7 @@ internal unsafe partial class Module1
     /// Palette_UserControl_Close, so the control's own closing work happens while it is still in
     /// place.
     /// </summary>
-    internal static unsafe void chy(MivoZo_View* b)
+    internal static unsafe void View_ClosePalette(MivoZo_View* b)
     {
         NemAll_FemPlatteUC p_ctrl;
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
@@ -148,7 +148,7 @@ internal unsafe partial class Module1
         {
             // The control site yields the hosted managed control, which is cast to the palette's
             // concrete control type. The cast throws if the site hosts a different control type.
-            p_ctrl = ((NemAll_FemPlatteUC)(cey(a)));
+            p_ctrl = ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a)));
         }
 
         // wichtig zum löschen des Managed Controls
@@ -160,7 +160,7 @@ internal unsafe partial class Module1
     /// Forwards wall data to the control and returns its result code unchanged. Zugfeder is
     /// marshalled as a single byte to match a native one-byte bool.
     /// </summary>
-    internal static unsafe int cih(MivoZo_View* b, double Dicke, int ZrichtCount, double VerschiebungZ, int WandachseCount, double VerdrWandachse, int SenkrechtCount, double VerdrSenkrecht, int MatID, [MarshalAs(UnmanagedType.U1)] bool Zugfeder)
+    internal static unsafe int View_SetWandAllPGData(MivoZo_View* b, double Dicke, int ZrichtCount, double VerschiebungZ, int WandachseCount, double VerdrWandachse, int SenkrechtCount, double VerdrSenkrecht, int MatID, [MarshalAs(UnmanagedType.U1)] bool Zugfeder)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -173,7 +173,7 @@ internal unsafe partial class Module1
             // The same site lookup and cast pattern is repeated by every forwarding method below.
             // Each of them passes its arguments through in the order given and adds no checking of
             // its own.
-            return ((NemAll_FemPlatteUC)(cey(a))).SetWandAllPGData(Dicke, ZrichtCount, VerschiebungZ, WandachseCount, VerdrWandachse, SenkrechtCount, VerdrSenkrecht, MatID, Zugfeder);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetWandAllPGData(Dicke, ZrichtCount, VerschiebungZ, WandachseCount, VerdrWandachse, SenkrechtCount, VerdrSenkrecht, MatID, Zugfeder);
         }
     }
 
@@ -183,7 +183,7 @@ internal unsafe partial class Module1
     /// Forwards column data to the control. The parameters must arrive in this exact order, because
     /// the native caller passes them positionally.
     /// </summary>
-    internal static unsafe int cij(MivoZo_View* b, int Form, double B, double D, double Bi, double Di, double Drehw, int MatID, [MarshalAs(UnmanagedType.U1)] bool Zugfeder, int ZrichtungCount, double VerschiebungZ, int XachseCount, double VerdrehungX, int YachseCount, double VerdrehungY)
+    internal static unsafe int View_SetStuetzeAllPGData(MivoZo_View* b, int Form, double B, double D, double Bi, double Di, double Drehw, int MatID, [MarshalAs(UnmanagedType.U1)] bool Zugfeder, int ZrichtungCount, double VerschiebungZ, int XachseCount, double VerdrehungX, int YachseCount, double VerdrehungY)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -193,14 +193,14 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetStuetzeAllPGData(Form, B, D, Bi, Di, Drehw, MatID, Zugfeder, ZrichtungCount, VerschiebungZ, XachseCount, VerdrehungX, YachseCount, VerdrehungY);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetStuetzeAllPGData(Form, B, D, Bi, Di, Drehw, MatID, Zugfeder, ZrichtungCount, VerschiebungZ, XachseCount, VerdrehungX, YachseCount, VerdrehungY);
         }
     }
 
     /// <summary>
     /// Forwards beam data to the control and returns the control's result.
     /// </summary>
-    internal static unsafe int cil(MivoZo_View* b, int Art, double B0, double D0, double Bm, double Dp, double Lt, double Lb, double BewO, double BewU)
+    internal static unsafe int View_SetUnterzugAllPGData(MivoZo_View* b, int Art, double B0, double D0, double Bm, double Dp, double Lt, double Lb, double BewO, double BewU)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -210,7 +210,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetUnterzugAllPGData(Art, B0, D0, Bm, Dp, Lt, Lb, BewO, BewU);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetUnterzugAllPGData(Art, B0, D0, Bm, Dp, Lt, Lb, BewO, BewU);
         }
     }
 
@@ -218,7 +218,7 @@ internal unsafe partial class Module1
     /// Forwards parapet data, including the material id, to the control and returns the control's
     /// result.
     /// </summary>
-    internal static unsafe int cin(MivoZo_View* b, int Art, double Bo, double D0, double Bm, double D1, double Lt, double Lb, double BewO, double BewU, int MatID)
+    internal static unsafe int View_SetBruestungAllPGData(MivoZo_View* b, int Art, double Bo, double D0, double Bm, double D1, double Lt, double Lb, double BewO, double BewU, int MatID)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -228,14 +228,14 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetBruestungAllPGData(Art, Bo, D0, Bm, D1, Lt, Lb, BewO, BewU, MatID);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetBruestungAllPGData(Art, Bo, D0, Bm, D1, Lt, Lb, BewO, BewU, MatID);
         }
     }
     /// <summary>
     /// Forwards only the opening type. Geometry for openings travels separately through the point
     /// methods further down.
     /// </summary>
-    internal static unsafe int cip(MivoZo_View* b, int Typ)
+    internal static unsafe int View_SetAussparungAllPGData(MivoZo_View* b, int Typ)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -245,11 +245,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetAussparungAllPGData(Typ);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetAussparungAllPGData(Typ);
         }
     }
 
-    internal static unsafe int cir(MivoZo_View* b, double Dicke)
+    internal static unsafe int View_SetDickenbereichAllPGData(MivoZo_View* b, double Dicke)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -259,11 +259,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetDickenbereichAllPGData(Dicke);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetDickenbereichAllPGData(Dicke);
         }
     }
 
-    internal static unsafe int cit(MivoZo_View* b, double Ziffer)
+    internal static unsafe int View_SetBettungsbereichAllPGData(MivoZo_View* b, double Ziffer)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -273,11 +273,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetBettungsbereichAllPGData(Ziffer);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetBettungsbereichAllPGData(Ziffer);
         }
     }
 
-    internal static unsafe int civ(MivoZo_View* b, double Winkel)
+    internal static unsafe int View_SetTragrichtungAllPGData(MivoZo_View* b, double Winkel)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -287,11 +287,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetTragrichtungAllPGData(Winkel);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetTragrichtungAllPGData(Winkel);
         }
     }
 
-    internal static unsafe int cix(MivoZo_View* b, int Lage, double Winkel, double Du1, double Du2, int Art, int Matten, double As1, double As2)
+    internal static unsafe int View_SetBewehrungAllPGData(MivoZo_View* b, int Lage, double Winkel, double Du1, double Du2, int Art, int Matten, double As1, double As2)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -301,7 +301,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetBewehrungAllPGData(Lage, Winkel, Du1, Du2, Art, Matten, As1, As2);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetBewehrungAllPGData(Lage, Winkel, Du1, Du2, Art, Matten, As1, As2);
         }
     }
 
@@ -309,7 +309,7 @@ internal unsafe partial class Module1
     /// The control fills these arguments by reference, but they are local parameters of this
     /// method, and only the int result reaches the native side.
     /// </summary>
-    internal static unsafe int ciz(MivoZo_View* b, double avg_length, double min_length, int itype, int calc_spots, [MarshalAs(UnmanagedType.U1)] bool schub)
+    internal static unsafe int View_GetNetzAllPGData(MivoZo_View* b, double avg_length, double min_length, int itype, int calc_spots, [MarshalAs(UnmanagedType.U1)] bool schub)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -319,7 +319,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).GetNetzAllPGData(ref avg_length, ref min_length, ref itype, ref calc_spots, ref schub);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).GetNetzAllPGData(ref avg_length, ref min_length, ref itype, ref calc_spots, ref schub);
         }
     }
 
@@ -327,7 +327,7 @@ internal unsafe partial class Module1
     /// Sets the point-load values in the control. The load is added to a load case only by the
     /// separate add call that follows.
     /// </summary>
-    internal static unsafe int cjb(MivoZo_View* b, double fz, double mx, double my, double wink)
+    internal static unsafe int View_SetPunktlastAllPGData(MivoZo_View* b, double fz, double mx, double my, double wink)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -337,14 +337,14 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetPunktlastAllPGData(fz, mx, my, wink);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetPunktlastAllPGData(fz, mx, my, wink);
         }
     }
     /// <summary>
     /// Adds the point load currently held by the control to a load case, so the values must be set
     /// beforehand.
     /// </summary>
-    internal static unsafe int cjc(MivoZo_View* b)
+    internal static unsafe int View_AddPunktlastToLastfall(MivoZo_View* b)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -354,7 +354,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).AddPunktlastToLastfall();
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).AddPunktlastToLastfall();
         }
     }
 
@@ -362,7 +362,7 @@ internal unsafe partial class Module1
     /// Exchanges line-load data with the control through reference arguments, like the mesh call
     /// above.
     /// </summary>
-    internal static unsafe int cje(MivoZo_View* b, [MarshalAs(UnmanagedType.U1)] bool konst, double qz, double m, double qz2, double m2)
+    internal static unsafe int View_GetLinienlastAllPGData(MivoZo_View* b, [MarshalAs(UnmanagedType.U1)] bool konst, double qz, double m, double qz2, double m2)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -372,14 +372,14 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).GetLinienlastAllPGData(ref konst, ref qz, ref m, ref qz2, ref m2);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).GetLinienlastAllPGData(ref konst, ref qz, ref m, ref qz2, ref m2);
         }
     }
 
     /// <summary>
     /// Adds the line load currently held by the control to a load case.
     /// </summary>
-    internal static unsafe int cjf(MivoZo_View* b)
+    internal static unsafe int View_AddLinienlastToLastfall(MivoZo_View* b)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -389,7 +389,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).AddLinienlastToLastfall();
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).AddLinienlastToLastfall();
         }
     }
 
@@ -397,7 +397,7 @@ internal unsafe partial class Module1
     /// Sets the area-load values in the control. They are added to a load case by the following
     /// method.
     /// </summary>
-    internal static unsafe int cjh(MivoZo_View* b, double qz, [MarshalAs(UnmanagedType.U1)] bool konst, double qz1, double qz2)
+    internal static unsafe int View_SetFlachenlastAllPGData(MivoZo_View* b, double qz, [MarshalAs(UnmanagedType.U1)] bool konst, double qz1, double qz2)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -407,14 +407,14 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetFlachenlastAllPGData(qz, konst, qz1, qz2);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetFlachenlastAllPGData(qz, konst, qz1, qz2);
         }
     }
 
     /// <summary>
     /// Adds the area load currently held by the control to a load case.
     /// </summary>
-    internal static unsafe int cji(MivoZo_View* b)
+    internal static unsafe int View_AddFlachenlastToLastfall(MivoZo_View* b)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -424,14 +424,14 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).AddFlachenlastToLastfall();
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).AddFlachenlastToLastfall();
         }
     }
 
     /// <summary>
     /// Sets the temperature-load values for the top and bottom surfaces, named oben and unten.
     /// </summary>
-    internal static unsafe int cjk(MivoZo_View* b, double oben, double unten)
+    internal static unsafe int View_SetTemplastAllPGData(MivoZo_View* b, double oben, double unten)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -441,14 +441,14 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetTemplastAllPGData(oben, unten);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetTemplastAllPGData(oben, unten);
         }
     }
 
     /// <summary>
     /// Adds the temperature load currently held by the control to a load case.
     /// </summary>
-    internal static unsafe int cjl(MivoZo_View* b)
+    internal static unsafe int View_AddTemplastToLastfall(MivoZo_View* b)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -458,14 +458,14 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).AddTemplastToLastfall();
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).AddTemplastToLastfall();
         }
     }
     /// <summary>
     /// Looks up a load-case id by list position. Index and id are different numbers, so callers
     /// must not mix them up.
     /// </summary>
-    internal static unsafe int cjp(MivoZo_View* b, int index)
+    internal static unsafe int View_GetLastfallIDWithIndex(MivoZo_View* b, int index)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -475,7 +475,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).GetLastfallIDWithIndex(index);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).GetLastfallIDWithIndex(index);
         }
     }
 
@@ -483,7 +483,7 @@ internal unsafe partial class Module1
     /// The bool result is marshalled as one byte so the native caller reads a C++ bool.
     /// </summary>
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool cjq(MivoZo_View* b, int index)
+    internal static unsafe bool View_GetVisibilityOfLastfallWithIndex(MivoZo_View* b, int index)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -493,7 +493,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).GetVisibilityOfLastfallWithIndex(index);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).GetVisibilityOfLastfallWithIndex(index);
         }
     }
 
@@ -501,7 +501,7 @@ internal unsafe partial class Module1
     /// Same query as above, but keyed by load-case id rather than by position.
     /// </summary>
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool cjr(MivoZo_View* b, int id)
+    internal static unsafe bool View_GetVisibilityOfLastfallWithID(MivoZo_View* b, int id)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -511,11 +511,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).GetVisibilityOfLastfallWithID(id);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).GetVisibilityOfLastfallWithID(id);
         }
     }
 
-    internal static unsafe int cjs(MivoZo_View* b, int m_lastfall_selected)
+    internal static unsafe int View_SetSelectedLastfall(MivoZo_View* b, int m_lastfall_selected)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -525,11 +525,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetSelectedLastfall(m_lastfall_selected);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetSelectedLastfall(m_lastfall_selected);
         }
     }
 
-    internal static unsafe int cjt(MivoZo_View* b, int m_actual_norm)
+    internal static unsafe int View_SetActualNorm(MivoZo_View* b, int m_actual_norm)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -539,7 +539,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetActualNorm(m_actual_norm);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetActualNorm(m_actual_norm);
         }
     }
 
@@ -547,7 +547,7 @@ internal unsafe partial class Module1
     /// Passes the last used load-case id so that new ids handed out by the control continue from
     /// it.
     /// </summary>
-    internal static unsafe int cju(MivoZo_View* b, int last_id)
+    internal static unsafe int View_SetLastfall_LastID(MivoZo_View* b, int last_id)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -557,14 +557,14 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetLastfall_LastID(last_id);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetLastfall_LastID(last_id);
         }
     }
 
     /// <summary>
     /// Passes the last used material id so that new material ids continue from it.
     /// </summary>
-    internal static unsafe int cjv(MivoZo_View* b, int last_id)
+    internal static unsafe int View_SetMaterial_LastID(MivoZo_View* b, int last_id)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -574,7 +574,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetMaterial_LastID(last_id);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetMaterial_LastID(last_id);
         }
     }
 
@@ -582,7 +582,7 @@ internal unsafe partial class Module1
     /// Stores the number of point, line, area and temperature loads for one load case in a single
     /// call.
     /// </summary>
-    internal static unsafe int cjx(MivoZo_View* b, int lastfall_id, int punkt, int linien, int flachen, int temp)
+    internal static unsafe int View_SetLastfallLastCounts(MivoZo_View* b, int lastfall_id, int punkt, int linien, int flachen, int temp)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -592,11 +592,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetLastfallLastCounts(lastfall_id, punkt, linien, flachen, temp);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetLastfallLastCounts(lastfall_id, punkt, linien, flachen, temp);
         }
     }
 
-    internal static unsafe int cjy(MivoZo_View* b, int mat_id, [MarshalAs(UnmanagedType.U1)] bool used)
+    internal static unsafe int View_SetMaterialAsUsed(MivoZo_View* b, int mat_id, [MarshalAs(UnmanagedType.U1)] bool used)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -606,7 +606,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetMaterialAsUsed(mat_id, used);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetMaterialAsUsed(mat_id, used);
         }
     }
 
@@ -614,7 +614,7 @@ internal unsafe partial class Module1
     /// Clears the used flag on every material. It is typically followed by SetMaterialAsUsed for
     /// the materials that remain referenced.
     /// </summary>
-    internal static unsafe int cjz(MivoZo_View* b)
+    internal static unsafe int View_SetAllMaterialAsUnused(MivoZo_View* b)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -624,7 +624,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetAllMaterialAsUnused();
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetAllMaterialAsUnused();
         }
     }
 
@@ -633,7 +633,7 @@ internal unsafe partial class Module1
     /// Empties the control's load-case list. Ids and counts set earlier refer to the cleared
     /// entries.
     /// </summary>
-    internal static unsafe int cka(MivoZo_View* b)
+    internal static unsafe int View_DeleteLastfallList(MivoZo_View* b)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -643,14 +643,14 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).DeleteLastfallList();
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).DeleteLastfallList();
         }
     }
 
     /// <summary>
     /// Empties the control's material list.
     /// </summary>
-    internal static unsafe int ckd(MivoZo_View* b)
+    internal static unsafe int View_DeleteMaterialList(MivoZo_View* b)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -660,12 +660,12 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).DeleteMaterialList();
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).DeleteMaterialList();
         }
     }
 
 
-    internal static unsafe int ckg(MivoZo_View* b, int element_type)
+    internal static unsafe int View_GetActualElementColor(MivoZo_View* b, int element_type)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -675,7 +675,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).GetActualElementColor(element_type);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).GetActualElementColor(element_type);
         }
     }
 
@@ -684,7 +684,7 @@ internal unsafe partial class Module1
     /// below.
     /// </summary>
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool ckh(MivoZo_View* b)
+    internal static unsafe bool View_CommonDataChanged(MivoZo_View* b)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -694,11 +694,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).CommonDataChanged();
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).CommonDataChanged();
         }
     }
 
-    internal static unsafe int cki(MivoZo_View* b, [MarshalAs(UnmanagedType.U1)] bool val)
+    internal static unsafe int View_SetCommonDataChanged(MivoZo_View* b, [MarshalAs(UnmanagedType.U1)] bool val)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -708,7 +708,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetCommonDataChanged(val);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetCommonDataChanged(val);
         }
     }
 
@@ -716,7 +716,7 @@ internal unsafe partial class Module1
     /// Forwards a full set of material parameters in a single call. The argument order must match
     /// the native caller exactly.
     /// </summary>
-    internal static unsafe int ckn(MivoZo_View* b, double Em1, double Em2, double Nue1, double Nue2, double Gm1, double Gm2, double Wichte, double Alpha1, double Alpha2, double Angle, double Gam, double Sig0)
+    internal static unsafe int View_SetMaterialkennwerte(MivoZo_View* b, double Em1, double Em2, double Nue1, double Nue2, double Gm1, double Gm2, double Wichte, double Alpha1, double Alpha2, double Angle, double Gam, double Sig0)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -726,7 +726,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).SetMaterialkennwerte(Em1, Em2, Nue1, Nue2, Gm1, Gm2, Wichte, Alpha1, Alpha2, Angle, Gam, Sig0);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).SetMaterialkennwerte(Em1, Em2, Nue1, Nue2, Gm1, Gm2, Wichte, Alpha1, Alpha2, Angle, Gam, Sig0);
         }
     }
 
@@ -734,7 +734,7 @@ internal unsafe partial class Module1
     /// Point-count queries take the element index ielem. The same index must be used for the clear,
     /// set and add calls on that element.
     /// </summary>
-    internal static unsafe int cko(MivoZo_View* b, int ielem)
+    internal static unsafe int View_Platte_GetGeoPointCount(MivoZo_View* b, int ielem)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -744,7 +744,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).Platte_GetGeoPointCount(ielem);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Platte_GetGeoPointCount(ielem);
         }
     }
 
@@ -752,7 +752,7 @@ internal unsafe partial class Module1
     /// Removes all geometry points of the element, so the add calls that follow rebuild its outline
     /// from an empty list.
     /// </summary>
-    internal static unsafe void ckp(MivoZo_View* b, int ielem)
+    internal static unsafe void View_Platte_ClearGeoPoints(MivoZo_View* b, int ielem)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -762,7 +762,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            ((NemAll_FemPlatteUC)(cey(a))).Platte_ClearGeoPoints(ielem);
+            ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Platte_ClearGeoPoints(ielem);
         }
     }
 
@@ -771,7 +771,7 @@ internal unsafe partial class Module1
     /// accepted the index.
     /// </summary>
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool ckr(MivoZo_View* b, int ielem, int index, double x, double y)
+    internal static unsafe bool View_Platte_SetGeoPoint(MivoZo_View* b, int ielem, int index, double x, double y)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -781,14 +781,14 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).Platte_SetGeoPoint(ielem, index, x, y);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Platte_SetGeoPoint(ielem, index, x, y);
         }
     }
 
     /// <summary>
     /// Appends one point after the existing ones, so the call order sets the order of the outline.
     /// </summary>
-    internal static unsafe void cks(MivoZo_View* b, int ielem, double x, double y)
+    internal static unsafe void View_Platte_AddGeoPoint(MivoZo_View* b, int ielem, double x, double y)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -798,7 +798,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            ((NemAll_FemPlatteUC)(cey(a))).Platte_AddGeoPoint(ielem, x, y);
+            ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Platte_AddGeoPoint(ielem, x, y);
         }
     }
 
@@ -806,7 +806,7 @@ internal unsafe partial class Module1
     /// A wall is described by its two end points together with the derived offsets, length and
     /// angle. All values come from the caller, and none are recomputed here.
     /// </summary>
-    internal static unsafe void cku(MivoZo_View* b, int ielem, double x1, double y1, double x2, double y2, double dx, double dy, double l, double alfa)
+    internal static unsafe void View_Wand_SetGeoParams(MivoZo_View* b, int ielem, double x1, double y1, double x2, double y2, double dx, double dy, double l, double alfa)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -816,14 +816,14 @@ internal unsafe partial class Module1
         }
         else
         {
-            ((NemAll_FemPlatteUC)(cey(a))).Wand_SetGeoParams(ielem, x1, y1, x2, y2, dx, dy, l, alfa);
+            ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Wand_SetGeoParams(ielem, x1, y1, x2, y2, dx, dy, l, alfa);
         }
     }
 
     /// <summary>
     /// A column is placed by a single point.
     /// </summary>
-    internal static unsafe void ckw(MivoZo_View* b, int ielem, double x, double y)
+    internal static unsafe void View_Stuetze_SetGeoParams(MivoZo_View* b, int ielem, double x, double y)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -833,14 +833,14 @@ internal unsafe partial class Module1
         }
         else
         {
-            ((NemAll_FemPlatteUC)(cey(a))).Stuetze_SetGeoParams(ielem, x, y);
+            ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Stuetze_SetGeoParams(ielem, x, y);
         }
     }
 
     /// <summary>
     /// Beams use the same end-point, offset, length and angle set as walls.
     /// </summary>
-    internal static unsafe void cky(MivoZo_View* b, int ielem, double x1, double y1, double x2, double y2, double dx, double dy, double l, double alfa)
+    internal static unsafe void View_Unterzug_SetGeoParams(MivoZo_View* b, int ielem, double x1, double y1, double x2, double y2, double dx, double dy, double l, double alfa)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -850,14 +850,14 @@ internal unsafe partial class Module1
         }
         else
         {
-            ((NemAll_FemPlatteUC)(cey(a))).Unterzug_SetGeoParams(ielem, x1, y1, x2, y2, dx, dy, l, alfa);
+            ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Unterzug_SetGeoParams(ielem, x1, y1, x2, y2, dx, dy, l, alfa);
         }
     }
 
     /// <summary>
     /// Parapets use the same end-point, offset, length and angle set as walls.
     /// </summary>
-    internal static unsafe void cla(MivoZo_View* b, int ielem, double x1, double y1, double x2, double y2, double dx, double dy, double l, double alfa)
+    internal static unsafe void View_Bruestung_SetGeoParams(MivoZo_View* b, int ielem, double x1, double y1, double x2, double y2, double dx, double dy, double l, double alfa)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -867,7 +867,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            ((NemAll_FemPlatteUC)(cey(a))).Bruestung_SetGeoParams(ielem, x1, y1, x2, y2, dx, dy, l, alfa);
+            ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Bruestung_SetGeoParams(ielem, x1, y1, x2, y2, dx, dy, l, alfa);
         }
     }
 
@@ -875,7 +875,7 @@ internal unsafe partial class Module1
     /// The opening, thickness-region, bedding-region and reinforcement point methods below follow
     /// the same count, clear, set and add pattern as the slab outline.
     /// </summary>
-    internal static unsafe int clb(MivoZo_View* b, int ielem)
+    internal static unsafe int View_Aussparung_GetGeoPointCount(MivoZo_View* b, int ielem)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -885,11 +885,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).Aussparung_GetGeoPointCount(ielem);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Aussparung_GetGeoPointCount(ielem);
         }
     }
 
-    internal static unsafe void clc(MivoZo_View* b, int ielem)
+    internal static unsafe void View_Aussparung_ClearGeoPoints(MivoZo_View* b, int ielem)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -899,12 +899,12 @@ internal unsafe partial class Module1
         }
         else
         {
-            ((NemAll_FemPlatteUC)(cey(a))).Aussparung_ClearGeoPoints(ielem);
+            ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Aussparung_ClearGeoPoints(ielem);
         }
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool cle(MivoZo_View* b, int ielem, int index, double x, double y)
+    internal static unsafe bool View_Aussparung_SetGeoPoint(MivoZo_View* b, int ielem, int index, double x, double y)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -914,11 +914,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).Aussparung_SetGeoPoint(ielem, index, x, y);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Aussparung_SetGeoPoint(ielem, index, x, y);
         }
     }
 
-    internal static unsafe void clf(MivoZo_View* b, int ielem, double x, double y)
+    internal static unsafe void View_Aussparung_AddGeoPoint(MivoZo_View* b, int ielem, double x, double y)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -928,11 +928,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            ((NemAll_FemPlatteUC)(cey(a))).Aussparung_AddGeoPoint(ielem, x, y);
+            ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Aussparung_AddGeoPoint(ielem, x, y);
         }
     }
 
-    internal static unsafe int clg(MivoZo_View* b, int ielem)
+    internal static unsafe int View_Dickenb_GetGeoPointCount(MivoZo_View* b, int ielem)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -942,11 +942,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).Dickenb_GetGeoPointCount(ielem);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Dickenb_GetGeoPointCount(ielem);
         }
     }
 
-    internal static unsafe void clh(MivoZo_View* b, int ielem)
+    internal static unsafe void View_Dickenb_ClearGeoPoints(MivoZo_View* b, int ielem)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -956,12 +956,12 @@ internal unsafe partial class Module1
         }
         else
         {
-            ((NemAll_FemPlatteUC)(cey(a))).Dickenb_ClearGeoPoints(ielem);
+            ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Dickenb_ClearGeoPoints(ielem);
         }
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool clj(MivoZo_View* b, int ielem, int index, double x, double y)
+    internal static unsafe bool View_Dickenb_SetGeoPoint(MivoZo_View* b, int ielem, int index, double x, double y)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -971,11 +971,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).Dickenb_SetGeoPoint(ielem, index, x, y);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Dickenb_SetGeoPoint(ielem, index, x, y);
         }
     }
 
-    internal static unsafe void clk(MivoZo_View* b, int ielem, double x, double y)
+    internal static unsafe void View_Dickenb_AddGeoPoint(MivoZo_View* b, int ielem, double x, double y)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -985,11 +985,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            ((NemAll_FemPlatteUC)(cey(a))).Dickenb_AddGeoPoint(ielem, x, y);
+            ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Dickenb_AddGeoPoint(ielem, x, y);
         }
     }
 
-    internal static unsafe int cll(MivoZo_View* b, int ielem)
+    internal static unsafe int View_Bettungsb_GetGeoPointCount(MivoZo_View* b, int ielem)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -999,11 +999,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).Bettungsb_GetGeoPointCount(ielem);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Bettungsb_GetGeoPointCount(ielem);
         }
     }
 
-    internal static unsafe void clm(MivoZo_View* b, int ielem)
+    internal static unsafe void View_Bettungsb_ClearGeoPoints(MivoZo_View* b, int ielem)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -1013,12 +1013,12 @@ internal unsafe partial class Module1
         }
         else
         {
-            ((NemAll_FemPlatteUC)(cey(a))).Bettungsb_ClearGeoPoints(ielem);
+            ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Bettungsb_ClearGeoPoints(ielem);
         }
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool clo(MivoZo_View* b, int ielem, int index, double x, double y)
+    internal static unsafe bool View_Bettungsb_SetGeoPoint(MivoZo_View* b, int ielem, int index, double x, double y)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -1028,11 +1028,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).Bettungsb_SetGeoPoint(ielem, index, x, y);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Bettungsb_SetGeoPoint(ielem, index, x, y);
         }
     }
 
-    internal static unsafe void clp(MivoZo_View* b, int ielem, double x, double y)
+    internal static unsafe void View_Bettungsb_AddGeoPoint(MivoZo_View* b, int ielem, double x, double y)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -1042,11 +1042,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            ((NemAll_FemPlatteUC)(cey(a))).Bettungsb_AddGeoPoint(ielem, x, y);
+            ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Bettungsb_AddGeoPoint(ielem, x, y);
         }
     }
 
-    internal static unsafe int clq(MivoZo_View* b, int ielem)
+    internal static unsafe int View_Bewehrung_GetGeoPointCount(MivoZo_View* b, int ielem)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -1056,11 +1056,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).Bewehrung_GetGeoPointCount(ielem);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Bewehrung_GetGeoPointCount(ielem);
         }
     }
 
-    internal static unsafe void clr(MivoZo_View* b, int ielem)
+    internal static unsafe void View_Bewehrung_ClearGeoPoints(MivoZo_View* b, int ielem)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -1070,12 +1070,12 @@ internal unsafe partial class Module1
         }
         else
         {
-            ((NemAll_FemPlatteUC)(cey(a))).Bewehrung_ClearGeoPoints(ielem);
+            ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Bewehrung_ClearGeoPoints(ielem);
         }
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool clt(MivoZo_View* b, int ielem, int index, double x, double y)
+    internal static unsafe bool View_Bewehrung_SetGeoPoint(MivoZo_View* b, int ielem, int index, double x, double y)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -1085,11 +1085,11 @@ internal unsafe partial class Module1
         }
         else
         {
-            return ((NemAll_FemPlatteUC)(cey(a))).Bewehrung_SetGeoPoint(ielem, index, x, y);
+            return ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Bewehrung_SetGeoPoint(ielem, index, x, y);
         }
     }
 
-    internal static unsafe void clu(MivoZo_View* b, int ielem, double x, double y)
+    internal static unsafe void View_Bewehrung_AddGeoPoint(MivoZo_View* b, int ielem, double x, double y)
     {
         Microsoft.VisualC.MFC.CWinFormsControlSite* a;
         a = *(Microsoft.VisualC.MFC.CWinFormsControlSite**)(((byte*)(b) + 172));
@@ -1099,7 +1099,7 @@ internal unsafe partial class Module1
         }
         else
         {
-            ((NemAll_FemPlatteUC)(cey(a))).Bewehrung_AddGeoPoint(ielem, x, y);
+            ((NemAll_FemPlatteUC)(CWinFormsControlSite_GetControl(a))).Bewehrung_AddGeoPoint(ielem, x, y);
         }
     }
 }

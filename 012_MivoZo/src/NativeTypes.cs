@@ -126,7 +126,7 @@ internal partial class Module1
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe int UpdateWindow(int hWnd);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe System.Windows.Forms.Control cey(Microsoft.VisualC.MFC.CWinFormsControlSite* self);
+	internal static extern unsafe System.Windows.Forms.Control CWinFormsControlSite_GetControl(Microsoft.VisualC.MFC.CWinFormsControlSite* self);
 }
 
 namespace MivoZo
