@@ -39,7 +39,7 @@ internal unsafe partial class Module1
     public unsafe static extern int InterlockedIncrement(int* Addend);
 
     // class _com_error
-    internal static void cgl(int hr)
+    internal static void _com_util_CheckError(int hr)
     {
         // HRESULTs with the severity bit set are negative, so only failures are raised. Success
         // codes such as S_OK and S_FALSE, which are zero or positive, pass through silently.
@@ -51,7 +51,7 @@ internal unsafe partial class Module1
 
     // class _bstr_t
     [System.Runtime.CompilerServices.SpecialName]
-    internal static unsafe _bstr_t* cgm(_bstr_t* b, _bstr_t* s)
+    internal static unsafe _bstr_t* _bstr_t_ctor(_bstr_t* b, _bstr_t* s)
     {
         // The string object holds one 32-bit pointer to a shared data block. Copying it makes b
         // and s share the same block instead of duplicating the text.
@@ -75,7 +75,7 @@ internal unsafe partial class Module1
     /// Adds a reference for the data block b already points to, for use after b's pointer field has
     /// been filled in by other means.
     /// </summary>
-    internal static unsafe void cgn(_bstr_t* b)
+    internal static unsafe void _bstr_t_AddRef(_bstr_t* b)
     {
         // The field is read as an unsigned 32-bit address, so this pointer arithmetic holds only
         // for a 32-bit process.
@@ -91,7 +91,7 @@ internal unsafe partial class Module1
     /// increment. Another thread may change the count between the increment and this read, so the
     /// returned value can differ from the one InterlockedIncrement produced.
     /// </summary>
-    internal static unsafe uint cgo(_bstr_t.Data_t* b)
+    internal static unsafe uint _bstr_t_Data_t_AddRef(_bstr_t.Data_t* b)
     {
         // The count lives 8 bytes past the start of the data block, the same offset used by the
         // two methods above.
@@ -102,7 +102,7 @@ internal unsafe partial class Module1
 
     // class _variant_t
     [System.Runtime.CompilerServices.SpecialName]
-    internal static unsafe _variant_t* cgp(_variant_t* b, _variant_t* varSrc)
+    internal static unsafe _variant_t* _variant_t_ctor(_variant_t* b, _variant_t* varSrc)
     {
         int h;
         // VariantCopy clears the destination before writing to it. Initialising first keeps it
