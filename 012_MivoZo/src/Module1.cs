@@ -40,7 +40,7 @@ internal partial class Module1
     }
 
     /// <summary>
-    /// This releases the held reference through dga when one is present. The field itself is left
+    /// This releases the held reference through CNOI_BaseRefCount_Release when one is present. The field itself is left
     /// unchanged, so the holder must not be used afterwards.
     /// </summary>
     internal static unsafe void btz(pu* self)
@@ -48,12 +48,12 @@ internal partial class Module1
         uint num = *(uint*)self;
         if (num != 0)
         {
-            dga(num);
+            CNOI_BaseRefCount_Release(num);
         }
     }
 
     /// <summary>
-    /// This stores the pointer and then takes a reference through dfz. A null pointer is stored
+    /// This stores the pointer and then takes a reference through CNOI_BaseRefCount_AddRef. A null pointer is stored
     /// without taking a reference.
     /// </summary>
     internal static unsafe ju* btf(ju* self, CNOI_DBObject* p)
@@ -61,7 +61,7 @@ internal partial class Module1
         *(nint*)self = (nint)p;
         if (p != null)
         {
-            dfz((CNOI_BaseRefCount*)p);
+            CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)p);
         }
         return self;
     }
@@ -71,7 +71,7 @@ internal partial class Module1
         uint num = *(uint*)self;
         if (num != 0)
         {
-            dga(num);
+            CNOI_BaseRefCount_Release(num);
         }
     }
 
@@ -189,7 +189,7 @@ internal partial class Module1
                 num = *(uint*)ptr;
                 if (num != 0)
                 {
-                    dga(num);
+                    CNOI_BaseRefCount_Release(num);
                 }
                 ptr = (ju*)((byte*)ptr + 4);
             }
@@ -216,7 +216,7 @@ internal partial class Module1
                     num2 = *(uint*)ptr2;
                     if (num2 != 0)
                     {
-                        dga(num2);
+                        CNOI_BaseRefCount_Release(num2);
                     }
                     ptr2 = (ju*)((byte*)ptr2 + 4);
                 }
@@ -396,7 +396,7 @@ internal partial class Module1
                 num = *(uint*)ptr;
                 if (num != 0)
                 {
-                    dga(num);
+                    CNOI_BaseRefCount_Release(num);
                 }
                 ptr = (ju*)((byte*)ptr + 4);
             }
@@ -421,12 +421,12 @@ internal partial class Module1
                 ptr2 = *(void**)_Val;
                 if (ptr2 != null)
                 {
-                    dfz((CNOI_BaseRefCount*)ptr2);
+                    CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)ptr2);
                 }
                 num = *(uint*)ptr;
                 if (num != 0)
                 {
-                    dga(num);
+                    CNOI_BaseRefCount_Release(num);
                 }
                 *(int*)ptr = (int)ptr2;
                 ptr = (ju*)((byte*)ptr + 4);
@@ -471,12 +471,12 @@ internal partial class Module1
                 ptr3 = *(void**)((byte*)ptr2 + num);
                 if (ptr3 != null)
                 {
-                    dfz((CNOI_BaseRefCount*)ptr3);
+                    CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)ptr3);
                 }
                 num2 = *(uint*)ptr2;
                 if (num2 != 0)
                 {
-                    dga(num2);
+                    CNOI_BaseRefCount_Release(num2);
                 }
                 *(int*)ptr2 = (int)ptr3;
                 ptr2 = (ju*)((byte*)ptr2 + 4);
@@ -496,7 +496,7 @@ internal partial class Module1
                 num = *(uint*)_First;
                 if (num != 0)
                 {
-                    dga(num);
+                    CNOI_BaseRefCount_Release(num);
                 }
                 _First = (ju*)((byte*)_First + 4);
             }
@@ -515,12 +515,12 @@ internal partial class Module1
                 ptr = *(void**)_Val;
                 if (ptr != null)
                 {
-                    dfz((CNOI_BaseRefCount*)ptr);
+                    CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)ptr);
                 }
                 num = *(uint*)_First;
                 if (num != 0)
                 {
-                    dga(num);
+                    CNOI_BaseRefCount_Release(num);
                 }
                 *(int*)_First = (int)ptr;
                 _First = (ju*)((byte*)_First + 4);
@@ -550,11 +550,11 @@ internal partial class Module1
                 void* ptr2 = *(void**)_Val;
                 if (ptr2 != null)
                 {
-                    dfz((CNOI_BaseRefCount*)ptr2);
+                    CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)ptr2);
                     uint num = *(uint*)_Ptr;
                     if (num != 0)
                     {
-                        dga(num);
+                        CNOI_BaseRefCount_Release(num);
                     }
                 }
                 *(int*)_Ptr = (int)ptr2;
@@ -577,7 +577,7 @@ internal partial class Module1
         uint num = *(uint*)_Ptr;
         if (num != 0)
         {
-            dga(num);
+            CNOI_BaseRefCount_Release(num);
         }
     }
 
@@ -586,12 +586,12 @@ internal partial class Module1
         void* ptr = *(void**)other;
         if (ptr != null)
         {
-            dfz((CNOI_BaseRefCount*)ptr);
+            CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)ptr);
         }
         uint num = *(uint*)self;
         if (num != 0)
         {
-            dga(num);
+            CNOI_BaseRefCount_Release(num);
         }
         *(int*)self = (int)ptr;
         return self;
@@ -617,12 +617,12 @@ internal partial class Module1
                 ptr = *(void**)_First;
                 if (ptr != null)
                 {
-                    dfz((CNOI_BaseRefCount*)ptr);
+                    CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)ptr);
                 }
                 num = *(uint*)_Dest;
                 if (num != 0)
                 {
-                    dga(num);
+                    CNOI_BaseRefCount_Release(num);
                 }
                 *(int*)_Dest = (int)ptr;
                 _Dest = (ju*)((byte*)_Dest + 4);
@@ -652,12 +652,12 @@ internal partial class Module1
                 ptr3 = *(void**)((byte*)ptr2 + num);
                 if (ptr3 != null)
                 {
-                    dfz((CNOI_BaseRefCount*)ptr3);
+                    CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)ptr3);
                 }
                 num2 = *(uint*)ptr2;
                 if (num2 != 0)
                 {
-                    dga(num2);
+                    CNOI_BaseRefCount_Release(num2);
                 }
                 *(int*)ptr2 = (int)ptr3;
             }
@@ -678,11 +678,11 @@ internal partial class Module1
                 void* ptr2 = *(void**)_Val;
                 if (ptr2 != null)
                 {
-                    dfz((CNOI_BaseRefCount*)ptr2);
+                    CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)ptr2);
                     uint num = *(uint*)_Ptr;
                     if (num != 0)
                     {
-                        dga(num);
+                        CNOI_BaseRefCount_Release(num);
                     }
                 }
                 *(int*)_Ptr = (int)ptr2;
@@ -703,7 +703,7 @@ internal partial class Module1
         uint num = *(uint*)_Ptr;
         if (num != 0)
         {
-            dga(num);
+            CNOI_BaseRefCount_Release(num);
         }
     }
 
@@ -716,7 +716,7 @@ internal partial class Module1
         uint num = *(uint*)self;
         if (num != 0)
         {
-            dga(num);
+            CNOI_BaseRefCount_Release(num);
         }
         if ((flags & 1) != 0)
         {
@@ -741,12 +741,12 @@ internal partial class Module1
                 ptr = *(void**)_Last;
                 if (ptr != null)
                 {
-                    dfz((CNOI_BaseRefCount*)ptr);
+                    CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)ptr);
                 }
                 num = *(uint*)_Dest;
                 if (num != 0)
                 {
-                    dga(num);
+                    CNOI_BaseRefCount_Release(num);
                 }
                 *(int*)_Dest = (int)ptr;
             }
@@ -756,15 +756,15 @@ internal partial class Module1
     }
 
     /// <summary>
-    /// This sets the document's modified flag, which is stored as an int at offset 72. bwm reads
+    /// This sets the document's modified flag, which is stored as an int at offset 72. CDocument_IsModified reads
     /// the same field.
     /// </summary>
-    internal static unsafe void bwl(CDocument* self, int bModified)
+    internal static unsafe void CDocument_SetModifiedFlag(CDocument* self, int bModified)
     {
         *(int*)((byte*)self + 72) = bModified;
     }
 
-    internal static unsafe int bwm(CDocument* self)
+    internal static unsafe int CDocument_IsModified(CDocument* self)
     {
         return *(int*)((byte*)self + 72);
     }
@@ -796,25 +796,25 @@ internal partial class Module1
         return true;
     }
 
-    internal static unsafe NA_FP_InputFunction bwp(MivoZo_Input_Aussparung* self)
+    internal static unsafe NA_FP_InputFunction Input_GetInputFunction(MivoZo_Input_Aussparung* self)
     {
         return NA_FP_InputFunction.NA_FP_INPUT_AUSSPARUNG;
     }
 
     /// <summary>
-    /// This assigns the input-mode value through dov and returns self so assignments can be
+    /// This assigns the input-mode value through CBaseEnum_assign and returns self so assignments can be
     /// chained.
     /// </summary>
-    internal static unsafe CBaseInputMode.eInputMode* bws(CBaseInputMode.eInputMode* self, CBaseInputMode.eInputMode* other)
+    internal static unsafe CBaseInputMode.eInputMode* CBaseInputMode_eInputMode_assign(CBaseInputMode.eInputMode* self, CBaseInputMode.eInputMode* other)
     {
-        dov((CBaseEnum*)self, (CBaseEnum*)other);
+        CBaseEnum_assign((CBaseEnum*)self, (CBaseEnum*)other);
         return self;
     }
 
     /// <summary>
     /// The view's modify state is a single byte at offset 212, stored as 1 or 0.
     /// </summary>
-    internal static unsafe void bwt(MivoZo_View* self, [MarshalAs(UnmanagedType.U1)] bool modify)
+    internal static unsafe void View_SetModify(MivoZo_View* self, [MarshalAs(UnmanagedType.U1)] bool modify)
     {
         *(sbyte*)((byte*)self + 212) = (modify ? ((sbyte)1) : ((sbyte)0));
     }
@@ -823,7 +823,7 @@ internal partial class Module1
     /// The document embeds its object list at offset 260. The returned pointer is valid only while
     /// the document lives.
     /// </summary>
-    internal static unsafe kx* bwu(MivoZo_Doc* self)
+    internal static unsafe kx* Doc_GetObjectList(MivoZo_Doc* self)
     {
         return (kx*)((byte*)self + 260);
     }
@@ -833,7 +833,7 @@ internal partial class Module1
         uint num = *(uint*)self;
         if (num != 0)
         {
-            dga(num);
+            CNOI_BaseRefCount_Release(num);
         }
     }
 
@@ -868,7 +868,7 @@ internal partial class Module1
     }
 
     /// <summary>
-    /// This passes each 20-byte identifier in [_First, _Last) to dgn and leaves the storage
+    /// This passes each 20-byte identifier in [_First, _Last) to CNOI_UUID_dtor and leaves the storage
     /// allocated.
     /// </summary>
     internal static unsafe void bxb(qn* self, CNOI_UUID* _First, CNOI_UUID* _Last)
@@ -878,7 +878,7 @@ internal partial class Module1
         {
             do
             {
-                dgn(ptr);
+                CNOI_UUID_dtor(ptr);
                 ptr = (CNOI_UUID*)((byte*)ptr + 20);
             }
             while (ptr != _Last);
@@ -936,7 +936,7 @@ internal partial class Module1
     }
 
     /// <summary>
-    /// This assigns identifiers front to back through dou and returns _Dest + count * 20. For
+    /// This assigns identifiers front to back through CNOI_UUID_assign and returns _Dest + count * 20. For
     /// example, 60 bytes of source is 3 elements, giving _Dest + 60.
     /// </summary>
     internal static unsafe CNOI_UUID* bxh(CNOI_UUID* _First, CNOI_UUID* _Last, CNOI_UUID* _Dest)
@@ -948,7 +948,7 @@ internal partial class Module1
             int num = (int)((nint)_Dest - (nint)_First);
             do
             {
-                dou((CNOI_UUID*)((byte*)ptr2 + num), ptr2);
+                CNOI_UUID_assign((CNOI_UUID*)((byte*)ptr2 + num), ptr2);
                 ptr2 = (CNOI_UUID*)((byte*)ptr2 + 20);
             }
             while (ptr2 != _Last);
@@ -963,7 +963,7 @@ internal partial class Module1
         {
             do
             {
-                dgn(ptr);
+                CNOI_UUID_dtor(ptr);
                 ptr = (CNOI_UUID*)((byte*)ptr + 20);
             }
             while (ptr != _Last);
@@ -994,7 +994,7 @@ internal partial class Module1
             int num = (int)((nint)_Dest - (nint)_First);
             do
             {
-                dou((CNOI_UUID*)((byte*)ptr2 + num), ptr2);
+                CNOI_UUID_assign((CNOI_UUID*)((byte*)ptr2 + num), ptr2);
                 ptr2 = (CNOI_UUID*)((byte*)ptr2 + 20);
             }
             while (ptr2 != _Last);
@@ -1008,7 +1008,7 @@ internal partial class Module1
         {
             do
             {
-                dgn(_First);
+                CNOI_UUID_dtor(_First);
                 _First = (CNOI_UUID*)((byte*)_First + 20);
             }
             while (_First != _Last);
@@ -1017,7 +1017,7 @@ internal partial class Module1
 
     internal static unsafe void bxn(qv* self, CNOI_UUID* _Ptr)
     {
-        dgn(_Ptr);
+        CNOI_UUID_dtor(_Ptr);
     }
 
     internal static unsafe CNOI_UUID* bxj(CNOI_UUID** _It, _Unchanged_checked_iterator_base_type_tag __unnamed001)
@@ -1031,7 +1031,7 @@ internal partial class Module1
         {
             do
             {
-                dou(_Dest, _First);
+                CNOI_UUID_assign(_Dest, _First);
                 _Dest = (CNOI_UUID*)((byte*)_Dest + 20);
                 _First = (CNOI_UUID*)((byte*)_First + 20);
             }
@@ -1042,12 +1042,12 @@ internal partial class Module1
 
     internal static unsafe void bxp(CNOI_UUID* _Ptr)
     {
-        dgn(_Ptr);
+        CNOI_UUID_dtor(_Ptr);
     }
 
-    internal static unsafe void* bxq(CNOI_UUID* self, uint flags)
+    internal static unsafe void* CNOI_UUID_scalar_deleting_dtor(CNOI_UUID* self, uint flags)
     {
-        dgn(self);
+        CNOI_UUID_dtor(self);
         if ((flags & 1) != 0)
         {
             delete((void*)self);
@@ -1059,12 +1059,12 @@ internal partial class Module1
     /// This calls UpdateWindow with the handle stored at offset 32. Any pending paint is done
     /// immediately rather than through the message queue.
     /// </summary>
-    internal static unsafe void bxs(CWnd* self)
+    internal static unsafe void CWnd_UpdateWindow(CWnd* self)
     {
         UpdateWindow(*(int*)((byte*)self + 32));
     }
 
-    internal static unsafe NA_FP_InputFunction bxt(MivoZo_Input_Bettungsb* self)
+    internal static unsafe NA_FP_InputFunction Input_GetInputFunction(MivoZo_Input_Bettungsb* self)
     {
         return NA_FP_InputFunction.NA_FP_INPUT_BETTUNGSB;
     }
@@ -1106,7 +1106,7 @@ internal partial class Module1
         uint num = *(uint*)self;
         if (num != 0)
         {
-            dga(num);
+            CNOI_BaseRefCount_Release(num);
         }
     }
 
@@ -1115,7 +1115,7 @@ internal partial class Module1
         uint num = *(uint*)self;
         if (num != 0)
         {
-            dga(num);
+            CNOI_BaseRefCount_Release(num);
         }
     }
 
@@ -1212,7 +1212,7 @@ internal partial class Module1
     }
 
     /// <summary>
-    /// This assigns *_Val to every identifier in the range through dou.
+    /// This assigns *_Val to every identifier in the range through CNOI_UUID_assign.
     /// </summary>
     internal static unsafe void byw(CNOI_UUID* _First, CNOI_UUID* _Last, CNOI_UUID* _Val)
     {
@@ -1221,7 +1221,7 @@ internal partial class Module1
         {
             do
             {
-                dou(ptr, _Val);
+                CNOI_UUID_assign(ptr, _Val);
                 ptr = (CNOI_UUID*)((byte*)ptr + 20);
             }
             while (ptr != _Last);
@@ -1242,7 +1242,7 @@ internal partial class Module1
             do
             {
                 ptr2 = (CNOI_UUID*)((byte*)ptr2 - 20);
-                dou((CNOI_UUID*)((byte*)ptr2 + num), ptr2);
+                CNOI_UUID_assign((CNOI_UUID*)((byte*)ptr2 + num), ptr2);
             }
             while (ptr2 != _First);
         }
@@ -1255,7 +1255,7 @@ internal partial class Module1
         {
             do
             {
-                dou(_First, _Val);
+                CNOI_UUID_assign(_First, _Val);
                 _First = (CNOI_UUID*)((byte*)_First + 20);
             }
             while (_First != _Last);
@@ -1277,7 +1277,7 @@ internal partial class Module1
             do
             {
                 ptr2 = (CNOI_UUID*)((byte*)ptr2 - 20);
-                dou((CNOI_UUID*)((byte*)ptr2 + num), ptr2);
+                CNOI_UUID_assign((CNOI_UUID*)((byte*)ptr2 + num), ptr2);
             }
             while (ptr2 != _First);
         }
@@ -1285,7 +1285,7 @@ internal partial class Module1
     }
 
     /// <summary>
-    /// This constructs an identifier in place from *_Val through dgo. A null _Ptr is skipped. If
+    /// This constructs an identifier in place from *_Val through CNOI_UUID_ctor. A null _Ptr is skipped. If
     /// construction throws, only the no-op placement delete runs.
     /// </summary>
     internal static unsafe void bze(qv* self, CNOI_UUID* _Ptr, CNOI_UUID* _Val)
@@ -1296,7 +1296,7 @@ internal partial class Module1
         {
             if (_Ptr != null)
             {
-                dgo(_Ptr, _Val);
+                CNOI_UUID_ctor(_Ptr, _Val);
             }
             flag = true;
         }

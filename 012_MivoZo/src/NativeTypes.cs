@@ -112,17 +112,17 @@ internal partial class Module1
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe ju* bux(std.ls* self, uint _Count);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe void dfz(CNOI_BaseRefCount* self);
+	internal static extern unsafe void CNOI_BaseRefCount_AddRef(CNOI_BaseRefCount* self);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe void dga(uint self);
+	internal static extern unsafe void CNOI_BaseRefCount_Release(uint self);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe void dgn(CNOI_UUID* self);
+	internal static extern unsafe void CNOI_UUID_dtor(CNOI_UUID* self);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe void dgo(CNOI_UUID* self, CNOI_UUID* other);
+	internal static extern unsafe void CNOI_UUID_ctor(CNOI_UUID* self, CNOI_UUID* other);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe void dou(CNOI_UUID* self, CNOI_UUID* other);
+	internal static extern unsafe void CNOI_UUID_assign(CNOI_UUID* self, CNOI_UUID* other);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe void dov(CBaseEnum* self, CBaseEnum* other);
+	internal static extern unsafe void CBaseEnum_assign(CBaseEnum* self, CBaseEnum* other);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe int UpdateWindow(int hWnd);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
