@@ -10,7 +10,7 @@ internal partial class Module1
     /// the last pointer. For example, first 0x1000 and last 0x1010 give 16 bytes, which is 4
     /// elements.
     /// </summary>
-    internal static unsafe uint btv(std.kx* self)
+    internal static unsafe uint vector_size(std.kx* self)
     {
         uint num = *(uint*)((byte*)self + 4);
         uint result;
@@ -29,7 +29,7 @@ internal partial class Module1
     /// This is a bounds-checked element reference. It rejects a missing buffer and any _Pos at or
     /// past the count before it forms the address. For example, _Pos 3 yields first + 12.
     /// </summary>
-    internal static unsafe ju* btw(std.kx* self, uint _Pos)
+    internal static unsafe ju* vector_at(std.kx* self, uint _Pos)
     {
         uint num = *(uint*)((byte*)self + 4);
         if (num == 0 || _Pos >= (uint)(*(nint*)((byte*)self + 8) - (nint)num >> 2))
@@ -97,7 +97,7 @@ internal partial class Module1
     /// The capacity comes from the end-of-storage pointer at offset 12, not from the last pointer.
     /// It is zero while no buffer exists.
     /// </summary>
-    internal static unsafe uint buf(std.kx* self)
+    internal static unsafe uint vector_capacity(std.kx* self)
     {
         uint num = *(uint*)((byte*)self + 4);
         uint result;
@@ -117,7 +117,7 @@ internal partial class Module1
     /// offset 0 and its position at offset 4. A first pointer beyond the last pointer means the
     /// container is corrupt and is reported.
     /// </summary>
-    internal static unsafe std.jc* bug(std.kx* self, std.jc* result)
+    internal static unsafe std.jc* vector_begin(std.kx* self, std.jc* result)
     {
         ju* ptr = (ju*)*(int*)((byte*)self + 4);
         *(int*)result = 0;
@@ -134,7 +134,7 @@ internal partial class Module1
     /// This builds a checked iterator one past the last element, using the same first &lt;= last
     /// check.
     /// </summary>
-    internal static unsafe std.jc* buh(std.kx* self, std.jc* result)
+    internal static unsafe std.jc* vector_end(std.kx* self, std.jc* result)
     {
         ju* ptr = (ju*)*(int*)((byte*)self + 8);
         *(int*)result = 0;
@@ -152,7 +152,7 @@ internal partial class Module1
     /// three pointers are cleared first, so a zero request returns false with no buffer at all.
     /// </summary>
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool buk(std.kx* self, uint _Capacity)
+    internal static unsafe bool vector_Buy(std.kx* self, uint _Capacity)
     {
         *(int*)((byte*)self + 4) = 0;
         *(int*)((byte*)self + 8) = 0;
@@ -162,12 +162,12 @@ internal partial class Module1
             return false;
         }
         // 1073741823 is the largest count whose byte size, count * 4 = 4294967292, still fits in
-        // 32 bits. Larger requests are passed to buw before any allocation.
+        // 32 bits. Larger requests are passed to vector_Xlen before any allocation.
         if (1073741823 < _Capacity)
         {
-            buw();
+            vector_Xlen();
         }
-        ju* buffer = bux((ls*)self, _Capacity);
+        ju* buffer = allocator_allocate((ls*)self, _Capacity);
         *(int*)((byte*)self + 4) = (int)buffer;
         *(int*)((byte*)self + 8) = (int)buffer;
         *(int*)((byte*)self + 12) = (int)_Capacity * 4 + (int)buffer;
@@ -178,7 +178,7 @@ internal partial class Module1
     /// This releases every non-null reference in [_First, _Last) but leaves the slots and the
     /// storage untouched. An empty range does nothing.
     /// </summary>
-    internal static unsafe void bul(std.kx* self, ju* _First, ju* _Last)
+    internal static unsafe void vector_Destroy(std.kx* self, ju* _First, ju* _Last)
     {
         ju* ptr = _First;
         uint num;
@@ -201,7 +201,7 @@ internal partial class Module1
     /// This releases every element, then frees the buffer. The three pointers are zeroed
     /// afterwards, so the list reads as empty and a second call does nothing.
     /// </summary>
-    internal static unsafe void bum(std.kx* self)
+    internal static unsafe void vector_Tidy(std.kx* self)
     {
         uint num = *(uint*)((byte*)self + 4);
         if (num != 0)
@@ -229,18 +229,18 @@ internal partial class Module1
         *(int*)((byte*)self + 12) = 0;
     }
 
-    internal static unsafe std.pw* buo(std.pw* self, std.ls* _Al)
+    internal static unsafe std.pw* _Vector_val_ctor(std.pw* self, std.ls* _Al)
     {
         return self;
     }
 
-    internal static unsafe std.ls* bup(std.ls* self)
+    internal static unsafe std.ls* allocator_ctor(std.ls* self)
     {
         return self;
     }
 
     [SpecialName]
-    internal static unsafe std.ls* bup(std.ls* self, std.ls* other)
+    internal static unsafe std.ls* allocator_ctor(std.ls* self, std.ls* other)
     {
         return self;
     }
@@ -248,7 +248,7 @@ internal partial class Module1
     /// <summary>
     /// This frees storage by plain delete. The element count is not used.
     /// </summary>
-    internal static unsafe void buq(std.ls* self, ju* _Ptr, uint __unnamed001)
+    internal static unsafe void allocator_deallocate(std.ls* self, ju* _Ptr, uint __unnamed001)
     {
         delete((void*)_Ptr);
     }
@@ -290,9 +290,9 @@ internal partial class Module1
     }
 
     /// <summary>
-    /// This maximum matches the limit checked in buk, 1073741823 four-byte slots.
+    /// This maximum matches the limit checked in vector_Buy, 1073741823 four-byte slots.
     /// </summary>
-    internal static unsafe uint buu(std.kx* self)
+    internal static unsafe uint vector_max_size(std.kx* self)
     {
         return 1073741823u;
     }
@@ -301,7 +301,7 @@ internal partial class Module1
     /// A checked iterator may point anywhere from first to last inclusive, where last is the end
     /// position. A null container or a position outside that span is reported.
     /// </summary>
-    internal static unsafe std.jc* buy(std.jc* self, ju* _Ptr, std._Container_base* _Pvector)
+    internal static unsafe std.jc* vector_iterator_ctor(std.jc* self, ju* _Ptr, std._Container_base* _Pvector)
     {
         *(int*)self = 0;
         if ((ju*)_Pvector == null || *(uint*)((byte*)_Pvector + 4) > (uint)_Ptr || (uint)_Ptr > *(uint*)((byte*)_Pvector + 8))
@@ -318,7 +318,7 @@ internal partial class Module1
     /// non-null container. For example, positions 0x1010 and 0x1004 give 12 bytes, which is 3
     /// elements.
     /// </summary>
-    internal static unsafe int bva(std.jc* self, std.ly* _Right)
+    internal static unsafe int vector_iterator_minus(std.jc* self, std.ly* _Right)
     {
         if (*(uint*)self == 0u || (nint)(*(uint*)self) != *(int*)_Right)
         {
@@ -331,7 +331,7 @@ internal partial class Module1
     /// This is the inequality test. It has the same same-container precondition as the distance.
     /// </summary>
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool bvb(std.ly* self, std.ly* _Right)
+    internal static unsafe bool vector_const_iterator_ne(std.ly* self, std.ly* _Right)
     {
         if (*(uint*)self == 0u || (nint)(*(uint*)self) != *(int*)_Right)
         {
@@ -340,12 +340,12 @@ internal partial class Module1
         return (byte)((*(int*)((byte*)self + 4) == *(int*)((byte*)_Right + 4)) ? 1u : 0u) == 0;
     }
 
-    internal static unsafe uint bvc(std.ls* self)
+    internal static unsafe uint allocator_max_size(std.ls* self)
     {
         return 1073741823u;
     }
 
-    internal static unsafe std.ly* bve(std.ly* self, ju* _Ptr, std._Container_base* _Pvector)
+    internal static unsafe std.ly* vector_const_iterator_ctor(std.ly* self, ju* _Ptr, std._Container_base* _Pvector)
     {
         *(int*)self = 0;
         if ((ju*)_Pvector == null || *(uint*)((byte*)_Pvector + 4) > (uint)_Ptr || (uint)_Ptr > *(uint*)((byte*)_Pvector + 8))
@@ -357,7 +357,7 @@ internal partial class Module1
         return self;
     }
 
-    internal static unsafe int bvf(std.ly* self, std.ly* _Right)
+    internal static unsafe int vector_const_iterator_minus(std.ly* self, std.ly* _Right)
     {
         if (*(uint*)self == 0u || (nint)(*(uint*)self) != *(int*)_Right)
         {
@@ -367,7 +367,7 @@ internal partial class Module1
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool bvg(std.ly* self, std.ly* _Right)
+    internal static unsafe bool vector_const_iterator_eq(std.ly* self, std.ly* _Right)
     {
         if (*(uint*)self == 0u || (nint)(*(uint*)self) != *(int*)_Right)
         {
@@ -538,7 +538,7 @@ internal partial class Module1
     /// This constructs a slot in place as a copy of *_Val. The slot is zeroed first, so it never
     /// starts with an unrelated pointer.
     /// </summary>
-    internal static unsafe void bwa(std.ls* self, ju* _Ptr, ju* _Val)
+    internal static unsafe void allocator_construct(std.ls* self, ju* _Ptr, ju* _Val)
     {
         ju* ptr = _Ptr;
         bool flag = false;
@@ -572,7 +572,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe void bwb(std.ls* self, ju* _Ptr)
+    internal static unsafe void allocator_destroy(std.ls* self, ju* _Ptr)
     {
         uint num = *(uint*)_Ptr;
         if (num != 0)
@@ -841,7 +841,7 @@ internal partial class Module1
     /// This builds a begin iterator over the identifier list, which has the same layout as the
     /// object list with 20-byte elements.
     /// </summary>
-    internal static unsafe ql* bwy(qn* self, ql* result)
+    internal static unsafe ql* vector_begin(qn* self, ql* result)
     {
         void* ptr = *(void**)((byte*)self + 4);
         *(int*)result = 0;
@@ -854,7 +854,7 @@ internal partial class Module1
         return result;
     }
 
-    internal static unsafe ql* bwz(qn* self, ql* result)
+    internal static unsafe ql* vector_end(qn* self, ql* result)
     {
         void* ptr = *(void**)((byte*)self + 8);
         *(int*)result = 0;
@@ -871,7 +871,7 @@ internal partial class Module1
     /// This passes each 20-byte identifier in [_First, _Last) to CNOI_UUID_dtor and leaves the storage
     /// allocated.
     /// </summary>
-    internal static unsafe void bxb(qn* self, CNOI_UUID* _First, CNOI_UUID* _Last)
+    internal static unsafe void vector_Destroy(qn* self, CNOI_UUID* _First, CNOI_UUID* _Last)
     {
         CNOI_UUID* ptr = _First;
         if (_First != _Last)
@@ -885,7 +885,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe ql* bxc(ql* self, CNOI_UUID* _Ptr, std._Container_base* _Pvector)
+    internal static unsafe ql* vector_iterator_ctor(ql* self, CNOI_UUID* _Ptr, std._Container_base* _Pvector)
     {
         *(int*)self = 0;
         if ((CNOI_UUID*)_Pvector == null || *(uint*)((byte*)_Pvector + 4) > (uint)_Ptr || (uint)_Ptr > *(uint*)((byte*)_Pvector + 8))
@@ -898,7 +898,7 @@ internal partial class Module1
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool bxd(qt* self, qt* _Right)
+    internal static unsafe bool vector_const_iterator_ne(qt* self, qt* _Right)
     {
         if (*(uint*)self == 0u || (nint)(*(uint*)self) != *(int*)_Right)
         {
@@ -907,7 +907,7 @@ internal partial class Module1
         return (byte)((*(int*)((byte*)self + 4) == *(int*)((byte*)_Right + 4)) ? 1u : 0u) == 0;
     }
 
-    internal static unsafe qt* bxe(qt* self, CNOI_UUID* _Ptr, std._Container_base* _Pvector)
+    internal static unsafe qt* vector_const_iterator_ctor(qt* self, CNOI_UUID* _Ptr, std._Container_base* _Pvector)
     {
         *(int*)self = 0;
         if ((CNOI_UUID*)_Pvector == null || *(uint*)((byte*)_Pvector + 4) > (uint)_Ptr || (uint)_Ptr > *(uint*)((byte*)_Pvector + 8))
@@ -920,7 +920,7 @@ internal partial class Module1
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool bxf(qt* self, qt* _Right)
+    internal static unsafe bool vector_const_iterator_eq(qt* self, qt* _Right)
     {
         if (*(uint*)self == 0u || (nint)(*(uint*)self) != *(int*)_Right)
         {
@@ -1015,7 +1015,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe void bxn(qv* self, CNOI_UUID* _Ptr)
+    internal static unsafe void allocator_destroy(qv* self, CNOI_UUID* _Ptr)
     {
         CNOI_UUID_dtor(_Ptr);
     }
@@ -1073,7 +1073,7 @@ internal partial class Module1
     /// The identifier count is the byte span divided by 20. For example, first 0x3000 and last
     /// 0x303C give 60 bytes, which is 3 identifiers.
     /// </summary>
-    internal static unsafe uint bxv(qn* self)
+    internal static unsafe uint vector_size(qn* self)
     {
         uint num = *(uint*)((byte*)self + 4);
         uint result;
@@ -1091,7 +1091,7 @@ internal partial class Module1
     /// <summary>
     /// This is a bounds-checked identifier reference. For example, _Pos 2 yields first + 40.
     /// </summary>
-    internal static unsafe CNOI_UUID* bxw(qn* self, uint _Pos)
+    internal static unsafe CNOI_UUID* vector_at(qn* self, uint _Pos)
     {
         uint num = *(uint*)((byte*)self + 4);
         if (num == 0 || _Pos >= (uint)((*(nint*)((byte*)self + 8) - (nint)num) / 20))
@@ -1122,7 +1122,7 @@ internal partial class Module1
     /// <summary>
     /// The identifier capacity is the span up to end of storage divided by 20.
     /// </summary>
-    internal static unsafe uint byd(qn* self)
+    internal static unsafe uint vector_capacity(qn* self)
     {
         uint num = *(uint*)((byte*)self + 4);
         uint result;
@@ -1174,7 +1174,7 @@ internal partial class Module1
     /// This gives the distance between identifier iterators in whole 20-byte elements. Both must
     /// refer to the same container.
     /// </summary>
-    internal static unsafe int byl(ql* self, qt* _Right)
+    internal static unsafe int vector_iterator_minus(ql* self, qt* _Right)
     {
         if (*(uint*)self == 0u || (nint)(*(uint*)self) != *(int*)_Right)
         {
@@ -1187,17 +1187,17 @@ internal partial class Module1
     /// 214748364 is 4294967295 / 20 rounded down, so 214748364 * 20 = 4294967280 still fits in 32
     /// bits.
     /// </summary>
-    internal static unsafe uint bym(qn* self)
+    internal static unsafe uint vector_max_size(qn* self)
     {
         return 214748364u;
     }
 
-    internal static unsafe void byo(qv* self, CNOI_UUID* _Ptr, uint __unnamed001)
+    internal static unsafe void allocator_deallocate(qv* self, CNOI_UUID* _Ptr, uint __unnamed001)
     {
         delete((void*)_Ptr);
     }
 
-    internal static unsafe int byr(qt* self, qt* _Right)
+    internal static unsafe int vector_const_iterator_minus(qt* self, qt* _Right)
     {
         if (*(uint*)self == 0u || (nint)(*(uint*)self) != *(int*)_Right)
         {
@@ -1206,7 +1206,7 @@ internal partial class Module1
         return (*(int*)((byte*)self + 4) - *(int*)((byte*)_Right + 4)) / 20;
     }
 
-    internal static unsafe uint bys(qv* self)
+    internal static unsafe uint allocator_max_size(qv* self)
     {
         return 214748364u;
     }
@@ -1288,7 +1288,7 @@ internal partial class Module1
     /// This constructs an identifier in place from *_Val through CNOI_UUID_ctor. A null _Ptr is skipped. If
     /// construction throws, only the no-op placement delete runs.
     /// </summary>
-    internal static unsafe void bze(qv* self, CNOI_UUID* _Ptr, CNOI_UUID* _Val)
+    internal static unsafe void allocator_construct(qv* self, CNOI_UUID* _Ptr, CNOI_UUID* _Val)
     {
         CNOI_UUID* ptr = _Ptr;
         bool flag = false;
