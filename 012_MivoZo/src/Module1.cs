@@ -43,7 +43,7 @@ internal partial class Module1
     /// This releases the held reference through CNOI_BaseRefCount_Release when one is present. The field itself is left
     /// unchanged, so the holder must not be used afterwards.
     /// </summary>
-    internal static unsafe void btz(pu* self)
+    internal static unsafe void ref_ptr_dtor(pu* self)
     {
         uint num = *(uint*)self;
         if (num != 0)
@@ -56,7 +56,7 @@ internal partial class Module1
     /// This stores the pointer and then takes a reference through CNOI_BaseRefCount_AddRef. A null pointer is stored
     /// without taking a reference.
     /// </summary>
-    internal static unsafe ju* btf(ju* self, CNOI_DBObject* p)
+    internal static unsafe ju* ref_ptr_ctor(ju* self, CNOI_DBObject* p)
     {
         *(nint*)self = (nint)p;
         if (p != null)
@@ -66,7 +66,7 @@ internal partial class Module1
         return self;
     }
 
-    internal static unsafe void bub(ju* self)
+    internal static unsafe void ref_ptr_dtor(ju* self)
     {
         uint num = *(uint*)self;
         if (num != 0)
@@ -79,7 +79,7 @@ internal partial class Module1
     /// This returns true when the holder has a non-null pointer.
     /// </summary>
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool bud(ju* self)
+    internal static unsafe bool ref_ptr_IsNotNull(ju* self)
     {
         int result;
         if (*(int*)self == 0)
@@ -257,7 +257,7 @@ internal partial class Module1
     /// This returns true when the held pointer is null.
     /// </summary>
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool bur(pu* self)
+    internal static unsafe bool ref_ptr_IsNull(pu* self)
     {
         int result = 0;
         if (*(int*)self == 0)
@@ -268,7 +268,7 @@ internal partial class Module1
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool bus(ju* self)
+    internal static unsafe bool ref_ptr_IsNull(ju* self)
     {
         int result = 0;
         if (*(int*)self == 0)
@@ -279,7 +279,7 @@ internal partial class Module1
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool but(pv* self)
+    internal static unsafe bool ref_ptr_IsNull(pv* self)
     {
         int result = 0;
         if (*(int*)self == 0)
@@ -581,7 +581,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe ju* bwc(ju* self, ju* other)
+    internal static unsafe ju* ref_ptr_assign(ju* self, ju* other)
     {
         void* ptr = *(void**)other;
         if (ptr != null)
@@ -711,7 +711,7 @@ internal partial class Module1
     /// This releases the held reference and frees the holder itself only when bit 0 of flags is
     /// set.
     /// </summary>
-    internal static unsafe void* bwj(ju* self, uint flags)
+    internal static unsafe void* ref_ptr_scalar_deleting_dtor(ju* self, uint flags)
     {
         uint num = *(uint*)self;
         if (num != 0)
@@ -828,7 +828,7 @@ internal partial class Module1
         return (kx*)((byte*)self + 260);
     }
 
-    internal static unsafe void bwx(qq* self)
+    internal static unsafe void ref_ptr_dtor(qq* self)
     {
         uint num = *(uint*)self;
         if (num != 0)
@@ -1101,7 +1101,7 @@ internal partial class Module1
         return (CNOI_UUID*)(*(int*)((byte*)self + 4) + (int)(_Pos * 20));
     }
 
-    internal static unsafe void bxy(rc* self)
+    internal static unsafe void ref_ptr_dtor(rc* self)
     {
         uint num = *(uint*)self;
         if (num != 0)
@@ -1110,7 +1110,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe void byb(rd* self)
+    internal static unsafe void ref_ptr_dtor(rd* self)
     {
         uint num = *(uint*)self;
         if (num != 0)
@@ -1138,7 +1138,7 @@ internal partial class Module1
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool byg(rc* self)
+    internal static unsafe bool ref_ptr_IsNull(rc* self)
     {
         int result = 0;
         if (*(int*)self == 0)
@@ -1149,7 +1149,7 @@ internal partial class Module1
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool byh(qq* self)
+    internal static unsafe bool ref_ptr_IsNull(qq* self)
     {
         int result = 0;
         if (*(int*)self == 0)
@@ -1160,7 +1160,7 @@ internal partial class Module1
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool byi(rd* self)
+    internal static unsafe bool ref_ptr_IsNull(rd* self)
     {
         int result = 0;
         if (*(int*)self == 0)
