@@ -385,7 +385,7 @@ internal partial class Module1
     /// <summary>
     /// This releases every reference in [_First, _Last) without freeing storage.
     /// </summary>
-    internal static unsafe void bvk(ju* _First, ju* _Last, std.ls* _Al)
+    internal static unsafe void _Destroy_range(ju* _First, ju* _Last, std.ls* _Al)
     {
         ju* ptr = _First;
         uint num;
@@ -409,7 +409,7 @@ internal partial class Module1
     /// old pointer is released. That order keeps a slot that already holds the same object from
     /// passing through a release-only state. _Val is reread on every pass.
     /// </summary>
-    internal static unsafe void bvn(ju* _First, ju* _Last, ju* _Val)
+    internal static unsafe void fill(ju* _First, ju* _Last, ju* _Val)
     {
         ju* ptr = _First;
         uint num;
@@ -435,17 +435,17 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe ju* bvq(ju** _It)
+    internal static unsafe ju* _Checked_base(ju** _It)
     {
         return (ju*)*(int*)_It;
     }
 
-    internal static unsafe random_access_iterator_tag* bvr(random_access_iterator_tag* self, ju** first, ju** last)
+    internal static unsafe random_access_iterator_tag* _Iter_random(random_access_iterator_tag* self, ju** first, ju** last)
     {
         return self;
     }
 
-    internal static unsafe _Nonscalar_ptr_iterator_tag bvs(ju** first, ju** last)
+    internal static unsafe _Nonscalar_ptr_iterator_tag _Ptr_cat(ju** first, ju** last)
     {
         return default(_Nonscalar_ptr_iterator_tag);
     }
@@ -455,7 +455,7 @@ internal partial class Module1
     /// 12. Front-to-back order is what allows overlapping ranges when _Dest lies before _First. The
     /// source is reached through the fixed byte offset _First - _Dest.
     /// </summary>
-    internal static unsafe ju* bvt(ju* _First, ju* _Last, ju* _Dest, random_access_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
+    internal static unsafe ju* _Copy_opt(ju* _First, ju* _Last, ju* _Dest, random_access_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
     {
         ju* ptr = (ju*)(((nint)_Last - (nint)_First >> 2) * 4 + (nint)_Dest);
         ju* ptr2 = _Dest;
@@ -486,7 +486,7 @@ internal partial class Module1
         return ptr;
     }
 
-    internal static unsafe void bvk(ju* _First, ju* _Last, std.ls* _Al, _Nonscalar_ptr_iterator_tag __unnamed003)
+    internal static unsafe void _Destroy_range(ju* _First, ju* _Last, std.ls* _Al, _Nonscalar_ptr_iterator_tag __unnamed003)
     {
         if (_First != _Last)
         {
@@ -504,7 +504,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe void bvx(ju* _First, ju* _Last, ju* _Val)
+    internal static unsafe void _Fill(ju* _First, ju* _Last, ju* _Val)
     {
         if (_First != _Last)
         {
@@ -529,7 +529,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe _Undefined_move_tag bvy(ju** iterator)
+    internal static unsafe _Undefined_move_tag _Move_cat(ju** iterator)
     {
         return default(_Undefined_move_tag);
     }
@@ -597,7 +597,7 @@ internal partial class Module1
         return self;
     }
 
-    internal static unsafe ju* bvq(ju** _It, _Unchanged_checked_iterator_base_type_tag __unnamed001)
+    internal static unsafe ju* _Checked_base(ju** _It, _Unchanged_checked_iterator_base_type_tag __unnamed001)
     {
         return (ju*)*(int*)_It;
     }
@@ -606,7 +606,7 @@ internal partial class Module1
     /// This copies front to back through the destination and returns the position just past the
     /// last written slot.
     /// </summary>
-    internal static unsafe ju* bwd(ju* _First, ju* _Last, ju* _Dest, std.forward_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
+    internal static unsafe ju* _Copy_opt(ju* _First, ju* _Last, ju* _Dest, std.forward_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
     {
         if (_First != _Last)
         {
@@ -637,7 +637,7 @@ internal partial class Module1
     /// This copies back to front so that overlapping ranges can shift toward higher addresses. It
     /// returns _Dest - count; for example, 4 elements give _Dest - 16.
     /// </summary>
-    internal static unsafe ju* bwg(ju* _First, ju* _Last, ju* _Dest, random_access_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
+    internal static unsafe ju* _Copy_backward_opt(ju* _First, ju* _Last, ju* _Dest, random_access_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
     {
         ju* ptr = (ju*)((nint)_Dest - ((nint)_Last - (nint)_First >> 2 << 2));
         ju* ptr2 = _Dest;
@@ -666,7 +666,7 @@ internal partial class Module1
         return ptr;
     }
 
-    internal static unsafe void bwh(ju* _Ptr, ju* _Val)
+    internal static unsafe void _Construct(ju* _Ptr, ju* _Val)
     {
         ju* ptr = _Ptr;
         bool flag = false;
@@ -698,7 +698,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe void bwi(ju* _Ptr)
+    internal static unsafe void _Destroy(ju* _Ptr)
     {
         uint num = *(uint*)_Ptr;
         if (num != 0)
@@ -728,7 +728,7 @@ internal partial class Module1
     /// <summary>
     /// This copies back to front ending at _Dest and returns the lowest slot written.
     /// </summary>
-    internal static unsafe ju* bwk(ju* _First, ju* _Last, ju* _Dest, forward_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
+    internal static unsafe ju* _Copy_backward_opt(ju* _First, ju* _Last, ju* _Dest, forward_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
     {
         if (_First != _Last)
         {
@@ -939,7 +939,7 @@ internal partial class Module1
     /// This assigns identifiers front to back through CNOI_UUID_assign and returns _Dest + count * 20. For
     /// example, 60 bytes of source is 3 elements, giving _Dest + 60.
     /// </summary>
-    internal static unsafe CNOI_UUID* bxh(CNOI_UUID* _First, CNOI_UUID* _Last, CNOI_UUID* _Dest)
+    internal static unsafe CNOI_UUID* copy(CNOI_UUID* _First, CNOI_UUID* _Last, CNOI_UUID* _Dest)
     {
         CNOI_UUID* ptr = (CNOI_UUID*)(((nint)_Last - (nint)_First) / 20 * 20 + (nint)_Dest);
         CNOI_UUID* ptr2 = _First;
@@ -956,7 +956,7 @@ internal partial class Module1
         return ptr;
     }
 
-    internal static unsafe void bxi(CNOI_UUID* _First, CNOI_UUID* _Last, qv* _Al)
+    internal static unsafe void _Destroy_range(CNOI_UUID* _First, CNOI_UUID* _Last, qv* _Al)
     {
         CNOI_UUID* ptr = _First;
         if (_First != _Last)
@@ -970,22 +970,22 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe CNOI_UUID* bxj(CNOI_UUID** _It)
+    internal static unsafe CNOI_UUID* _Checked_base(CNOI_UUID** _It)
     {
         return (CNOI_UUID*)*(int*)_It;
     }
 
-    internal static unsafe random_access_iterator_tag* bxk(random_access_iterator_tag* self, CNOI_UUID** first, CNOI_UUID** last)
+    internal static unsafe random_access_iterator_tag* _Iter_random(random_access_iterator_tag* self, CNOI_UUID** first, CNOI_UUID** last)
     {
         return self;
     }
 
-    internal static unsafe _Nonscalar_ptr_iterator_tag bxl(CNOI_UUID** first, CNOI_UUID** last)
+    internal static unsafe _Nonscalar_ptr_iterator_tag _Ptr_cat(CNOI_UUID** first, CNOI_UUID** last)
     {
         return default(_Nonscalar_ptr_iterator_tag);
     }
 
-    internal static unsafe CNOI_UUID* bxm(CNOI_UUID* _First, CNOI_UUID* _Last, CNOI_UUID* _Dest, random_access_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
+    internal static unsafe CNOI_UUID* _Copy_opt(CNOI_UUID* _First, CNOI_UUID* _Last, CNOI_UUID* _Dest, random_access_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
     {
         CNOI_UUID* ptr = (CNOI_UUID*)(((nint)_Last - (nint)_First) / 20 * 20 + (nint)_Dest);
         CNOI_UUID* ptr2 = _First;
@@ -1002,7 +1002,7 @@ internal partial class Module1
         return ptr;
     }
 
-    internal static unsafe void bxi(CNOI_UUID* _First, CNOI_UUID* _Last, qv* _Al, _Nonscalar_ptr_iterator_tag __unnamed003)
+    internal static unsafe void _Destroy_range(CNOI_UUID* _First, CNOI_UUID* _Last, qv* _Al, _Nonscalar_ptr_iterator_tag __unnamed003)
     {
         if (_First != _Last)
         {
@@ -1020,12 +1020,12 @@ internal partial class Module1
         CNOI_UUID_dtor(_Ptr);
     }
 
-    internal static unsafe CNOI_UUID* bxj(CNOI_UUID** _It, _Unchanged_checked_iterator_base_type_tag __unnamed001)
+    internal static unsafe CNOI_UUID* _Checked_base(CNOI_UUID** _It, _Unchanged_checked_iterator_base_type_tag __unnamed001)
     {
         return (CNOI_UUID*)*(int*)_It;
     }
 
-    internal static unsafe CNOI_UUID* bxo(CNOI_UUID* _First, CNOI_UUID* _Last, CNOI_UUID* _Dest, forward_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
+    internal static unsafe CNOI_UUID* _Copy_opt(CNOI_UUID* _First, CNOI_UUID* _Last, CNOI_UUID* _Dest, forward_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
     {
         if (_First != _Last)
         {
@@ -1040,7 +1040,7 @@ internal partial class Module1
         return _Dest;
     }
 
-    internal static unsafe void bxp(CNOI_UUID* _Ptr)
+    internal static unsafe void _Destroy(CNOI_UUID* _Ptr)
     {
         CNOI_UUID_dtor(_Ptr);
     }
@@ -1214,7 +1214,7 @@ internal partial class Module1
     /// <summary>
     /// This assigns *_Val to every identifier in the range through CNOI_UUID_assign.
     /// </summary>
-    internal static unsafe void byw(CNOI_UUID* _First, CNOI_UUID* _Last, CNOI_UUID* _Val)
+    internal static unsafe void fill(CNOI_UUID* _First, CNOI_UUID* _Last, CNOI_UUID* _Val)
     {
         CNOI_UUID* ptr = _First;
         if (_First != _Last)
@@ -1232,7 +1232,7 @@ internal partial class Module1
     /// This assigns back to front so that an overlapping shift toward higher addresses reads each
     /// source before it is overwritten. It returns _Dest - count * 20.
     /// </summary>
-    internal static unsafe CNOI_UUID* byx(CNOI_UUID* _First, CNOI_UUID* _Last, CNOI_UUID* _Dest)
+    internal static unsafe CNOI_UUID* copy_backward(CNOI_UUID* _First, CNOI_UUID* _Last, CNOI_UUID* _Dest)
     {
         CNOI_UUID* ptr = (CNOI_UUID*)((nint)_Dest - ((nint)_Last - (nint)_First) / 20 * 20);
         CNOI_UUID* ptr2 = _Last;
@@ -1249,7 +1249,7 @@ internal partial class Module1
         return ptr;
     }
 
-    internal static unsafe void bzb(CNOI_UUID* _First, CNOI_UUID* _Last, CNOI_UUID* _Val)
+    internal static unsafe void _Fill(CNOI_UUID* _First, CNOI_UUID* _Last, CNOI_UUID* _Val)
     {
         if (_First != _Last)
         {
@@ -1262,12 +1262,12 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe _Undefined_move_tag bzc(CNOI_UUID** iterator)
+    internal static unsafe _Undefined_move_tag _Move_cat(CNOI_UUID** iterator)
     {
         return default(_Undefined_move_tag);
     }
 
-    internal static unsafe CNOI_UUID* bzd(CNOI_UUID* _First, CNOI_UUID* _Last, CNOI_UUID* _Dest, random_access_iterator_tag _First_dest_cat, _Undefined_move_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
+    internal static unsafe CNOI_UUID* _Move_backward_opt(CNOI_UUID* _First, CNOI_UUID* _Last, CNOI_UUID* _Dest, random_access_iterator_tag _First_dest_cat, _Undefined_move_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
     {
         CNOI_UUID* ptr = (CNOI_UUID*)((nint)_Dest - ((nint)_Last - (nint)_First) / 20 * 20);
         CNOI_UUID* ptr2 = _Last;
