@@ -10,7 +10,7 @@ internal partial class Module1
     /// the last pointer. For example, first 0x1000 and last 0x1010 give 16 bytes, which is 4
     /// elements.
     /// </summary>
-    internal static unsafe uint vector_size(std.kx* self)
+    internal static unsafe uint vector_size(std.ref_ptr_vector* self)
     {
         uint num = *(uint*)((byte*)self + 4);
         uint result;
@@ -29,14 +29,14 @@ internal partial class Module1
     /// This is a bounds-checked element reference. It rejects a missing buffer and any _Pos at or
     /// past the count before it forms the address. For example, _Pos 3 yields first + 12.
     /// </summary>
-    internal static unsafe ju* vector_at(std.kx* self, uint _Pos)
+    internal static unsafe ref_ptr* vector_at(std.ref_ptr_vector* self, uint _Pos)
     {
         uint num = *(uint*)((byte*)self + 4);
         if (num == 0 || _Pos >= (uint)(*(nint*)((byte*)self + 8) - (nint)num >> 2))
         {
             _invalid_parameter_noinfo();
         }
-        return (ju*)((int)(_Pos << 2) + *(int*)((byte*)self + 4));
+        return (ref_ptr*)((int)(_Pos << 2) + *(int*)((byte*)self + 4));
     }
 
     /// <summary>
@@ -56,7 +56,7 @@ internal partial class Module1
     /// This stores the pointer and then takes a reference through CNOI_BaseRefCount_AddRef. A null pointer is stored
     /// without taking a reference.
     /// </summary>
-    internal static unsafe ju* ref_ptr_ctor(ju* self, CNOI_DBObject* p)
+    internal static unsafe ref_ptr* ref_ptr_ctor(ref_ptr* self, CNOI_DBObject* p)
     {
         *(nint*)self = (nint)p;
         if (p != null)
@@ -66,7 +66,7 @@ internal partial class Module1
         return self;
     }
 
-    internal static unsafe void ref_ptr_dtor(ju* self)
+    internal static unsafe void ref_ptr_dtor(ref_ptr* self)
     {
         uint num = *(uint*)self;
         if (num != 0)
@@ -79,7 +79,7 @@ internal partial class Module1
     /// This returns true when the holder has a non-null pointer.
     /// </summary>
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool ref_ptr_IsNotNull(ju* self)
+    internal static unsafe bool ref_ptr_IsNotNull(ref_ptr* self)
     {
         int result;
         if (*(int*)self == 0)
@@ -97,7 +97,7 @@ internal partial class Module1
     /// The capacity comes from the end-of-storage pointer at offset 12, not from the last pointer.
     /// It is zero while no buffer exists.
     /// </summary>
-    internal static unsafe uint vector_capacity(std.kx* self)
+    internal static unsafe uint vector_capacity(std.ref_ptr_vector* self)
     {
         uint num = *(uint*)((byte*)self + 4);
         uint result;
@@ -117,9 +117,9 @@ internal partial class Module1
     /// offset 0 and its position at offset 4. A first pointer beyond the last pointer means the
     /// container is corrupt and is reported.
     /// </summary>
-    internal static unsafe std.jc* vector_begin(std.kx* self, std.jc* result)
+    internal static unsafe std.ref_ptr_vector_iterator* vector_begin(std.ref_ptr_vector* self, std.ref_ptr_vector_iterator* result)
     {
-        ju* ptr = (ju*)*(int*)((byte*)self + 4);
+        ref_ptr* ptr = (ref_ptr*)*(int*)((byte*)self + 4);
         *(int*)result = 0;
         if ((uint)ptr > *(uint*)((byte*)self + 8))
         {
@@ -134,9 +134,9 @@ internal partial class Module1
     /// This builds a checked iterator one past the last element, using the same first &lt;= last
     /// check.
     /// </summary>
-    internal static unsafe std.jc* vector_end(std.kx* self, std.jc* result)
+    internal static unsafe std.ref_ptr_vector_iterator* vector_end(std.ref_ptr_vector* self, std.ref_ptr_vector_iterator* result)
     {
-        ju* ptr = (ju*)*(int*)((byte*)self + 8);
+        ref_ptr* ptr = (ref_ptr*)*(int*)((byte*)self + 8);
         *(int*)result = 0;
         if (*(uint*)((byte*)self + 4) > (uint)ptr)
         {
@@ -152,7 +152,7 @@ internal partial class Module1
     /// three pointers are cleared first, so a zero request returns false with no buffer at all.
     /// </summary>
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool vector_Buy(std.kx* self, uint _Capacity)
+    internal static unsafe bool vector_Buy(std.ref_ptr_vector* self, uint _Capacity)
     {
         *(int*)((byte*)self + 4) = 0;
         *(int*)((byte*)self + 8) = 0;
@@ -167,7 +167,7 @@ internal partial class Module1
         {
             vector_Xlen();
         }
-        ju* buffer = allocator_allocate((ls*)self, _Capacity);
+        ref_ptr* buffer = allocator_allocate((ref_ptr_allocator*)self, _Capacity);
         *(int*)((byte*)self + 4) = (int)buffer;
         *(int*)((byte*)self + 8) = (int)buffer;
         *(int*)((byte*)self + 12) = (int)_Capacity * 4 + (int)buffer;
@@ -178,9 +178,9 @@ internal partial class Module1
     /// This releases every non-null reference in [_First, _Last) but leaves the slots and the
     /// storage untouched. An empty range does nothing.
     /// </summary>
-    internal static unsafe void vector_Destroy(std.kx* self, ju* _First, ju* _Last)
+    internal static unsafe void vector_Destroy(std.ref_ptr_vector* self, ref_ptr* _First, ref_ptr* _Last)
     {
-        ju* ptr = _First;
+        ref_ptr* ptr = _First;
         uint num;
         if (_First != _Last)
         {
@@ -191,7 +191,7 @@ internal partial class Module1
                 {
                     CNOI_BaseRefCount_Release(num);
                 }
-                ptr = (ju*)((byte*)ptr + 4);
+                ptr = (ref_ptr*)((byte*)ptr + 4);
             }
             while (ptr != _Last);
         }
@@ -201,13 +201,13 @@ internal partial class Module1
     /// This releases every element, then frees the buffer. The three pointers are zeroed
     /// afterwards, so the list reads as empty and a second call does nothing.
     /// </summary>
-    internal static unsafe void vector_Tidy(std.kx* self)
+    internal static unsafe void vector_Tidy(std.ref_ptr_vector* self)
     {
         uint num = *(uint*)((byte*)self + 4);
         if (num != 0)
         {
-            ju* ptr = (ju*)*(int*)((byte*)self + 8);
-            ju* ptr2 = (ju*)num;
+            ref_ptr* ptr = (ref_ptr*)*(int*)((byte*)self + 8);
+            ref_ptr* ptr2 = (ref_ptr*)num;
             uint num2;
             if (ptr2 != ptr)
             {
@@ -218,7 +218,7 @@ internal partial class Module1
                     {
                         CNOI_BaseRefCount_Release(num2);
                     }
-                    ptr2 = (ju*)((byte*)ptr2 + 4);
+                    ptr2 = (ref_ptr*)((byte*)ptr2 + 4);
                 }
                 while (ptr2 != ptr);
             }
@@ -229,18 +229,18 @@ internal partial class Module1
         *(int*)((byte*)self + 12) = 0;
     }
 
-    internal static unsafe std.pw* _Vector_val_ctor(std.pw* self, std.ls* _Al)
+    internal static unsafe std.pw* _Vector_val_ctor(std.pw* self, std.ref_ptr_allocator* _Al)
     {
         return self;
     }
 
-    internal static unsafe std.ls* allocator_ctor(std.ls* self)
+    internal static unsafe std.ref_ptr_allocator* allocator_ctor(std.ref_ptr_allocator* self)
     {
         return self;
     }
 
     [SpecialName]
-    internal static unsafe std.ls* allocator_ctor(std.ls* self, std.ls* other)
+    internal static unsafe std.ref_ptr_allocator* allocator_ctor(std.ref_ptr_allocator* self, std.ref_ptr_allocator* other)
     {
         return self;
     }
@@ -248,7 +248,7 @@ internal partial class Module1
     /// <summary>
     /// This frees storage by plain delete. The element count is not used.
     /// </summary>
-    internal static unsafe void allocator_deallocate(std.ls* self, ju* _Ptr, uint __unnamed001)
+    internal static unsafe void allocator_deallocate(std.ref_ptr_allocator* self, ref_ptr* _Ptr, uint __unnamed001)
     {
         delete((void*)_Ptr);
     }
@@ -268,7 +268,7 @@ internal partial class Module1
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool ref_ptr_IsNull(ju* self)
+    internal static unsafe bool ref_ptr_IsNull(ref_ptr* self)
     {
         int result = 0;
         if (*(int*)self == 0)
@@ -292,7 +292,7 @@ internal partial class Module1
     /// <summary>
     /// This maximum matches the limit checked in vector_Buy, 1073741823 four-byte slots.
     /// </summary>
-    internal static unsafe uint vector_max_size(std.kx* self)
+    internal static unsafe uint vector_max_size(std.ref_ptr_vector* self)
     {
         return 1073741823u;
     }
@@ -301,10 +301,10 @@ internal partial class Module1
     /// A checked iterator may point anywhere from first to last inclusive, where last is the end
     /// position. A null container or a position outside that span is reported.
     /// </summary>
-    internal static unsafe std.jc* vector_iterator_ctor(std.jc* self, ju* _Ptr, std._Container_base* _Pvector)
+    internal static unsafe std.ref_ptr_vector_iterator* vector_iterator_ctor(std.ref_ptr_vector_iterator* self, ref_ptr* _Ptr, std._Container_base* _Pvector)
     {
         *(int*)self = 0;
-        if ((ju*)_Pvector == null || *(uint*)((byte*)_Pvector + 4) > (uint)_Ptr || (uint)_Ptr > *(uint*)((byte*)_Pvector + 8))
+        if ((ref_ptr*)_Pvector == null || *(uint*)((byte*)_Pvector + 4) > (uint)_Ptr || (uint)_Ptr > *(uint*)((byte*)_Pvector + 8))
         {
             _invalid_parameter_noinfo();
         }
@@ -318,7 +318,7 @@ internal partial class Module1
     /// non-null container. For example, positions 0x1010 and 0x1004 give 12 bytes, which is 3
     /// elements.
     /// </summary>
-    internal static unsafe int vector_iterator_minus(std.jc* self, std.ly* _Right)
+    internal static unsafe int vector_iterator_minus(std.ref_ptr_vector_iterator* self, std.ref_ptr_vector_const_iterator* _Right)
     {
         if (*(uint*)self == 0u || (nint)(*(uint*)self) != *(int*)_Right)
         {
@@ -331,7 +331,7 @@ internal partial class Module1
     /// This is the inequality test. It has the same same-container precondition as the distance.
     /// </summary>
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool vector_const_iterator_ne(std.ly* self, std.ly* _Right)
+    internal static unsafe bool vector_const_iterator_ne(std.ref_ptr_vector_const_iterator* self, std.ref_ptr_vector_const_iterator* _Right)
     {
         if (*(uint*)self == 0u || (nint)(*(uint*)self) != *(int*)_Right)
         {
@@ -340,15 +340,15 @@ internal partial class Module1
         return (byte)((*(int*)((byte*)self + 4) == *(int*)((byte*)_Right + 4)) ? 1u : 0u) == 0;
     }
 
-    internal static unsafe uint allocator_max_size(std.ls* self)
+    internal static unsafe uint allocator_max_size(std.ref_ptr_allocator* self)
     {
         return 1073741823u;
     }
 
-    internal static unsafe std.ly* vector_const_iterator_ctor(std.ly* self, ju* _Ptr, std._Container_base* _Pvector)
+    internal static unsafe std.ref_ptr_vector_const_iterator* vector_const_iterator_ctor(std.ref_ptr_vector_const_iterator* self, ref_ptr* _Ptr, std._Container_base* _Pvector)
     {
         *(int*)self = 0;
-        if ((ju*)_Pvector == null || *(uint*)((byte*)_Pvector + 4) > (uint)_Ptr || (uint)_Ptr > *(uint*)((byte*)_Pvector + 8))
+        if ((ref_ptr*)_Pvector == null || *(uint*)((byte*)_Pvector + 4) > (uint)_Ptr || (uint)_Ptr > *(uint*)((byte*)_Pvector + 8))
         {
             _invalid_parameter_noinfo();
         }
@@ -357,7 +357,7 @@ internal partial class Module1
         return self;
     }
 
-    internal static unsafe int vector_const_iterator_minus(std.ly* self, std.ly* _Right)
+    internal static unsafe int vector_const_iterator_minus(std.ref_ptr_vector_const_iterator* self, std.ref_ptr_vector_const_iterator* _Right)
     {
         if (*(uint*)self == 0u || (nint)(*(uint*)self) != *(int*)_Right)
         {
@@ -367,7 +367,7 @@ internal partial class Module1
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool vector_const_iterator_eq(std.ly* self, std.ly* _Right)
+    internal static unsafe bool vector_const_iterator_eq(std.ref_ptr_vector_const_iterator* self, std.ref_ptr_vector_const_iterator* _Right)
     {
         if (*(uint*)self == 0u || (nint)(*(uint*)self) != *(int*)_Right)
         {
@@ -385,9 +385,9 @@ internal partial class Module1
     /// <summary>
     /// This releases every reference in [_First, _Last) without freeing storage.
     /// </summary>
-    internal static unsafe void _Destroy_range(ju* _First, ju* _Last, std.ls* _Al)
+    internal static unsafe void _Destroy_range(ref_ptr* _First, ref_ptr* _Last, std.ref_ptr_allocator* _Al)
     {
-        ju* ptr = _First;
+        ref_ptr* ptr = _First;
         uint num;
         if (_First != _Last)
         {
@@ -398,7 +398,7 @@ internal partial class Module1
                 {
                     CNOI_BaseRefCount_Release(num);
                 }
-                ptr = (ju*)((byte*)ptr + 4);
+                ptr = (ref_ptr*)((byte*)ptr + 4);
             }
             while (ptr != _Last);
         }
@@ -409,9 +409,9 @@ internal partial class Module1
     /// old pointer is released. That order keeps a slot that already holds the same object from
     /// passing through a release-only state. _Val is reread on every pass.
     /// </summary>
-    internal static unsafe void fill(ju* _First, ju* _Last, ju* _Val)
+    internal static unsafe void fill(ref_ptr* _First, ref_ptr* _Last, ref_ptr* _Val)
     {
-        ju* ptr = _First;
+        ref_ptr* ptr = _First;
         uint num;
         if (_First != _Last)
         {
@@ -429,23 +429,23 @@ internal partial class Module1
                     CNOI_BaseRefCount_Release(num);
                 }
                 *(int*)ptr = (int)ptr2;
-                ptr = (ju*)((byte*)ptr + 4);
+                ptr = (ref_ptr*)((byte*)ptr + 4);
             }
             while (ptr != _Last);
         }
     }
 
-    internal static unsafe ju* _Checked_base(ju** _It)
+    internal static unsafe ref_ptr* _Checked_base(ref_ptr** _It)
     {
-        return (ju*)*(int*)_It;
+        return (ref_ptr*)*(int*)_It;
     }
 
-    internal static unsafe random_access_iterator_tag* _Iter_random(random_access_iterator_tag* self, ju** first, ju** last)
+    internal static unsafe random_access_iterator_tag* _Iter_random(random_access_iterator_tag* self, ref_ptr** first, ref_ptr** last)
     {
         return self;
     }
 
-    internal static unsafe _Nonscalar_ptr_iterator_tag _Ptr_cat(ju** first, ju** last)
+    internal static unsafe _Nonscalar_ptr_iterator_tag _Ptr_cat(ref_ptr** first, ref_ptr** last)
     {
         return default(_Nonscalar_ptr_iterator_tag);
     }
@@ -455,10 +455,10 @@ internal partial class Module1
     /// 12. Front-to-back order is what allows overlapping ranges when _Dest lies before _First. The
     /// source is reached through the fixed byte offset _First - _Dest.
     /// </summary>
-    internal static unsafe ju* _Copy_opt(ju* _First, ju* _Last, ju* _Dest, random_access_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
+    internal static unsafe ref_ptr* _Copy_opt(ref_ptr* _First, ref_ptr* _Last, ref_ptr* _Dest, random_access_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
     {
-        ju* ptr = (ju*)(((nint)_Last - (nint)_First >> 2) * 4 + (nint)_Dest);
-        ju* ptr2 = _Dest;
+        ref_ptr* ptr = (ref_ptr*)(((nint)_Last - (nint)_First >> 2) * 4 + (nint)_Dest);
+        ref_ptr* ptr2 = _Dest;
         if (_First != _Last)
         {
             int num = (int)((nint)_First - (nint)_Dest);
@@ -479,14 +479,14 @@ internal partial class Module1
                     CNOI_BaseRefCount_Release(num2);
                 }
                 *(int*)ptr2 = (int)ptr3;
-                ptr2 = (ju*)((byte*)ptr2 + 4);
+                ptr2 = (ref_ptr*)((byte*)ptr2 + 4);
             }
-            while ((ju*)((byte*)ptr2 + num) != _Last);
+            while ((ref_ptr*)((byte*)ptr2 + num) != _Last);
         }
         return ptr;
     }
 
-    internal static unsafe void _Destroy_range(ju* _First, ju* _Last, std.ls* _Al, _Nonscalar_ptr_iterator_tag __unnamed003)
+    internal static unsafe void _Destroy_range(ref_ptr* _First, ref_ptr* _Last, std.ref_ptr_allocator* _Al, _Nonscalar_ptr_iterator_tag __unnamed003)
     {
         if (_First != _Last)
         {
@@ -498,13 +498,13 @@ internal partial class Module1
                 {
                     CNOI_BaseRefCount_Release(num);
                 }
-                _First = (ju*)((byte*)_First + 4);
+                _First = (ref_ptr*)((byte*)_First + 4);
             }
             while (_First != _Last);
         }
     }
 
-    internal static unsafe void _Fill(ju* _First, ju* _Last, ju* _Val)
+    internal static unsafe void _Fill(ref_ptr* _First, ref_ptr* _Last, ref_ptr* _Val)
     {
         if (_First != _Last)
         {
@@ -523,13 +523,13 @@ internal partial class Module1
                     CNOI_BaseRefCount_Release(num);
                 }
                 *(int*)_First = (int)ptr;
-                _First = (ju*)((byte*)_First + 4);
+                _First = (ref_ptr*)((byte*)_First + 4);
             }
             while (_First != _Last);
         }
     }
 
-    internal static unsafe _Undefined_move_tag _Move_cat(ju** iterator)
+    internal static unsafe _Undefined_move_tag _Move_cat(ref_ptr** iterator)
     {
         return default(_Undefined_move_tag);
     }
@@ -538,9 +538,9 @@ internal partial class Module1
     /// This constructs a slot in place as a copy of *_Val. The slot is zeroed first, so it never
     /// starts with an unrelated pointer.
     /// </summary>
-    internal static unsafe void allocator_construct(std.ls* self, ju* _Ptr, ju* _Val)
+    internal static unsafe void allocator_construct(std.ref_ptr_allocator* self, ref_ptr* _Ptr, ref_ptr* _Val)
     {
-        ju* ptr = _Ptr;
+        ref_ptr* ptr = _Ptr;
         bool flag = false;
         try
         {
@@ -572,7 +572,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe void allocator_destroy(std.ls* self, ju* _Ptr)
+    internal static unsafe void allocator_destroy(std.ref_ptr_allocator* self, ref_ptr* _Ptr)
     {
         uint num = *(uint*)_Ptr;
         if (num != 0)
@@ -581,7 +581,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe ju* ref_ptr_assign(ju* self, ju* other)
+    internal static unsafe ref_ptr* ref_ptr_assign(ref_ptr* self, ref_ptr* other)
     {
         void* ptr = *(void**)other;
         if (ptr != null)
@@ -597,16 +597,16 @@ internal partial class Module1
         return self;
     }
 
-    internal static unsafe ju* _Checked_base(ju** _It, _Unchanged_checked_iterator_base_type_tag __unnamed001)
+    internal static unsafe ref_ptr* _Checked_base(ref_ptr** _It, _Unchanged_checked_iterator_base_type_tag __unnamed001)
     {
-        return (ju*)*(int*)_It;
+        return (ref_ptr*)*(int*)_It;
     }
 
     /// <summary>
     /// This copies front to back through the destination and returns the position just past the
     /// last written slot.
     /// </summary>
-    internal static unsafe ju* _Copy_opt(ju* _First, ju* _Last, ju* _Dest, std.forward_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
+    internal static unsafe ref_ptr* _Copy_opt(ref_ptr* _First, ref_ptr* _Last, ref_ptr* _Dest, std.forward_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
     {
         if (_First != _Last)
         {
@@ -625,8 +625,8 @@ internal partial class Module1
                     CNOI_BaseRefCount_Release(num);
                 }
                 *(int*)_Dest = (int)ptr;
-                _Dest = (ju*)((byte*)_Dest + 4);
-                _First = (ju*)((byte*)_First + 4);
+                _Dest = (ref_ptr*)((byte*)_Dest + 4);
+                _First = (ref_ptr*)((byte*)_First + 4);
             }
             while (_First != _Last);
         }
@@ -637,10 +637,10 @@ internal partial class Module1
     /// This copies back to front so that overlapping ranges can shift toward higher addresses. It
     /// returns _Dest - count; for example, 4 elements give _Dest - 16.
     /// </summary>
-    internal static unsafe ju* _Copy_backward_opt(ju* _First, ju* _Last, ju* _Dest, random_access_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
+    internal static unsafe ref_ptr* _Copy_backward_opt(ref_ptr* _First, ref_ptr* _Last, ref_ptr* _Dest, random_access_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
     {
-        ju* ptr = (ju*)((nint)_Dest - ((nint)_Last - (nint)_First >> 2 << 2));
-        ju* ptr2 = _Dest;
+        ref_ptr* ptr = (ref_ptr*)((nint)_Dest - ((nint)_Last - (nint)_First >> 2 << 2));
+        ref_ptr* ptr2 = _Dest;
         if (_First != _Last)
         {
             int num = (int)((nint)_Last - (nint)_Dest);
@@ -648,7 +648,7 @@ internal partial class Module1
             uint num2;
             do
             {
-                ptr2 = (ju*)((byte*)ptr2 - 4);
+                ptr2 = (ref_ptr*)((byte*)ptr2 - 4);
                 ptr3 = *(void**)((byte*)ptr2 + num);
                 if (ptr3 != null)
                 {
@@ -661,14 +661,14 @@ internal partial class Module1
                 }
                 *(int*)ptr2 = (int)ptr3;
             }
-            while ((ju*)((byte*)ptr2 + num) != _First);
+            while ((ref_ptr*)((byte*)ptr2 + num) != _First);
         }
         return ptr;
     }
 
-    internal static unsafe void _Construct(ju* _Ptr, ju* _Val)
+    internal static unsafe void _Construct(ref_ptr* _Ptr, ref_ptr* _Val)
     {
-        ju* ptr = _Ptr;
+        ref_ptr* ptr = _Ptr;
         bool flag = false;
         try
         {
@@ -698,7 +698,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe void _Destroy(ju* _Ptr)
+    internal static unsafe void _Destroy(ref_ptr* _Ptr)
     {
         uint num = *(uint*)_Ptr;
         if (num != 0)
@@ -711,7 +711,7 @@ internal partial class Module1
     /// This releases the held reference and frees the holder itself only when bit 0 of flags is
     /// set.
     /// </summary>
-    internal static unsafe void* ref_ptr_scalar_deleting_dtor(ju* self, uint flags)
+    internal static unsafe void* ref_ptr_scalar_deleting_dtor(ref_ptr* self, uint flags)
     {
         uint num = *(uint*)self;
         if (num != 0)
@@ -728,7 +728,7 @@ internal partial class Module1
     /// <summary>
     /// This copies back to front ending at _Dest and returns the lowest slot written.
     /// </summary>
-    internal static unsafe ju* _Copy_backward_opt(ju* _First, ju* _Last, ju* _Dest, forward_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
+    internal static unsafe ref_ptr* _Copy_backward_opt(ref_ptr* _First, ref_ptr* _Last, ref_ptr* _Dest, forward_iterator_tag __unnamed003, _Nonscalar_ptr_iterator_tag __unnamed004, _Range_checked_iterator_tag __unnamed005)
     {
         if (_First != _Last)
         {
@@ -736,8 +736,8 @@ internal partial class Module1
             uint num;
             do
             {
-                _Last = (ju*)((byte*)_Last - 4);
-                _Dest = (ju*)((byte*)_Dest - 4);
+                _Last = (ref_ptr*)((byte*)_Last - 4);
+                _Dest = (ref_ptr*)((byte*)_Dest - 4);
                 ptr = *(void**)_Last;
                 if (ptr != null)
                 {
@@ -823,9 +823,9 @@ internal partial class Module1
     /// The document embeds its object list at offset 260. The returned pointer is valid only while
     /// the document lives.
     /// </summary>
-    internal static unsafe kx* Doc_GetObjectList(MivoZo_Doc* self)
+    internal static unsafe ref_ptr_vector* Doc_GetObjectList(MivoZo_Doc* self)
     {
-        return (kx*)((byte*)self + 260);
+        return (ref_ptr_vector*)((byte*)self + 260);
     }
 
     internal static unsafe void ref_ptr_dtor(qq* self)
@@ -841,7 +841,7 @@ internal partial class Module1
     /// This builds a begin iterator over the identifier list, which has the same layout as the
     /// object list with 20-byte elements.
     /// </summary>
-    internal static unsafe ql* vector_begin(qn* self, ql* result)
+    internal static unsafe uuid_vector_iterator* vector_begin(uuid_vector* self, uuid_vector_iterator* result)
     {
         void* ptr = *(void**)((byte*)self + 4);
         *(int*)result = 0;
@@ -854,7 +854,7 @@ internal partial class Module1
         return result;
     }
 
-    internal static unsafe ql* vector_end(qn* self, ql* result)
+    internal static unsafe uuid_vector_iterator* vector_end(uuid_vector* self, uuid_vector_iterator* result)
     {
         void* ptr = *(void**)((byte*)self + 8);
         *(int*)result = 0;
@@ -871,7 +871,7 @@ internal partial class Module1
     /// This passes each 20-byte identifier in [_First, _Last) to CNOI_UUID_dtor and leaves the storage
     /// allocated.
     /// </summary>
-    internal static unsafe void vector_Destroy(qn* self, CNOI_UUID* _First, CNOI_UUID* _Last)
+    internal static unsafe void vector_Destroy(uuid_vector* self, CNOI_UUID* _First, CNOI_UUID* _Last)
     {
         CNOI_UUID* ptr = _First;
         if (_First != _Last)
@@ -885,7 +885,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe ql* vector_iterator_ctor(ql* self, CNOI_UUID* _Ptr, std._Container_base* _Pvector)
+    internal static unsafe uuid_vector_iterator* vector_iterator_ctor(uuid_vector_iterator* self, CNOI_UUID* _Ptr, std._Container_base* _Pvector)
     {
         *(int*)self = 0;
         if ((CNOI_UUID*)_Pvector == null || *(uint*)((byte*)_Pvector + 4) > (uint)_Ptr || (uint)_Ptr > *(uint*)((byte*)_Pvector + 8))
@@ -898,7 +898,7 @@ internal partial class Module1
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool vector_const_iterator_ne(qt* self, qt* _Right)
+    internal static unsafe bool vector_const_iterator_ne(uuid_vector_const_iterator* self, uuid_vector_const_iterator* _Right)
     {
         if (*(uint*)self == 0u || (nint)(*(uint*)self) != *(int*)_Right)
         {
@@ -907,7 +907,7 @@ internal partial class Module1
         return (byte)((*(int*)((byte*)self + 4) == *(int*)((byte*)_Right + 4)) ? 1u : 0u) == 0;
     }
 
-    internal static unsafe qt* vector_const_iterator_ctor(qt* self, CNOI_UUID* _Ptr, std._Container_base* _Pvector)
+    internal static unsafe uuid_vector_const_iterator* vector_const_iterator_ctor(uuid_vector_const_iterator* self, CNOI_UUID* _Ptr, std._Container_base* _Pvector)
     {
         *(int*)self = 0;
         if ((CNOI_UUID*)_Pvector == null || *(uint*)((byte*)_Pvector + 4) > (uint)_Ptr || (uint)_Ptr > *(uint*)((byte*)_Pvector + 8))
@@ -920,7 +920,7 @@ internal partial class Module1
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool vector_const_iterator_eq(qt* self, qt* _Right)
+    internal static unsafe bool vector_const_iterator_eq(uuid_vector_const_iterator* self, uuid_vector_const_iterator* _Right)
     {
         if (*(uint*)self == 0u || (nint)(*(uint*)self) != *(int*)_Right)
         {
@@ -956,7 +956,7 @@ internal partial class Module1
         return ptr;
     }
 
-    internal static unsafe void _Destroy_range(CNOI_UUID* _First, CNOI_UUID* _Last, qv* _Al)
+    internal static unsafe void _Destroy_range(CNOI_UUID* _First, CNOI_UUID* _Last, uuid_allocator* _Al)
     {
         CNOI_UUID* ptr = _First;
         if (_First != _Last)
@@ -1002,7 +1002,7 @@ internal partial class Module1
         return ptr;
     }
 
-    internal static unsafe void _Destroy_range(CNOI_UUID* _First, CNOI_UUID* _Last, qv* _Al, _Nonscalar_ptr_iterator_tag __unnamed003)
+    internal static unsafe void _Destroy_range(CNOI_UUID* _First, CNOI_UUID* _Last, uuid_allocator* _Al, _Nonscalar_ptr_iterator_tag __unnamed003)
     {
         if (_First != _Last)
         {
@@ -1015,7 +1015,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe void allocator_destroy(qv* self, CNOI_UUID* _Ptr)
+    internal static unsafe void allocator_destroy(uuid_allocator* self, CNOI_UUID* _Ptr)
     {
         CNOI_UUID_dtor(_Ptr);
     }
@@ -1073,7 +1073,7 @@ internal partial class Module1
     /// The identifier count is the byte span divided by 20. For example, first 0x3000 and last
     /// 0x303C give 60 bytes, which is 3 identifiers.
     /// </summary>
-    internal static unsafe uint vector_size(qn* self)
+    internal static unsafe uint vector_size(uuid_vector* self)
     {
         uint num = *(uint*)((byte*)self + 4);
         uint result;
@@ -1091,7 +1091,7 @@ internal partial class Module1
     /// <summary>
     /// This is a bounds-checked identifier reference. For example, _Pos 2 yields first + 40.
     /// </summary>
-    internal static unsafe CNOI_UUID* vector_at(qn* self, uint _Pos)
+    internal static unsafe CNOI_UUID* vector_at(uuid_vector* self, uint _Pos)
     {
         uint num = *(uint*)((byte*)self + 4);
         if (num == 0 || _Pos >= (uint)((*(nint*)((byte*)self + 8) - (nint)num) / 20))
@@ -1122,7 +1122,7 @@ internal partial class Module1
     /// <summary>
     /// The identifier capacity is the span up to end of storage divided by 20.
     /// </summary>
-    internal static unsafe uint vector_capacity(qn* self)
+    internal static unsafe uint vector_capacity(uuid_vector* self)
     {
         uint num = *(uint*)((byte*)self + 4);
         uint result;
@@ -1174,7 +1174,7 @@ internal partial class Module1
     /// This gives the distance between identifier iterators in whole 20-byte elements. Both must
     /// refer to the same container.
     /// </summary>
-    internal static unsafe int vector_iterator_minus(ql* self, qt* _Right)
+    internal static unsafe int vector_iterator_minus(uuid_vector_iterator* self, uuid_vector_const_iterator* _Right)
     {
         if (*(uint*)self == 0u || (nint)(*(uint*)self) != *(int*)_Right)
         {
@@ -1187,17 +1187,17 @@ internal partial class Module1
     /// 214748364 is 4294967295 / 20 rounded down, so 214748364 * 20 = 4294967280 still fits in 32
     /// bits.
     /// </summary>
-    internal static unsafe uint vector_max_size(qn* self)
+    internal static unsafe uint vector_max_size(uuid_vector* self)
     {
         return 214748364u;
     }
 
-    internal static unsafe void allocator_deallocate(qv* self, CNOI_UUID* _Ptr, uint __unnamed001)
+    internal static unsafe void allocator_deallocate(uuid_allocator* self, CNOI_UUID* _Ptr, uint __unnamed001)
     {
         delete((void*)_Ptr);
     }
 
-    internal static unsafe int vector_const_iterator_minus(qt* self, qt* _Right)
+    internal static unsafe int vector_const_iterator_minus(uuid_vector_const_iterator* self, uuid_vector_const_iterator* _Right)
     {
         if (*(uint*)self == 0u || (nint)(*(uint*)self) != *(int*)_Right)
         {
@@ -1206,7 +1206,7 @@ internal partial class Module1
         return (*(int*)((byte*)self + 4) - *(int*)((byte*)_Right + 4)) / 20;
     }
 
-    internal static unsafe uint allocator_max_size(qv* self)
+    internal static unsafe uint allocator_max_size(uuid_allocator* self)
     {
         return 214748364u;
     }
@@ -1288,7 +1288,7 @@ internal partial class Module1
     /// This constructs an identifier in place from *_Val through CNOI_UUID_ctor. A null _Ptr is skipped. If
     /// construction throws, only the no-op placement delete runs.
     /// </summary>
-    internal static unsafe void allocator_construct(qv* self, CNOI_UUID* _Ptr, CNOI_UUID* _Val)
+    internal static unsafe void allocator_construct(uuid_allocator* self, CNOI_UUID* _Ptr, CNOI_UUID* _Val)
     {
         CNOI_UUID* ptr = _Ptr;
         bool flag = false;

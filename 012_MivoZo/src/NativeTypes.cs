@@ -86,15 +86,15 @@ internal unsafe struct _bstr_t
 }
 internal unsafe struct _variant_t { }
 // The host's short-named helpers: vector iterators, element slots.
-internal unsafe struct ju { }
+internal unsafe struct ref_ptr { }
 internal unsafe struct pu { }
 internal unsafe struct pv { }
-internal unsafe struct ql { }
-internal unsafe struct qn { }
+internal unsafe struct uuid_vector_iterator { }
+internal unsafe struct uuid_vector { }
 internal unsafe struct qq { }
-internal unsafe struct qt { }
+internal unsafe struct uuid_vector_const_iterator { }
 internal unsafe struct qu { }
-internal unsafe struct qv { }
+internal unsafe struct uuid_allocator { }
 internal unsafe struct rc { }
 internal unsafe struct rd { }
 
@@ -110,7 +110,7 @@ internal partial class Module1
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe void vector_Xlen();
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe ju* allocator_allocate(std.ls* self, uint _Count);
+	internal static extern unsafe ref_ptr* allocator_allocate(std.ref_ptr_allocator* self, uint _Count);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe void CNOI_BaseRefCount_AddRef(CNOI_BaseRefCount* self);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
@@ -159,10 +159,10 @@ namespace std
 	internal unsafe struct _Range_checked_iterator_tag { }
 	internal unsafe struct _Undefined_move_tag { }
 	internal unsafe struct _Unchanged_checked_iterator_base_type_tag { }
-	internal unsafe struct jc { }
-	internal unsafe struct kx { }
-	internal unsafe struct ls { }
-	internal unsafe struct ly { }
+	internal unsafe struct ref_ptr_vector_iterator { }
+	internal unsafe struct ref_ptr_vector { }
+	internal unsafe struct ref_ptr_allocator { }
+	internal unsafe struct ref_ptr_vector_const_iterator { }
 	internal unsafe struct lz { }
 	internal unsafe struct pw { }
 }
