@@ -21,17 +21,17 @@ namespace Project
     internal partial class Module1
     {
         // Methods
-        internal static unsafe void cfo(CWnd* self)
+        internal static unsafe void CWnd_EnableWindow(CWnd* self)
         {
             EnableWindow(*(((int*)(((IntPtr) 0x20) + ((int) self)))), 1);
         }
 
-        internal static unsafe CDocument* cfp(CView* self)
+        internal static unsafe CDocument* CView_GetDocument(CView* self)
         {
             return *(((CDocument**)(((IntPtr) 0x54) + ((int) self))));
         }
 
-        internal static unsafe uint cfq(CWinThread* self)
+        internal static unsafe uint CWinThread_ResumeThread(CWinThread* self)
         {
             return ResumeThread(*(((int*)(((IntPtr) 0x2c) + ((int) self)))));
         }
@@ -43,7 +43,7 @@ namespace Project
 
         internal static float pow(float _X, int _Y)
         {
-            return clt(_X, _Y);
+            return _Pow_int(_X, _Y);
         }
 
         /// <summary>
@@ -51,7 +51,7 @@ namespace Project
         /// so only one of them holds it afterward.
         /// </summary>
         [SpecialName]
-        internal static unsafe CHandle* cfr(CHandle* self, CHandle* h)
+        internal static unsafe CHandle* CHandle_CopyConstruct(CHandle* self, CHandle* h)
         {
             void* voidPtr = *(((void**)(((IntPtr) 0) + ((int) h))));
             *(((void**)(((IntPtr) 0) + ((int) h)))) = null;
@@ -59,7 +59,7 @@ namespace Project
             return self;
         }
 
-        internal static unsafe void cfs(CHandle* self, void* h)
+        internal static unsafe void CHandle_Attach(CHandle* self, void* h)
         {
             *(((void**)(((IntPtr) 0) + ((int) self)))) = h;
         }
@@ -68,14 +68,14 @@ namespace Project
         /// Detaches and returns the handle; the holder is left null and the caller becomes
         /// responsible for it.
         /// </summary>
-        internal static unsafe void* cft(CHandle* self)
+        internal static unsafe void* CHandle_Detach(CHandle* self)
         {
             void* voidPtr = *(((void**)(((IntPtr) 0) + ((int) self))));
             *(((void**)(((IntPtr) 0) + ((int) self)))) = null;
             return voidPtr;
         }
 
-        internal static unsafe CAtlReleaseManagedClassFactories* cfv(CAtlReleaseManagedClassFactories* self)
+        internal static unsafe CAtlReleaseManagedClassFactories* CAtlReleaseManagedClassFactories_Construct(CAtlReleaseManagedClassFactories* self)
         {
             return self;
         }
@@ -90,7 +90,7 @@ namespace Project
         /// closed twice.
         /// </summary>
         [SpecialName]
-        internal static unsafe CRegKey* cfz(CRegKey* self, CRegKey* key)
+        internal static unsafe CRegKey* CRegKey_CopyConstruct(CRegKey* self, CRegKey* key)
         {
             HKEY__* keyPtr = *(((HKEY__**)(((IntPtr) 0) + ((int) key))));
             *(((HKEY__**)(((IntPtr) 0) + ((int) key)))) = null;
@@ -101,19 +101,19 @@ namespace Project
         /// <summary>
         /// Detaches the key from the holder without closing it; the caller must close it.
         /// </summary>
-        internal static unsafe HKEY__* cga(CRegKey* self)
+        internal static unsafe HKEY__* CRegKey_Detach(CRegKey* self)
         {
             HKEY__* keyPtr = *(((HKEY__**)(((IntPtr) 0) + ((int) self))));
             *(((HKEY__**)(((IntPtr) 0) + ((int) self)))) = null;
             return keyPtr;
         }
 
-        internal static unsafe void cgb(CRegKey* self, HKEY__* hKey)
+        internal static unsafe void CRegKey_Attach(CRegKey* self, HKEY__* hKey)
         {
             *(((HKEY__**)(((IntPtr) 0) + ((int) self)))) = hKey;
         }
 
-        internal static unsafe void cgc(CWinFormsView* self, CDC* dc)
+        internal static unsafe void CWinFormsView_OnDraw(CWinFormsView* self, CDC* dc)
         {
         }
 
@@ -131,7 +131,7 @@ namespace Project
         /// Fetches the hosted WinForms control through the GCHandle kept in the control site; a
         /// null helper target or control raises an invalid-argument exception.
         /// </summary>
-        internal static unsafe Control cgf(CWinFormsControlSite* self)
+        internal static unsafe Control GetControlFromHost(CWinFormsControlSite* self)
         {
             Control m_pControl;
             IntPtr ptr = new IntPtr((long) *(((int*)(((IntPtr) 240) + ((int) self)))));
@@ -151,25 +151,25 @@ namespace Project
             dxn((CWnd*) self);
         }
 
-        internal static unsafe Control cgk(CWinFormsView* self)
+        internal static unsafe Control CWinFormsView_GetControl(CWinFormsView* self)
         {
             CWinFormsControlSite* sitePtr = *(((CWinFormsControlSite**)(((IntPtr) 0xac) + ((int) self))));
             Control control = null;
             if (sitePtr != null)
             {
-                control = cgf(sitePtr);
+                control = GetControlFromHost(sitePtr);
             }
             return control;
         }
 
-        internal static unsafe sbyte* cgo(logic_error* self)
+        internal static unsafe sbyte* logic_error_what(logic_error* self)
         {
-            return dux((kf*) (((IntPtr) 12) + ((int) self)));
+            return string_c_str((kf*) (((IntPtr) 12) + ((int) self)));
         }
 
-        internal static unsafe sbyte* cgt(runtime_error* self)
+        internal static unsafe sbyte* runtime_error_what(runtime_error* self)
         {
-            return dux((kf*) (((IntPtr) 12) + ((int) self)));
+            return string_c_str((kf*) (((IntPtr) 12) + ((int) self)));
         }
 
         /// <summary>
@@ -197,7 +197,7 @@ namespace Project
             {
                 if (!constructed)
                 {
-                    ___CxxCallUnwindDelDtor(cff, (void*) viewPtr);
+                    ___CxxCallUnwindDelDtor(operator_delete, (void*) viewPtr);
                 }
             }
             return (CObject*) resultPtr;
@@ -251,7 +251,7 @@ namespace Project
             Control control = null;
             if (sitePtr != null)
             {
-                control = cgf(sitePtr);
+                control = GetControlFromHost(sitePtr);
             }
             ((Palette_UserControl) control).Palette_UserControl_Close();
         }
@@ -262,7 +262,7 @@ namespace Project
             Control control = null;
             if (sitePtr != null)
             {
-                control = cgf(sitePtr);
+                control = GetControlFromHost(sitePtr);
             }
             ((Palette_UserControl) control).EnableControl(enable);
         }
@@ -322,9 +322,9 @@ namespace Project
             return *(((CNP_FFBauteil_Doc**)(((IntPtr) 0x54) + ((int) self))));
         }
 
-        internal unsafe static void cih(bad_weak_ptr* self)
+        internal unsafe static void bad_weak_ptr_Destruct(bad_weak_ptr* self)
         {
-            ecg((exception*) self);
+            exception_Destruct((exception*) self);
         }
 
         internal static unsafe void cij(CNP_FFBauteil_Doc* self, NP_FFBauteil_Doc_InputActual inputActual)
@@ -372,7 +372,7 @@ namespace Project
             {
                 if (!constructed)
                 {
-                    ___CxxCallUnwindDelDtor(cff, (void*) viewPtr);
+                    ___CxxCallUnwindDelDtor(operator_delete, (void*) viewPtr);
                 }
             }
             return (CObject*) resultPtr;
@@ -389,7 +389,7 @@ namespace Project
             Control control = null;
             if (sitePtr != null)
             {
-                control = cgf(sitePtr);
+                control = GetControlFromHost(sitePtr);
             }
             ((Palette_UserControl) (NP_FFBauteilUC) control).DLG_Ctrl.InitAllActiveValueInGraphic();
         }
@@ -434,7 +434,7 @@ namespace Project
             Control control = null;
             if (sitePtr != null)
             {
-                control = cgf(sitePtr);
+                control = GetControlFromHost(sitePtr);
             }
             bauteilUC = (NP_FFBauteilUC) control;
             ((Bt_Stuetze3_Dlg_Data) ((Palette_UserControl) bauteilUC).DLG_Ctrl.DataClass).Eigensch_Dlg_BLage.Params_Dlg_LaengBew.Placement_From = *(((double*)(((IntPtr) 0x128) + ((int) self))));
@@ -448,7 +448,7 @@ namespace Project
             Control control = null;
             if (sitePtr != null)
             {
-                control = cgf(sitePtr);
+                control = GetControlFromHost(sitePtr);
             }
             bauteilUC = (NP_FFBauteilUC) control;
             ((Bt_Stuetze3_Dlg_Data) ((Palette_UserControl) bauteilUC).DLG_Ctrl.DataClass).Eigensch_Dlg_BLage.Params_Dlg_LaengBew.Placement_To = *(((double*)(((IntPtr) 0x130) + ((int) self))));
@@ -783,7 +783,7 @@ namespace Project
         /// 81, giving 243; a negative exponent returns the reciprocal of the positive power, and an
         /// exponent of zero gives 1.
         /// </summary>
-        internal static float clt(float _X, int _Y)
+        internal static float _Pow_int(float _X, int _Y)
         {
             uint exponent;
             if (_Y < 0)
@@ -824,7 +824,7 @@ namespace Project
             Control control = null;
             if (sitePtr != null)
             {
-                control = cgf(sitePtr);
+                control = GetControlFromHost(sitePtr);
             }
             return control;
         }
@@ -1112,7 +1112,7 @@ namespace Project
         /// <summary>
         /// Returns the window handle, or null when the window object itself is null.
         /// </summary>
-        internal unsafe static HWND__* cng(CWnd* self)
+        internal unsafe static HWND__* CWnd_GetSafeHwnd(CWnd* self)
         {
             CWnd* wnd = self;
             int hwnd = (wnd != null) ? *(((int*)(((IntPtr) 0x20) + ((int) wnd)))) : 0;

@@ -111,7 +111,7 @@ namespace Project
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe void ___CxxCallUnwindDelDtor(_DelDtor pDtor, void* pObject);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe void cff(void* p);
+		internal static extern unsafe void operator_delete(void* p);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe void cfy();
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
@@ -127,9 +127,9 @@ namespace Project
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe int ecr(Microsoft.VisualC.MFC.CWinFormsView* self, sbyte* lpszClassName, sbyte* lpszWindowName, uint dwStyle, tagRECT* rect, CWnd* pParentWnd, uint nID, CCreateContext* pContext);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe void ecg(std.exception* self);
+		internal static extern unsafe void exception_Destruct(std.exception* self);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe sbyte* dux(kf* self);
+		internal static extern unsafe sbyte* string_c_str(kf* self);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe void eax(CNOI_BaseRefCount* self);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
