@@ -176,7 +176,7 @@ namespace Project
         /// Allocates the view and runs its constructor; if construction throws, the finally block
         /// frees the raw memory, and a failed allocation yields null.
         /// </summary>
-        internal unsafe static CObject* chb()
+        internal unsafe static CObject* CNP__View_CreateObject()
         {
             CNP__View* viewPtr = (CNP__View*) @new(0xd4);
             bool constructed = false;
@@ -185,7 +185,7 @@ namespace Project
             {
                 if (viewPtr != null)
                 {
-                    resultPtr = chh(viewPtr);
+                    resultPtr = CNP__View_CNP__View(viewPtr);
                 }
                 else
                 {
@@ -203,14 +203,14 @@ namespace Project
             return (CObject*) resultPtr;
         }
 
-        internal static unsafe CRuntimeClass* chc()
+        internal static unsafe CRuntimeClass* CNP__View_GetRuntimeClass()
         {
-            return ecj();
+            return CNP__View_GetThisClass();
         }
 
-        internal static unsafe AFX_MSGMAP* chf(CNP__View* self)
+        internal static unsafe AFX_MSGMAP* CNP__View_GetMessageMap(CNP__View* self)
         {
-            return chg();
+            return CNP__View_GetThisMessageMap();
         }
 
         /// <summary>
@@ -218,7 +218,7 @@ namespace Project
         /// and loads its last saved state; false only when no such constructor exists.
         /// </summary>
         [return: MarshalAs(UnmanagedType.U1)]
-        internal static unsafe bool chj(CNP__View* self)
+        internal static unsafe bool CNP__View_OnCreate(CNP__View* self)
         {
             Palette_UserControl control;
             int num = *(((int*)(((IntPtr) 0x58) + ((int) self))));
@@ -245,7 +245,7 @@ namespace Project
             return true;
         }
 
-        internal static unsafe void chn(CNP__View* self)
+        internal static unsafe void CNP__View_OnClose(CNP__View* self)
         {
             CWinFormsControlSite* sitePtr = *(((CWinFormsControlSite**)(((IntPtr) 0xac) + ((int) self))));
             Control control = null;
@@ -256,7 +256,7 @@ namespace Project
             ((Palette_UserControl) control).Palette_UserControl_Close();
         }
 
-        internal unsafe static void cho(CNP__View* self, [MarshalAs(UnmanagedType.U1)] bool enable)
+        internal unsafe static void CNP__View_EnableControl(CNP__View* self, [MarshalAs(UnmanagedType.U1)] bool enable)
         {
             CWinFormsControlSite* sitePtr = *(((CWinFormsControlSite**)(((IntPtr) 0xac) + ((int) self))));
             Control control = null;
@@ -267,9 +267,9 @@ namespace Project
             ((Palette_UserControl) control).EnableControl(enable);
         }
 
-        internal unsafe static void chq(CNP__View* self, object sender, EventArgs e)
+        internal unsafe static void CNP__View_OnPaletteStartStop(CNP__View* self, object sender, EventArgs e)
         {
-            dsy(self, *(((int*)(((IntPtr) 0x54) + ((int) self)))));
+            CNP__View_NotifyPaletteStartStop(self, *(((int*)(((IntPtr) 0x54) + ((int) self)))));
         }
 
         internal static unsafe CBewEingVor* chr(CBewObjekte* self)
@@ -317,7 +317,7 @@ namespace Project
             return *(((CBew3DSchPkt**)(((IntPtr) 0x56c) + ((int) self))));
         }
 
-        internal static unsafe CNP_FFBauteil_Doc* cib(CNP_FFBauteil_View* self)
+        internal static unsafe CNP_FFBauteil_Doc* CNP_FFBauteil_View_GetDocument(CNP_FFBauteil_View* self)
         {
             return *(((CNP_FFBauteil_Doc**)(((IntPtr) 0x54) + ((int) self))));
         }
@@ -327,12 +327,12 @@ namespace Project
             exception_Destruct((exception*) self);
         }
 
-        internal static unsafe void cij(CNP_FFBauteil_Doc* self, NP_FFBauteil_Doc_InputActual inputActual)
+        internal static unsafe void CNP_FFBauteil_Doc_SetInputActual(CNP_FFBauteil_Doc* self, NP_FFBauteil_Doc_InputActual inputActual)
         {
             *(((int*)(((IntPtr) 0xf8) + ((int) self)))) = (int) inputActual;
         }
 
-        internal static unsafe NP_FFBauteil_Doc_DefinitionTyp cik(CNP_FFBauteil_Doc* self)
+        internal static unsafe NP_FFBauteil_Doc_DefinitionTyp CNP_FFBauteil_Doc_GetDefinitionTyp(CNP_FFBauteil_Doc* self)
         {
             return (NP_FFBauteil_Doc_DefinitionTyp) (*(((int*)(((IntPtr) 0xfc) + ((int) self)))));
         }
@@ -351,7 +351,7 @@ namespace Project
         /// Same allocate-then-construct pattern as the smaller view, with the larger object size of
         /// this view.
         /// </summary>
-        internal unsafe static CObject* cin()
+        internal unsafe static CObject* CNP_FFBauteil_View_CreateObject()
         {
             CNP_FFBauteil_View* viewPtr = (CNP_FFBauteil_View*) @new(0x248);
             bool constructed = false;
@@ -360,7 +360,7 @@ namespace Project
             {
                 if (viewPtr != null)
                 {
-                    resultPtr = cit(viewPtr);
+                    resultPtr = CNP_FFBauteil_View_CNP_FFBauteil_View(viewPtr);
                 }
                 else
                 {
@@ -378,12 +378,12 @@ namespace Project
             return (CObject*) resultPtr;
         }
 
-        internal static unsafe int ciw(CNP_FFBauteil_View* self, sbyte* lpszClassName, sbyte* lpszWindowName, uint dwStyle, tagRECT* rect, CWnd* pParentWnd, uint nID, CCreateContext* pContext)
+        internal static unsafe int CNP_FFBauteil_View_Create(CNP_FFBauteil_View* self, sbyte* lpszClassName, sbyte* lpszWindowName, uint dwStyle, tagRECT* rect, CWnd* pParentWnd, uint nID, CCreateContext* pContext)
         {
-            return ecr((CWinFormsView*) self, lpszClassName, lpszWindowName, dwStyle, rect, pParentWnd, nID, pContext);
+            return CWinFormsView_Create((CWinFormsView*) self, lpszClassName, lpszWindowName, dwStyle, rect, pParentWnd, nID, pContext);
         }
 
-        internal unsafe static void ciz(CNP_FFBauteil_View* self, object sender, EventArgs e)
+        internal unsafe static void CNP_FFBauteil_View_InitAllActiveValueInGraphic(CNP_FFBauteil_View* self, object sender, EventArgs e)
         {
             CWinFormsControlSite* sitePtr = *(((CWinFormsControlSite**)(((IntPtr) 0xac) + ((int) self))));
             Control control = null;
@@ -398,7 +398,7 @@ namespace Project
         /// Copies the placement range from the dialog into both the view and its document, so both
         /// hold the same From and To values, then passes code 2 on to the view.
         /// </summary>
-        internal static unsafe void cjb(CNP_FFBauteil_View* self, object sender, UpdateReinf3DPlacement_DlgData_EventArgs e)
+        internal static unsafe void CNP_FFBauteil_View_UpdateReinf3DPlacement_DlgData(CNP_FFBauteil_View* self, object sender, UpdateReinf3DPlacement_DlgData_EventArgs e)
         {
             CNP_FFBauteil_Doc* docPtr = *(((CNP_FFBauteil_Doc**)(((IntPtr) 0x54) + ((int) self))));
             *(((double*)(((IntPtr) 0x128) + ((int) self)))) = e.PlacmntFrom;
@@ -415,7 +415,7 @@ namespace Project
         /// Rounds w to the nearest multiple of gen, halves away from zero: w 7.4 with gen 0.5 gives
         /// 7.5, w -7.4 gives -7.5. A gen of zero yields a division by zero.
         /// </summary>
-        internal static unsafe double cju(CNP_FFBauteil_View* self, double w, double gen)
+        internal static unsafe double CNP_FFBauteil_View_Round(CNP_FFBauteil_View* self, double w, double gen)
         {
             double offset = 0.5;
             // The offset follows the sign of w because the int cast truncates toward zero; without
@@ -427,7 +427,7 @@ namespace Project
             return (((int) ((w / gen) + offset)) * gen);
         }
 
-        internal unsafe static void cjv(CNP_FFBauteil_View* self)
+        internal unsafe static void CNP_FFBauteil_View_SetPlacement_From(CNP_FFBauteil_View* self)
         {
             NP_FFBauteilUC bauteilUC;
             CWinFormsControlSite* sitePtr = *(((CWinFormsControlSite**)(((IntPtr) 0xac) + ((int) self))));
@@ -441,7 +441,7 @@ namespace Project
             ((Palette_UserControl) bauteilUC).Palette_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.Refresh();
         }
 
-        internal unsafe static void cjw(CNP_FFBauteil_View* self)
+        internal unsafe static void CNP_FFBauteil_View_SetPlacement_To(CNP_FFBauteil_View* self)
         {
             NP_FFBauteilUC bauteilUC;
             CWinFormsControlSite* sitePtr = *(((CWinFormsControlSite**)(((IntPtr) 0xac) + ((int) self))));
@@ -532,7 +532,7 @@ namespace Project
         /// Creates the delegate proxy for the native view on first use and keeps it in the handle,
         /// so later calls return the same proxy.
         /// </summary>
-        internal unsafe static CNP__View.delegate_proxy_type ckq(delegate_map.@internal.lt* self, CNP__View* pNativeTarget)
+        internal unsafe static CNP__View.delegate_proxy_type CNP__View_GetDelegateProxy(delegate_map.@internal.lt* self, CNP__View* pNativeTarget)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)(((IntPtr) 4) + ((int) self)))));
             GCHandle handle = (GCHandle) ptr;
@@ -577,7 +577,7 @@ namespace Project
         /// Lazily creates and caches the proxy for this view type, the same way as for the other
         /// view.
         /// </summary>
-        internal unsafe static CNP_FFBauteil_View.delegate_proxy_type ckv(delegate_map.@internal.nr* self, CNP_FFBauteil_View* pNativeTarget)
+        internal unsafe static CNP_FFBauteil_View.delegate_proxy_type CNP_FFBauteil_View_GetDelegateProxy(delegate_map.@internal.nr* self, CNP_FFBauteil_View* pNativeTarget)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)(((IntPtr) 4) + ((int) self)))));
             GCHandle handle = (GCHandle) ptr;

@@ -68,7 +68,7 @@ internal unsafe struct CNP__View
 	{
 		private CNP__View* m_p_native_target;
 		public delegate_proxy_type(CNP__View* pNativeTarget) { m_p_native_target = pNativeTarget; }
-		public void chq(object sender, EventArgs e) { Project.Module1.chq(m_p_native_target, sender, e); }
+		public void OnPaletteStartStop(object sender, EventArgs e) { Project.Module1.CNP__View_OnPaletteStartStop(m_p_native_target, sender, e); }
 	}
 }
 
@@ -79,8 +79,8 @@ internal unsafe struct CNP_FFBauteil_View
 	{
 		private CNP_FFBauteil_View* m_p_native_target;
 		public delegate_proxy_type(CNP_FFBauteil_View* pNativeTarget) { m_p_native_target = pNativeTarget; }
-		public void ciz(object sender, EventArgs e) { Project.Module1.ciz(m_p_native_target, sender, e); }
-		public void cjb(object sender, Dormebex.Delegates.UpdateReinf3DPlacement_DlgData_EventArgs e) { Project.Module1.cjb(m_p_native_target, sender, e); }
+		public void InitAllActiveValueInGraphic(object sender, EventArgs e) { Project.Module1.CNP_FFBauteil_View_InitAllActiveValueInGraphic(m_p_native_target, sender, e); }
+		public void UpdateReinf3DPlacement_DlgData(object sender, Dormebex.Delegates.UpdateReinf3DPlacement_DlgData_EventArgs e) { Project.Module1.CNP_FFBauteil_View_UpdateReinf3DPlacement_DlgData(m_p_native_target, sender, e); }
 	}
 }
 
@@ -123,9 +123,9 @@ namespace Project
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe void eci(Microsoft.VisualC.MFC.CWinFormsControlSite* self);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe CRuntimeClass* ecj();
+		internal static extern unsafe CRuntimeClass* CNP__View_GetThisClass();
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe int ecr(Microsoft.VisualC.MFC.CWinFormsView* self, sbyte* lpszClassName, sbyte* lpszWindowName, uint dwStyle, tagRECT* rect, CWnd* pParentWnd, uint nID, CCreateContext* pContext);
+		internal static extern unsafe int CWinFormsView_Create(Microsoft.VisualC.MFC.CWinFormsView* self, sbyte* lpszClassName, sbyte* lpszWindowName, uint dwStyle, tagRECT* rect, CWnd* pParentWnd, uint nID, CCreateContext* pContext);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe void exception_Destruct(std.exception* self);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
@@ -149,13 +149,13 @@ namespace Project
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe void dxx(CStdLine3D* self, CStdLine3D* other);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe AFX_MSGMAP* chg();
+		internal static extern unsafe AFX_MSGMAP* CNP__View_GetThisMessageMap();
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe CNP__View* chh(CNP__View* self);
+		internal static extern unsafe CNP__View* CNP__View_CNP__View(CNP__View* self);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe void dsy(CNP__View* self, int pDoc);
+		internal static extern unsafe void CNP__View_NotifyPaletteStartStop(CNP__View* self, int pDoc);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe CNP_FFBauteil_View* cit(CNP_FFBauteil_View* self);
+		internal static extern unsafe CNP_FFBauteil_View* CNP_FFBauteil_View_CNP_FFBauteil_View(CNP_FFBauteil_View* self);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe void cjo(CNP_FFBauteil_View* self, int code);
 	}

@@ -139,7 +139,7 @@ namespace DormerioHost
                     stuetze.Eigensch_Dlg_BLage.Params_Dlg_LaengBew.Placement_To = double.Parse(Arg(args, 2) ?? "3000");
                     uc.Palette_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.Refresh();
                 }
-                // 026's view keeps the placement range in the 3D placement (cjb): the host's range goes
+                // 026's view keeps the placement range in the 3D placement (CNP_FFBauteil_View_UpdateReinf3DPlacement_DlgData): the host's range goes
                 // there too, for the opening edge the only range; the bars' range edits follow it.
                 var rand = data as Dormebex.QualeTraDlg.BewRandEinf.BewRandEinf_Data;
                 if (rand != null)
