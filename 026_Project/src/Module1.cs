@@ -272,17 +272,17 @@ namespace Project
             CNP__View_NotifyPaletteStartStop(self, *(((int*)(((IntPtr) 0x54) + ((int) self)))));
         }
 
-        internal static unsafe CBewEingVor* chr(CBewObjekte* self)
+        internal static unsafe CBewEingVor* CBewObjekte_GetBewEingVor(CBewObjekte* self)
         {
             return *(((CBewEingVor**)(((IntPtr) 0x10) + ((int) self))));
         }
 
-        internal static unsafe CSelEleImAus* chs(CBewObjekte* self)
+        internal static unsafe CSelEleImAus* CBewObjekte_GetSelEleImAus(CBewObjekte* self)
         {
             return *(((CSelEleImAus**)(((IntPtr) 0x18) + ((int) self))));
         }
 
-        internal static unsafe CBewStdWerte* cht(CBewObjekte* self)
+        internal static unsafe CBewStdWerte* CBewObjekte_GetBewStdWerte(CBewObjekte* self)
         {
             return *(((CBewStdWerte**)(((IntPtr) 0x1c) + ((int) self))));
         }
@@ -292,12 +292,12 @@ namespace Project
             *(((sbyte*)(((IntPtr) 0x56b) + ((int) self)))) = 0;
         }
 
-        internal static unsafe IBewBautDlgFunctions* chv(CBewBautExp* self)
+        internal static unsafe IBewBautDlgFunctions* CBewBautExp_GetBewBautDlgFunctions(CBewBautExp* self)
         {
             return *(((IBewBautDlgFunctions**)(((IntPtr) 0x560) + ((int) self))));
         }
 
-        internal static unsafe CBewBautObjekt* chw(CBewBautExp* self)
+        internal static unsafe CBewBautObjekt* CBewBautExp_GetBewBautObjekt(CBewBautExp* self)
         {
             return *(((CBewBautObjekt**)(((IntPtr) 0x554) + ((int) self))));
         }
@@ -307,12 +307,12 @@ namespace Project
             return *(((int*)(((IntPtr) 0x30) + ((int) self))));
         }
 
-        internal static unsafe CDblArray* chz(CBewBautZKooEing* self)
+        internal static unsafe CDblArray* CBewBautZKooEing_GetDblArray(CBewBautZKooEing* self)
         {
             return ((CDblArray*) (((IntPtr) 0x554) + ((int) self)));
         }
 
-        internal static unsafe CBew3DSchPkt* cia(CBewBautZKooEing* self)
+        internal static unsafe CBew3DSchPkt* CBewBautZKooEing_GetBew3DSchPkt(CBewBautZKooEing* self)
         {
             return *(((CBew3DSchPkt**)(((IntPtr) 0x56c) + ((int) self))));
         }
