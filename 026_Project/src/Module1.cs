@@ -455,14 +455,14 @@ namespace Project
             ((Palette_UserControl) bauteilUC).Palette_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.Refresh();
         }
 
-        internal static unsafe CWinFormsEventsHelper ckg(lr* self)
+        internal static unsafe CWinFormsEventsHelper CNP__View_GetEventsHelper(lr* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
             return (CWinFormsEventsHelper) handle.Target;
         }
 
-        internal static unsafe CWinFormsEventsHelper ckh(lr* self)
+        internal static unsafe CWinFormsEventsHelper CNP_FFBauteil_View_GetEventsHelper(lr* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -473,7 +473,7 @@ namespace Project
         /// Allocates a new GCHandle for the Type and keeps its value in the native slot; it must be
         /// freed later or the Type stays rooted.
         /// </summary>
-        internal static unsafe ls* cki(ls* self, Type t)
+        internal static unsafe ls* TypeHandle_Construct(ls* self, Type t)
         {
             IntPtr ptr = (IntPtr) GCHandle.Alloc(t);
             *(((int*)self)) = (int) ptr.ToPointer();
@@ -484,7 +484,7 @@ namespace Project
         /// Frees the handle and zeroes the slot so a second free finds no handle value.
         /// </summary>
         [DebuggerStepThrough]
-        internal static unsafe void ckj(ls* self)
+        internal static unsafe void TypeHandle_Destruct(ls* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -496,7 +496,7 @@ namespace Project
         /// Reuses the existing handle and only swaps its target, so no new handle is allocated.
         /// </summary>
         [DebuggerStepThrough]
-        internal static unsafe ls* ckk(ls* self, Type t)
+        internal static unsafe ls* TypeHandle_Assign(ls* self, Type t)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -504,7 +504,7 @@ namespace Project
             return self;
         }
 
-        internal static unsafe Type ckl(ls* self)
+        internal static unsafe Type TypeHandle_GetTarget(ls* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -512,7 +512,7 @@ namespace Project
         }
 
         [DebuggerStepThrough]
-        internal static unsafe ka* ckm(ka* self)
+        internal static unsafe ka* DelegateHandle_Construct(ka* self)
         {
             IntPtr ptr = (IntPtr) GCHandle.Alloc(null);
             *(((int*)self)) = (int) ptr.ToPointer();
@@ -520,7 +520,7 @@ namespace Project
         }
 
         [DebuggerStepThrough]
-        internal static unsafe void ckn(ka* self)
+        internal static unsafe void DelegateHandle_Destruct(ka* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -652,7 +652,7 @@ namespace Project
         }
 
         [DebuggerStepThrough]
-        internal static unsafe oq* clf(oq* self)
+        internal static unsafe oq* ViewProxyHandle_Construct(oq* self)
         {
             IntPtr ptr = (IntPtr) GCHandle.Alloc(null);
             *(((int*)self)) = (int) ptr.ToPointer();
@@ -660,7 +660,7 @@ namespace Project
         }
 
         [DebuggerStepThrough]
-        internal static unsafe void clg(oq* self)
+        internal static unsafe void ViewProxyHandle_Destruct(oq* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -669,7 +669,7 @@ namespace Project
         }
 
         [DebuggerStepThrough]
-        internal static unsafe oq* clh(oq* self, CNP__View.delegate_proxy_type t)
+        internal static unsafe oq* ViewProxyHandle_Assign(oq* self, CNP__View.delegate_proxy_type t)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -677,14 +677,14 @@ namespace Project
             return self;
         }
 
-        internal static unsafe CNP__View.delegate_proxy_type cli(oq* self)
+        internal static unsafe CNP__View.delegate_proxy_type ViewProxyHandle_GetTarget(oq* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
             return (CNP__View.delegate_proxy_type) handle.Target;
         }
 
-        internal static unsafe CNP__View.delegate_proxy_type clj(oq* self)
+        internal static unsafe CNP__View.delegate_proxy_type ViewProxyHandle_Dereference(oq* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -692,7 +692,7 @@ namespace Project
         }
 
         [DebuggerStepThrough]
-        internal static unsafe oy* clk(oy* self)
+        internal static unsafe oy* FFBauteilViewProxyHandle_Construct(oy* self)
         {
             IntPtr ptr = (IntPtr) GCHandle.Alloc(null);
             *(((int*)self)) = (int) ptr.ToPointer();
@@ -700,7 +700,7 @@ namespace Project
         }
 
         [DebuggerStepThrough]
-        internal static unsafe void cll(oy* self)
+        internal static unsafe void FFBauteilViewProxyHandle_Destruct(oy* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -709,7 +709,7 @@ namespace Project
         }
 
         [DebuggerStepThrough]
-        internal static unsafe oy* clm(oy* self, CNP_FFBauteil_View.delegate_proxy_type t)
+        internal static unsafe oy* FFBauteilViewProxyHandle_Assign(oy* self, CNP_FFBauteil_View.delegate_proxy_type t)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -717,14 +717,14 @@ namespace Project
             return self;
         }
 
-        internal static unsafe CNP_FFBauteil_View.delegate_proxy_type cln(oy* self)
+        internal static unsafe CNP_FFBauteil_View.delegate_proxy_type FFBauteilViewProxyHandle_GetTarget(oy* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
             return (CNP_FFBauteil_View.delegate_proxy_type) handle.Target;
         }
 
-        internal static unsafe CNP_FFBauteil_View.delegate_proxy_type clo(oy* self)
+        internal static unsafe CNP_FFBauteil_View.delegate_proxy_type FFBauteilViewProxyHandle_Dereference(oy* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
