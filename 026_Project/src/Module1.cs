@@ -552,7 +552,7 @@ namespace Project
         /// Element count of the vector, taken as the distance between its first and end pointers in
         /// 4-byte steps; an unallocated vector counts as zero.
         /// </summary>
-        internal static unsafe uint ckr(kv* self)
+        internal static unsafe uint PointerVector_Size(kv* self)
         {
             uint first = (uint) *(((int*)(((IntPtr) 4) + ((int) self))));
             int count = (first == 0) ? 0 : ((*(((int*)(((IntPtr) 8) + ((int) self)))) - ((int) first)) >> 2);
@@ -563,7 +563,7 @@ namespace Project
         /// Out-of-range positions are reported, and the address is still computed from the first
         /// pointer.
         /// </summary>
-        internal static unsafe nk* cks(kv* self, uint _Pos)
+        internal static unsafe nk* PointerVector_At(kv* self, uint _Pos)
         {
             uint first = (uint) *(((int*)(((IntPtr) 4) + ((int) self))));
             if ((first == 0) || (_Pos >= ((uint)((*(((int*)(((IntPtr) 8) + ((int) self)))) - ((int) first)) >> 2))))
@@ -593,12 +593,12 @@ namespace Project
             return (CNP_FFBauteil_View.delegate_proxy_type) handle3.Target;
         }
 
-        internal static unsafe void ckx(kx* self)
+        internal static unsafe void GeoMatrixPtr_Destruct(kx* self)
         {
             uint rep = (uint) *(((int*)self));
             if (rep != 0)
             {
-                eay(rep);
+                CNOI_BaseRefCount_Release(rep);
             }
         }
 
@@ -607,44 +607,44 @@ namespace Project
         /// the old one is released.
         /// </summary>
         [SpecialName]
-        internal static unsafe kx* cky(kx* self, kx* other)
+        internal static unsafe kx* GeoMatrixPtr_CopyConstruct(kx* self, kx* other)
         {
             *(((int*)self)) = 0;
             CNOI_GeoMatrix_4x4* matrixPtr = (CNOI_GeoMatrix_4x4*) *(((int*)other));
             if (matrixPtr != null)
             {
-                eax((CNOI_BaseRefCount*) matrixPtr);
+                CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*) matrixPtr);
                 uint rep = (uint) *(((int*)self));
                 if (rep != 0)
                 {
-                    eay(rep);
+                    CNOI_BaseRefCount_Release(rep);
                 }
             }
             *(((int*)self)) = (int) matrixPtr;
             return self;
         }
 
-        internal static unsafe void clb(nt* self)
+        internal static unsafe void FFUnitPtr_Destruct(nt* self)
         {
             uint rep = (uint) *(((int*)self));
             if (rep != 0)
             {
-                eay(rep);
+                CNOI_BaseRefCount_Release(rep);
             }
         }
 
         [SpecialName]
-        internal static unsafe nt* clc(nt* self, nt* other)
+        internal static unsafe nt* FFUnitPtr_CopyConstruct(nt* self, nt* other)
         {
             *(((int*)self)) = 0;
             CNOI_ENG_FFUnit* unitPtr = (CNOI_ENG_FFUnit*) *(((int*)other));
             if (unitPtr != null)
             {
-                eax((CNOI_BaseRefCount*) unitPtr);
+                CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*) unitPtr);
                 uint rep = (uint) *(((int*)self));
                 if (rep != 0)
                 {
-                    eay(rep);
+                    CNOI_BaseRefCount_Release(rep);
                 }
             }
             *(((int*)self)) = (int) unitPtr;
@@ -732,13 +732,13 @@ namespace Project
         }
 
         [return: MarshalAs(UnmanagedType.U1)]
-        internal static unsafe bool clp(nk* self)
+        internal static unsafe bool VectorItem_IsNull(nk* self)
         {
             return (*(((int*)self)) == 0);
         }
 
         [return: MarshalAs(UnmanagedType.U1)]
-        internal static unsafe bool clq(kx* self)
+        internal static unsafe bool GeoMatrixPtr_IsNull(kx* self)
         {
             return (*(((int*)self)) == 0);
         }
@@ -747,16 +747,16 @@ namespace Project
         /// The incoming pointer is referenced before the old one is released, so assigning an
         /// object to itself does not free it in between.
         /// </summary>
-        internal static unsafe void clr(kx* self, CNOI_GeoMatrix_4x4* other_pRep)
+        internal static unsafe void GeoMatrixPtr_AssignPointer(kx* self, CNOI_GeoMatrix_4x4* other_pRep)
         {
             if (other_pRep != null)
             {
-                eax((CNOI_BaseRefCount*) other_pRep);
+                CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*) other_pRep);
             }
             uint rep = (uint) *(((int*)self));
             if (rep != 0)
             {
-                eay(rep);
+                CNOI_BaseRefCount_Release(rep);
             }
             *(((int*)self)) = (int) other_pRep;
         }
@@ -764,16 +764,16 @@ namespace Project
         /// <summary>
         /// Same reference-before-release order for the unit pointer as for the matrix pointer.
         /// </summary>
-        internal static unsafe void cls(nt* self, CNOI_ENG_FFUnit* other_pRep)
+        internal static unsafe void FFUnitPtr_AssignPointer(nt* self, CNOI_ENG_FFUnit* other_pRep)
         {
             if (other_pRep != null)
             {
-                eax((CNOI_BaseRefCount*) other_pRep);
+                CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*) other_pRep);
             }
             uint rep = (uint) *(((int*)self));
             if (rep != 0)
             {
-                eay(rep);
+                CNOI_BaseRefCount_Release(rep);
             }
             *(((int*)self)) = (int) other_pRep;
         }

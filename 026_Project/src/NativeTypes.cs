@@ -131,9 +131,9 @@ namespace Project
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe sbyte* string_c_str(kf* self);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe void eax(CNOI_BaseRefCount* self);
+		internal static extern unsafe void CNOI_BaseRefCount_AddRef(CNOI_BaseRefCount* self);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe void eay(uint self);
+		internal static extern unsafe void CNOI_BaseRefCount_Release(uint self);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe void dvm(CArchive* ar, void* lpBuf, uint nMax);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
