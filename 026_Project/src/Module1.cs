@@ -829,7 +829,7 @@ namespace Project
             return control;
         }
 
-        internal unsafe static int clw(pj* self)
+        internal unsafe static int CArray_GetSize(pj* self)
         {
             return *(((int*)(((IntPtr) 8) + ((int) self))));
         }
@@ -838,7 +838,7 @@ namespace Project
         /// Returns the address of element nIndex of a double array; indices outside zero to size
         /// minus one raise an invalid-argument exception.
         /// </summary>
-        internal unsafe static double* cly(pj* self, int nIndex)
+        internal unsafe static double* CArray_GetAt(pj* self, int nIndex)
         {
             if ((nIndex >= 0) && (nIndex < *(((int*)(((IntPtr) 8) + ((int) self))))))
             {
@@ -848,12 +848,12 @@ namespace Project
             return null;
         }
 
-        internal unsafe static int clz(qc* self)
+        internal unsafe static int CArray_GetSize(qc* self)
         {
             return *(((int*)(((IntPtr) 8) + ((int) self))));
         }
 
-        internal unsafe static CBewBaseExpansion** cma(qc* self, int nIndex)
+        internal unsafe static CBewBaseExpansion** CArray_GetAt(qc* self, int nIndex)
         {
             if ((nIndex >= 0) && (nIndex < *(((int*)(((IntPtr) 8) + ((int) self))))))
             {
@@ -863,7 +863,7 @@ namespace Project
             return null;
         }
 
-        internal unsafe static int cmc(kw* self)
+        internal unsafe static int CArray_GetSize(kw* self)
         {
             return *(((int*)(((IntPtr) 8) + ((int) self))));
         }
@@ -872,13 +872,13 @@ namespace Project
         /// Releases the element block and resets size and capacity to zero, so a later add starts
         /// from an empty array.
         /// </summary>
-        internal unsafe static void cmd(kw* self)
+        internal unsafe static void CArray_RemoveAll(kw* self)
         {
             kw* pieces = (kw*) (((IntPtr) 4) + ((int) self));
             uint data = (uint) *(((int*)pieces));
             if (data != 0)
             {
-                dyu(data);
+                operator_delete_array(data);
                 *(((int*)pieces)) = 0;
             }
             *(((int*)(((IntPtr) 12) + ((int) self)))) = 0;
@@ -889,19 +889,19 @@ namespace Project
         /// Appends at the current size: the array grows by one first so the slot exists, then the
         /// new line is copied into it; the returned index is the old size.
         /// </summary>
-        internal unsafe static int cme(kw* self, CStdLine3D* newElement)
+        internal unsafe static int CArray_Add(kw* self, CStdLine3D* newElement)
         {
             int index = *(((int*)(((IntPtr) 8) + ((int) self))));
             if (index < 0)
             {
                 AfxThrowInvalidArgException();
             }
-            cmv(self, index + 1, -1);
-            dxx((CStdLine3D*) ((72 * index) + *(((int*)(((IntPtr) 4) + ((int) self))))), newElement);
+            CArray_SetSize(self, index + 1, -1);
+            CStdLine3D_Assign((CStdLine3D*) ((72 * index) + *(((int*)(((IntPtr) 4) + ((int) self))))), newElement);
             return index;
         }
 
-        internal unsafe static CStdLine3D* cmf(kw* self, int nIndex)
+        internal unsafe static CStdLine3D* CArray_GetAt(kw* self, int nIndex)
         {
             if ((nIndex >= 0) && (nIndex < *(((int*)(((IntPtr) 8) + ((int) self))))))
             {
@@ -915,38 +915,38 @@ namespace Project
         /// Stores the element count and then the elements, or when loading reads the count first
         /// and resizes the array to it, so the block read after it finds storage of the right size.
         /// </summary>
-        internal unsafe static void cmh(kw* self, CArchive* ar)
+        internal unsafe static void CArray_Serialize(kw* self, CArchive* ar)
         {
             if ((((uint)(*(((int*)(((IntPtr) 0x18) + ((int) ar)))))) & 1) == 0)
             {
-                dvo(ar, (uint) *(((int*)(((IntPtr) 8) + ((int) self)))));
+                CArchive_WriteCount(ar, (uint) *(((int*)(((IntPtr) 8) + ((int) self)))));
             }
             else
             {
-                uint count = dvn(ar);
-                cmv(self, (int) count, -1);
+                uint count = CArchive_ReadCount(ar);
+                CArray_SetSize(self, (int) count, -1);
             }
-            cmy(ar, (CStdLine3D*) *(((int*)(((IntPtr) 4) + ((int) self)))), *(((int*)(((IntPtr) 8) + ((int) self)))));
+            SerializeElements(ar, (CStdLine3D*) *(((int*)(((IntPtr) 4) + ((int) self)))), *(((int*)(((IntPtr) 8) + ((int) self)))));
         }
 
-        internal unsafe static int cmj(qs* self)
+        internal unsafe static int CArray_GetSize(qs* self)
         {
             return *(((int*)(((IntPtr) 8) + ((int) self))));
         }
 
-        internal unsafe static void cmk(qs* self)
+        internal unsafe static void CArray_RemoveAll(qs* self)
         {
             uint data = (uint) *(((int*)(((IntPtr) 4) + ((int) self))));
             if (data != 0)
             {
-                dyu(data);
+                operator_delete_array(data);
                 *(((int*)(((IntPtr) 4) + ((int) self)))) = 0;
             }
             *(((int*)(((IntPtr) 12) + ((int) self)))) = 0;
             *(((int*)(((IntPtr) 8) + ((int) self)))) = 0;
         }
 
-        internal unsafe static CStdGeoEleLinie** cmm(qs* self, int nIndex)
+        internal unsafe static CStdGeoEleLinie** CArray_GetAt(qs* self, int nIndex)
         {
             if ((nIndex >= 0) && (nIndex < *(((int*)(((IntPtr) 8) + ((int) self))))))
             {
@@ -960,21 +960,21 @@ namespace Project
         /// Same count-then-block order as the line array serializer; on load the array is resized
         /// before the pointer block is read into it.
         /// </summary>
-        internal unsafe static void cmo(qs* self, CArchive* ar)
+        internal unsafe static void CArray_Serialize(qs* self, CArchive* ar)
         {
             if ((((uint)(*(((int*)(((IntPtr) 0x18) + ((int) ar)))))) & 1) == 0)
             {
-                dvo(ar, (uint) *(((int*)(((IntPtr) 8) + ((int) self)))));
+                CArchive_WriteCount(ar, (uint) *(((int*)(((IntPtr) 8) + ((int) self)))));
             }
             else
             {
-                uint count = dvn(ar);
-                cmz(self, (int) count, -1);
+                uint count = CArchive_ReadCount(ar);
+                CArray_SetSize(self, (int) count, -1);
             }
-            cnc(ar, (CStdGeoEleLinie**) *(((int*)(((IntPtr) 4) + ((int) self)))), *(((int*)(((IntPtr) 8) + ((int) self)))));
+            SerializeElements(ar, (CStdGeoEleLinie**) *(((int*)(((IntPtr) 4) + ((int) self)))), *(((int*)(((IntPtr) 8) + ((int) self)))));
         }
 
-        internal unsafe static double* cmu(pj* self, int nIndex)
+        internal unsafe static double* CArray_ElementAt(pj* self, int nIndex)
         {
             if ((nIndex >= 0) && (nIndex < *(((int*)(((IntPtr) 8) + ((int) self))))))
             {
@@ -984,7 +984,7 @@ namespace Project
             return null;
         }
 
-        internal unsafe static CStdLine3D* cmw(kw* self, int nIndex)
+        internal unsafe static CStdLine3D* CArray_ElementAt(kw* self, int nIndex)
         {
             if ((nIndex >= 0) && (nIndex < *(((int*)(((IntPtr) 8) + ((int) self))))))
             {
@@ -998,7 +998,7 @@ namespace Project
         /// Writing past the end grows the array to nIndex + 1 before the copy, so gaps between the
         /// old size and nIndex are filled by the resize.
         /// </summary>
-        internal unsafe static void cmx(kw* self, int nIndex, CStdLine3D* newElement)
+        internal unsafe static void CArray_SetAtGrow(kw* self, int nIndex, CStdLine3D* newElement)
         {
             if (nIndex < 0)
             {
@@ -1006,16 +1006,16 @@ namespace Project
             }
             if (nIndex >= *(((int*)(((IntPtr) 8) + ((int) self)))))
             {
-                cmv(self, nIndex + 1, -1);
+                CArray_SetSize(self, nIndex + 1, -1);
             }
-            dxx((CStdLine3D*) ((72 * nIndex) + *(((int*)(((IntPtr) 4) + ((int) self))))), newElement);
+            CStdLine3D_Assign((CStdLine3D*) ((72 * nIndex) + *(((int*)(((IntPtr) 4) + ((int) self))))), newElement);
         }
 
         /// <summary>
         /// Serializes a block of CStdLine3D elements as raw bytes, 0x48 bytes each; a null block is
         /// rejected only when the count is not zero, so an empty array with no storage passes.
         /// </summary>
-        internal static unsafe void cmy(CArchive* ar, CStdLine3D* pElements, int nCount)
+        internal static unsafe void SerializeElements(CArchive* ar, CStdLine3D* pElements, int nCount)
         {
             if ((nCount != 0) && (pElements == null))
             {
@@ -1034,7 +1034,7 @@ namespace Project
                     // as one chunk of 0x1c6ca71 and a second chunk of the rest.
                     uint chunk = (remaining < 0x1c6ca71) ? remaining : 0x1c6ca71;
                     uint bytes = chunk * 0x48;
-                    dvm(ar, (void*) current, bytes);
+                    CArchive_Write(ar, (void*) current, bytes);
                     remaining -= chunk;
                     current = (CStdLine3D*) (((byte*) current) + bytes);
                 }
@@ -1047,7 +1047,7 @@ namespace Project
                     uint bytes = chunk * 0x48;
                     // A short read means the archive ended early; it raises an archive exception
                     // and the remaining elements are left as they were.
-                    if (dvl(ar, (void*) current, bytes) != bytes)
+                    if (CArchive_Read(ar, (void*) current, bytes) != bytes)
                     {
                         AfxThrowArchiveException(3, 0);
                         return;
@@ -1058,7 +1058,7 @@ namespace Project
             }
         }
 
-        internal unsafe static CStdGeoEleLinie** cna(qs* self, int nIndex)
+        internal unsafe static CStdGeoEleLinie** CArray_ElementAt(qs* self, int nIndex)
         {
             if ((nIndex >= 0) && (nIndex < *(((int*)(((IntPtr) 8) + ((int) self))))))
             {
@@ -1072,7 +1072,7 @@ namespace Project
         /// Same chunked raw transfer as the line array, but for an array of 4-byte element
         /// pointers; only the pointer values move, not the objects they point to.
         /// </summary>
-        internal static unsafe void cnc(CArchive* ar, CStdGeoEleLinie** pElements, int nCount)
+        internal static unsafe void SerializeElements(CArchive* ar, CStdGeoEleLinie** pElements, int nCount)
         {
             if ((nCount != 0) && (pElements == null))
             {
@@ -1087,7 +1087,7 @@ namespace Project
                     // Pointer elements are 4 bytes wide, so at most 0x1fffffff are handled per
                     // pass, which keeps chunk * 4 below the 32-bit limit.
                     uint chunk = (remaining < 0x1fffffff) ? remaining : 0x1fffffff;
-                    dvm(ar, (void*) current, (uint) (chunk * 4));
+                    CArchive_Write(ar, (void*) current, (uint) (chunk * 4));
                     remaining -= chunk;
                     current = (CStdGeoEleLinie**) (((byte*) current) + (chunk * 4));
                 }
@@ -1098,7 +1098,7 @@ namespace Project
                 {
                     uint chunk = (remaining < 0x1fffffff) ? remaining : 0x1fffffff;
                     uint bytes = chunk * 4;
-                    if (dvl(ar, (void*) current, bytes) != bytes)
+                    if (CArchive_Read(ar, (void*) current, bytes) != bytes)
                     {
                         AfxThrowArchiveException(3, 0);
                         return;

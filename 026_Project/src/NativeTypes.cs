@@ -115,7 +115,7 @@ namespace Project
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe void cfy();
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe void dyu(uint p);
+		internal static extern unsafe void operator_delete_array(uint p);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe void dxn(CWnd* self);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
@@ -135,19 +135,19 @@ namespace Project
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe void CNOI_BaseRefCount_Release(uint self);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe void dvm(CArchive* ar, void* lpBuf, uint nMax);
+		internal static extern unsafe void CArchive_Write(CArchive* ar, void* lpBuf, uint nMax);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe uint dvl(CArchive* ar, void* lpBuf, uint nMax);
+		internal static extern unsafe uint CArchive_Read(CArchive* ar, void* lpBuf, uint nMax);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe uint dvn(CArchive* ar);
+		internal static extern unsafe uint CArchive_ReadCount(CArchive* ar);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe void dvo(CArchive* ar, uint dwCount);
+		internal static extern unsafe void CArchive_WriteCount(CArchive* ar, uint dwCount);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe void cmv(kw* self, int nNewSize, int nGrowBy);
+		internal static extern unsafe void CArray_SetSize(kw* self, int nNewSize, int nGrowBy);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe void cmz(qs* self, int nNewSize, int nGrowBy);
+		internal static extern unsafe void CArray_SetSize(qs* self, int nNewSize, int nGrowBy);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe void dxx(CStdLine3D* self, CStdLine3D* other);
+		internal static extern unsafe void CStdLine3D_Assign(CStdLine3D* self, CStdLine3D* other);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe AFX_MSGMAP* CNP__View_GetThisMessageMap();
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
