@@ -146,9 +146,9 @@ namespace Project
             return m_pControl;
         }
 
-        internal static unsafe void cgi(jz* self)
+        internal static unsafe void ThunkBuilder_Microsoft_VisualC_MFC_CWinForms_OnWndMsg_Thunk(jz* self)
         {
-            dxn((CWnd*) self);
+            CWnd_OnWndMsg((CWnd*) self);
         }
 
         internal static unsafe Control CWinFormsView_GetControl(CWinFormsView* self)
@@ -818,7 +818,7 @@ namespace Project
             }
         }
 
-        internal unsafe static Control clv(jz* self)
+        internal unsafe static Control CWinFormsPaletteControl_GetControl(jz* self)
         {
             CWinFormsControlSite* sitePtr = *(((CWinFormsControlSite**)(((IntPtr) 80) + ((int) self))));
             Control control = null;
