@@ -146,7 +146,7 @@ namespace Project
             return m_pControl;
         }
 
-        internal static unsafe void ThunkBuilder_Microsoft_VisualC_MFC_CWinForms_OnWndMsg_Thunk(jz* self)
+        internal static unsafe void ThunkBuilder_Microsoft_VisualC_MFC_CWinForms_OnWndMsg_Thunk(CWinFormsPaletteControl* self)
         {
             CWnd_OnWndMsg((CWnd*) self);
         }
@@ -164,12 +164,12 @@ namespace Project
 
         internal static unsafe sbyte* logic_error_what(logic_error* self)
         {
-            return string_c_str((kf*) (((IntPtr) 12) + ((int) self)));
+            return string_c_str((StdString*) (((IntPtr) 12) + ((int) self)));
         }
 
         internal static unsafe sbyte* runtime_error_what(runtime_error* self)
         {
-            return string_c_str((kf*) (((IntPtr) 12) + ((int) self)));
+            return string_c_str((StdString*) (((IntPtr) 12) + ((int) self)));
         }
 
         /// <summary>
@@ -337,9 +337,9 @@ namespace Project
             return (NP_FFBauteil_Doc_DefinitionTyp) (*(((int*)(((IntPtr) 0xfc) + ((int) self)))));
         }
 
-        internal static unsafe kv* cil(CNP_FFBauteil_Doc* self)
+        internal static unsafe PointerVector* cil(CNP_FFBauteil_Doc* self)
         {
-            return (kv*) (((IntPtr) 0xe8) + ((int) self));
+            return (PointerVector*) (((IntPtr) 0xe8) + ((int) self));
         }
 
         internal static unsafe CPalette_WinFormsView* cim()
@@ -455,14 +455,14 @@ namespace Project
             ((Palette_UserControl) bauteilUC).Palette_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.Refresh();
         }
 
-        internal static unsafe CWinFormsEventsHelper CNP__View_GetEventsHelper(lr* self)
+        internal static unsafe CWinFormsEventsHelper CNP__View_GetEventsHelper(EventsHelperHandle* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
             return (CWinFormsEventsHelper) handle.Target;
         }
 
-        internal static unsafe CWinFormsEventsHelper CNP_FFBauteil_View_GetEventsHelper(lr* self)
+        internal static unsafe CWinFormsEventsHelper CNP_FFBauteil_View_GetEventsHelper(EventsHelperHandle* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -473,7 +473,7 @@ namespace Project
         /// Allocates a new GCHandle for the Type and keeps its value in the native slot; it must be
         /// freed later or the Type stays rooted.
         /// </summary>
-        internal static unsafe ls* TypeHandle_Construct(ls* self, Type t)
+        internal static unsafe TypeHandle* TypeHandle_Construct(TypeHandle* self, Type t)
         {
             IntPtr ptr = (IntPtr) GCHandle.Alloc(t);
             *(((int*)self)) = (int) ptr.ToPointer();
@@ -484,7 +484,7 @@ namespace Project
         /// Frees the handle and zeroes the slot so a second free finds no handle value.
         /// </summary>
         [DebuggerStepThrough]
-        internal static unsafe void TypeHandle_Destruct(ls* self)
+        internal static unsafe void TypeHandle_Destruct(TypeHandle* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -496,7 +496,7 @@ namespace Project
         /// Reuses the existing handle and only swaps its target, so no new handle is allocated.
         /// </summary>
         [DebuggerStepThrough]
-        internal static unsafe ls* TypeHandle_Assign(ls* self, Type t)
+        internal static unsafe TypeHandle* TypeHandle_Assign(TypeHandle* self, Type t)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -504,7 +504,7 @@ namespace Project
             return self;
         }
 
-        internal static unsafe Type TypeHandle_GetTarget(ls* self)
+        internal static unsafe Type TypeHandle_GetTarget(TypeHandle* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -512,7 +512,7 @@ namespace Project
         }
 
         [DebuggerStepThrough]
-        internal static unsafe ka* DelegateHandle_Construct(ka* self)
+        internal static unsafe DelegateHandle* DelegateHandle_Construct(DelegateHandle* self)
         {
             IntPtr ptr = (IntPtr) GCHandle.Alloc(null);
             *(((int*)self)) = (int) ptr.ToPointer();
@@ -520,7 +520,7 @@ namespace Project
         }
 
         [DebuggerStepThrough]
-        internal static unsafe void DelegateHandle_Destruct(ka* self)
+        internal static unsafe void DelegateHandle_Destruct(DelegateHandle* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -532,7 +532,7 @@ namespace Project
         /// Creates the delegate proxy for the native view on first use and keeps it in the handle,
         /// so later calls return the same proxy.
         /// </summary>
-        internal unsafe static CNP__View.delegate_proxy_type CNP__View_GetDelegateProxy(delegate_map.@internal.lt* self, CNP__View* pNativeTarget)
+        internal unsafe static CNP__View.delegate_proxy_type CNP__View_GetDelegateProxy(delegate_map.@internal.DelegateProxyFactory_PaletteView* self, CNP__View* pNativeTarget)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)(((IntPtr) 4) + ((int) self)))));
             GCHandle handle = (GCHandle) ptr;
@@ -552,7 +552,7 @@ namespace Project
         /// Element count of the vector, taken as the distance between its first and end pointers in
         /// 4-byte steps; an unallocated vector counts as zero.
         /// </summary>
-        internal static unsafe uint PointerVector_Size(kv* self)
+        internal static unsafe uint PointerVector_Size(PointerVector* self)
         {
             uint first = (uint) *(((int*)(((IntPtr) 4) + ((int) self))));
             int count = (first == 0) ? 0 : ((*(((int*)(((IntPtr) 8) + ((int) self)))) - ((int) first)) >> 2);
@@ -563,21 +563,21 @@ namespace Project
         /// Out-of-range positions are reported, and the address is still computed from the first
         /// pointer.
         /// </summary>
-        internal static unsafe nk* PointerVector_At(kv* self, uint _Pos)
+        internal static unsafe VectorItem* PointerVector_At(PointerVector* self, uint _Pos)
         {
             uint first = (uint) *(((int*)(((IntPtr) 4) + ((int) self))));
             if ((first == 0) || (_Pos >= ((uint)((*(((int*)(((IntPtr) 8) + ((int) self)))) - ((int) first)) >> 2))))
             {
                 _invalid_parameter_noinfo();
             }
-            return ((nk*) (((int) (_Pos * 4)) + *(((int*)(((IntPtr) 4) + ((int) self))))));
+            return ((VectorItem*) (((int) (_Pos * 4)) + *(((int*)(((IntPtr) 4) + ((int) self))))));
         }
 
         /// <summary>
         /// Lazily creates and caches the proxy for this view type, the same way as for the other
         /// view.
         /// </summary>
-        internal unsafe static CNP_FFBauteil_View.delegate_proxy_type CNP_FFBauteil_View_GetDelegateProxy(delegate_map.@internal.nr* self, CNP_FFBauteil_View* pNativeTarget)
+        internal unsafe static CNP_FFBauteil_View.delegate_proxy_type CNP_FFBauteil_View_GetDelegateProxy(delegate_map.@internal.DelegateProxyFactory_FFBauteilView* self, CNP_FFBauteil_View* pNativeTarget)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)(((IntPtr) 4) + ((int) self)))));
             GCHandle handle = (GCHandle) ptr;
@@ -593,7 +593,7 @@ namespace Project
             return (CNP_FFBauteil_View.delegate_proxy_type) handle3.Target;
         }
 
-        internal static unsafe void GeoMatrixPtr_Destruct(kx* self)
+        internal static unsafe void GeoMatrixPtr_Destruct(GeoMatrixPtr* self)
         {
             uint rep = (uint) *(((int*)self));
             if (rep != 0)
@@ -607,7 +607,7 @@ namespace Project
         /// the old one is released.
         /// </summary>
         [SpecialName]
-        internal static unsafe kx* GeoMatrixPtr_CopyConstruct(kx* self, kx* other)
+        internal static unsafe GeoMatrixPtr* GeoMatrixPtr_CopyConstruct(GeoMatrixPtr* self, GeoMatrixPtr* other)
         {
             *(((int*)self)) = 0;
             CNOI_GeoMatrix_4x4* matrixPtr = (CNOI_GeoMatrix_4x4*) *(((int*)other));
@@ -624,7 +624,7 @@ namespace Project
             return self;
         }
 
-        internal static unsafe void FFUnitPtr_Destruct(nt* self)
+        internal static unsafe void FFUnitPtr_Destruct(FFUnitPtr* self)
         {
             uint rep = (uint) *(((int*)self));
             if (rep != 0)
@@ -634,7 +634,7 @@ namespace Project
         }
 
         [SpecialName]
-        internal static unsafe nt* FFUnitPtr_CopyConstruct(nt* self, nt* other)
+        internal static unsafe FFUnitPtr* FFUnitPtr_CopyConstruct(FFUnitPtr* self, FFUnitPtr* other)
         {
             *(((int*)self)) = 0;
             CNOI_ENG_FFUnit* unitPtr = (CNOI_ENG_FFUnit*) *(((int*)other));
@@ -652,7 +652,7 @@ namespace Project
         }
 
         [DebuggerStepThrough]
-        internal static unsafe oq* ViewProxyHandle_Construct(oq* self)
+        internal static unsafe ViewProxyHandle* ViewProxyHandle_Construct(ViewProxyHandle* self)
         {
             IntPtr ptr = (IntPtr) GCHandle.Alloc(null);
             *(((int*)self)) = (int) ptr.ToPointer();
@@ -660,7 +660,7 @@ namespace Project
         }
 
         [DebuggerStepThrough]
-        internal static unsafe void ViewProxyHandle_Destruct(oq* self)
+        internal static unsafe void ViewProxyHandle_Destruct(ViewProxyHandle* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -669,7 +669,7 @@ namespace Project
         }
 
         [DebuggerStepThrough]
-        internal static unsafe oq* ViewProxyHandle_Assign(oq* self, CNP__View.delegate_proxy_type t)
+        internal static unsafe ViewProxyHandle* ViewProxyHandle_Assign(ViewProxyHandle* self, CNP__View.delegate_proxy_type t)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -677,14 +677,14 @@ namespace Project
             return self;
         }
 
-        internal static unsafe CNP__View.delegate_proxy_type ViewProxyHandle_GetTarget(oq* self)
+        internal static unsafe CNP__View.delegate_proxy_type ViewProxyHandle_GetTarget(ViewProxyHandle* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
             return (CNP__View.delegate_proxy_type) handle.Target;
         }
 
-        internal static unsafe CNP__View.delegate_proxy_type ViewProxyHandle_Dereference(oq* self)
+        internal static unsafe CNP__View.delegate_proxy_type ViewProxyHandle_Dereference(ViewProxyHandle* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -692,7 +692,7 @@ namespace Project
         }
 
         [DebuggerStepThrough]
-        internal static unsafe oy* FFBauteilViewProxyHandle_Construct(oy* self)
+        internal static unsafe FFBauteilViewProxyHandle* FFBauteilViewProxyHandle_Construct(FFBauteilViewProxyHandle* self)
         {
             IntPtr ptr = (IntPtr) GCHandle.Alloc(null);
             *(((int*)self)) = (int) ptr.ToPointer();
@@ -700,7 +700,7 @@ namespace Project
         }
 
         [DebuggerStepThrough]
-        internal static unsafe void FFBauteilViewProxyHandle_Destruct(oy* self)
+        internal static unsafe void FFBauteilViewProxyHandle_Destruct(FFBauteilViewProxyHandle* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -709,7 +709,7 @@ namespace Project
         }
 
         [DebuggerStepThrough]
-        internal static unsafe oy* FFBauteilViewProxyHandle_Assign(oy* self, CNP_FFBauteil_View.delegate_proxy_type t)
+        internal static unsafe FFBauteilViewProxyHandle* FFBauteilViewProxyHandle_Assign(FFBauteilViewProxyHandle* self, CNP_FFBauteil_View.delegate_proxy_type t)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -717,14 +717,14 @@ namespace Project
             return self;
         }
 
-        internal static unsafe CNP_FFBauteil_View.delegate_proxy_type FFBauteilViewProxyHandle_GetTarget(oy* self)
+        internal static unsafe CNP_FFBauteil_View.delegate_proxy_type FFBauteilViewProxyHandle_GetTarget(FFBauteilViewProxyHandle* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
             return (CNP_FFBauteil_View.delegate_proxy_type) handle.Target;
         }
 
-        internal static unsafe CNP_FFBauteil_View.delegate_proxy_type FFBauteilViewProxyHandle_Dereference(oy* self)
+        internal static unsafe CNP_FFBauteil_View.delegate_proxy_type FFBauteilViewProxyHandle_Dereference(FFBauteilViewProxyHandle* self)
         {
             IntPtr ptr = new IntPtr((long) *(((int*)self)));
             GCHandle handle = (GCHandle) ptr;
@@ -732,13 +732,13 @@ namespace Project
         }
 
         [return: MarshalAs(UnmanagedType.U1)]
-        internal static unsafe bool VectorItem_IsNull(nk* self)
+        internal static unsafe bool VectorItem_IsNull(VectorItem* self)
         {
             return (*(((int*)self)) == 0);
         }
 
         [return: MarshalAs(UnmanagedType.U1)]
-        internal static unsafe bool GeoMatrixPtr_IsNull(kx* self)
+        internal static unsafe bool GeoMatrixPtr_IsNull(GeoMatrixPtr* self)
         {
             return (*(((int*)self)) == 0);
         }
@@ -747,7 +747,7 @@ namespace Project
         /// The incoming pointer is referenced before the old one is released, so assigning an
         /// object to itself does not free it in between.
         /// </summary>
-        internal static unsafe void GeoMatrixPtr_AssignPointer(kx* self, CNOI_GeoMatrix_4x4* other_pRep)
+        internal static unsafe void GeoMatrixPtr_AssignPointer(GeoMatrixPtr* self, CNOI_GeoMatrix_4x4* other_pRep)
         {
             if (other_pRep != null)
             {
@@ -764,7 +764,7 @@ namespace Project
         /// <summary>
         /// Same reference-before-release order for the unit pointer as for the matrix pointer.
         /// </summary>
-        internal static unsafe void FFUnitPtr_AssignPointer(nt* self, CNOI_ENG_FFUnit* other_pRep)
+        internal static unsafe void FFUnitPtr_AssignPointer(FFUnitPtr* self, CNOI_ENG_FFUnit* other_pRep)
         {
             if (other_pRep != null)
             {
@@ -818,7 +818,7 @@ namespace Project
             }
         }
 
-        internal unsafe static Control CWinFormsPaletteControl_GetControl(jz* self)
+        internal unsafe static Control CWinFormsPaletteControl_GetControl(CWinFormsPaletteControl* self)
         {
             CWinFormsControlSite* sitePtr = *(((CWinFormsControlSite**)(((IntPtr) 80) + ((int) self))));
             Control control = null;
@@ -829,7 +829,7 @@ namespace Project
             return control;
         }
 
-        internal unsafe static int CArray_GetSize(pj* self)
+        internal unsafe static int CArray_GetSize(DoubleArray* self)
         {
             return *(((int*)(((IntPtr) 8) + ((int) self))));
         }
@@ -838,7 +838,7 @@ namespace Project
         /// Returns the address of element nIndex of a double array; indices outside zero to size
         /// minus one raise an invalid-argument exception.
         /// </summary>
-        internal unsafe static double* CArray_GetAt(pj* self, int nIndex)
+        internal unsafe static double* CArray_GetAt(DoubleArray* self, int nIndex)
         {
             if ((nIndex >= 0) && (nIndex < *(((int*)(((IntPtr) 8) + ((int) self))))))
             {
@@ -848,12 +848,12 @@ namespace Project
             return null;
         }
 
-        internal unsafe static int CArray_GetSize(qc* self)
+        internal unsafe static int CArray_GetSize(CBewBaseExpansionArray* self)
         {
             return *(((int*)(((IntPtr) 8) + ((int) self))));
         }
 
-        internal unsafe static CBewBaseExpansion** CArray_GetAt(qc* self, int nIndex)
+        internal unsafe static CBewBaseExpansion** CArray_GetAt(CBewBaseExpansionArray* self, int nIndex)
         {
             if ((nIndex >= 0) && (nIndex < *(((int*)(((IntPtr) 8) + ((int) self))))))
             {
@@ -863,7 +863,7 @@ namespace Project
             return null;
         }
 
-        internal unsafe static int CArray_GetSize(kw* self)
+        internal unsafe static int CArray_GetSize(CStdLine3DArray* self)
         {
             return *(((int*)(((IntPtr) 8) + ((int) self))));
         }
@@ -872,9 +872,9 @@ namespace Project
         /// Releases the element block and resets size and capacity to zero, so a later add starts
         /// from an empty array.
         /// </summary>
-        internal unsafe static void CArray_RemoveAll(kw* self)
+        internal unsafe static void CArray_RemoveAll(CStdLine3DArray* self)
         {
-            kw* pieces = (kw*) (((IntPtr) 4) + ((int) self));
+            CStdLine3DArray* pieces = (CStdLine3DArray*) (((IntPtr) 4) + ((int) self));
             uint data = (uint) *(((int*)pieces));
             if (data != 0)
             {
@@ -889,7 +889,7 @@ namespace Project
         /// Appends at the current size: the array grows by one first so the slot exists, then the
         /// new line is copied into it; the returned index is the old size.
         /// </summary>
-        internal unsafe static int CArray_Add(kw* self, CStdLine3D* newElement)
+        internal unsafe static int CArray_Add(CStdLine3DArray* self, CStdLine3D* newElement)
         {
             int index = *(((int*)(((IntPtr) 8) + ((int) self))));
             if (index < 0)
@@ -901,7 +901,7 @@ namespace Project
             return index;
         }
 
-        internal unsafe static CStdLine3D* CArray_GetAt(kw* self, int nIndex)
+        internal unsafe static CStdLine3D* CArray_GetAt(CStdLine3DArray* self, int nIndex)
         {
             if ((nIndex >= 0) && (nIndex < *(((int*)(((IntPtr) 8) + ((int) self))))))
             {
@@ -915,7 +915,7 @@ namespace Project
         /// Stores the element count and then the elements, or when loading reads the count first
         /// and resizes the array to it, so the block read after it finds storage of the right size.
         /// </summary>
-        internal unsafe static void CArray_Serialize(kw* self, CArchive* ar)
+        internal unsafe static void CArray_Serialize(CStdLine3DArray* self, CArchive* ar)
         {
             if ((((uint)(*(((int*)(((IntPtr) 0x18) + ((int) ar)))))) & 1) == 0)
             {
@@ -929,12 +929,12 @@ namespace Project
             SerializeElements(ar, (CStdLine3D*) *(((int*)(((IntPtr) 4) + ((int) self)))), *(((int*)(((IntPtr) 8) + ((int) self)))));
         }
 
-        internal unsafe static int CArray_GetSize(qs* self)
+        internal unsafe static int CArray_GetSize(CStdGeoEleLinieArray* self)
         {
             return *(((int*)(((IntPtr) 8) + ((int) self))));
         }
 
-        internal unsafe static void CArray_RemoveAll(qs* self)
+        internal unsafe static void CArray_RemoveAll(CStdGeoEleLinieArray* self)
         {
             uint data = (uint) *(((int*)(((IntPtr) 4) + ((int) self))));
             if (data != 0)
@@ -946,7 +946,7 @@ namespace Project
             *(((int*)(((IntPtr) 8) + ((int) self)))) = 0;
         }
 
-        internal unsafe static CStdGeoEleLinie** CArray_GetAt(qs* self, int nIndex)
+        internal unsafe static CStdGeoEleLinie** CArray_GetAt(CStdGeoEleLinieArray* self, int nIndex)
         {
             if ((nIndex >= 0) && (nIndex < *(((int*)(((IntPtr) 8) + ((int) self))))))
             {
@@ -960,7 +960,7 @@ namespace Project
         /// Same count-then-block order as the line array serializer; on load the array is resized
         /// before the pointer block is read into it.
         /// </summary>
-        internal unsafe static void CArray_Serialize(qs* self, CArchive* ar)
+        internal unsafe static void CArray_Serialize(CStdGeoEleLinieArray* self, CArchive* ar)
         {
             if ((((uint)(*(((int*)(((IntPtr) 0x18) + ((int) ar)))))) & 1) == 0)
             {
@@ -974,7 +974,7 @@ namespace Project
             SerializeElements(ar, (CStdGeoEleLinie**) *(((int*)(((IntPtr) 4) + ((int) self)))), *(((int*)(((IntPtr) 8) + ((int) self)))));
         }
 
-        internal unsafe static double* CArray_ElementAt(pj* self, int nIndex)
+        internal unsafe static double* CArray_ElementAt(DoubleArray* self, int nIndex)
         {
             if ((nIndex >= 0) && (nIndex < *(((int*)(((IntPtr) 8) + ((int) self))))))
             {
@@ -984,7 +984,7 @@ namespace Project
             return null;
         }
 
-        internal unsafe static CStdLine3D* CArray_ElementAt(kw* self, int nIndex)
+        internal unsafe static CStdLine3D* CArray_ElementAt(CStdLine3DArray* self, int nIndex)
         {
             if ((nIndex >= 0) && (nIndex < *(((int*)(((IntPtr) 8) + ((int) self))))))
             {
@@ -998,7 +998,7 @@ namespace Project
         /// Writing past the end grows the array to nIndex + 1 before the copy, so gaps between the
         /// old size and nIndex are filled by the resize.
         /// </summary>
-        internal unsafe static void CArray_SetAtGrow(kw* self, int nIndex, CStdLine3D* newElement)
+        internal unsafe static void CArray_SetAtGrow(CStdLine3DArray* self, int nIndex, CStdLine3D* newElement)
         {
             if (nIndex < 0)
             {
@@ -1058,7 +1058,7 @@ namespace Project
             }
         }
 
-        internal unsafe static CStdGeoEleLinie** CArray_ElementAt(qs* self, int nIndex)
+        internal unsafe static CStdGeoEleLinie** CArray_ElementAt(CStdGeoEleLinieArray* self, int nIndex)
         {
             if ((nIndex >= 0) && (nIndex < *(((int*)(((IntPtr) 8) + ((int) self))))))
             {

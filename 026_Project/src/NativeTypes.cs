@@ -1,7 +1,7 @@
 // Stand-in for what the precast-component reinforcement view's managed half uses of the CAD host:
 // its native view and document classes, the reinforcement input objects (CBew*, CStd*), the NOI
 // objects and their reference-counted pointers, MFC, ATL and its Windows Forms bridge, the C++ and
-// boost libraries and the delegate maps (the short names are the host's own). The host is not
+// boost libraries and the delegate maps. The host is not
 // rebuilt: each native type is an opaque struct, only ever handled through a pointer the host hands
 // in; its functions are externs whose native bodies lie in the host's own image (signatures from
 // the call sites).
@@ -44,22 +44,22 @@ internal unsafe struct IBewBautDlgFunctions { }
 internal unsafe struct CSelEleImAus { }
 internal unsafe struct CStdLine3D { }
 internal unsafe struct CStdGeoEleLinie { }
-// The host's short-named helpers: GCHandle slots, reference-counted pointers, arrays and vectors.
-internal unsafe struct jz { }
-internal unsafe struct ka { }
-internal unsafe struct kf { }
-internal unsafe struct kv { }
-internal unsafe struct kw { }
-internal unsafe struct kx { }
-internal unsafe struct lr { }
-internal unsafe struct ls { }
-internal unsafe struct nk { }
-internal unsafe struct nt { }
-internal unsafe struct oq { }
-internal unsafe struct oy { }
-internal unsafe struct pj { }
-internal unsafe struct qc { }
-internal unsafe struct qs { }
+// The host's helpers: GCHandle slots, reference-counted pointers, arrays and vectors.
+internal unsafe struct CWinFormsPaletteControl { }
+internal unsafe struct DelegateHandle { }
+internal unsafe struct StdString { }
+internal unsafe struct PointerVector { }
+internal unsafe struct CStdLine3DArray { }
+internal unsafe struct GeoMatrixPtr { }
+internal unsafe struct EventsHelperHandle { }
+internal unsafe struct TypeHandle { }
+internal unsafe struct VectorItem { }
+internal unsafe struct FFUnitPtr { }
+internal unsafe struct ViewProxyHandle { }
+internal unsafe struct FFBauteilViewProxyHandle { }
+internal unsafe struct DoubleArray { }
+internal unsafe struct CBewBaseExpansionArray { }
+internal unsafe struct CStdGeoEleLinieArray { }
 
 /// <summary>The palette view: the host's delegate proxy forwards the palette's events to it.</summary>
 internal unsafe struct CNP__View
@@ -129,7 +129,7 @@ namespace Project
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe void exception_Destruct(std.exception* self);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe sbyte* string_c_str(kf* self);
+		internal static extern unsafe sbyte* string_c_str(StdString* self);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe void CNOI_BaseRefCount_AddRef(CNOI_BaseRefCount* self);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
@@ -143,9 +143,9 @@ namespace Project
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe void CArchive_WriteCount(CArchive* ar, uint dwCount);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe void CArray_SetSize(kw* self, int nNewSize, int nGrowBy);
+		internal static extern unsafe void CArray_SetSize(CStdLine3DArray* self, int nNewSize, int nGrowBy);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern unsafe void CArray_SetSize(qs* self, int nNewSize, int nGrowBy);
+		internal static extern unsafe void CArray_SetSize(CStdGeoEleLinieArray* self, int nNewSize, int nGrowBy);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern unsafe void CStdLine3D_Assign(CStdLine3D* self, CStdLine3D* other);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
@@ -188,8 +188,8 @@ namespace msclr
 	{
 		internal static class @internal
 		{
-			internal unsafe struct lt { }
-			internal unsafe struct nr { }
+			internal unsafe struct DelegateProxyFactory_PaletteView { }
+			internal unsafe struct DelegateProxyFactory_FFBauteilView { }
 		}
 	}
 }
