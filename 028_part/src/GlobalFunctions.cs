@@ -127,7 +127,7 @@ internal static unsafe partial class GlobalFunctions {
 			constructed = true;
 		} finally {
 			if (!constructed) {
-				___CxxCallUnwindDelDtor ((delegate*<void*, void>) &cru, memory);
+				___CxxCallUnwindDelDtor ((delegate*<void*, void>) &CObject_operator_delete, memory);
 			}
 		}
 		return (CObject*) view;
@@ -197,7 +197,7 @@ internal static unsafe partial class GlobalFunctions {
 			constructed = true;
 		} finally {
 			if (!constructed) {
-				___CxxCallUnwindDelDtor ((delegate*<void*, void>) &cru, memory);
+				___CxxCallUnwindDelDtor ((delegate*<void*, void>) &CObject_operator_delete, memory);
 			}
 		}
 		return (CObject*) view;

@@ -55,7 +55,7 @@ internal partial class Module1
 		{
 			// When the site is null the control stays null. The casts below then pass null
 			// through, and the first member access throws a NullReferenceException.
-			pUserControl = Module1.ckg(pSite);
+			pUserControl = Module1.CWinFormsControlSite_GetControl(pSite);
 		}
 
         PG_FFBew2000_Data PGData = (PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl))).DLG_Ctrl.DataClass;
@@ -70,7 +70,7 @@ internal partial class Module1
 		Control pUserControl = null;
 		if (pSite != null)
 		{
-			pUserControl = Module1.ckg(pSite);
+			pUserControl = Module1.CWinFormsControlSite_GetControl(pSite);
 		}
         // The update flag is read from the first position only. The setter below writes to the
         // same place.
@@ -83,7 +83,7 @@ internal partial class Module1
 		Control pUserControl = null;
 		if (pSite != null)
 		{
-			pUserControl = Module1.ckg(pSite);
+			pUserControl = Module1.CWinFormsControlSite_GetControl(pSite);
 		}
         ((PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl))).DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0].UpdateThisClass = update;
     }
@@ -94,7 +94,7 @@ internal partial class Module1
 		Control pUserControl = null;
 		if (pSite != null)
 		{
-			pUserControl = Module1.ckg(pSite);
+			pUserControl = Module1.CWinFormsControlSite_GetControl(pSite);
 		}
         return ((PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl))).DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0].UpdateDormerio;
     }
@@ -105,7 +105,7 @@ internal partial class Module1
 		Control pUserControl = null;
 		if (pSite != null)
 		{
-			pUserControl = Module1.ckg(pSite);
+			pUserControl = Module1.CWinFormsControlSite_GetControl(pSite);
 		}
         ((PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl))).DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0].UpdateDormerio = update;
     }
@@ -125,7 +125,7 @@ internal partial class Module1
 		Control pUserControl = null;
 		if (pSite != null)
 		{
-			pUserControl = Module1.ckg(pSite);
+			pUserControl = Module1.CWinFormsControlSite_GetControl(pSite);
 		}
         BewForm = (PG_BewExpForm_Data)((PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl))).DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0];
         // With uniform cover the single Betondeckung value always wins, even if an array of
@@ -164,7 +164,7 @@ internal partial class Module1
 		Control pUserControl = null;
 		if (pSite != null)
 		{
-			pUserControl = Module1.ckg(pSite);
+			pUserControl = Module1.CWinFormsControlSite_GetControl(pSite);
 		}
         BewForm = (PG_BewExpForm_Data)((PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl))).DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0];
         // A null array counts as length zero, so every index then falls back to Betondeckung.
@@ -196,7 +196,7 @@ internal partial class Module1
 		Control pUserControl = null;
 		if (pSite != null)
 		{
-			pUserControl = Module1.ckg(pSite);
+			pUserControl = Module1.CWinFormsControlSite_GetControl(pSite);
 		}
         BewForm = (PG_BewBaseForm_Data)((PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl))).DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0];
         // Only the two standard hook types are mapped. Any other type leaves HakenwinkelAnf
@@ -230,7 +230,7 @@ internal partial class Module1
 		Control pUserControl = null;
 		if (pSite != null)
 		{
-			pUserControl = Module1.ckg(pSite);
+			pUserControl = Module1.CWinFormsControlSite_GetControl(pSite);
 		}
         return ((PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl))).DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0].BetondeckungGleich;
     }
@@ -267,14 +267,14 @@ internal partial class Module1
 		Control pUserControl = null;
 		if (pSite != null)
 		{
-			pUserControl = Module1.ckg(pSite);
+			pUserControl = Module1.CWinFormsControlSite_GetControl(pSite);
 		}
         ff = (NP_FFBew2000_UC)pUserControl;
         CWinFormsControlSite* pSite2 = *(CWinFormsControlSite**)((byte*)b + 172);
 		Control pUserControl2 = null;
 		if (pSite2 != null)
 		{
-			pUserControl2 = Module1.ckg(pSite2);
+			pUserControl2 = Module1.CWinFormsControlSite_GetControl(pSite2);
 		}
     
         ((PG_BewFreieForm_Data)((PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl2))).DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0]).SchenkelAddieren();
@@ -288,14 +288,14 @@ internal partial class Module1
 		Control pUserControl2 = null;
 		if (pSite2 != null)
 		{
-			pUserControl2 = Module1.ckg(pSite2);
+			pUserControl2 = Module1.CWinFormsControlSite_GetControl(pSite2);
 		}
         ((PG_BewFreieForm_Data)((PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl2))).DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0]).RestoreVariables();
         CWinFormsControlSite* pSite = *(CWinFormsControlSite**)((byte*)b + 172);
 		Control pUserControl = null;
 		if (pSite != null)
 		{
-			pUserControl = Module1.ckg(pSite);
+			pUserControl = Module1.CWinFormsControlSite_GetControl(pSite);
 		}
 
         ff = (NP_FFBew2000_UC)pUserControl;
@@ -337,7 +337,7 @@ internal partial class Module1
 		Control pUserControl = null;
 		if (pSite != null)
 		{
-			pUserControl = Module1.ckg(pSite);
+			pUserControl = Module1.CWinFormsControlSite_GetControl(pSite);
 		}
         BewForm = (PG_BewFreieForm_Data)((PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl))).DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0];
         // This toggles the flag. Calling it twice restores the original state.
@@ -351,7 +351,7 @@ internal partial class Module1
 		Control pUserControl = null;
 		if (pSite != null)
 		{
-			pUserControl = Module1.ckg(pSite);
+			pUserControl = Module1.CWinFormsControlSite_GetControl(pSite);
 		}
         return ((PG_BewFreieForm_Data)((PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl))).DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0]).Schenkel.SchenkelNummer;
     }
@@ -776,14 +776,14 @@ internal partial class Module1
         return *(int*)((byte*)b + 8);
     }
 
-    internal static unsafe Control cqs(jz* b)
+    internal static unsafe Control CWinFormsControl_GetControl(jz* b)
     {
         // For this type the control site lives at offset 80, not 172.
         CWinFormsControlSite* pSite = *(CWinFormsControlSite**)((byte*)b + 80);
 		Control pUserControl = null;
 		if (pSite != null)
 		{
-			pUserControl = Module1.ckg(pSite);
+			pUserControl = Module1.CWinFormsControlSite_GetControl(pSite);
 		}
         return pUserControl;
     }
@@ -819,14 +819,14 @@ internal partial class Module1
         return b;
     }
 
-    internal static unsafe void crf(CWnd* b)
+    internal static unsafe void CWnd_Enable(CWnd* b)
     {
         // The window handle is read from offset 32. A second argument of 1 enables the window and
         // 0 disables it.
         EnableWindow(*(int*)((byte*)b + 32), 1);
     }
 
-    internal static unsafe void crg(CWnd* b)
+    internal static unsafe void CWnd_Disable(CWnd* b)
     {
         EnableWindow(*(int*)((byte*)b + 32), 0);
     }
@@ -835,28 +835,28 @@ internal partial class Module1
     /// These overrides do nothing, so data exchange, dump, validity checks and serialisation have
     /// no effect for these objects.
     /// </summary>
-    internal static unsafe void crh(CWnd* b, CDataExchange* pDX)
+    internal static unsafe void CWnd_DoDataExchange(CWnd* b, CDataExchange* pDX)
     {
     }
 
-    internal static unsafe void cri(CObject* b, CDumpContext* dc)
+    internal static unsafe void CObject_Dump(CObject* b, CDumpContext* dc)
     {
     }
 
-    internal static unsafe void crj(CObject* b)
+    internal static unsafe void CObject_AssertValid(CObject* b)
     {
     }
 
-    internal static unsafe void crk(CObject* b, CArchive* ar)
+    internal static unsafe void CObject_Serialize(CObject* b, CArchive* ar)
     {
     }
 
-    internal static unsafe ATL.IAtlStringMgr* crl()
+    internal static unsafe ATL.IAtlStringMgr* StrTraitMFC_GetDefaultManager()
     {
         return AfxGetStringManager();
     }
 
-    internal static unsafe int crm(CWnd* b, tagRECT* lpRectUpdate, CRgn* prgnUpdate, uint flags)
+    internal static unsafe int CWnd_RedrawWindow(CWnd* b, tagRECT* lpRectUpdate, CRgn* prgnUpdate, uint flags)
     {
         HRGN__* hRgn;
 
@@ -874,7 +874,7 @@ internal partial class Module1
         return RedrawWindow(*(int*)((byte*)b + 32), lpRectUpdate, hRgn, flags);
     }
 
-    internal static unsafe void* crn(CGdiObject* b)
+    internal static unsafe void* CGdiObject_GetSafeHandle(CGdiObject* b)
     {
         void* handle;
 
@@ -907,36 +907,36 @@ internal partial class Module1
         return System.Math.Abs(_X);
 	}
 
-    internal static unsafe int cro(CObArray* b, CObject* newElement)
+    internal static unsafe int CObArray_Add(CObArray* b, CObject* newElement)
     {
         // The current size is read from offset 8, and the new element goes in at that index. For
         // example, with three elements the element lands at index 3 and 3 is returned.
         int num = *(int*)((byte*)b + 8);
-        eps(b, num, newElement);
+        CObArray_SetAtGrow(b, num, newElement);
         return num;
     }
 
-    internal static unsafe CDocument* crp(CView* b)
+    internal static unsafe CDocument* CView_GetDocument(CView* b)
     {
         return *(CDocument**)((byte*)b + 84);
     }
 
-    internal static unsafe void crq(CObArray* b)
+    internal static unsafe void CObArray_RemoveAll(CObArray* b)
     {
-        epu(b, 0, -1);
+        CObArray_SetSize(b, 0, -1);
     }
 
-    internal static unsafe void* crs(uint nSize)
+    internal static unsafe void* CObject_operator_new(uint nSize)
     {
         return @new(nSize);
     }
 
-    internal static unsafe int crt(CObArray* b)
+    internal static unsafe int CObArray_GetSize(CObArray* b)
     {
         return *(int*)((byte*)b + 8);
     }
 
-    internal static unsafe void cru(void* p)
+    internal static unsafe void CObject_operator_delete(void* p)
     {
         delete(p);
     }

@@ -133,9 +133,9 @@ internal partial class Module1
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe void emm(uint self);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe void eps(CObArray* self, int nIndex, CObject* newElement);
+	internal static extern unsafe void CObArray_SetAtGrow(CObArray* self, int nIndex, CObject* newElement);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe void epu(CObArray* self, int nNewSize, int nGrowBy);
+	internal static extern unsafe void CObArray_SetSize(CObArray* self, int nNewSize, int nGrowBy);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe HookAngleTyp efr(CBewFormPolDat* self);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
@@ -166,7 +166,7 @@ internal partial class Module1
 	internal static extern unsafe void cmp(CNP_FFBew2000_View* self, int mode);
 
 	/// <summary>The control of a control site: GlobalFunctions holds this member under its readable name.</summary>
-	internal static unsafe System.Windows.Forms.Control ckg(Microsoft.VisualC.MFC.CWinFormsControlSite* site)
+	internal static unsafe System.Windows.Forms.Control CWinFormsControlSite_GetControl(Microsoft.VisualC.MFC.CWinFormsControlSite* site)
 	{
 		return GlobalFunctions.GetControl(site);
 	}
