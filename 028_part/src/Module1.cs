@@ -406,18 +406,18 @@ internal partial class Module1
         return (lt*)((int)(_Pos * 4u) + *((int*)((byte*)b + 4)));
     }
 
-    internal static unsafe void cou(jt* b)
+    internal static unsafe void BarsDefinitionNormalStylePtr_Destruct(jt* b)
     {
         // Releasing happens only for a non-null pointer, so an empty holder can be destroyed
         // without effect.
         uint ptr = (uint)(*(int*)b);
         if (ptr != 0)
         {
-            emm(ptr);
+            CNOI_BaseRefCount_Release(ptr);
         }
     }
 
-    internal static unsafe jt* cov(jt* b, jt* other)
+    internal static unsafe jt* BarsDefinitionNormalStylePtr_CopyConstruct(jt* b, jt* other)
     {
         *(int*)b = 0;
         CNOI_ENG_BarsDefinitionNormalStyle* other_pRep = *(CNOI_ENG_BarsDefinitionNormalStyle**)other;
@@ -425,54 +425,54 @@ internal partial class Module1
         {
             // The shared object's reference count is raised before the pointer is stored, so both
             // holders own one reference each. A null source leaves the target null.
-            emc((CNOI_BaseRefCount*)other_pRep);
+            CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)other_pRep);
             uint ptr = (uint)(*((int*)b));
             if (ptr != 0)
             {
-                emm(ptr);
+                CNOI_BaseRefCount_Release(ptr);
             }
         }
         *(CNOI_ENG_BarsDefinitionNormalStyle**)b = other_pRep;
         return b;
     }
 
-    internal static unsafe void cox(lu* b)
+    internal static unsafe void RefPtr_Destruct(lu* b)
     {
         uint ptr = (uint)(*(int*)b);
         if (ptr != 0)
         {
-            emm(ptr);
+            CNOI_BaseRefCount_Release(ptr);
         }
     }
 
-    internal static unsafe lw* cpa(lw* b, lw* other)
+    internal static unsafe lw* EngViewPtr_CopyConstruct(lw* b, lw* other)
     {
         *(int*)b = 0;
         CNOI_ENG_View* other_pRep = *(CNOI_ENG_View**)other;
         if (other_pRep != null)
         {
-            emc((CNOI_BaseRefCount*)other_pRep);
+            CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)other_pRep);
             uint ptr = (uint)(*((int*)b));
             if (ptr != 0)
             {
-                emm(ptr);
+                CNOI_BaseRefCount_Release(ptr);
             }
         }
         *(CNOI_ENG_View**)b = other_pRep;
         return b;
     }
 
-    internal static unsafe lx* cpb(lx* b, lx* other)
+    internal static unsafe lx* AssocViewRepresentationPtr_CopyConstruct(lx* b, lx* other)
     {
         *(int*)b = 0;
         CNOI_BasisAssocViewRepresentation* other_pRep = *(CNOI_BasisAssocViewRepresentation**)other;
         if (other_pRep != null)
         {
-            emc((CNOI_BaseRefCount*)other_pRep);
+            CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)other_pRep);
             uint ptr = (uint)(*((int*)b));
             if (ptr != 0)
             {
-                emm(ptr);
+                CNOI_BaseRefCount_Release(ptr);
             }
         }
         *(CNOI_BasisAssocViewRepresentation**)b = other_pRep;
@@ -595,14 +595,14 @@ internal partial class Module1
         return h;
     }
 
-    internal static unsafe INOI_Pool* cpt(mp* b)
+    internal static unsafe INOI_Pool* PoolPtr_GetPointer(mp* b)
     {
         // This returns the raw pool pointer without adding a reference.
         return *(INOI_Pool**)b;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool cpu(mp* b)
+    internal static unsafe bool PoolPtr_IsValid(mp* b)
     {
         bool result;
         // A non-zero pool pointer counts as valid.
@@ -618,70 +618,70 @@ internal partial class Module1
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool cpx(jt* b)
+    internal static unsafe bool BarsDefinitionNormalStylePtr_IsNull(jt* b)
     {
         // These tests report true when the holder contains no object.
         return *(int*)b == 0;
     }
 
-    internal static unsafe void cpy(jt* b, CNOI_ENG_BarsDefinitionNormalStyle* other_pRep)
+    internal static unsafe void BarsDefinitionNormalStylePtr_AssignPointer(jt* b, CNOI_ENG_BarsDefinitionNormalStyle* other_pRep)
     {
         if (other_pRep != null)
         {
             // The new object is counted up before the old one is released. On self-assignment the
             // count therefore never falls to zero in between.
-            emc((CNOI_BaseRefCount*)other_pRep);
+            CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)other_pRep);
         }
         uint ptr = (uint)(*((int*)b));
         if (ptr != 0)
         {
-            emm(ptr);
+            CNOI_BaseRefCount_Release(ptr);
         }
         *(CNOI_ENG_BarsDefinitionNormalStyle**)b = other_pRep;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool cpz(lu* b)
+    internal static unsafe bool RefPtr_IsNull(lu* b)
     {
         return *(int*)b == 0;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool cqa(lv* b)
+    internal static unsafe bool RefPtr_IsNull(lv* b)
     {
         return *(int*)b == 0;
     }
 
-    internal static unsafe void cqb(lw* b, CNOI_ENG_View* other_pRep)
+    internal static unsafe void EngViewPtr_AssignPointer(lw* b, CNOI_ENG_View* other_pRep)
     {
         if (other_pRep != null)
         {
-            emc((CNOI_BaseRefCount*)other_pRep);
+            CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)other_pRep);
         }
         uint ptr = (uint)(*((int*)b));
         if (ptr != 0)
         {
-            emm(ptr);
+            CNOI_BaseRefCount_Release(ptr);
         }
         *(CNOI_ENG_View**)b = other_pRep;
     }
 
-    internal static unsafe void cqc(lx* b, CNOI_BasisAssocViewRepresentation* other_pRep)
+    internal static unsafe void AssocViewRepresentationPtr_AssignPointer(lx* b, CNOI_BasisAssocViewRepresentation* other_pRep)
     {
         if (other_pRep != null)
         {
-            emc((CNOI_BaseRefCount*)other_pRep);
+            CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)other_pRep);
         }
         uint ptr = (uint)(*((int*)b));
         if (ptr != 0)
         {
-            emm(ptr);
+            CNOI_BaseRefCount_Release(ptr);
         }
         *(CNOI_BasisAssocViewRepresentation**)b = other_pRep;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool cqd(lt* b)
+    internal static unsafe bool DBObjectPtr_IsNull(lt* b)
     {
         return *(int*)b == 0;
     }
@@ -788,31 +788,31 @@ internal partial class Module1
         return pUserControl;
     }
 
-    internal static unsafe void cqz(lt* b, CNOI_DBObject* other_pRep)
+    internal static unsafe void DBObjectPtr_AssignPointer(lt* b, CNOI_DBObject* other_pRep)
     {
         if (other_pRep != null)
         {
-            emc((CNOI_BaseRefCount*)other_pRep);
+            CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)other_pRep);
         }
         uint ptr = (uint)(*((int*)b));
         if (ptr != 0)
         {
-            emm(ptr);
+            CNOI_BaseRefCount_Release(ptr);
         }
         *(CNOI_DBObject**)b = other_pRep;
     }
 
-    internal static unsafe lt* cra(lt* b, lt* other)
+    internal static unsafe lt* DBObjectPtr_CopyConstruct(lt* b, lt* other)
     {
         *(int*)b = 0;
         CNOI_DBObject* other_pRep = *(CNOI_DBObject**)other;
         if (other_pRep != null)
         {
-            emc((CNOI_BaseRefCount*)other_pRep);
+            CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)other_pRep);
             uint ptr = (uint)(*((int*)b));
             if (ptr != 0)
             {
-                emm(ptr);
+                CNOI_BaseRefCount_Release(ptr);
             }
         }
         *(CNOI_DBObject**)b = other_pRep;
