@@ -298,34 +298,34 @@ internal static unsafe partial class GlobalFunctions {
 			PG_DynamicBaseClass position = tabs.Position [i];
 			// Each handler is removed before it is added. This keeps repeated registration at one
 			// subscription per event, and removing a handler that was never added does nothing.
-			position.ChangeValueInPG -= new ChangeValueInPGDelegate (cpq (delegates, view).ChangeValueInPG);
-			position.ChangeValueInPG += new ChangeValueInPGDelegate (cpq (delegates, view).ChangeValueInPG);
+			position.ChangeValueInPG -= new ChangeValueInPGDelegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).ChangeValueInPG);
+			position.ChangeValueInPG += new ChangeValueInPGDelegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).ChangeValueInPG);
 			PG_DynamicBaseClass positionExtended = tabs.PositionExtended [i];
-			positionExtended.ChangeValueInPG -= new ChangeValueInPGDelegate (cpq (delegates, view).ChangeValueInPG);
-			positionExtended.ChangeValueInPG += new ChangeValueInPGDelegate (cpq (delegates, view).ChangeValueInPG);
+			positionExtended.ChangeValueInPG -= new ChangeValueInPGDelegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).ChangeValueInPG);
+			positionExtended.ChangeValueInPG += new ChangeValueInPGDelegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).ChangeValueInPG);
 
 			// The position type depends on the bar type. Only the free form has leg and corner
 			// sub-objects whose events need wiring.
 			if (GetDialogData (view).FFBewehrung != "Frei") {
 				PG_BewExpForm_Data expForm = tabs.Position [i] as PG_BewExpForm_Data;
-				expForm.InfoIfMarkNumberExist_DlgData -= new InfoIfMarkNumberExist_DlgData_Delegate (cpq (delegates, view).InfoIfMarkNumberExist_DlgData);
-				expForm.InfoIfMarkNumberExist_DlgData += new InfoIfMarkNumberExist_DlgData_Delegate (cpq (delegates, view).InfoIfMarkNumberExist_DlgData);
+				expForm.InfoIfMarkNumberExist_DlgData -= new InfoIfMarkNumberExist_DlgData_Delegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).InfoIfMarkNumberExist_DlgData);
+				expForm.InfoIfMarkNumberExist_DlgData += new InfoIfMarkNumberExist_DlgData_Delegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).InfoIfMarkNumberExist_DlgData);
 			} else {
 				PG_BewFreieForm_Data freeForm = tabs.Position [i] as PG_BewFreieForm_Data;
-				freeForm.InfoIfMarkNumberExist_DlgData -= new InfoIfMarkNumberExist_DlgData_Delegate (cpq (delegates, view).InfoIfMarkNumberExist_DlgData);
-				freeForm.InfoIfMarkNumberExist_DlgData += new InfoIfMarkNumberExist_DlgData_Delegate (cpq (delegates, view).InfoIfMarkNumberExist_DlgData);
+				freeForm.InfoIfMarkNumberExist_DlgData -= new InfoIfMarkNumberExist_DlgData_Delegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).InfoIfMarkNumberExist_DlgData);
+				freeForm.InfoIfMarkNumberExist_DlgData += new InfoIfMarkNumberExist_DlgData_Delegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).InfoIfMarkNumberExist_DlgData);
 
 				PG_DynamicBaseClass leg = freeForm.Schenkel;
-				leg.ChangeValueInPG -= new ChangeValueInPGDelegate (cpq (delegates, view).ChangeValueInPG);
-				leg.ChangeValueInPG += new ChangeValueInPGDelegate (cpq (delegates, view).ChangeValueInPG);
-				freeForm.Schenkel.InitializeAufbiegungDlgEvent -= new InitializeForSchenkel_Delegate (cpq (delegates, view).InitializeAufbiegungDlg);
-				freeForm.Schenkel.InitializeAufbiegungDlgEvent += new InitializeForSchenkel_Delegate (cpq (delegates, view).InitializeAufbiegungDlg);
-				freeForm.Schenkel.AufbiegungDlgForSchenkelEvent -= new AufbiegungDlgForSchenkel_Delegate (cpq (delegates, view).AufbiegungDlgBerueksichtigen);
-				freeForm.Schenkel.AufbiegungDlgForSchenkelEvent += new AufbiegungDlgForSchenkel_Delegate (cpq (delegates, view).AufbiegungDlgBerueksichtigen);
+				leg.ChangeValueInPG -= new ChangeValueInPGDelegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).ChangeValueInPG);
+				leg.ChangeValueInPG += new ChangeValueInPGDelegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).ChangeValueInPG);
+				freeForm.Schenkel.InitializeAufbiegungDlgEvent -= new InitializeForSchenkel_Delegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).InitializeAufbiegungDlg);
+				freeForm.Schenkel.InitializeAufbiegungDlgEvent += new InitializeForSchenkel_Delegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).InitializeAufbiegungDlg);
+				freeForm.Schenkel.AufbiegungDlgForSchenkelEvent -= new AufbiegungDlgForSchenkel_Delegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).AufbiegungDlgBerueksichtigen);
+				freeForm.Schenkel.AufbiegungDlgForSchenkelEvent += new AufbiegungDlgForSchenkel_Delegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).AufbiegungDlgBerueksichtigen);
 
 				PG_DynamicBaseClass corner = freeForm.Ecke;
-				corner.ChangeValueInPG -= new ChangeValueInPGDelegate (cpq (delegates, view).ChangeValueInPG);
-				corner.ChangeValueInPG += new ChangeValueInPGDelegate (cpq (delegates, view).ChangeValueInPG);
+				corner.ChangeValueInPG -= new ChangeValueInPGDelegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).ChangeValueInPG);
+				corner.ChangeValueInPG += new ChangeValueInPGDelegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).ChangeValueInPG);
 			}
 		}
 	}
@@ -336,12 +336,12 @@ internal static unsafe partial class GlobalFunctions {
 		DelegateMap* delegates = (DelegateMap*) ((byte*) view + 316);
 		// These events are only added, never removed first, so calling this method more than once
 		// gives duplicate handler calls.
-		palette.DLG_Ctrl.UpdateNOIObject_DlgData += new UpdateNOIObject_DlgData_Delegate (cpq (delegates, view).UpdateNOIObject_DlgData);
-		userControl.SetBendingformToInputFunktion += new SetBendingformToInputFunktionDelegate (cpq (delegates, view).SetBendingformToInputFunktion);
-		userControl.InfoAboutModificationsTyp_DlgData += new InfoAboutModificationsTyp_DlgData_Delegate (cpq (delegates, view).InfoAboutModificationsTyp_DlgData);
-		palette.DLG_Ctrl.UpdateAllActiveElementInGraphic_DlgData += new UpdateAllActiveElementInGraphic_DlgData_Delegate (cpq (delegates, view).UpdateAllActiveElementInGraphic_DlgData);
-		palette.MainSelectionChanged += new EventHandler (cpq (delegates, view).OnMainSelectionChanged);
-		palette.OptionenButtonPush += new EventHandler (cpq (delegates, view).OnOptionenButtonPush);
+		palette.DLG_Ctrl.UpdateNOIObject_DlgData += new UpdateNOIObject_DlgData_Delegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).UpdateNOIObject_DlgData);
+		userControl.SetBendingformToInputFunktion += new SetBendingformToInputFunktionDelegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).SetBendingformToInputFunktion);
+		userControl.InfoAboutModificationsTyp_DlgData += new InfoAboutModificationsTyp_DlgData_Delegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).InfoAboutModificationsTyp_DlgData);
+		palette.DLG_Ctrl.UpdateAllActiveElementInGraphic_DlgData += new UpdateAllActiveElementInGraphic_DlgData_Delegate (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).UpdateAllActiveElementInGraphic_DlgData);
+		palette.MainSelectionChanged += new EventHandler (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).OnMainSelectionChanged);
+		palette.OptionenButtonPush += new EventHandler (CNP_FFBew2000_View_GetDelegateProxy (delegates, view).OnOptionenButtonPush);
 	}
 
 	internal static void InitializeView (CNP_FFBew2000_View* view) {

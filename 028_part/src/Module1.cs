@@ -499,17 +499,17 @@ internal partial class Module1
         return result;
     }
 
-    internal static unsafe mh* cpf(mh* b, Type t)
+    internal static unsafe mh* TypeHandle_Construct(mh* b, Type t)
     {
         // A normal (non-pinned) handle is allocated and its value is kept in the native field. It
-        // stays alive until cpg frees it.
+        // stays alive until TypeHandle_Destruct frees it.
         IntPtr value = (IntPtr)System.Runtime.InteropServices.GCHandle.Alloc(t);
         *(int*)b = (int)value.ToPointer();
         return b;
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe void cpg(mh* b)
+    internal static unsafe void TypeHandle_Destruct(mh* b)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
@@ -520,7 +520,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe mh* cph(mh* b, Type t)
+    internal static unsafe mh* TypeHandle_Assign(mh* b, Type t)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
@@ -530,7 +530,7 @@ internal partial class Module1
         return b;
     }
 
-    internal static unsafe Type cpi(mh* b)
+    internal static unsafe Type TypeHandle_GetTarget(mh* b)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
@@ -538,7 +538,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe ka* cpj(ka* b)
+    internal static unsafe ka* DelegateHandle_Construct(ka* b)
     {
         // The handle starts with a null target, and its target is filled in later through the
         // matching setter.
@@ -548,7 +548,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe void cpk(ka* b)
+    internal static unsafe void DelegateHandle_Destruct(ka* b)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
@@ -556,7 +556,7 @@ internal partial class Module1
         *(int*)b = 0;
     }
 
-    internal static unsafe CNP__View.delegate_proxy_type cpn(msclr.delegate_map.@internal.mi* b, CNP__View* pNativeTarget)
+    internal static unsafe CNP__View.delegate_proxy_type CNP__View_GetDelegateProxy(msclr.delegate_map.@internal.mi* b, CNP__View* pNativeTarget)
     {
         CNP__View.delegate_proxy_type h = null;
         // For delegate maps the handle is stored at offset 4.
@@ -577,7 +577,7 @@ internal partial class Module1
         return h;
     }
 
-    internal static unsafe CNP_FFBew2000_View.delegate_proxy_type cpq(msclr.delegate_map.@internal.mj* b, CNP_FFBew2000_View* pNativeTarget)
+    internal static unsafe CNP_FFBew2000_View.delegate_proxy_type CNP_FFBew2000_View_GetDelegateProxy(msclr.delegate_map.@internal.mj* b, CNP_FFBew2000_View* pNativeTarget)
     {
         CNP_FFBew2000_View.delegate_proxy_type h = null;
         IntPtr ptr = new System.IntPtr(*(int*)((byte*)b + 4));
@@ -687,7 +687,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe ng* cqe(ng* b)
+    internal static unsafe ng* ViewProxyHandle_Construct(ng* b)
     {
         IntPtr value = (IntPtr)System.Runtime.InteropServices.GCHandle.Alloc(null);
         *(int*)b = (int)value.ToPointer();
@@ -695,7 +695,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe void cqf(ng* b)
+    internal static unsafe void ViewProxyHandle_Destruct(ng* b)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
@@ -704,7 +704,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe ng* cqg(ng* b, CNP__View.delegate_proxy_type t)
+    internal static unsafe ng* ViewProxyHandle_Assign(ng* b, CNP__View.delegate_proxy_type t)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
@@ -727,7 +727,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe nh* cqj(nh* b)
+    internal static unsafe nh* FFBew2000ViewProxyHandle_Construct(nh* b)
     {
         IntPtr value = (IntPtr)System.Runtime.InteropServices.GCHandle.Alloc(null);
         *(int*)b = (int)value.ToPointer();
@@ -735,7 +735,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe void cqk(nh* b)
+    internal static unsafe void FFBew2000ViewProxyHandle_Destruct(nh* b)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
@@ -744,7 +744,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe nh* cql(nh* b, CNP_FFBew2000_View.delegate_proxy_type t)
+    internal static unsafe nh* FFBew2000ViewProxyHandle_Assign(nh* b, CNP_FFBew2000_View.delegate_proxy_type t)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
