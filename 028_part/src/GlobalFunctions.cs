@@ -46,7 +46,7 @@ internal static unsafe partial class GlobalFunctions {
 	}
 
 	internal static void DestroyBadWeakPtr (boost.bad_weak_ptr* ptr) {
-		eqt ((std.exception*) ptr);
+		std_exception_Destruct ((std.exception*) ptr);
 	}
 
 	#endregion

@@ -357,20 +357,20 @@ internal partial class Module1
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool cop(ATL.bj* str1, sbyte* psz2)
+    internal static unsafe bool CString_Equals(ATL.bj* str1, sbyte* psz2)
     {
-        // A result of zero from egm means the strings match. cop tests for equality and coq for
-        // inequality.
-        return Module1.egm(str1, psz2) == 0;
+        // A result of zero from CString_Compare means the strings match. CString_Equals tests for
+        // equality and CString_NotEquals for inequality.
+        return Module1.CString_Compare(str1, psz2) == 0;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool coq(ATL.bj* str1, sbyte* psz2)
+    internal static unsafe bool CString_NotEquals(ATL.bj* str1, sbyte* psz2)
     {
-        return Module1.egm(str1, psz2) != 0;
+        return Module1.CString_Compare(str1, psz2) != 0;
     }
 
-    internal static unsafe uint cor(std.jy* b)
+    internal static unsafe uint vector_size(std.jy* b)
     {
         int* h;
         // The begin pointer sits at offset 4 and the end pointer at offset 8. The element count is
@@ -392,7 +392,7 @@ internal partial class Module1
         return (uint)num;
     }
 
-    internal static unsafe lt* cot(std.jy* b, uint _Pos)
+    internal static unsafe lt* vector_at(std.jy* b, uint _Pos)
     {
         uint num2 = (uint)(*(int*)((byte*)b + 4));
         // An empty container, or a position at or past the count, goes to the invalid-parameter
