@@ -123,7 +123,7 @@ internal static unsafe partial class GlobalFunctions {
 		bool constructed = false;
 		CNP__View* view;
 		try {
-			view = (memory != null) ? cks (memory) : null;
+			view = (memory != null) ? CNP__View_CNP__View (memory) : null;
 			constructed = true;
 		} finally {
 			if (!constructed) {
@@ -134,11 +134,11 @@ internal static unsafe partial class GlobalFunctions {
 	}
 
 	internal static CRuntimeClass* GetBaseViewClass () {
-		return eqf ();
+		return CNP__View_GetThisClass ();
 	}
 
 	internal static AFX_MSGMAP* GetBaseViewMessageMap (CNP__View* view) {
-		return ckr ();
+		return CNP__View_GetThisMessageMap ();
 	}
 
 	internal static bool CreatePaletteControl (CNP__View* view) {
@@ -193,7 +193,7 @@ internal static unsafe partial class GlobalFunctions {
 		bool constructed = false;
 		CNP_FFBew2000_View* view;
 		try {
-			view = (memory != null) ? clk (memory) : null;
+			view = (memory != null) ? CNP_FFBew2000_View_CNP_FFBew2000_View (memory) : null;
 			constructed = true;
 		} finally {
 			if (!constructed) {
@@ -379,28 +379,28 @@ internal static unsafe partial class GlobalFunctions {
 		// against 1 for XY. Code 1 and any unlisted value, including 0, fall back to XY.
 		switch (plane) {
 			case -3:
-				fiq (GetNoiWrapper (doc), CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.ZY);
+				CNP_FFBew2000_NOI_Wrapper_SetDatumPlane (GetNoiWrapper (doc), CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.ZY);
 				GetDialogData (view).FFBew2000Tabs.Position [0].Projektion = Projektion.ZY;
 				break;
 			case -2:
-				fiq (GetNoiWrapper (doc), CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.ZX);
+				CNP_FFBew2000_NOI_Wrapper_SetDatumPlane (GetNoiWrapper (doc), CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.ZX);
 				GetDialogData (view).FFBew2000Tabs.Position [0].Projektion = Projektion.ZX;
 				break;
 			case -1:
-				fiq (GetNoiWrapper (doc), CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.YX);
+				CNP_FFBew2000_NOI_Wrapper_SetDatumPlane (GetNoiWrapper (doc), CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.YX);
 				GetDialogData (view).FFBew2000Tabs.Position [0].Projektion = Projektion.YX;
 				break;
 			case 2:
-				fiq (GetNoiWrapper (doc), CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.XZ);
+				CNP_FFBew2000_NOI_Wrapper_SetDatumPlane (GetNoiWrapper (doc), CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.XZ);
 				GetDialogData (view).FFBew2000Tabs.Position [0].Projektion = Projektion.XZ;
 				break;
 			case 3:
-				fiq (GetNoiWrapper (doc), CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.YZ);
+				CNP_FFBew2000_NOI_Wrapper_SetDatumPlane (GetNoiWrapper (doc), CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.YZ);
 				GetDialogData (view).FFBew2000Tabs.Position [0].Projektion = Projektion.YZ;
 				break;
 			case 1:
 			default:
-				fiq (GetNoiWrapper (doc), CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.XY);
+				CNP_FFBew2000_NOI_Wrapper_SetDatumPlane (GetNoiWrapper (doc), CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.XY);
 				GetDialogData (view).FFBew2000Tabs.Position [0].Projektion = Projektion.XY;
 				break;
 		}

@@ -8,34 +8,34 @@ using Dormebex.NP_FFBew2000;
 
 internal partial class Module1
 {
-    internal static unsafe void cnk(CNP_FFBew2000_View* b, CNP_FFBew2000_NOI_Wrapper* wraper, PG_FFBew2000Tabs bewTabs)
+    internal static unsafe void CNP_FFBew2000_View_SetDatumPlaneFromProjektion(CNP_FFBew2000_View* b, CNP_FFBew2000_NOI_Wrapper* wraper, PG_FFBew2000Tabs bewTabs)
     {
         // Only the first entry of Position decides the view direction. Any other entries are never
         // looked at here.
         switch (bewTabs.Position[0].Projektion)
         {
             case Dormebex.SyvoLix.Projektion.Front:
-                Module1.fiq(wraper, CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.NOI_PLANE_SOUTH);
+                Module1.CNP_FFBew2000_NOI_Wrapper_SetDatumPlane(wraper, CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.NOI_PLANE_SOUTH);
                 break;
             case Dormebex.SyvoLix.Projektion.Right:
-                Module1.fiq(wraper, CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.NOI_PLANE_WEST);
+                Module1.CNP_FFBew2000_NOI_Wrapper_SetDatumPlane(wraper, CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.NOI_PLANE_WEST);
                 break;
             case Dormebex.SyvoLix.Projektion.Left:
-                Module1.fiq(wraper, CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.NOI_PLANE_EAST);
+                Module1.CNP_FFBew2000_NOI_Wrapper_SetDatumPlane(wraper, CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.NOI_PLANE_EAST);
                 break;
             case Dormebex.SyvoLix.Projektion.Rear:
-                Module1.fiq(wraper, CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.NOI_PLANE_NORTH);
+                Module1.CNP_FFBew2000_NOI_Wrapper_SetDatumPlane(wraper, CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.NOI_PLANE_NORTH);
                 break;
             case Dormebex.SyvoLix.Projektion.Top:
-                Module1.fiq(wraper, CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.NOI_PLANE_TOP);
+                Module1.CNP_FFBew2000_NOI_Wrapper_SetDatumPlane(wraper, CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.NOI_PLANE_TOP);
                 break;
             case Dormebex.SyvoLix.Projektion.Bottom:
-                Module1.fiq(wraper, CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.NOI_PLANE_BOTTOM);
+                Module1.CNP_FFBew2000_NOI_Wrapper_SetDatumPlane(wraper, CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.NOI_PLANE_BOTTOM);
                 break;
             // Any projection not listed above gets the same plane as Bottom. This means a new enum
             // value silently becomes a bottom view.
             default:
-                Module1.fiq(wraper, CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.NOI_PLANE_BOTTOM);
+                Module1.CNP_FFBew2000_NOI_Wrapper_SetDatumPlane(wraper, CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE.NOI_PLANE_BOTTOM);
                 break;
         }
     }
@@ -45,7 +45,7 @@ internal partial class Module1
     /// </summary>
     internal static unsafe void cnq(CNP_FFBew2000_View* b) { }
 
-    internal static unsafe void cnv(CNP_FFBew2000_View* b)
+    internal static unsafe void CNP_FFBew2000_View_SendAllValuesToDormerio(CNP_FFBew2000_View* b)
     {
         // The native view keeps its Windows Forms control site pointer at byte offset 172. If that
         // layout changes, every accessor in this file that repeats this read must change with it.
@@ -64,7 +64,7 @@ internal partial class Module1
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool cnw(CNP_FFBew2000_View* b)
+    internal static unsafe bool CNP_FFBew2000_View_UpdateThisClass(CNP_FFBew2000_View* b)
     {
         CWinFormsControlSite* pSite = *(CWinFormsControlSite**)((byte*)b + 172);
 		Control pUserControl = null;
@@ -77,7 +77,7 @@ internal partial class Module1
         return ((PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl))).DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0].UpdateThisClass;
     }
 
-    internal static unsafe void cnw(CNP_FFBew2000_View* b, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)] bool update)
+    internal static unsafe void CNP_FFBew2000_View_UpdateThisClass(CNP_FFBew2000_View* b, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)] bool update)
     {
         CWinFormsControlSite* pSite = *(CWinFormsControlSite**)((byte*)b + 172);
 		Control pUserControl = null;
@@ -88,7 +88,7 @@ internal partial class Module1
         ((PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl))).DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0].UpdateThisClass = update;
     }
 
-    internal static unsafe int cnx(CNP_FFBew2000_View* b)
+    internal static unsafe int CNP_FFBew2000_View_UpdateDormerio(CNP_FFBew2000_View* b)
     {
         CWinFormsControlSite* pSite = *(CWinFormsControlSite**)((byte*)b + 172);
 		Control pUserControl = null;
@@ -99,7 +99,7 @@ internal partial class Module1
         return ((PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl))).DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0].UpdateDormerio;
     }
 
-    internal static unsafe void cnx(CNP_FFBew2000_View* b, int update)
+    internal static unsafe void CNP_FFBew2000_View_UpdateDormerio(CNP_FFBew2000_View* b, int update)
     {
         CWinFormsControlSite* pSite = *(CWinFormsControlSite**)((byte*)b + 172);
 		Control pUserControl = null;
@@ -110,14 +110,14 @@ internal partial class Module1
         ((PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl))).DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0].UpdateDormerio = update;
     }
 
-    internal static unsafe EnumActivityType cny(CNP_FFBew2000_View* b)
+    internal static unsafe EnumActivityType CNP_FFBew2000_View_GetActivityType(CNP_FFBew2000_View* b)
     {
         // The activity type is stored in the native view as a plain 32-bit integer at offset 216.
         // It is cast straight to the enum, so it is not checked against the defined values.
         return (EnumActivityType)(*((int*)((byte*)b + 216)));
     }
 
-    internal static unsafe double coa(CNP_FFBew2000_View* b)
+    internal static unsafe double CNP_FFBew2000_View_GetBetondeckung(CNP_FFBew2000_View* b)
     {
         PG_BewExpForm_Data BewForm;
         double muDBetondeckung;
@@ -156,7 +156,7 @@ internal partial class Module1
         return muDBetondeckung;
     }
 
-    internal static unsafe double coa(CNP_FFBew2000_View* b, int index)
+    internal static unsafe double CNP_FFBew2000_View_GetBetondeckung(CNP_FFBew2000_View* b, int index)
     {
         PG_BewExpForm_Data BewForm;
         double muDBetondeckung;
@@ -189,7 +189,7 @@ internal partial class Module1
         return muDBetondeckung;
     }
 
-    internal static unsafe void cob(CNP_FFBew2000_View* b, CBewFormPol* BewFormPol)
+    internal static unsafe void CNP_FFBew2000_View_SetHakenwinkel(CNP_FFBew2000_View* b, CBewFormPol* BewFormPol)
     {
         PG_BewBaseForm_Data BewForm;
         CWinFormsControlSite* pSite = *(CWinFormsControlSite**)((byte*)b + 172);
@@ -201,30 +201,30 @@ internal partial class Module1
         BewForm = (PG_BewBaseForm_Data)((PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl))).DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0];
         // Only the two standard hook types are mapped. Any other type leaves HakenwinkelAnf
         // exactly as it was.
-        if (Module1.efr((CBewFormPolDat*)BewFormPol) == HookAngleTyp.Std90)
+        if (Module1.CBewFormPolDat_GetStartHookAngleTyp((CBewFormPolDat*)BewFormPol) == HookAngleTyp.Std90)
         {
             BewForm.HakenwinkelAnf = 0.0;
         }
-        else if (Module1.efr((CBewFormPolDat*)BewFormPol) == HookAngleTyp.Std135)
+        else if (Module1.CBewFormPolDat_GetStartHookAngleTyp((CBewFormPolDat*)BewFormPol) == HookAngleTyp.Std135)
         {
             // The Std135 case stores the fixed value 2000000.0 rather than an angle in degrees.
             // Readers of HakenwinkelAnf must treat it as a marker value.
             BewForm.HakenwinkelAnf = 2000000.0;
         }
         // The end hook follows the same rule as the start hook, and it is read separately through
-        // eft.
-        if (Module1.eft((CBewFormPolDat*)BewFormPol) == HookAngleTyp.Std90)
+        // CBewFormPolDat_GetEndHookAngleTyp.
+        if (Module1.CBewFormPolDat_GetEndHookAngleTyp((CBewFormPolDat*)BewFormPol) == HookAngleTyp.Std90)
         {
             BewForm.HakenwinkelEnd = 0.0;
         }
-        else if (Module1.eft((CBewFormPolDat*)BewFormPol)  == HookAngleTyp.Std135)
+        else if (Module1.CBewFormPolDat_GetEndHookAngleTyp((CBewFormPolDat*)BewFormPol)  == HookAngleTyp.Std135)
         {
             BewForm.HakenwinkelEnd = 2000000.0;
         }
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool coc(CNP_FFBew2000_View* b)
+    internal static unsafe bool CNP_FFBew2000_View_GetBetondeckungGleich(CNP_FFBew2000_View* b)
     {
         CWinFormsControlSite* pSite = *(CWinFormsControlSite**)((byte*)b + 172);
 		Control pUserControl = null;
@@ -235,7 +235,7 @@ internal partial class Module1
         return ((PG_FFBew2000_Data)((Dormebex.DordaVik.UserControls.Palette_UserControl)((NP_FFBew2000_UC)(pUserControl))).DLG_Ctrl.DataClass).FFBew2000Tabs.Position[0].BetondeckungGleich;
     }
 
-    internal static unsafe ESchenkelTyp coe(CNP_FFBew2000_View* b, SchenkelTyp typ)
+    internal static unsafe ESchenkelTyp CNP_FFBew2000_View_ToESchenkelTyp(CNP_FFBew2000_View* b, SchenkelTyp typ)
     {
         // Each leg type maps to its counterpart. Anything unrecognised becomes ESCHENKEL_KEIN, so
         // new SchenkelTyp values need a branch here.
@@ -254,13 +254,13 @@ internal partial class Module1
         return (typ == SchenkelTyp.TYP_SCHENKELECKE_LINKS) ? ESchenkelTyp.ESCHENKELECKE_LINKS : ESchenkelTyp.ESCHENKEL_KEIN;
     }
 
-    internal static unsafe EEckTyp cof(CNP_FFBew2000_View* b, EckTyp typ)
+    internal static unsafe EEckTyp CNP_FFBew2000_View_ToEEckTyp(CNP_FFBew2000_View* b, EckTyp typ)
     {
         // Every corner type other than KONTUREN maps to NORMAL.
         return typ == EckTyp.ECKTYP_KONTUREN ? EEckTyp.EECKTYP_KONTUREN : EEckTyp.EECKTYP_NORMAL;
     }
 
-    internal static unsafe void coh(CNP_FFBew2000_View* b)
+    internal static unsafe void CNP_FFBew2000_View_SchenkelAddieren(CNP_FFBew2000_View* b)
     {
         NP_FFBew2000_UC ff;
         CWinFormsControlSite* pSite = *(CWinFormsControlSite**)((byte*)b + 172);
@@ -281,7 +281,7 @@ internal partial class Module1
         ff.RefreshTreeAndTabPages();
     }
 
-    internal static unsafe void coj(CNP_FFBew2000_View* b)
+    internal static unsafe void CNP_FFBew2000_View_RestoreVariables(CNP_FFBew2000_View* b)
     {
         NP_FFBew2000_UC ff;
         CWinFormsControlSite* pSite2 = *(CWinFormsControlSite**)((byte*)b + 172);
@@ -302,7 +302,7 @@ internal partial class Module1
         ff.RefreshTreeAndTabPages();
     }
 
-    internal static unsafe void col(CNP_FFBew2000_View* b, object sender, AufbiegungDlgForSchenkel_EventArgs args)
+    internal static unsafe void CNP_FFBew2000_View_AufbiegungDlgBerueksichtigen(CNP_FFBew2000_View* b, object sender, AufbiegungDlgForSchenkel_EventArgs args)
     {
         int index;
         int num2;
@@ -320,16 +320,16 @@ internal partial class Module1
             // the height.
             if (args.aufbiegung)
             {
-                Module1.fwq(*((int*)((byte*)b + 220)), index, laenge);
+                Module1.SetAufbiegung(*((int*)((byte*)b + 220)), index, laenge);
             }
             else
             {
-                Module1.fwr(*((int*)((byte*)b + 220)), index, laenge, args.kroepfungLaenge, args.hoehe);
+                Module1.SetKroepfung(*((int*)((byte*)b + 220)), index, laenge, args.kroepfungLaenge, args.hoehe);
             }
         }
     }
 
-    internal static unsafe void com(CNP_FFBew2000_View* b)
+    internal static unsafe void CNP_FFBew2000_View_ToggleWechselnBetondeck(CNP_FFBew2000_View* b)
     {
         PG_BewFreieForm_Data BewForm;
 
@@ -345,7 +345,7 @@ internal partial class Module1
         BewForm.Schenkel.SchenkelData_n.m_WechselnBetondeck_n = isWechselnBetondeck;
     }
 
-    internal static unsafe int coo(CNP_FFBew2000_View* b)
+    internal static unsafe int CNP_FFBew2000_View_GetSchenkelNummer(CNP_FFBew2000_View* b)
     {
         CWinFormsControlSite* pSite = *(CWinFormsControlSite**)((byte*)b + 172);
 		Control pUserControl = null;

@@ -86,7 +86,7 @@ internal unsafe struct CNP_FFBew2000_View
 		public void ChangeValueInPG(object sender, ChangeValueInPGEventArgs e) { Module1.CNP_FFBew2000_View_ChangeValueInPG(m_p_native_target, sender, e); }
 		public void InfoIfMarkNumberExist_DlgData(object sender, InfoIfMarkNumberExist_DlgData_EventArgs e) { Module1.CNP_FFBew2000_View_InfoIfMarkNumberExist_DlgData(m_p_native_target, sender, e); }
 		public void InitializeAufbiegungDlg(object sender, InitializeForSchenkel_EventArgs e) { Module1.CNP_FFBew2000_View_InitializeAufbiegungDlg(m_p_native_target, sender, e); }
-		public void AufbiegungDlgBerueksichtigen(object sender, AufbiegungDlgForSchenkel_EventArgs e) { Module1.col(m_p_native_target, sender, e); }
+		public void AufbiegungDlgBerueksichtigen(object sender, AufbiegungDlgForSchenkel_EventArgs e) { Module1.CNP_FFBew2000_View_AufbiegungDlgBerueksichtigen(m_p_native_target, sender, e); }
 		public void UpdateNOIObject_DlgData(object sender, EventArgs e) { Module1.CNP_FFBew2000_View_UpdateNOIObject_DlgData(m_p_native_target, sender, e); }
 		public void SetBendingformToInputFunktion(object sender, EventArgs e) { Module1.CNP_FFBew2000_View_SetBendingformToInputFunktion(m_p_native_target, sender, e); }
 		public void InfoAboutModificationsTyp_DlgData(object sender, InfoAboutModificationsTyp_DlgData_EventArgs e) { GlobalFunctions.OnInfoAboutModificationsTyp(m_p_native_target, sender, e); }
@@ -125,7 +125,7 @@ internal partial class Module1
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe void eqk(Microsoft.VisualC.MFC.CWinFormsControlSite* self);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe CRuntimeClass* eqf();
+	internal static extern unsafe CRuntimeClass* CNP__View_GetThisClass();
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe int CString_Compare(ATL.bj* str1, sbyte* psz2);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
@@ -137,29 +137,29 @@ internal partial class Module1
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe void CObArray_SetSize(CObArray* self, int nNewSize, int nGrowBy);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe HookAngleTyp efr(CBewFormPolDat* self);
+	internal static extern unsafe HookAngleTyp CBewFormPolDat_GetStartHookAngleTyp(CBewFormPolDat* self);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe HookAngleTyp eft(CBewFormPolDat* self);
+	internal static extern unsafe HookAngleTyp CBewFormPolDat_GetEndHookAngleTyp(CBewFormPolDat* self);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe int eqp(int handle);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe void fwq(int handle, int index, double laenge);
+	internal static extern unsafe void SetAufbiegung(int handle, int index, double laenge);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe void fwr(int handle, int index, double laenge, double kroepfungLaenge, double hoehe);
+	internal static extern unsafe void SetKroepfung(int handle, int index, double laenge, double kroepfungLaenge, double hoehe);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe void fio(CNP_FFBew2000_NOI_Wrapper* self);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe void fip(CNP_FFBew2000_NOI_Wrapper* self);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe void fiq(CNP_FFBew2000_NOI_Wrapper* self, CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE plane);
+	internal static extern unsafe void CNP_FFBew2000_NOI_Wrapper_SetDatumPlane(CNP_FFBew2000_NOI_Wrapper* self, CNOI_GeoMatrix_4x4.NOI_DATUM_PLANE plane);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe AFX_MSGMAP* ckr();
+	internal static extern unsafe AFX_MSGMAP* CNP__View_GetThisMessageMap();
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe CNP__View* cks(CNP__View* self);
+	internal static extern unsafe CNP__View* CNP__View_CNP__View(CNP__View* self);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe void egk(CNP__View* self, CDocument* pDoc);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe CNP_FFBew2000_View* clk(CNP_FFBew2000_View* self);
+	internal static extern unsafe CNP_FFBew2000_View* CNP_FFBew2000_View_CNP_FFBew2000_View(CNP_FFBew2000_View* self);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe void cng(CNP_FFBew2000_View* self);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
