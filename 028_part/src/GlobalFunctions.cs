@@ -14,7 +14,7 @@ using Dormebex.SyvoLix.PG_Data;
 using Dormebex.NP_FFBew2000;
 
 using Mfc = Microsoft.VisualC.MFC;
-using DelegateMap = msclr.delegate_map.@internal.mj;
+using DelegateMap = msclr.delegate_map.@internal.DelegateProxyFactory_FFBew2000View;
 
 internal static unsafe partial class GlobalFunctions {
 
@@ -58,8 +58,8 @@ internal static unsafe partial class GlobalFunctions {
 		return *(CStdLine2DArray**) ((byte*) doc + 280);
 	}
 
-	internal static std.jy* GetNoiFont (CNP_FFBew2000_Doc* doc) {
-		return (std.jy*) ((byte*) doc + 116);
+	internal static std.DBObjectPtrVector* GetNoiFont (CNP_FFBew2000_Doc* doc) {
+		return (std.DBObjectPtrVector*) ((byte*) doc + 116);
 	}
 
 	internal static void SetUpdateFlag (CNP_FFBew2000_Doc* doc, bool update) {

@@ -357,7 +357,7 @@ internal partial class Module1
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool CString_Equals(ATL.bj* str1, sbyte* psz2)
+    internal static unsafe bool CString_Equals(ATL.CStringT* str1, sbyte* psz2)
     {
         // A result of zero from CString_Compare means the strings match. CString_Equals tests for
         // equality and CString_NotEquals for inequality.
@@ -365,12 +365,12 @@ internal partial class Module1
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool CString_NotEquals(ATL.bj* str1, sbyte* psz2)
+    internal static unsafe bool CString_NotEquals(ATL.CStringT* str1, sbyte* psz2)
     {
         return Module1.CString_Compare(str1, psz2) != 0;
     }
 
-    internal static unsafe uint vector_size(std.jy* b)
+    internal static unsafe uint vector_size(std.DBObjectPtrVector* b)
     {
         int* h;
         // The begin pointer sits at offset 4 and the end pointer at offset 8. The element count is
@@ -392,7 +392,7 @@ internal partial class Module1
         return (uint)num;
     }
 
-    internal static unsafe lt* vector_at(std.jy* b, uint _Pos)
+    internal static unsafe DBObjectPtr* vector_at(std.DBObjectPtrVector* b, uint _Pos)
     {
         uint num2 = (uint)(*(int*)((byte*)b + 4));
         // An empty container, or a position at or past the count, goes to the invalid-parameter
@@ -403,10 +403,10 @@ internal partial class Module1
         }
         // The element address is begin plus four times the position. For example, position 2 is
         // begin + 8.
-        return (lt*)((int)(_Pos * 4u) + *((int*)((byte*)b + 4)));
+        return (DBObjectPtr*)((int)(_Pos * 4u) + *((int*)((byte*)b + 4)));
     }
 
-    internal static unsafe void BarsDefinitionNormalStylePtr_Destruct(jt* b)
+    internal static unsafe void BarsDefinitionNormalStylePtr_Destruct(BarsDefinitionNormalStylePtr* b)
     {
         // Releasing happens only for a non-null pointer, so an empty holder can be destroyed
         // without effect.
@@ -417,7 +417,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe jt* BarsDefinitionNormalStylePtr_CopyConstruct(jt* b, jt* other)
+    internal static unsafe BarsDefinitionNormalStylePtr* BarsDefinitionNormalStylePtr_CopyConstruct(BarsDefinitionNormalStylePtr* b, BarsDefinitionNormalStylePtr* other)
     {
         *(int*)b = 0;
         CNOI_ENG_BarsDefinitionNormalStyle* other_pRep = *(CNOI_ENG_BarsDefinitionNormalStyle**)other;
@@ -445,7 +445,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe lw* EngViewPtr_CopyConstruct(lw* b, lw* other)
+    internal static unsafe EngViewPtr* EngViewPtr_CopyConstruct(EngViewPtr* b, EngViewPtr* other)
     {
         *(int*)b = 0;
         CNOI_ENG_View* other_pRep = *(CNOI_ENG_View**)other;
@@ -462,7 +462,7 @@ internal partial class Module1
         return b;
     }
 
-    internal static unsafe lx* AssocViewRepresentationPtr_CopyConstruct(lx* b, lx* other)
+    internal static unsafe AssocViewRepresentationPtr* AssocViewRepresentationPtr_CopyConstruct(AssocViewRepresentationPtr* b, AssocViewRepresentationPtr* other)
     {
         *(int*)b = 0;
         CNOI_BasisAssocViewRepresentation* other_pRep = *(CNOI_BasisAssocViewRepresentation**)other;
@@ -479,7 +479,7 @@ internal partial class Module1
         return b;
     }
 
-    internal static unsafe CWinFormsEventsHelper cpd(mg* b)
+    internal static unsafe CWinFormsEventsHelper cpd(EventsHelperHandle* b)
     {
         CWinFormsEventsHelper result;
         // The native field holds the GCHandle as a 32-bit integer. It is turned back into a handle
@@ -490,7 +490,7 @@ internal partial class Module1
         return result;
     }
 
-    internal static unsafe CWinFormsEventsHelper cpe(mg* b)
+    internal static unsafe CWinFormsEventsHelper cpe(EventsHelperHandle* b)
     {
         CWinFormsEventsHelper result;
         IntPtr ptr = new System.IntPtr(*(int*)b);
@@ -499,7 +499,7 @@ internal partial class Module1
         return result;
     }
 
-    internal static unsafe mh* TypeHandle_Construct(mh* b, Type t)
+    internal static unsafe TypeHandle* TypeHandle_Construct(TypeHandle* b, Type t)
     {
         // A normal (non-pinned) handle is allocated and its value is kept in the native field. It
         // stays alive until TypeHandle_Destruct frees it.
@@ -509,7 +509,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe void TypeHandle_Destruct(mh* b)
+    internal static unsafe void TypeHandle_Destruct(TypeHandle* b)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
@@ -520,7 +520,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe mh* TypeHandle_Assign(mh* b, Type t)
+    internal static unsafe TypeHandle* TypeHandle_Assign(TypeHandle* b, Type t)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
@@ -530,7 +530,7 @@ internal partial class Module1
         return b;
     }
 
-    internal static unsafe Type TypeHandle_GetTarget(mh* b)
+    internal static unsafe Type TypeHandle_GetTarget(TypeHandle* b)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
@@ -538,7 +538,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe ka* DelegateHandle_Construct(ka* b)
+    internal static unsafe DelegateHandle* DelegateHandle_Construct(DelegateHandle* b)
     {
         // The handle starts with a null target, and its target is filled in later through the
         // matching setter.
@@ -548,7 +548,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe void DelegateHandle_Destruct(ka* b)
+    internal static unsafe void DelegateHandle_Destruct(DelegateHandle* b)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
@@ -556,7 +556,7 @@ internal partial class Module1
         *(int*)b = 0;
     }
 
-    internal static unsafe CNP__View.delegate_proxy_type CNP__View_GetDelegateProxy(msclr.delegate_map.@internal.mi* b, CNP__View* pNativeTarget)
+    internal static unsafe CNP__View.delegate_proxy_type CNP__View_GetDelegateProxy(msclr.delegate_map.@internal.DelegateProxyFactory_PaletteView* b, CNP__View* pNativeTarget)
     {
         CNP__View.delegate_proxy_type h = null;
         // For delegate maps the handle is stored at offset 4.
@@ -577,7 +577,7 @@ internal partial class Module1
         return h;
     }
 
-    internal static unsafe CNP_FFBew2000_View.delegate_proxy_type CNP_FFBew2000_View_GetDelegateProxy(msclr.delegate_map.@internal.mj* b, CNP_FFBew2000_View* pNativeTarget)
+    internal static unsafe CNP_FFBew2000_View.delegate_proxy_type CNP_FFBew2000_View_GetDelegateProxy(msclr.delegate_map.@internal.DelegateProxyFactory_FFBew2000View* b, CNP_FFBew2000_View* pNativeTarget)
     {
         CNP_FFBew2000_View.delegate_proxy_type h = null;
         IntPtr ptr = new System.IntPtr(*(int*)((byte*)b + 4));
@@ -595,14 +595,14 @@ internal partial class Module1
         return h;
     }
 
-    internal static unsafe INOI_Pool* PoolPtr_GetPointer(mp* b)
+    internal static unsafe INOI_Pool* PoolPtr_GetPointer(PoolPtr* b)
     {
         // This returns the raw pool pointer without adding a reference.
         return *(INOI_Pool**)b;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool PoolPtr_IsValid(mp* b)
+    internal static unsafe bool PoolPtr_IsValid(PoolPtr* b)
     {
         bool result;
         // A non-zero pool pointer counts as valid.
@@ -618,13 +618,13 @@ internal partial class Module1
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool BarsDefinitionNormalStylePtr_IsNull(jt* b)
+    internal static unsafe bool BarsDefinitionNormalStylePtr_IsNull(BarsDefinitionNormalStylePtr* b)
     {
         // These tests report true when the holder contains no object.
         return *(int*)b == 0;
     }
 
-    internal static unsafe void BarsDefinitionNormalStylePtr_AssignPointer(jt* b, CNOI_ENG_BarsDefinitionNormalStyle* other_pRep)
+    internal static unsafe void BarsDefinitionNormalStylePtr_AssignPointer(BarsDefinitionNormalStylePtr* b, CNOI_ENG_BarsDefinitionNormalStyle* other_pRep)
     {
         if (other_pRep != null)
         {
@@ -652,7 +652,7 @@ internal partial class Module1
         return *(int*)b == 0;
     }
 
-    internal static unsafe void EngViewPtr_AssignPointer(lw* b, CNOI_ENG_View* other_pRep)
+    internal static unsafe void EngViewPtr_AssignPointer(EngViewPtr* b, CNOI_ENG_View* other_pRep)
     {
         if (other_pRep != null)
         {
@@ -666,7 +666,7 @@ internal partial class Module1
         *(CNOI_ENG_View**)b = other_pRep;
     }
 
-    internal static unsafe void AssocViewRepresentationPtr_AssignPointer(lx* b, CNOI_BasisAssocViewRepresentation* other_pRep)
+    internal static unsafe void AssocViewRepresentationPtr_AssignPointer(AssocViewRepresentationPtr* b, CNOI_BasisAssocViewRepresentation* other_pRep)
     {
         if (other_pRep != null)
         {
@@ -681,13 +681,13 @@ internal partial class Module1
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool DBObjectPtr_IsNull(lt* b)
+    internal static unsafe bool DBObjectPtr_IsNull(DBObjectPtr* b)
     {
         return *(int*)b == 0;
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe ng* ViewProxyHandle_Construct(ng* b)
+    internal static unsafe ViewProxyHandle* ViewProxyHandle_Construct(ViewProxyHandle* b)
     {
         IntPtr value = (IntPtr)System.Runtime.InteropServices.GCHandle.Alloc(null);
         *(int*)b = (int)value.ToPointer();
@@ -695,7 +695,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe void ViewProxyHandle_Destruct(ng* b)
+    internal static unsafe void ViewProxyHandle_Destruct(ViewProxyHandle* b)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
@@ -704,7 +704,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe ng* ViewProxyHandle_Assign(ng* b, CNP__View.delegate_proxy_type t)
+    internal static unsafe ViewProxyHandle* ViewProxyHandle_Assign(ViewProxyHandle* b, CNP__View.delegate_proxy_type t)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
@@ -712,14 +712,14 @@ internal partial class Module1
         return b;
     }
 
-    internal static unsafe CNP__View.delegate_proxy_type cqh(ng* b)
+    internal static unsafe CNP__View.delegate_proxy_type cqh(ViewProxyHandle* b)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
         return (CNP__View.delegate_proxy_type)gchandle.Target;
     }
 
-    internal static unsafe CNP__View.delegate_proxy_type cqi(ng* b)
+    internal static unsafe CNP__View.delegate_proxy_type cqi(ViewProxyHandle* b)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
@@ -727,7 +727,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe nh* FFBew2000ViewProxyHandle_Construct(nh* b)
+    internal static unsafe FFBew2000ViewProxyHandle* FFBew2000ViewProxyHandle_Construct(FFBew2000ViewProxyHandle* b)
     {
         IntPtr value = (IntPtr)System.Runtime.InteropServices.GCHandle.Alloc(null);
         *(int*)b = (int)value.ToPointer();
@@ -735,7 +735,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe void FFBew2000ViewProxyHandle_Destruct(nh* b)
+    internal static unsafe void FFBew2000ViewProxyHandle_Destruct(FFBew2000ViewProxyHandle* b)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
@@ -744,7 +744,7 @@ internal partial class Module1
     }
 
     [System.Diagnostics.DebuggerStepThrough]
-    internal static unsafe nh* FFBew2000ViewProxyHandle_Assign(nh* b, CNP_FFBew2000_View.delegate_proxy_type t)
+    internal static unsafe FFBew2000ViewProxyHandle* FFBew2000ViewProxyHandle_Assign(FFBew2000ViewProxyHandle* b, CNP_FFBew2000_View.delegate_proxy_type t)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
@@ -752,14 +752,14 @@ internal partial class Module1
         return b;
     }
 
-    internal static unsafe CNP_FFBew2000_View.delegate_proxy_type cqm(nh* b)
+    internal static unsafe CNP_FFBew2000_View.delegate_proxy_type cqm(FFBew2000ViewProxyHandle* b)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
         return (CNP_FFBew2000_View.delegate_proxy_type)gchandle.Target;
     }
 
-    internal static unsafe CNP_FFBew2000_View.delegate_proxy_type cqn(nh* b)
+    internal static unsafe CNP_FFBew2000_View.delegate_proxy_type cqn(FFBew2000ViewProxyHandle* b)
     {
         IntPtr ptr = new System.IntPtr(*(int*)b);
         System.Runtime.InteropServices.GCHandle gchandle = (System.Runtime.InteropServices.GCHandle)ptr;
@@ -788,7 +788,7 @@ internal partial class Module1
         return pUserControl;
     }
 
-    internal static unsafe void DBObjectPtr_AssignPointer(lt* b, CNOI_DBObject* other_pRep)
+    internal static unsafe void DBObjectPtr_AssignPointer(DBObjectPtr* b, CNOI_DBObject* other_pRep)
     {
         if (other_pRep != null)
         {
@@ -802,7 +802,7 @@ internal partial class Module1
         *(CNOI_DBObject**)b = other_pRep;
     }
 
-    internal static unsafe lt* DBObjectPtr_CopyConstruct(lt* b, lt* other)
+    internal static unsafe DBObjectPtr* DBObjectPtr_CopyConstruct(DBObjectPtr* b, DBObjectPtr* other)
     {
         *(int*)b = 0;
         CNOI_DBObject* other_pRep = *(CNOI_DBObject**)other;

@@ -49,19 +49,19 @@ internal enum HookAngleTyp { Std90, Std135 }
 internal enum ESchenkelTyp { ESCHENKEL_KEIN, ESCHENKEL_RECHTS, ESCHENKEL_LINKS, ESCHENKELECKE_RECHTS, ESCHENKELECKE_LINKS }
 internal enum EEckTyp { EECKTYP_NORMAL, EECKTYP_KONTUREN }
 // The host's short-named helpers: GCHandle slots, reference-counted pointers and vectors.
-internal unsafe struct jt { }
+internal unsafe struct BarsDefinitionNormalStylePtr { }
 internal unsafe struct jz { }
-internal unsafe struct ka { }
-internal unsafe struct lt { }
+internal unsafe struct DelegateHandle { }
+internal unsafe struct DBObjectPtr { }
 internal unsafe struct lu { }
 internal unsafe struct lv { }
-internal unsafe struct lw { }
-internal unsafe struct lx { }
-internal unsafe struct mg { }
-internal unsafe struct mh { }
-internal unsafe struct mp { }
-internal unsafe struct ng { }
-internal unsafe struct nh { }
+internal unsafe struct EngViewPtr { }
+internal unsafe struct AssocViewRepresentationPtr { }
+internal unsafe struct EventsHelperHandle { }
+internal unsafe struct TypeHandle { }
+internal unsafe struct PoolPtr { }
+internal unsafe struct ViewProxyHandle { }
+internal unsafe struct FFBew2000ViewProxyHandle { }
 internal unsafe struct nz { }
 internal unsafe struct oa { }
 
@@ -127,7 +127,7 @@ internal partial class Module1
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe CRuntimeClass* CNP__View_GetThisClass();
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe int CString_Compare(ATL.bj* str1, sbyte* psz2);
+	internal static extern unsafe int CString_Compare(ATL.CStringT* str1, sbyte* psz2);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe void CNOI_BaseRefCount_AddRef(CNOI_BaseRefCount* self);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
@@ -187,7 +187,7 @@ internal partial class Module1
 namespace std
 {
 	internal unsafe struct exception { }
-	internal unsafe struct jy { }
+	internal unsafe struct DBObjectPtrVector { }
 }
 
 namespace boost
@@ -197,14 +197,14 @@ namespace boost
 
 namespace ATL
 {
-	internal unsafe struct bj { }
+	internal unsafe struct CStringT { }
 	internal unsafe struct IAtlStringMgr { }
 }
 
 namespace msclr.delegate_map.@internal
 {
-	internal unsafe struct mi { }
-	internal unsafe struct mj { }
+	internal unsafe struct DelegateProxyFactory_PaletteView { }
+	internal unsafe struct DelegateProxyFactory_FFBew2000View { }
 }
 
 namespace Microsoft.VisualC.MFC
