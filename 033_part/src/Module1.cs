@@ -21,17 +21,17 @@ internal partial class Module1
 	/// release check below finds nothing to release, and the source object gains one reference.
 	/// </summary>
 	[SpecialName]
-	internal unsafe static mp* brv(mp* b, mp* other)
+	internal unsafe static mp* BarsLinearPlacementPtr_CopyConstruct(mp* b, mp* other)
 	{
 		*(int*)b = 0;
 		CNOI_ENG_BarsLinearPlacement* ptr = (CNOI_ENG_BarsLinearPlacement*)*(int*)other;
 		if (ptr != null)
 		{
-			dbx((CNOI_BaseRefCount*)ptr);
+			CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)ptr);
 			uint num = (uint)(*(int*)b);
 			if (num != 0U)
 			{
-				dby(num);
+				CNOI_BaseRefCount_Release(num);
 			}
 		}
 		*(int*)b = (int)ptr;
@@ -39,17 +39,17 @@ internal partial class Module1
 	}
 
 	[SpecialName]
-	internal unsafe static mm* bry(mm* b, mm* other)
+	internal unsafe static mm* DBObjectPtr_CopyConstruct(mm* b, mm* other)
 	{
 		*(int*)b = 0;
 		CNOI_DBObject* ptr = (CNOI_DBObject*)*(int*)other;
 		if (ptr != null)
 		{
-			dbx((CNOI_BaseRefCount*)ptr);
+			CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)ptr);
 			uint num = (uint)(*(int*)b);
 			if (num != 0U)
 			{
-				dby(num);
+				CNOI_BaseRefCount_Release(num);
 			}
 		}
 		*(int*)b = (int)ptr;
@@ -61,30 +61,30 @@ internal partial class Module1
 	/// one is released, so assigning a handle to itself never drops the count to zero in between.
 	/// Null is allowed and just releases the old object.
 	/// </summary>
-	internal unsafe static void brw(mp* b, CNOI_ENG_BarsLinearPlacement* other_pRep)
+	internal unsafe static void BarsLinearPlacementPtr_Assign(mp* b, CNOI_ENG_BarsLinearPlacement* other_pRep)
 	{
 		if (other_pRep != null)
 		{
-			dbx((CNOI_BaseRefCount*)other_pRep);
+			CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)other_pRep);
 		}
 		uint num = (uint)(*(int*)b);
 		if (num != 0U)
 		{
-			dby(num);
+			CNOI_BaseRefCount_Release(num);
 		}
 		*(int*)b = (int)other_pRep;
 	}
 
-	internal unsafe static void brz(mm* b, CNOI_DBObject* other_pRep)
+	internal unsafe static void DBObjectPtr_Assign(mm* b, CNOI_DBObject* other_pRep)
 	{
 		if (other_pRep != null)
 		{
-			dbx((CNOI_BaseRefCount*)other_pRep);
+			CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)other_pRep);
 		}
 		uint num = (uint)(*(int*)b);
 		if (num != 0U)
 		{
-			dby(num);
+			CNOI_BaseRefCount_Release(num);
 		}
 		*(int*)b = (int)other_pRep;
 	}
@@ -152,7 +152,7 @@ internal partial class Module1
 		return result;
 	}
 
-	internal unsafe static _Iterator_base* bso(_Iterator_base* b)
+	internal unsafe static _Iterator_base* _Iterator_base_Construct(_Iterator_base* b)
 	{
 		*(int*)b = 0;
 		return b;
@@ -554,11 +554,11 @@ internal partial class Module1
 				int num2 = *(int*)((byte*)ptr3 + 8) - (int)num >> 2;
 				if ((uint)num2 > 0U)
 				{
-					if (djv((CNOI_Object*)byc((mm*)*(int*)((byte*)ptr3 + 4)), dju()))
+					if (djv((CNOI_Object*)DBObjectPtr_Get((mm*)*(int*)((byte*)ptr3 + 4)), dju()))
 					{
 						((Palette_UserControl)np_RVerlegungUC).selectionUC_DoubleClick_event("modify");
 					}
-					else if (djv((CNOI_Object*)byc(Module1.bwo(ptr3, 0U)), djt()))
+					else if (djv((CNOI_Object*)DBObjectPtr_Get(Module1.DBObjectPtrVector_At(ptr3, 0U)), djt()))
 					{
 						((Palette_UserControl)np_RVerlegungUC).selectionUC_DoubleClick_event("rotation");
 					}
@@ -912,7 +912,7 @@ internal partial class Module1
 	/// Number of 4-byte entries in the vector. It returns 0 when the begin pointer is null, so an
 	/// unallocated vector counts as empty.
 	/// </summary>
-	internal unsafe static uint bwn(ml* b)
+	internal unsafe static uint DBObjectPtrVector_Size(ml* b)
 	{
 		uint num = (uint)(*(int*)((byte*)b + 4));
 		int result;
@@ -931,7 +931,7 @@ internal partial class Module1
 	/// Returns the address of entry _Pos. An index at or past the count, or any index on an empty
 	/// vector, goes to the invalid-parameter handler before the address is formed.
 	/// </summary>
-	internal unsafe static mm* bwo(ml* b, uint _Pos)
+	internal unsafe static mm* DBObjectPtrVector_At(ml* b, uint _Pos)
 	{
 		uint num = (uint)(*(int*)((byte*)b + 4));
 		bool inRange = false;
@@ -951,97 +951,97 @@ internal partial class Module1
 	/// Releases the held object, if any. The stored pointer is not cleared, so this must run only
 	/// once per handle.
 	/// </summary>
-	internal unsafe static void bwr(pr* b)
+	internal unsafe static void GeometryPtr_Destruct(pr* b)
 	{
 		uint num = (uint)(*(int*)b);
 		if (num != 0U)
 		{
-			dby(num);
+			CNOI_BaseRefCount_Release(num);
 		}
 	}
 
 	[SpecialName]
-	internal unsafe static pr* bws(pr* b, pr* other)
+	internal unsafe static pr* GeometryPtr_CopyConstruct(pr* b, pr* other)
 	{
 		*(int*)b = 0;
 		CNOI_Geometry* ptr = (CNOI_Geometry*)*(int*)other;
 		if (ptr != null)
 		{
-			dbx((CNOI_BaseRefCount*)ptr);
+			CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)ptr);
 			uint num = (uint)(*(int*)b);
 			if (num != 0U)
 			{
-				dby(num);
+				CNOI_BaseRefCount_Release(num);
 			}
 		}
 		*(int*)b = (int)ptr;
 		return b;
 	}
 
-	internal unsafe static void bwv(pm* b)
+	internal unsafe static void RefPtr_Destruct(pm* b)
 	{
 		uint num = (uint)(*(int*)b);
 		if (num != 0U)
 		{
-			dby(num);
+			CNOI_BaseRefCount_Release(num);
 		}
 	}
 
-	internal unsafe static void bwy(pq* b)
+	internal unsafe static void BarsRotationalPlacementStylePtr_Destruct(pq* b)
 	{
 		uint num = (uint)(*(int*)b);
 		if (num != 0U)
 		{
-			dby(num);
+			CNOI_BaseRefCount_Release(num);
 		}
 	}
 
 	[SpecialName]
-	internal unsafe static pq* bwz(pq* b, pq* other)
+	internal unsafe static pq* BarsRotationalPlacementStylePtr_CopyConstruct(pq* b, pq* other)
 	{
 		*(int*)b = 0;
 		CNOI_ENG_BarsRotationalPlacementStyle* ptr = (CNOI_ENG_BarsRotationalPlacementStyle*)*(int*)other;
 		if (ptr != null)
 		{
-			dbx((CNOI_BaseRefCount*)ptr);
+			CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)ptr);
 			uint num = (uint)(*(int*)b);
 			if (num != 0U)
 			{
-				dby(num);
+				CNOI_BaseRefCount_Release(num);
 			}
 		}
 		*(int*)b = (int)ptr;
 		return b;
 	}
 
-	internal unsafe static void bxb(ps* b)
+	internal unsafe static void RefPtr_Destruct(ps* b)
 	{
 		uint num = (uint)(*(int*)b);
 		if (num != 0U)
 		{
-			dby(num);
+			CNOI_BaseRefCount_Release(num);
 		}
 	}
 
 	/// <summary>
 	/// Takes the raw pointer and adds one reference to it unless it is null.
 	/// </summary>
-	internal unsafe static pt* bxd(pt* b, CNOI_GeoMatrix_4x4* p)
+	internal unsafe static pt* GeoMatrixPtr_Construct(pt* b, CNOI_GeoMatrix_4x4* p)
 	{
 		*(int*)b = (int)p;
 		if (p != null)
 		{
-			dbx((CNOI_BaseRefCount*)p);
+			CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)p);
 		}
 		return b;
 	}
 
-	internal unsafe static void bxe(pt* b)
+	internal unsafe static void GeoMatrixPtr_Destruct(pt* b)
 	{
 		uint num = (uint)(*(int*)b);
 		if (num != 0U)
 		{
-			dby(num);
+			CNOI_BaseRefCount_Release(num);
 		}
 	}
 
@@ -1049,37 +1049,37 @@ internal partial class Module1
 	/// Same order as the other assignments: add a reference to the new object first, then release
 	/// the old one.
 	/// </summary>
-	internal unsafe static pt* bxf(pt* b, pt* other)
+	internal unsafe static pt* GeoMatrixPtr_Assign(pt* b, pt* other)
 	{
 		CNOI_GeoMatrix_4x4* ptr = (CNOI_GeoMatrix_4x4*)*(int*)other;
 		if (ptr != null)
 		{
-			dbx((CNOI_BaseRefCount*)ptr);
+			CNOI_BaseRefCount_AddRef((CNOI_BaseRefCount*)ptr);
 		}
 		uint num = (uint)(*(int*)b);
 		if (num != 0U)
 		{
-			dby(num);
+			CNOI_BaseRefCount_Release(num);
 		}
 		*(int*)b = (int)ptr;
 		return b;
 	}
 
-	internal unsafe static void bxh(pv* b)
+	internal unsafe static void RefPtr_Destruct(pv* b)
 	{
 		uint num = (uint)(*(int*)b);
 		if (num != 0U)
 		{
-			dby(num);
+			CNOI_BaseRefCount_Release(num);
 		}
 	}
 
-	internal unsafe static void bxj(pw* b)
+	internal unsafe static void RefPtr_Destruct(pw* b)
 	{
 		uint num = (uint)(*(int*)b);
 		if (num != 0U)
 		{
-			dby(num);
+			CNOI_BaseRefCount_Release(num);
 		}
 	}
 }

@@ -74,11 +74,11 @@ internal partial class Module1
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern void _invalid_parameter_noinfo();
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe void dbx(CNOI_BaseRefCount* b);
+	internal static extern unsafe void CNOI_BaseRefCount_AddRef(CNOI_BaseRefCount* b);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe void dby(uint b);
+	internal static extern unsafe void CNOI_BaseRefCount_Release(uint b);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe CNOI_DBObject* byc(mm* b);
+	internal static extern unsafe CNOI_DBObject* DBObjectPtr_Get(mm* b);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	[return: MarshalAs(UnmanagedType.U1)]
 	internal static extern unsafe bool djv(CNOI_Object* b, CNOI_RuntimeClass* pRuntimeClass);
