@@ -89,14 +89,14 @@ internal partial class Module1
 		*(int*)b = (int)other_pRep;
 	}
 
-	internal unsafe static CSize* bsd(CSize* b, int initCX, int initCY)
+	internal unsafe static CSize* CSize_Construct(CSize* b, int initCX, int initCY)
 	{
 		*(int*)b = initCX;
 		*(int*)((byte*)b + 4) = initCY;
 		return b;
 	}
 
-	internal unsafe static CRect* bse(CRect* d, int l, int t, int r, int b)
+	internal unsafe static CRect* CRect_Construct(CRect* d, int l, int t, int r, int b)
 	{
 		*(int*)d = l;
 		*(int*)((byte*)d + 4) = t;
@@ -108,7 +108,7 @@ internal partial class Module1
 	/// <summary>
 	/// A null window maps to a null handle instead of being dereferenced.
 	/// </summary>
-	internal unsafe static HWND__* bsg(CWnd* b)
+	internal unsafe static HWND__* CWnd_GetSafeHwnd(CWnd* b)
 	{
 		int result;
 		if (b == null)
@@ -122,11 +122,11 @@ internal partial class Module1
 		return (HWND__*)result;
 	}
 
-	internal unsafe static void bsh(CWinFormsView* b, CDC* d)
+	internal unsafe static void CWinFormsView_OnDraw(CWinFormsView* b, CDC* d)
 	{
 	}
 
-	internal unsafe static Control bsi(CWinFormsControlSite* b)
+	internal unsafe static Control CWinFormsControlSite_GetControl(CWinFormsControlSite* b)
 	{
 		Control pControl = ((CWinFormsEventsHelper)((GCHandle)new IntPtr(*(int*)((byte*)b + 240))).Target).m_pControl;
 		if (((GCHandle)new IntPtr(*(int*)((byte*)b + 240))).Target == null || pControl == null)
@@ -141,13 +141,13 @@ internal partial class Module1
 		dks((CWnd*)b);
 	}
 
-	internal unsafe static Control bsn(CWinFormsView* b)
+	internal unsafe static Control CWinFormsView_GetControl(CWinFormsView* b)
 	{
 		CWinFormsControlSite* ptr = (CWinFormsControlSite*)*(int*)((byte*)b + 172);
 		Control result = null;
 		if (ptr != null)
 		{
-			result = bsi(ptr);
+			result = CWinFormsControlSite_GetControl(ptr);
 		}
 		return result;
 	}
@@ -163,7 +163,7 @@ internal partial class Module1
 	/// constructor throws, and in that case the memory is freed in the finally block. A failed
 	/// allocation yields null.
 	/// </summary>
-	internal unsafe static CObject* bsp()
+	internal unsafe static CObject* CNP__View_CreateObject()
 	{
 		CNP__View* ptr = (CNP__View*)@new(212U);
 		bool flag = false;
@@ -172,7 +172,7 @@ internal partial class Module1
 		{
 			if (ptr != null)
 			{
-				result = bsv(ptr);
+				result = CNP__View_CNP__View(ptr);
 				flag = true;
 			}
 			else
@@ -185,27 +185,27 @@ internal partial class Module1
 		{
 			if (!flag)
 			{
-				cfr((void*)ptr);
+				operator_delete((void*)ptr);
 			}
 		}
 		return (CObject*)result;
 	}
 
-	internal unsafe static CRuntimeClass* bsq()
+	internal unsafe static CRuntimeClass* CNP__View_GetRuntimeClass()
 	{
-		return dko();
+		return CNP__View_GetThisClass();
 	}
 
-	internal unsafe static AFX_MSGMAP* bst(CNP__View* b)
+	internal unsafe static AFX_MSGMAP* CNP__View_GetMessageMap(CNP__View* b)
 	{
-		return bsu();
+		return CNP__View_GetThisMessageMap();
 	}
 
 	/// <summary>
 	/// Builds the palette control from the stored type through its parameterless constructor. It
 	/// returns false when no such constructor exists.
 	/// </summary>
-	internal unsafe static bool bsx(CNP__View* b)
+	internal unsafe static bool CNP__View_OnCreate(CNP__View* b)
 	{
 		ConstructorInfo constructor = ((Type)((GCHandle)new IntPtr(*(int*)((byte*)b + 88))).Target).GetConstructor(new Type[0]);
 		if (constructor != null)
@@ -230,31 +230,31 @@ internal partial class Module1
 		return false;
 	}
 
-	internal unsafe static void btb(CNP__View* b)
+	internal unsafe static void CNP__View_OnClose(CNP__View* b)
 	{
 		CWinFormsControlSite* ptr = (CWinFormsControlSite*)*(int*)((byte*)b + 172);
 		Control control = null;
 		if (ptr != null)
 		{
-			control = Module1.bsi(ptr);
+			control = Module1.CWinFormsControlSite_GetControl(ptr);
 		}
 		((Palette_UserControl)control).Palette_UserControl_Close();
 	}
 
-	internal unsafe static void btc(CNP__View* b, bool enable)
+	internal unsafe static void CNP__View_EnableControl(CNP__View* b, bool enable)
 	{
 		CWinFormsControlSite* ptr = (CWinFormsControlSite*)*(int*)((byte*)b + 172);
 		Control control = null;
 		if (ptr != null)
 		{
-			control = Module1.bsi(ptr);
+			control = Module1.CWinFormsControlSite_GetControl(ptr);
 		}
 		((Palette_UserControl)control).EnableControl(enable);
 	}
 
-	internal unsafe static void bte(CNP__View* b, object sender, EventArgs e)
+	internal unsafe static void CNP__View_OnPaletteStartStop(CNP__View* b, object sender, EventArgs e)
 	{
-		dct(b, *(int*)((byte*)b + 84));
+		CNP__View_NotifyPaletteStartStop(b, *(int*)((byte*)b + 84));
 	}
 
 	internal unsafe static CNP_RVerlegung_Doc* btf(CNP_RVerlegung_View* b)
@@ -268,7 +268,7 @@ internal partial class Module1
 		Control control = null;
 		if (ptr != null)
 		{
-			control = Module1.bsi(ptr);
+			control = Module1.CWinFormsControlSite_GetControl(ptr);
 		}
 		return ((RVerl_Modif_Dlg_Data)((Palette_UserControl)(NP_RVerlegungUC)control).DLG_Ctrl.DataClass).Data_ModifGeneral[i];
 	}
@@ -279,7 +279,7 @@ internal partial class Module1
 		Control control = null;
 		if (ptr != null)
 		{
-			control = Module1.bsi(ptr);
+			control = Module1.CWinFormsControlSite_GetControl(ptr);
 		}
 		return ((RVerl_Modif_Dlg_Data)((Palette_UserControl)(NP_RVerlegungUC)control).DLG_Ctrl.DataClass).Data_ModifGeneral.Length;
 	}
@@ -290,7 +290,7 @@ internal partial class Module1
 		Control control = null;
 		if (ptr != null)
 		{
-			control = Module1.bsi(ptr);
+			control = Module1.CWinFormsControlSite_GetControl(ptr);
 		}
 		return ((RVerl_Modif_Dlg_Data)((Palette_UserControl)(NP_RVerlegungUC)control).DLG_Ctrl.DataClass).Data_ModifRotation[i];
 	}
@@ -301,7 +301,7 @@ internal partial class Module1
 		Control control = null;
 		if (ptr != null)
 		{
-			control = Module1.bsi(ptr);
+			control = Module1.CWinFormsControlSite_GetControl(ptr);
 		}
 		return ((RVerl_Modif_Dlg_Data)((Palette_UserControl)(NP_RVerlegungUC)control).DLG_Ctrl.DataClass).Data_ModifRotation.Length;
 	}
@@ -487,7 +487,7 @@ internal partial class Module1
 	}
 
 	/// <summary>
-	/// Same pattern as bsp, for the 224-byte placement view.
+	/// Same pattern as CNP__View_CreateObject, for the 224-byte placement view.
 	/// </summary>
 	internal unsafe static CObject* buu()
 	{
@@ -511,7 +511,7 @@ internal partial class Module1
 		{
 			if (!flag)
 			{
-				cfr((void*)ptr);
+				operator_delete((void*)ptr);
 			}
 		}
 		return (CObject*)result;
@@ -523,7 +523,7 @@ internal partial class Module1
 		Control control = null;
 		if (ptr != null)
 		{
-			control = Module1.bsi(ptr);
+			control = Module1.CWinFormsControlSite_GetControl(ptr);
 		}
 		return (RVerl_Modif_Dlg_Data)((Palette_UserControl)(NP_RVerlegungUC)control).DLG_Ctrl.DataClass;
 	}
@@ -540,7 +540,7 @@ internal partial class Module1
 		Control control = null;
 		if (ptr2 != null)
 		{
-			control = Module1.bsi(ptr2);
+			control = Module1.CWinFormsControlSite_GetControl(ptr2);
 		}
 		NP_RVerlegungUC np_RVerlegungUC = (NP_RVerlegungUC)control;
 		if (init == 1 || init == 3)
@@ -554,11 +554,11 @@ internal partial class Module1
 				int num2 = *(int*)((byte*)ptr3 + 8) - (int)num >> 2;
 				if ((uint)num2 > 0U)
 				{
-					if (djv((CNOI_Object*)DBObjectPtr_Get((mm*)*(int*)((byte*)ptr3 + 4)), dju()))
+					if (CNOI_Object_IsKindOf((CNOI_Object*)DBObjectPtr_Get((mm*)*(int*)((byte*)ptr3 + 4)), dju()))
 					{
 						((Palette_UserControl)np_RVerlegungUC).selectionUC_DoubleClick_event("modify");
 					}
-					else if (djv((CNOI_Object*)DBObjectPtr_Get(Module1.DBObjectPtrVector_At(ptr3, 0U)), djt()))
+					else if (CNOI_Object_IsKindOf((CNOI_Object*)DBObjectPtr_Get(Module1.DBObjectPtrVector_At(ptr3, 0U)), djt()))
 					{
 						((Palette_UserControl)np_RVerlegungUC).selectionUC_DoubleClick_event("rotation");
 					}
@@ -578,7 +578,7 @@ internal partial class Module1
 		Control control = null;
 		if (ptr != null)
 		{
-			control = Module1.bsi(ptr);
+			control = Module1.CWinFormsControlSite_GetControl(ptr);
 		}
 		NP_RVerlegungUC np_RVerlegungUC = (NP_RVerlegungUC)control;
 		if (np_RVerlegungUC != null)
@@ -672,7 +672,7 @@ internal partial class Module1
 		Control control = null;
 		if (ptr != null)
 		{
-			control = Module1.bsi(ptr);
+			control = Module1.CWinFormsControlSite_GetControl(ptr);
 		}
 		((Palette_UserControl)(NP_RVerlegungUC)control).DLG_Ctrl.InitAllActiveValueInGraphic();
 	}
@@ -828,33 +828,33 @@ internal partial class Module1
 		Control control = null;
 		if (ptr2 != null)
 		{
-			control = Module1.bsi(ptr2);
+			control = Module1.CWinFormsControlSite_GetControl(ptr2);
 		}
 		((Palette_UserControl)(NP_RVerlegungUC)control).Palette_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.Refresh();
 	}
 
-	internal unsafe static CWinFormsEventsHelper bwc(ma* b)
+	internal unsafe static CWinFormsEventsHelper CNP__View_GetEventsHelper(ma* b)
 	{
 		return (CWinFormsEventsHelper)((GCHandle)new IntPtr(*(int*)b)).Target;
 	}
 
-	internal unsafe static CWinFormsEventsHelper bwd(ma* b)
+	internal unsafe static CWinFormsEventsHelper CNP_RVerlegung_View_GetEventsHelper(ma* b)
 	{
 		return (CWinFormsEventsHelper)((GCHandle)new IntPtr(*(int*)b)).Target;
 	}
 
 	/// <summary>
-	/// Allocates a normal GC handle that keeps the type alive. It must be paired with bwf, which
+	/// Allocates a normal GC handle that keeps the type alive. It must be paired with TypeHandle_Destruct, which
 	/// frees the handle and sets the slot to 0.
 	/// </summary>
-	internal unsafe static mb* bwe(mb* b, Type t)
+	internal unsafe static mb* TypeHandle_Construct(mb* b, Type t)
 	{
 		*(int*)b = (int)(IntPtr)GCHandle.Alloc(t);
 		return b;
 	}
 
 	[DebuggerStepThrough]
-	internal unsafe static void bwf(mb* b)
+	internal unsafe static void TypeHandle_Destruct(mb* b)
 	{
 		GCHandle gchandle = (GCHandle)new IntPtr(*(int*)b);
 		gchandle.Free();
@@ -862,14 +862,14 @@ internal partial class Module1
 	}
 
 	[DebuggerStepThrough]
-	internal unsafe static mb* bwg(mb* b, Type t)
+	internal unsafe static mb* TypeHandle_Assign(mb* b, Type t)
 	{
 		GCHandle gchandle = (GCHandle)new IntPtr(*(int*)b);
 		gchandle.Target = t;
 		return b;
 	}
 
-	internal unsafe static Type bwh(mb* b)
+	internal unsafe static Type TypeHandle_GetTarget(mb* b)
 	{
 		GCHandle gchandle = (GCHandle)new IntPtr(*(int*)b);
 		return (Type)gchandle.Target;
@@ -879,14 +879,14 @@ internal partial class Module1
 	/// Allocates an empty handle whose target is filled in later.
 	/// </summary>
 	[DebuggerStepThrough]
-	internal unsafe static lh* bwi(lh* b)
+	internal unsafe static lh* DelegateHandle_Construct(lh* b)
 	{
 		*(int*)b = (int)(IntPtr)GCHandle.Alloc(null);
 		return b;
 	}
 
 	[DebuggerStepThrough]
-	internal unsafe static void bwj(lh* b)
+	internal unsafe static void DelegateHandle_Destruct(lh* b)
 	{
 		GCHandle gchandle = (GCHandle)new IntPtr(*(int*)b);
 		gchandle.Free();
@@ -897,7 +897,7 @@ internal partial class Module1
 	/// Creates the delegate proxy lazily on first use and stores it in the existing handle. Later
 	/// calls return the same proxy.
 	/// </summary>
-	internal unsafe static CNP__View.delegate_proxy_type bwm(mc* b, CNP__View* pNativeTarget)
+	internal unsafe static CNP__View.delegate_proxy_type CNP__View_GetDelegateProxy(mc* b, CNP__View* pNativeTarget)
 	{
 		if (((GCHandle)new IntPtr(*(int*)((byte*)b + 4))).Target == null)
 		{

@@ -58,7 +58,7 @@ internal unsafe struct CNP__View
 	{
 		private CNP__View* m_p_native_target;
 		public delegate_proxy_type(CNP__View* pNativeTarget) { m_p_native_target = pNativeTarget; }
-		public void bte(object sender, EventArgs e) { Module1.bte(m_p_native_target, sender, e); }
+		public void OnPaletteStartStop(object sender, EventArgs e) { Module1.CNP__View_OnPaletteStartStop(m_p_native_target, sender, e); }
 	}
 }
 
@@ -70,7 +70,7 @@ internal partial class Module1
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe void* @new(uint size);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe void cfr(void* p);
+	internal static extern unsafe void operator_delete(void* p);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern void _invalid_parameter_noinfo();
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
@@ -81,7 +81,7 @@ internal partial class Module1
 	internal static extern unsafe CNOI_DBObject* DBObjectPtr_Get(mm* b);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	[return: MarshalAs(UnmanagedType.U1)]
-	internal static extern unsafe bool djv(CNOI_Object* b, CNOI_RuntimeClass* pRuntimeClass);
+	internal static extern unsafe bool CNOI_Object_IsKindOf(CNOI_Object* b, CNOI_RuntimeClass* pRuntimeClass);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe CNOI_RuntimeClass* djt();
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
@@ -89,13 +89,13 @@ internal partial class Module1
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe void dks(CWnd* b);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe CRuntimeClass* dko();
+	internal static extern unsafe CRuntimeClass* CNP__View_GetThisClass();
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe AFX_MSGMAP* bsu();
+	internal static extern unsafe AFX_MSGMAP* CNP__View_GetThisMessageMap();
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe CNP__View* bsv(CNP__View* b);
+	internal static extern unsafe CNP__View* CNP__View_CNP__View(CNP__View* b);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe void dct(CNP__View* b, int pDoc);
+	internal static extern unsafe void CNP__View_NotifyPaletteStartStop(CNP__View* b, int pDoc);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe CNP_RVerlegung_View* bva(CNP_RVerlegung_View* b);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
