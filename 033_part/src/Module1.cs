@@ -257,12 +257,12 @@ internal partial class Module1
 		CNP__View_NotifyPaletteStartStop(b, *(int*)((byte*)b + 84));
 	}
 
-	internal unsafe static CNP_RVerlegung_Doc* btf(CNP_RVerlegung_View* b)
+	internal unsafe static CNP_RVerlegung_Doc* CNP_RVerlegung_View_GetDocument(CNP_RVerlegung_View* b)
 	{
 		return (CNP_RVerlegung_Doc*)*(int*)((byte*)b + 84);
 	}
 
-	internal unsafe static RVerlModif_General btg(CNP_RVerlegung_View* b, int i)
+	internal unsafe static RVerlModif_General CNP_RVerlegung_View_GetModifGeneral(CNP_RVerlegung_View* b, int i)
 	{
 		CWinFormsControlSite* ptr = (CWinFormsControlSite*)*(int*)((byte*)b + 172);
 		Control control = null;
@@ -273,7 +273,7 @@ internal partial class Module1
 		return ((RVerl_Modif_Dlg_Data)((Palette_UserControl)(NP_RVerlegungUC)control).DLG_Ctrl.DataClass).Data_ModifGeneral[i];
 	}
 
-	internal unsafe static int bth(CNP_RVerlegung_View* b)
+	internal unsafe static int CNP_RVerlegung_View_GetModifGeneralCount(CNP_RVerlegung_View* b)
 	{
 		CWinFormsControlSite* ptr = (CWinFormsControlSite*)*(int*)((byte*)b + 172);
 		Control control = null;
@@ -284,7 +284,7 @@ internal partial class Module1
 		return ((RVerl_Modif_Dlg_Data)((Palette_UserControl)(NP_RVerlegungUC)control).DLG_Ctrl.DataClass).Data_ModifGeneral.Length;
 	}
 
-	internal unsafe static RVerlModif_Rotation bti(CNP_RVerlegung_View* b, int i)
+	internal unsafe static RVerlModif_Rotation CNP_RVerlegung_View_GetModifRotation(CNP_RVerlegung_View* b, int i)
 	{
 		CWinFormsControlSite* ptr = (CWinFormsControlSite*)*(int*)((byte*)b + 172);
 		Control control = null;
@@ -295,7 +295,7 @@ internal partial class Module1
 		return ((RVerl_Modif_Dlg_Data)((Palette_UserControl)(NP_RVerlegungUC)control).DLG_Ctrl.DataClass).Data_ModifRotation[i];
 	}
 
-	internal unsafe static int btj(CNP_RVerlegung_View* b)
+	internal unsafe static int CNP_RVerlegung_View_GetModifRotationCount(CNP_RVerlegung_View* b)
 	{
 		CWinFormsControlSite* ptr = (CWinFormsControlSite*)*(int*)((byte*)b + 172);
 		Control control = null;
@@ -489,7 +489,7 @@ internal partial class Module1
 	/// <summary>
 	/// Same pattern as CNP__View_CreateObject, for the 224-byte placement view.
 	/// </summary>
-	internal unsafe static CObject* buu()
+	internal unsafe static CObject* CNP_RVerlegung_View_CreateObject()
 	{
 		CNP_RVerlegung_View* ptr = (CNP_RVerlegung_View*)@new(224U);
 		bool flag = false;
@@ -498,7 +498,7 @@ internal partial class Module1
 		{
 			if (ptr != null)
 			{
-				result = bva(ptr);
+				result = CNP_RVerlegung_View_CNP_RVerlegung_View(ptr);
 				flag = true;
 			}
 			else
@@ -517,7 +517,7 @@ internal partial class Module1
 		return (CObject*)result;
 	}
 
-	internal unsafe static RVerl_Modif_Dlg_Data bvd(CNP_RVerlegung_View* b)
+	internal unsafe static RVerl_Modif_Dlg_Data CNP_RVerlegung_View_GetDlgData(CNP_RVerlegung_View* b)
 	{
 		CWinFormsControlSite* ptr = (CWinFormsControlSite*)*(int*)((byte*)b + 172);
 		Control control = null;
@@ -533,7 +533,7 @@ internal partial class Module1
 	/// redraws them in the graphic, and init 3 does both in that order. With an empty selection
 	/// list the page choice is skipped.
 	/// </summary>
-	internal unsafe static void bvf(CNP_RVerlegung_View* b, int init)
+	internal unsafe static void CNP_RVerlegung_View_InitPalette(CNP_RVerlegung_View* b, int init)
 	{
 		CNP_RVerlegung_Doc* ptr = (CNP_RVerlegung_Doc*)*(int*)((byte*)b + 84);
 		CWinFormsControlSite* ptr2 = (CWinFormsControlSite*)*(int*)((byte*)b + 172);
@@ -572,7 +572,7 @@ internal partial class Module1
 		}
 	}
 
-	internal unsafe static void bvg(CNP_RVerlegung_View* b)
+	internal unsafe static void CNP_RVerlegung_View_SelectAutoPage(CNP_RVerlegung_View* b)
 	{
 		CWinFormsControlSite* ptr = (CWinFormsControlSite*)*(int*)((byte*)b + 172);
 		Control control = null;
@@ -592,13 +592,13 @@ internal partial class Module1
 	/// the update only happens in particular input states. The switch subtracts 2 from the
 	/// definition type, so case 0 is type 2 and case 3 is type 5.
 	/// </summary>
-	internal unsafe static void bvk(CNP_RVerlegung_View* b, object sender, EventArgs e)
+	internal unsafe static void CNP_RVerlegung_View_OnValueChanged(CNP_RVerlegung_View* b, object sender, EventArgs e)
 	{
 		CNP_RVerlegung_Doc* ptr = (CNP_RVerlegung_Doc*)*(int*)((byte*)b + 84);
 		switch (*(int*)((byte*)ptr + 696) - 2)
 		{
 		case 0:
-			bvs(b, 0);
+			CNP_RVerlegung_View_DlgDataToDoc(b, 0);
 			Module1.bvr(b);
 			break;
 		case 1:
@@ -611,7 +611,7 @@ internal partial class Module1
 		case 10:
 			if (*(int*)((byte*)ptr + 704) == 5)
 			{
-				bvs(b, 0);
+				CNP_RVerlegung_View_DlgDataToDoc(b, 0);
 				Module1.bvr(b);
 			}
 			break;
@@ -636,7 +636,7 @@ internal partial class Module1
 			// The fixed transport point flag at 1004 is read before and after the copy. Its fields
 			// are reset only when the copy really changed the flag.
 			int num2 = *(int*)((byte*)ptr + 1004);
-			bvs(b, 0);
+			CNP_RVerlegung_View_DlgDataToDoc(b, 0);
 			int num3 = *(int*)((byte*)ptr + 1004);
 			if (num2 != num3)
 			{
@@ -655,7 +655,7 @@ internal partial class Module1
 		case 4:
 			if (*(int*)((byte*)ptr + 704) == 5)
 			{
-				bvs(b, 0);
+				CNP_RVerlegung_View_DlgDataToDoc(b, 0);
 				// For type 6 the refresh runs only when bvw returns 0.
 				if (bvw(b) == 0)
 				{
@@ -666,7 +666,7 @@ internal partial class Module1
 		}
 	}
 
-	internal unsafe static void bvn(CNP_RVerlegung_View* b, object sender, EventArgs e)
+	internal unsafe static void CNP_RVerlegung_View_InitAllActiveValueInGraphic(CNP_RVerlegung_View* b, object sender, EventArgs e)
 	{
 		CWinFormsControlSite* ptr = (CWinFormsControlSite*)*(int*)((byte*)b + 172);
 		Control control = null;
@@ -682,7 +682,7 @@ internal partial class Module1
 	/// nothing when lfnr is past the end of the list for the current definition type, otherwise it
 	/// returns 0. Types not listed in the switch are left untouched and still return 0.
 	/// </summary>
-	internal unsafe static int bvs(CNP_RVerlegung_View* b, int lfnr)
+	internal unsafe static int CNP_RVerlegung_View_DlgDataToDoc(CNP_RVerlegung_View* b, int lfnr)
 	{
 		CNP_RVerlegung_Doc* ptr = (CNP_RVerlegung_Doc*)*(int*)((byte*)b + 84);
 		int num = *(int*)((byte*)ptr + 696);
@@ -694,11 +694,11 @@ internal partial class Module1
 		case 5:
 		case 6:
 		case 10:
-			if (lfnr >= Module1.bth(b))
+			if (lfnr >= Module1.CNP_RVerlegung_View_GetModifGeneralCount(b))
 			{
 				return 1;
 			}
-			RVerlModif_General rverlModif_General = Module1.btg(b, lfnr);
+			RVerlModif_General rverlModif_General = Module1.CNP_RVerlegung_View_GetModifGeneral(b, lfnr);
 			*(int*)((byte*)ptr + 884) = (int)rverlModif_General.StabAnzahl;
 			// Definition type 5 always places exactly one bar, whatever count the palette row
 			// holds.
@@ -753,11 +753,11 @@ internal partial class Module1
 			}
 			break;
 		case 8:
-			if (lfnr >= Module1.btj(b))
+			if (lfnr >= Module1.CNP_RVerlegung_View_GetModifRotationCount(b))
 			{
 				return 1;
 			}
-			RVerlModif_Rotation rverlModif_Rotation = Module1.bti(b, lfnr);
+			RVerlModif_Rotation rverlModif_Rotation = Module1.CNP_RVerlegung_View_GetModifRotation(b, lfnr);
 			Module1.btu(ptr, (int)rverlModif_Rotation.StabAnzahl);
 			*(double*)((byte*)ptr + 912) = rverlModif_Rotation.RandWinkelAnfang;
 			Module1.btz(ptr, rverlModif_Rotation.RandWinkelEnde);
@@ -778,12 +778,12 @@ internal partial class Module1
 	/// radians to degrees. Only definition type 8 does this, and only when at least one rotation
 	/// row exists.
 	/// </summary>
-	internal unsafe static void bvx(CNP_RVerlegung_View* b)
+	internal unsafe static void CNP_RVerlegung_View_InitPlacementAngle(CNP_RVerlegung_View* b)
 	{
 		CNP_RVerlegung_Doc* ptr = (CNP_RVerlegung_Doc*)*(int*)((byte*)b + 84);
-		if (*(int*)((byte*)ptr + 696) == 8 && Module1.btj(b) != 0)
+		if (*(int*)((byte*)ptr + 696) == 8 && Module1.CNP_RVerlegung_View_GetModifRotationCount(b) != 0)
 		{
-			RVerlModif_Rotation rverlModif_Rotation = Module1.bti(b, 0);
+			RVerlModif_Rotation rverlModif_Rotation = Module1.CNP_RVerlegung_View_GetModifRotation(b, 0);
 			if (rverlModif_Rotation != null)
 			{
 				double num = btt(ptr);
@@ -797,7 +797,7 @@ internal partial class Module1
 	/// row. If that list is empty or its first row is null, the method returns before the property
 	/// grid is refreshed.
 	/// </summary>
-	internal unsafe static void bwa(CNP_RVerlegung_View* b)
+	internal unsafe static void CNP_RVerlegung_View_SetIsModelBewehrenActiv(CNP_RVerlegung_View* b)
 	{
 		CNP_RVerlegung_Doc* ptr = (CNP_RVerlegung_Doc*)*(int*)((byte*)b + 84);
 		int num = *(int*)((byte*)ptr + 696);
@@ -810,11 +810,11 @@ internal partial class Module1
 		case 6:
 		case 10:
 		{
-			if (Module1.bth(b) == 0)
+			if (Module1.CNP_RVerlegung_View_GetModifGeneralCount(b) == 0)
 			{
 				return;
 			}
-			RVerlModif_General rverlModif_General = Module1.btg(b, 0);
+			RVerlModif_General rverlModif_General = Module1.CNP_RVerlegung_View_GetModifGeneral(b, 0);
 			if (rverlModif_General == null)
 			{
 				return;

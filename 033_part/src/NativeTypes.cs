@@ -97,7 +97,7 @@ internal partial class Module1
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe void CNP__View_NotifyPaletteStartStop(CNP__View* b, int pDoc);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe CNP_RVerlegung_View* bva(CNP_RVerlegung_View* b);
+	internal static extern unsafe CNP_RVerlegung_View* CNP_RVerlegung_View_CNP_RVerlegung_View(CNP_RVerlegung_View* b);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe void bvh(CNP_RVerlegung_View* b);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
