@@ -306,7 +306,7 @@ internal partial class Module1
 		return ((RVerl_Modif_Dlg_Data)((Palette_UserControl)(NP_RVerlegungUC)control).DLG_Ctrl.DataClass).Data_ModifRotation.Length;
 	}
 
-	internal unsafe static ml* btk(CNP_RVerlegung_Doc* b)
+	internal unsafe static ml* CNP_RVerlegung_Doc_GetSelectedObjects(CNP_RVerlegung_Doc* b)
 	{
 		return (ml*)((byte*)b + 628);
 	}
@@ -331,14 +331,14 @@ internal partial class Module1
 		return (ms*)((byte*)b + 712);
 	}
 
-	internal unsafe static void btq(CNP_RVerlegung_Doc* b, double x, double y, double z)
+	internal unsafe static void CNP_RVerlegung_Doc_SetStartPoint(CNP_RVerlegung_Doc* b, double x, double y, double z)
 	{
 		*(double*)((byte*)b + 160) = x;
 		*(double*)((byte*)b + 168) = y;
 		*(double*)((byte*)b + 176) = z;
 	}
 
-	internal unsafe static void btr(CNP_RVerlegung_Doc* b, double x, double y, double z)
+	internal unsafe static void CNP_RVerlegung_Doc_SetEndPoint(CNP_RVerlegung_Doc* b, double x, double y, double z)
 	{
 		*(double*)((byte*)b + 192) = x;
 		*(double*)((byte*)b + 200) = y;
@@ -350,7 +350,7 @@ internal partial class Module1
 	/// definition type 2 only the Z difference counts, for example z 1.0 to 3.5 gives 2.5. Every
 	/// other type uses the XY distance and ignores Z, for example (0,0) to (3,4) gives 5.
 	/// </summary>
-	internal unsafe static double bts(CNP_RVerlegung_Doc* b)
+	internal unsafe static double CNP_RVerlegung_Doc_GetLength(CNP_RVerlegung_Doc* b)
 	{
 		if (*(int*)((byte*)b + 696) == 2)
 		{
@@ -361,77 +361,77 @@ internal partial class Module1
 		return Math.Sqrt(num2 * num2 + num * num);
 	}
 
-	internal unsafe static void btu(CNP_RVerlegung_Doc* b, int dv)
+	internal unsafe static void CNP_RVerlegung_Doc_SetStabAnzahl(CNP_RVerlegung_Doc* b, int dv)
 	{
 		*(int*)((byte*)b + 884) = dv;
 	}
 
-	internal unsafe static void btv(CNP_RVerlegung_Doc* b, int dv)
+	internal unsafe static void CNP_RVerlegung_Doc_SetLage(CNP_RVerlegung_Doc* b, int dv)
 	{
 		*(int*)((byte*)b + 888) = dv;
 	}
 
-	internal unsafe static void btw(CNP_RVerlegung_Doc* b, double dv)
+	internal unsafe static void CNP_RVerlegung_Doc_SetRandAbstAnfang(CNP_RVerlegung_Doc* b, double dv)
 	{
 		*(double*)((byte*)b + 896) = dv;
 	}
 
-	internal unsafe static void btx(CNP_RVerlegung_Doc* b, double dv)
+	internal unsafe static void CNP_RVerlegung_Doc_SetRandAbstEnde(CNP_RVerlegung_Doc* b, double dv)
 	{
 		*(double*)((byte*)b + 904) = dv;
 	}
 
-	internal unsafe static void bty(CNP_RVerlegung_Doc* b, double dv)
+	internal unsafe static void CNP_RVerlegung_Doc_SetRandWinkelAnfang(CNP_RVerlegung_Doc* b, double dv)
 	{
 		*(double*)((byte*)b + 912) = dv;
 	}
 
-	internal unsafe static void btz(CNP_RVerlegung_Doc* b, double dv)
+	internal unsafe static void CNP_RVerlegung_Doc_SetRandWinkelEnde(CNP_RVerlegung_Doc* b, double dv)
 	{
 		*(double*)((byte*)b + 920) = dv;
 	}
 
-	internal unsafe static int bua(CNP_RVerlegung_Doc* b)
+	internal unsafe static int CNP_RVerlegung_Doc_GetPlacementtyp(CNP_RVerlegung_Doc* b)
 	{
 		return *(int*)((byte*)b + 928);
 	}
 
-	internal unsafe static void bub(CNP_RVerlegung_Doc* b, int dv)
+	internal unsafe static void CNP_RVerlegung_Doc_SetPlacementtyp(CNP_RVerlegung_Doc* b, int dv)
 	{
 		*(int*)((byte*)b + 928) = dv;
 	}
 
-	internal unsafe static void buc(CNP_RVerlegung_Doc* b, double dv)
+	internal unsafe static void CNP_RVerlegung_Doc_SetBetonDeckungAnfang(CNP_RVerlegung_Doc* b, double dv)
 	{
 		*(double*)((byte*)b + 936) = dv;
 	}
 
-	internal unsafe static void bud(CNP_RVerlegung_Doc* b, double dv)
+	internal unsafe static void CNP_RVerlegung_Doc_SetBetonDeckungEnde(CNP_RVerlegung_Doc* b, double dv)
 	{
 		*(double*)((byte*)b + 944) = dv;
 	}
 
-	internal unsafe static void bue(CNP_RVerlegung_Doc* b, double dv)
+	internal unsafe static void CNP_RVerlegung_Doc_SetBetonDeckungVerlegung(CNP_RVerlegung_Doc* b, double dv)
 	{
 		*(double*)((byte*)b + 952) = dv;
 	}
 
-	internal unsafe static double buf(CNP_RVerlegung_Doc* b)
+	internal unsafe static double CNP_RVerlegung_Doc_GetVerlegeWinkel(CNP_RVerlegung_Doc* b)
 	{
 		return *(double*)((byte*)b + 960);
 	}
 
-	internal unsafe static void bug(CNP_RVerlegung_Doc* b, double dv)
+	internal unsafe static void CNP_RVerlegung_Doc_SetVerlegeWinkel(CNP_RVerlegung_Doc* b, double dv)
 	{
 		*(double*)((byte*)b + 960) = dv;
 	}
 
-	internal unsafe static void buh(CNP_RVerlegung_Doc* b, double dv)
+	internal unsafe static void CNP_RVerlegung_Doc_SetDeltaWinkel(CNP_RVerlegung_Doc* b, double dv)
 	{
 		*(double*)((byte*)b + 968) = dv;
 	}
 
-	internal unsafe static void bui(CNP_RVerlegung_Doc* b, double dv)
+	internal unsafe static void CNP_RVerlegung_Doc_SetStabAbstand(CNP_RVerlegung_Doc* b, double dv)
 	{
 		*(double*)((byte*)b + 1024) = dv;
 	}
@@ -446,42 +446,42 @@ internal partial class Module1
 		return (pn*)((byte*)b + 680);
 	}
 
-	internal unsafe static void bul(CNP_RVerlegung_Doc* b, NP_TempPlacementView d)
+	internal unsafe static void CNP_RVerlegung_Doc_SetTempPlacementView(CNP_RVerlegung_Doc* b, NP_TempPlacementView d)
 	{
 		*(int*)((byte*)b + 692) = (int)d;
 	}
 
-	internal unsafe static NP_PlacementDefinitionTyp bum(CNP_RVerlegung_Doc* b)
+	internal unsafe static NP_PlacementDefinitionTyp CNP_RVerlegung_Doc_GetPlacementDefinitionTyp(CNP_RVerlegung_Doc* b)
 	{
 		return (NP_PlacementDefinitionTyp)(*(int*)((byte*)b + 696));
 	}
 
-	internal unsafe static void bun(CNP_RVerlegung_Doc* b, NP_InputPointPosition d)
+	internal unsafe static void CNP_RVerlegung_Doc_SetInputPointPosition(CNP_RVerlegung_Doc* b, NP_InputPointPosition d)
 	{
 		*(int*)((byte*)b + 1000) = (int)d;
 	}
 
-	internal unsafe static NP_Doc_InputActual buo(CNP_RVerlegung_Doc* b)
+	internal unsafe static NP_Doc_InputActual CNP_RVerlegung_Doc_GetInputActual(CNP_RVerlegung_Doc* b)
 	{
 		return (NP_Doc_InputActual)(*(int*)((byte*)b + 704));
 	}
 
-	internal unsafe static void bup(CNP_RVerlegung_Doc* b, int d)
+	internal unsafe static void CNP_RVerlegung_Doc_SetTransportPunktFix(CNP_RVerlegung_Doc* b, int d)
 	{
 		*(int*)((byte*)b + 1004) = d;
 	}
 
-	internal unsafe static int buq(CNP_RVerlegung_Doc* b)
+	internal unsafe static int CNP_RVerlegung_Doc_GetTransportPunktFix(CNP_RVerlegung_Doc* b)
 	{
 		return *(int*)((byte*)b + 1004);
 	}
 
-	internal unsafe static void bur(CNP_RVerlegung_Doc* b, double d)
+	internal unsafe static void CNP_RVerlegung_Doc_SetAbstand_dx(CNP_RVerlegung_Doc* b, double d)
 	{
 		*(double*)((byte*)b + 984) = d;
 	}
 
-	internal unsafe static void bus(CNP_RVerlegung_Doc* b, double d)
+	internal unsafe static void CNP_RVerlegung_Doc_SetAbstand_dy(CNP_RVerlegung_Doc* b, double d)
 	{
 		*(double*)((byte*)b + 992) = d;
 	}
@@ -758,16 +758,16 @@ internal partial class Module1
 				return 1;
 			}
 			RVerlModif_Rotation rverlModif_Rotation = Module1.CNP_RVerlegung_View_GetModifRotation(b, lfnr);
-			Module1.btu(ptr, (int)rverlModif_Rotation.StabAnzahl);
+			Module1.CNP_RVerlegung_Doc_SetStabAnzahl(ptr, (int)rverlModif_Rotation.StabAnzahl);
 			*(double*)((byte*)ptr + 912) = rverlModif_Rotation.RandWinkelAnfang;
-			Module1.btz(ptr, rverlModif_Rotation.RandWinkelEnde);
-			Module1.bub(ptr, rverlModif_Rotation.GetPlacementtyp());
-			Module1.buc(ptr, rverlModif_Rotation.BetonDeckungAnfang);
-			Module1.bud(ptr, rverlModif_Rotation.BetonDeckungEnde);
-			Module1.bue(ptr, rverlModif_Rotation.BetonDeckungVerlegung);
+			Module1.CNP_RVerlegung_Doc_SetRandWinkelEnde(ptr, rverlModif_Rotation.RandWinkelEnde);
+			Module1.CNP_RVerlegung_Doc_SetPlacementtyp(ptr, rverlModif_Rotation.GetPlacementtyp());
+			Module1.CNP_RVerlegung_Doc_SetBetonDeckungAnfang(ptr, rverlModif_Rotation.BetonDeckungAnfang);
+			Module1.CNP_RVerlegung_Doc_SetBetonDeckungEnde(ptr, rverlModif_Rotation.BetonDeckungEnde);
+			Module1.CNP_RVerlegung_Doc_SetBetonDeckungVerlegung(ptr, rverlModif_Rotation.BetonDeckungVerlegung);
 			// Both angles are converted from degrees to radians before they are stored.
-			Module1.bug(ptr, rverlModif_Rotation.VerlegeWinkel * 3.14159265 / 180.0);
-			Module1.buh(ptr, rverlModif_Rotation.DeltaWinkel * 3.14159265 / 180.0);
+			Module1.CNP_RVerlegung_Doc_SetVerlegeWinkel(ptr, rverlModif_Rotation.VerlegeWinkel * 3.14159265 / 180.0);
+			Module1.CNP_RVerlegung_Doc_SetDeltaWinkel(ptr, rverlModif_Rotation.DeltaWinkel * 3.14159265 / 180.0);
 			break;
 		}
 		return 0;
@@ -786,7 +786,7 @@ internal partial class Module1
 			RVerlModif_Rotation rverlModif_Rotation = Module1.CNP_RVerlegung_View_GetModifRotation(b, 0);
 			if (rverlModif_Rotation != null)
 			{
-				double num = btt(ptr);
+				double num = CNP_RVerlegung_Doc_GetPlacementAngle(ptr);
 				rverlModif_Rotation.InitPlacementAngle(num * 180.0 / 3.14159265);
 			}
 		}
@@ -819,7 +819,7 @@ internal partial class Module1
 			{
 				return;
 			}
-			bool isModelBewehrenActiv = dnz(ptr);
+			bool isModelBewehrenActiv = CNP_RVerlegung_Doc_IsModelBewehrenActiv(ptr);
 			rverlModif_General.SetIsModelBewehrenActiv(isModelBewehrenActiv);
 			break;
 		}

@@ -105,10 +105,10 @@ internal partial class Module1
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe int bvw(CNP_RVerlegung_View* b);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe double btt(CNP_RVerlegung_Doc* b);
+	internal static extern unsafe double CNP_RVerlegung_Doc_GetPlacementAngle(CNP_RVerlegung_Doc* b);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	[return: MarshalAs(UnmanagedType.U1)]
-	internal static extern unsafe bool dnz(CNP_RVerlegung_Doc* b);
+	internal static extern unsafe bool CNP_RVerlegung_Doc_IsModelBewehrenActiv(CNP_RVerlegung_Doc* b);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe void bwq(ml* b);
 }
