@@ -9,184 +9,154 @@ using System.Security;
 internal partial class Module1
 {
 	/// <summary>
-	/// The file numbers of a node.
-	/// </summary>
-	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsFiles* ama(NbsNode* p0);
-
-	/// <summary>
 	/// The documents of a node.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsDocuments* amb(NbsNode* p0);
+	public unsafe static extern NbsDocuments* GetNodeDocuments(NbsNode* p0);
 
 	/// <summary>
 	/// The user-defined attributes of a node.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsUserDefinedAttributes* amc(NbsNode* p0);
+	public unsafe static extern NbsUserDefinedAttributes* GetNodeUserDefinedAttributes(NbsNode* p0);
 
 	/// <summary>
 	/// The host's attributes of a node.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsDormerioAttributes* amd(NbsNode* p0);
-
-	/// <summary>
-	/// The internal attributes of a node.
-	/// </summary>
-	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsInternalAttributes* ame(NbsNode* p0);
-
-	/// <summary>
-	/// The child nodes of a node.
-	/// </summary>
-	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsNodes* amm(NbsNode* p0);
-
-	/// <summary>
-	/// The top-level nodes of the building structure.
-	/// </summary>
-	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsNodes* amo(NbsBuildingStructure* p0);
+	public unsafe static extern NbsDormerioAttributes* GetNodeDormerioAttributes(NbsNode* p0);
 
 	/// <summary>
 	/// The file numbers of the root.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsFiles* amq(NbsBuildingStructure* p0);
+	public unsafe static extern NbsFiles* GetStructureFiles(NbsBuildingStructure* p0);
 
 	/// <summary>
 	/// The documents of the root.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsDocuments* amr(NbsBuildingStructure* p0);
+	public unsafe static extern NbsDocuments* GetStructureDocuments(NbsBuildingStructure* p0);
 
 	/// <summary>
 	/// The user-defined attributes of the root.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsUserDefinedAttributes* ams(NbsBuildingStructure* p0);
+	public unsafe static extern NbsUserDefinedAttributes* GetStructureUserDefinedAttributes(NbsBuildingStructure* p0);
 
 	/// <summary>
 	/// The host's attributes of the root.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsDormerioAttributes* amt(NbsBuildingStructure* p0);
+	public unsafe static extern NbsDormerioAttributes* GetStructureDormerioAttributes(NbsBuildingStructure* p0);
 
 	/// <summary>
 	/// The internal attributes of the root.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsInternalAttributes* amu(NbsBuildingStructure* p0);
+	public unsafe static extern NbsInternalAttributes* GetStructureInternalAttributes(NbsBuildingStructure* p0);
 
 	/// <summary>
 	/// The id of the root.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsString* amv(NbsBuildingStructure* p0);
+	public unsafe static extern NbsString* GetStructureId(NbsBuildingStructure* p0);
 
 	/// <summary>
 	/// Destructs a user-defined node; the storage is released with delete.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern void ana(NbsUserDefinedNode* p0);
+	public unsafe static extern void DestructUserDefinedNode(NbsUserDefinedNode* p0);
 
 	/// <summary>
 	/// Destructs a site.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern void anb(NbsSite* p0);
+	public unsafe static extern void DestructSiteNode(NbsSite* p0);
 
 	/// <summary>
 	/// Destructs a construction.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern void anc(NbsConstruction* p0);
+	public unsafe static extern void DestructConstructionNode(NbsConstruction* p0);
 
 	/// <summary>
 	/// Destructs a building.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern void ane(NbsBuilding* p0);
+	public unsafe static extern void DestructBuildingNode(NbsBuilding* p0);
 
 	/// <summary>
 	/// Destructs a storey.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern void anf(NbsStorey* p0);
+	public unsafe static extern void DestructStoreyNode(NbsStorey* p0);
 
 	/// <summary>
 	/// Destructs a storey part.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern void ang(NbsStoreyPart* p0);
+	public unsafe static extern void DestructStoreyPartNode(NbsStoreyPart* p0);
 
 	/// <summary>
 	/// Destructs a string.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern void anh(NbsString* p0);
+	public unsafe static extern void DestructNbsString(NbsString* p0);
 
 	/// <summary>
 	/// Constructs a user-defined node with name and id in the storage given.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsUserDefinedNode* ani(NbsUserDefinedNode* p0, NbsString* p1, NbsString* p2);
+	public unsafe static extern NbsUserDefinedNode* ConstructUserDefinedNode(NbsUserDefinedNode* p0, NbsString* p1, NbsString* p2);
 
 	/// <summary>
 	/// Constructs a storey part with name and id in the storage given (0x38 bytes).
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsStoreyPart* anj(NbsStoreyPart* p0, NbsString* p1, NbsString* p2);
+	public unsafe static extern NbsStoreyPart* ConstructStoreyPartNode(NbsStoreyPart* p0, NbsString* p1, NbsString* p2);
 
 	/// <summary>
 	/// Constructs a storey with name and id.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsStorey* ank(NbsStorey* p0, NbsString* p1, NbsString* p2);
+	public unsafe static extern NbsStorey* ConstructStoreyNode(NbsStorey* p0, NbsString* p1, NbsString* p2);
 
 	/// <summary>
 	/// Constructs a building with name and id.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsBuilding* anl(NbsBuilding* p0, NbsString* p1, NbsString* p2);
+	public unsafe static extern NbsBuilding* ConstructBuildingNode(NbsBuilding* p0, NbsString* p1, NbsString* p2);
 
 	/// <summary>
 	/// Constructs a construction with name and id.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsConstruction* anm(NbsConstruction* p0, NbsString* p1, NbsString* p2);
-
-	/// <summary>
-	/// Adds a node to a node list; 0 when it was added.
-	/// </summary>
-	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern int ann(NbsNodes* p0, NbsNode* p1);
+	public unsafe static extern NbsConstruction* ConstructConstructionNode(NbsConstruction* p0, NbsString* p1, NbsString* p2);
 
 	/// <summary>
 	/// Constructs a site with name and id.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsSite* ano(NbsSite* p0, NbsString* p1, NbsString* p2);
+	public unsafe static extern NbsSite* ConstructSiteNode(NbsSite* p0, NbsString* p1, NbsString* p2);
 
 	/// <summary>
 	/// Constructs an empty string in the storage given (0x20 bytes).
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern NbsString* anp(NbsString* p0);
+	public unsafe static extern NbsString* ConstructNbsString(NbsString* p0);
 
 	/// <summary>
 	/// Forbids a node or file type at the root.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern void anq(NbsBuildingStructure* p0, int p1);
+	public unsafe static extern void SetStructureUnavailable(NbsBuildingStructure* p0, int p1);
 
 	/// <summary>
 	/// Forbids a node type or item at a node.
 	/// </summary>
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.ThisCall), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	public unsafe static extern void anr(NbsNode* p0, int p1);
+	public unsafe static extern void SetNodeUnavailable(NbsNode* p0, int p1);
 
 	/// <summary>
 	/// Constructs a list leaf of a summary with its name in the storage given (NsuWrapperRead's

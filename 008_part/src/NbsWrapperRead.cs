@@ -25,20 +25,20 @@ partial class NbsWrapperRead
 	/// this instance is still returned.
 	/// </summary>
 	public unsafe int readBuildingStructure( NbsBuildingStructure* nbsRoot, DormebexBuildingStructure bimNode ) {
-		setNbsString(Module1.amv(nbsRoot), bimNode.NodeID);
-		wrFiles.readFiles(Module1.amq(nbsRoot), bimNode.Files);
-		wrFiles.readDocuments(Module1.amr(nbsRoot), bimNode.Files);
+		setNbsString(Module1.GetStructureId(nbsRoot), bimNode.NodeID);
+		wrFiles.readFiles(Module1.GetStructureFiles(nbsRoot), bimNode.Files);
+		wrFiles.readDocuments(Module1.GetStructureDocuments(nbsRoot), bimNode.Files);
 		// Attributes are optional in the imported model. When they are absent, the native
 		// attribute containers are left as they are.
 		if(bimNode.Attributes != null){
-		  wrAttributes.readAttributes(Module1.amt(nbsRoot), Module1.ams(nbsRoot), Module1.amu(nbsRoot), bimNode.Attributes);
+		  wrAttributes.readAttributes(Module1.GetStructureDormerioAttributes(nbsRoot), Module1.GetStructureUserDefinedAttributes(nbsRoot), Module1.GetStructureInternalAttributes(nbsRoot), bimNode.Attributes);
 		}
 		readBsAvailability(nbsRoot, bimNode.Availability);
 		// Item is null when the structure has no child nodes. The root is then read without
 		// children.
 		if(bimNode.Item != null){
 		  foreach(NBS_BuildingStructureChildNode node in bimNode.Item.BuildingStructureChildNode){
-		    readXmlNode(Module1.amo(nbsRoot), node.Item);
+		    readXmlNode(Module1.GetStructureNodes(nbsRoot), node.Item);
 		  }
 		}
 		return m_error;
@@ -51,31 +51,31 @@ partial class NbsWrapperRead
 	unsafe void readNodeAvailability( NbsNode* node, NBS_Availability bimval ){
 		if(bimval != null ) {
 			if(bimval.AnyNode == false){
-			  Module1.anr(node, 0x1f5);
+			  Module1.SetNodeUnavailable(node, 0x1f5);
 			}
 			if(bimval.Attributes == false){
-			  Module1.anr(node, 0x1f6);
+			  Module1.SetNodeUnavailable(node, 0x1f6);
 			}
 			if(bimval.Files == false){
-			  Module1.anr(node, 0x1f7);
+			  Module1.SetNodeUnavailable(node, 0x1f7);
 			}
 			if(bimval.UserDefinedNodes == false){
-			  Module1.anr(node, 0x2bd);
+			  Module1.SetNodeUnavailable(node, 0x2bd);
 			}
 			if(bimval.Site == false){
-			  Module1.anr(node, 0x2be);
+			  Module1.SetNodeUnavailable(node, 0x2be);
 			}
 			if(bimval.Construction == false){
-			  Module1.anr(node, 0x2bf);
+			  Module1.SetNodeUnavailable(node, 0x2bf);
 			}
 			if(bimval.Building == false){
-			  Module1.anr(node, 0x2c0);
+			  Module1.SetNodeUnavailable(node, 0x2c0);
 			}
 			if(bimval.Storey == false){
-			  Module1.anr(node, 0x2c1);
+			  Module1.SetNodeUnavailable(node, 0x2c1);
 			}
 			if(bimval.StoreyPart == false){
-			  Module1.anr(node, 0x2c2);
+			  Module1.SetNodeUnavailable(node, 0x2c2);
 			}
 		}
 	}
@@ -87,46 +87,46 @@ partial class NbsWrapperRead
 	unsafe void readBsAvailability( NbsBuildingStructure* node, NBS_Availability bimval ){
 		if(bimval != null ) {
 			if(bimval.UserDefinedNodes == false){
-			  Module1.anq(node, 0x2bd);
+			  Module1.SetStructureUnavailable(node, 0x2bd);
 			}
 			if(bimval.Site == false){
-			  Module1.anq(node, 0x2be);
+			  Module1.SetStructureUnavailable(node, 0x2be);
 			}
 			if(bimval.Construction == false){
-			  Module1.anq(node, 0x2bf);
+			  Module1.SetStructureUnavailable(node, 0x2bf);
 			}
 			if(bimval.Building == false){
-			  Module1.anq(node, 0x2c0);
+			  Module1.SetStructureUnavailable(node, 0x2c0);
 			}
 			if(bimval.Storey == false){
-			  Module1.anq(node, 0x2c1);
+			  Module1.SetStructureUnavailable(node, 0x2c1);
 			}
 			if(bimval.StoreyPart == false){
-			  Module1.anq(node, 0x2c2);
+			  Module1.SetStructureUnavailable(node, 0x2c2);
 			}
 			if(bimval.FilesInRoot == false){
-			  Module1.anq(node, 0x1fe);
+			  Module1.SetStructureUnavailable(node, 0x1fe);
 			}
 			if(bimval.FilesInUserDefinedNodes == false){
-			  Module1.anq(node, 0x1ff);
+			  Module1.SetStructureUnavailable(node, 0x1ff);
 			}
 			if(bimval.FilesInSite == false){
-			  Module1.anq(node, 0x200);
+			  Module1.SetStructureUnavailable(node, 0x200);
 			}
 			if(bimval.FilesInConstruction == false){
-			  Module1.anq(node, 0x201);
+			  Module1.SetStructureUnavailable(node, 0x201);
 			}
 			if(bimval.FilesInBuilding == false){
-			  Module1.anq(node, 0x202);
+			  Module1.SetStructureUnavailable(node, 0x202);
 			}
 			if(bimval.FilesInStorey == false){
-			  Module1.anq(node, 0x203);
+			  Module1.SetStructureUnavailable(node, 0x203);
 			}
 			if(bimval.FilesInStoreyPart == false){
-			  Module1.anq(node, 0x204);
+			  Module1.SetStructureUnavailable(node, 0x204);
 			}
 			if(bimval.SortFiles == false){
-			  Module1.anq(node, 0x1f7);
+			  Module1.SetStructureUnavailable(node, 0x1f7);
 			}
 		}
 	}
@@ -170,7 +170,7 @@ partial class NbsWrapperRead
       {
         if (name != null) 
         {
-          name = Module1.anp(name);
+          name = Module1.ConstructNbsString(name);
         }
         else
         {
@@ -188,7 +188,7 @@ partial class NbsWrapperRead
       {
         if (id != null) 
         {
-          id = Module1.anp(id);
+          id = Module1.ConstructNbsString(id);
         }
         else
         {
@@ -213,7 +213,7 @@ partial class NbsWrapperRead
         {
           if (site != null)
           {
-            site = Module1.ano(site, name, id);
+            site = Module1.ConstructSiteNode(site, name, id);
           }
           else
           {
@@ -227,9 +227,9 @@ partial class NbsWrapperRead
         }
         if (site != null)
         {
-          // ann returns 0 when the node was added. Only then do properties and children get read
+          // AddNode returns 0 when the node was added. Only then do properties and children get read
           // into it.
-          if (Module1.ann(nem_nodes, (NbsNode*) site) == 0)
+          if (Module1.AddNode(nem_nodes, (NbsNode*) site) == 0)
           {
             NBS_SiteNodes item = val.Item;
             // Properties are read after the node has been added to its parent collection, so a
@@ -242,14 +242,14 @@ partial class NbsWrapperRead
                 NBS_SiteChildNode child = node;
                 // Recursion: each child is dispatched into the new node's own child collection, so
                 // the depth follows the imported hierarchy.
-                readXmlNode(Module1.amm((NbsNode *) site), child.Item);
+                readXmlNode(Module1.GetChildNodes((NbsNode *) site), child.Item);
               }
             }
           }
           else
           {
             // The node was rejected, so it is destroyed and freed here and nothing refers to it.
-            Module1.anb(site);
+            Module1.DestructSiteNode(site);
             Module1.delete(site);
             this.m_error = 0x4b3;
           }
@@ -263,12 +263,12 @@ partial class NbsWrapperRead
       // whether or not the node was created.
       if (name != null)
       {
-        Module1.anh(name);
+        Module1.DestructNbsString(name);
         Module1.delete(name);
       }
       if (id != null)
       {
-        Module1.anh(id);
+        Module1.DestructNbsString(id);
         Module1.delete(id);
       }
       return 0;
@@ -297,7 +297,7 @@ partial class NbsWrapperRead
       {
         if (name != null) 
         {
-          name = Module1.anp(name);
+          name = Module1.ConstructNbsString(name);
         }
         else
         {
@@ -315,7 +315,7 @@ partial class NbsWrapperRead
       {
         if (id != null) 
         {
-          id = Module1.anp(id);
+          id = Module1.ConstructNbsString(id);
         }
         else
         {
@@ -337,7 +337,7 @@ partial class NbsWrapperRead
         {
           if (construction != null)
           {
-            construction = Module1.anm(construction, name, id);
+            construction = Module1.ConstructConstructionNode(construction, name, id);
           }
           else
           {
@@ -351,7 +351,7 @@ partial class NbsWrapperRead
         }
         if (construction != null)
         {
-          if (Module1.ann(nem_nodes, (NbsNode*) construction) == 0)
+          if (Module1.AddNode(nem_nodes, (NbsNode*) construction) == 0)
           {
             NBS_ConstructionNodes item = val.Item;
             readNbsNodeProperties((NbsNode *) construction, val);
@@ -360,13 +360,13 @@ partial class NbsWrapperRead
               foreach (NBS_ConstructionChildNode node in item.ConstructionChildNode)
               {
                 NBS_ConstructionChildNode child = node;
-                readXmlNode(Module1.amm((NbsNode *) construction), child.Item);
+                readXmlNode(Module1.GetChildNodes((NbsNode *) construction), child.Item);
               }
             }
           }
           else
           {
-            Module1.anc(construction);
+            Module1.DestructConstructionNode(construction);
             Module1.delete(construction);
             this.m_error = 0x4b3;
           }
@@ -378,12 +378,12 @@ partial class NbsWrapperRead
       }
       if (name != null)
       {
-        Module1.anh(name);
+        Module1.DestructNbsString(name);
         Module1.delete(name);
       }
       if (id != null)
       {
-        Module1.anh(id);
+        Module1.DestructNbsString(id);
         Module1.delete(id);
       }
       return 0;
@@ -412,7 +412,7 @@ partial class NbsWrapperRead
       {
         if (name != null) 
         {
-          name = Module1.anp(name);
+          name = Module1.ConstructNbsString(name);
         }
         else
         {
@@ -430,7 +430,7 @@ partial class NbsWrapperRead
       {
         if (id != null) 
         {
-          id = Module1.anp(id);
+          id = Module1.ConstructNbsString(id);
         }
         else
         {
@@ -452,7 +452,7 @@ partial class NbsWrapperRead
         {
           if (building != null)
           {
-            building = Module1.anl(building, name, id);
+            building = Module1.ConstructBuildingNode(building, name, id);
           }
           else
           {
@@ -466,7 +466,7 @@ partial class NbsWrapperRead
         }
         if (building != null)
         {
-          if (Module1.ann(nem_nodes, (NbsNode*) building) == 0)
+          if (Module1.AddNode(nem_nodes, (NbsNode*) building) == 0)
           {
             NBS_BuildingNodes item = val.Item;
             readNbsNodeProperties((NbsNode *) building, val);
@@ -475,13 +475,13 @@ partial class NbsWrapperRead
               foreach (NBS_BuildingChildNode node in item.BuildingChildNode)
               {
                 NBS_BuildingChildNode child = node;
-                readXmlNode(Module1.amm((NbsNode *) building), child.Item);
+                readXmlNode(Module1.GetChildNodes((NbsNode *) building), child.Item);
               }
             }
           }
           else
           {
-            Module1.ane(building);
+            Module1.DestructBuildingNode(building);
             Module1.delete(building);
             this.m_error = 0x4b3;
           }
@@ -493,12 +493,12 @@ partial class NbsWrapperRead
       }
       if (name != null)
       {
-        Module1.anh(name);
+        Module1.DestructNbsString(name);
         Module1.delete(name);
       }
       if (id != null)
       {
-        Module1.anh(id);
+        Module1.DestructNbsString(id);
         Module1.delete(id);
       }
       return 0;
@@ -527,7 +527,7 @@ partial class NbsWrapperRead
       {
         if (name != null) 
         {
-          name = Module1.anp(name);
+          name = Module1.ConstructNbsString(name);
         }
         else
         {
@@ -545,7 +545,7 @@ partial class NbsWrapperRead
       {
         if (id != null) 
         {
-          id = Module1.anp(id);
+          id = Module1.ConstructNbsString(id);
         }
         else
         {
@@ -567,7 +567,7 @@ partial class NbsWrapperRead
         {
           if (storey != null)
           {
-            storey = Module1.ank(storey, name, id);
+            storey = Module1.ConstructStoreyNode(storey, name, id);
           }
           else
           {
@@ -581,7 +581,7 @@ partial class NbsWrapperRead
         }
         if (storey != null)
         {
-          if (Module1.ann(nem_nodes, (NbsNode*) storey) == 0)
+          if (Module1.AddNode(nem_nodes, (NbsNode*) storey) == 0)
           {
             NBS_StoreyNodes item = val.Item;
             readNbsNodeProperties((NbsNode *) storey, val);
@@ -590,13 +590,13 @@ partial class NbsWrapperRead
               foreach (NBS_StoreyChildNode node in item.StoreyChildNode)
               {
                 NBS_StoreyChildNode child = node;
-                readXmlNode(Module1.amm((NbsNode *) storey), child.Item);
+                readXmlNode(Module1.GetChildNodes((NbsNode *) storey), child.Item);
               }
             }
           }
           else
           {
-            Module1.anf(storey);
+            Module1.DestructStoreyNode(storey);
             Module1.delete(storey);
             this.m_error = 0x4b3;
           }
@@ -608,12 +608,12 @@ partial class NbsWrapperRead
       }
       if (name != null)
       {
-        Module1.anh(name);
+        Module1.DestructNbsString(name);
         Module1.delete(name);
       }
       if (id != null)
       {
-        Module1.anh(id);
+        Module1.DestructNbsString(id);
         Module1.delete(id);
       }
       return 0;
@@ -642,7 +642,7 @@ partial class NbsWrapperRead
       {
         if (name != null) 
         {
-          name = Module1.anp(name);
+          name = Module1.ConstructNbsString(name);
         }
         else
         {
@@ -660,7 +660,7 @@ partial class NbsWrapperRead
       {
         if (id != null) 
         {
-          id = Module1.anp(id);
+          id = Module1.ConstructNbsString(id);
         }
         else
         {
@@ -682,7 +682,7 @@ partial class NbsWrapperRead
         {
           if (part != null)
           {
-            part = Module1.anj(part, name, id);
+            part = Module1.ConstructStoreyPartNode(part, name, id);
           }
           else
           {
@@ -696,7 +696,7 @@ partial class NbsWrapperRead
         }
         if (part != null)
         {
-          if (Module1.ann(nem_nodes, (NbsNode*) part) == 0)
+          if (Module1.AddNode(nem_nodes, (NbsNode*) part) == 0)
           {
             NBS_StoreyPartNodes item = val.Item;
             readNbsNodeProperties((NbsNode *) part, val);
@@ -705,13 +705,13 @@ partial class NbsWrapperRead
               foreach (NBS_StoreyPartChildNode node in item.StoreyPartChildNode)
               {
                 NBS_StoreyPartChildNode child = node;
-                readXmlNode(Module1.amm((NbsNode *) part), child.Item);
+                readXmlNode(Module1.GetChildNodes((NbsNode *) part), child.Item);
               }
             }
           }
           else
           {
-            Module1.ang(part);
+            Module1.DestructStoreyPartNode(part);
             Module1.delete(part);
             this.m_error = 0x4b3;
           }
@@ -723,12 +723,12 @@ partial class NbsWrapperRead
       }
       if (name != null)
       {
-        Module1.anh(name);
+        Module1.DestructNbsString(name);
         Module1.delete(name);
       }
       if (id != null)
       {
-        Module1.anh(id);
+        Module1.DestructNbsString(id);
         Module1.delete(id);
       }
       return 0;
@@ -758,7 +758,7 @@ partial class NbsWrapperRead
       {
         if (name != null) 
         {
-          name = Module1.anp(name);
+          name = Module1.ConstructNbsString(name);
         }
         else
         {
@@ -776,7 +776,7 @@ partial class NbsWrapperRead
       {
         if (id != null) 
         {
-          id = Module1.anp(id);
+          id = Module1.ConstructNbsString(id);
         }
         else
         {
@@ -798,7 +798,7 @@ partial class NbsWrapperRead
         {
           if (node != null)
           {
-            node = Module1.ani(node, name, id);
+            node = Module1.ConstructUserDefinedNode(node, name, id);
           }
           else
           {
@@ -812,7 +812,7 @@ partial class NbsWrapperRead
         }
         if (node != null)
         {
-          if (Module1.ann(nem_nodes, (NbsNode*) node) == 0)
+          if (Module1.AddNode(nem_nodes, (NbsNode*) node) == 0)
           {
             NBS_SiteNodes item = val.Item;
             readNbsNodeProperties((NbsNode *) node, val);
@@ -821,13 +821,13 @@ partial class NbsWrapperRead
               foreach (NBS_SiteChildNode node2 in item.SiteChildNode)
               {
                 NBS_SiteChildNode child = node2;
-                readXmlNode(Module1.amm((NbsNode *) node), child.Item);
+                readXmlNode(Module1.GetChildNodes((NbsNode *) node), child.Item);
               }
             }
           }
           else
           {
-            Module1.ana(node);
+            Module1.DestructUserDefinedNode(node);
             Module1.delete(node);
             this.m_error = 0x4b3;
           }
@@ -839,12 +839,12 @@ partial class NbsWrapperRead
       }
       if (name != null)
       {
-        Module1.anh(name);
+        Module1.DestructNbsString(name);
         Module1.delete(name);
       }
       if (id != null)
       {
-        Module1.anh(id);
+        Module1.DestructNbsString(id);
         Module1.delete(id);
       }
       return 0;
@@ -873,7 +873,7 @@ partial class NbsWrapperRead
       {
         if (name != null) 
         {
-          name = Module1.anp(name);
+          name = Module1.ConstructNbsString(name);
         }
         else
         {
@@ -891,7 +891,7 @@ partial class NbsWrapperRead
       {
         if (id != null) 
         {
-          id = Module1.anp(id);
+          id = Module1.ConstructNbsString(id);
         }
         else
         {
@@ -913,7 +913,7 @@ partial class NbsWrapperRead
         {
           if (node != null)
           {
-            node = Module1.ani(node, name, id);
+            node = Module1.ConstructUserDefinedNode(node, name, id);
           }
           else
           {
@@ -927,7 +927,7 @@ partial class NbsWrapperRead
         }
         if (node != null)
         {
-          if (Module1.ann(nem_nodes, (NbsNode*) node) == 0)
+          if (Module1.AddNode(nem_nodes, (NbsNode*) node) == 0)
           {
             NBS_ConstructionNodes item = val.Item;
             readNbsNodeProperties((NbsNode *) node, val);
@@ -936,13 +936,13 @@ partial class NbsWrapperRead
               foreach (NBS_ConstructionChildNode node2 in item.ConstructionChildNode)
               {
                 NBS_ConstructionChildNode child = node2;
-                readXmlNode(Module1.amm((NbsNode *) node), child.Item);
+                readXmlNode(Module1.GetChildNodes((NbsNode *) node), child.Item);
               }
             }
           }
           else
           {
-            Module1.ana(node);
+            Module1.DestructUserDefinedNode(node);
             Module1.delete(node);
             this.m_error = 0x4b3;
           }
@@ -954,12 +954,12 @@ partial class NbsWrapperRead
       }
       if (name != null)
       {
-        Module1.anh(name);
+        Module1.DestructNbsString(name);
         Module1.delete(name);
       }
       if (id != null)
       {
-        Module1.anh(id);
+        Module1.DestructNbsString(id);
         Module1.delete(id);
       }
       return 0;
@@ -988,7 +988,7 @@ partial class NbsWrapperRead
       {
         if (name != null) 
         {
-          name = Module1.anp(name);
+          name = Module1.ConstructNbsString(name);
         }
         else
         {
@@ -1006,7 +1006,7 @@ partial class NbsWrapperRead
       {
         if (id != null) 
         {
-          id = Module1.anp(id);
+          id = Module1.ConstructNbsString(id);
         }
         else
         {
@@ -1028,7 +1028,7 @@ partial class NbsWrapperRead
         {
           if (node != null)
           {
-            node = Module1.ani(node, name, id);
+            node = Module1.ConstructUserDefinedNode(node, name, id);
           }
           else
           {
@@ -1042,7 +1042,7 @@ partial class NbsWrapperRead
         }
         if (node != null)
         {
-          if (Module1.ann(nem_nodes, (NbsNode*) node) == 0)
+          if (Module1.AddNode(nem_nodes, (NbsNode*) node) == 0)
           {
             NBS_BuildingNodes item = val.Item;
             readNbsNodeProperties((NbsNode *) node, val);
@@ -1051,13 +1051,13 @@ partial class NbsWrapperRead
               foreach (NBS_BuildingChildNode node2 in item.BuildingChildNode)
               {
                 NBS_BuildingChildNode child = node2;
-                readXmlNode(Module1.amm((NbsNode *) node), child.Item);
+                readXmlNode(Module1.GetChildNodes((NbsNode *) node), child.Item);
               }
             }
           }
           else
           {
-            Module1.ana(node);
+            Module1.DestructUserDefinedNode(node);
             Module1.delete(node);
             this.m_error = 0x4b3;
           }
@@ -1069,12 +1069,12 @@ partial class NbsWrapperRead
       }
       if (name != null)
       {
-        Module1.anh(name);
+        Module1.DestructNbsString(name);
         Module1.delete(name);
       }
       if (id != null)
       {
-        Module1.anh(id);
+        Module1.DestructNbsString(id);
         Module1.delete(id);
       }
       return 0;
@@ -1103,7 +1103,7 @@ partial class NbsWrapperRead
       {
         if (name != null) 
         {
-          name = Module1.anp(name);
+          name = Module1.ConstructNbsString(name);
         }
         else
         {
@@ -1121,7 +1121,7 @@ partial class NbsWrapperRead
       {
         if (id != null) 
         {
-          id = Module1.anp(id);
+          id = Module1.ConstructNbsString(id);
         }
         else
         {
@@ -1143,7 +1143,7 @@ partial class NbsWrapperRead
         {
           if (node != null)
           {
-            node = Module1.ani(node, name, id);
+            node = Module1.ConstructUserDefinedNode(node, name, id);
           }
           else
           {
@@ -1157,7 +1157,7 @@ partial class NbsWrapperRead
         }
         if (node != null)
         {
-          if (Module1.ann(nem_nodes, (NbsNode*) node) == 0)
+          if (Module1.AddNode(nem_nodes, (NbsNode*) node) == 0)
           {
             NBS_StoreyNodes item = val.Item;
             readNbsNodeProperties((NbsNode *) node, val);
@@ -1166,13 +1166,13 @@ partial class NbsWrapperRead
               foreach (NBS_StoreyChildNode node2 in item.StoreyChildNode)
               {
                 NBS_StoreyChildNode child = node2;
-                readXmlNode(Module1.amm((NbsNode *) node), child.Item);
+                readXmlNode(Module1.GetChildNodes((NbsNode *) node), child.Item);
               }
             }
           }
           else
           {
-            Module1.ana(node);
+            Module1.DestructUserDefinedNode(node);
             Module1.delete(node);
             this.m_error = 0x4b3;
           }
@@ -1184,12 +1184,12 @@ partial class NbsWrapperRead
       }
       if (name != null)
       {
-        Module1.anh(name);
+        Module1.DestructNbsString(name);
         Module1.delete(name);
       }
       if (id != null)
       {
-        Module1.anh(id);
+        Module1.DestructNbsString(id);
         Module1.delete(id);
       }
       return 0;
@@ -1218,7 +1218,7 @@ partial class NbsWrapperRead
       {
         if (name != null) 
         {
-          name = Module1.anp(name);
+          name = Module1.ConstructNbsString(name);
         }
         else
         {
@@ -1236,7 +1236,7 @@ partial class NbsWrapperRead
       {
         if (id != null) 
         {
-          id = Module1.anp(id);
+          id = Module1.ConstructNbsString(id);
         }
         else
         {
@@ -1258,7 +1258,7 @@ partial class NbsWrapperRead
         {
           if (node != null)
           {
-            node = Module1.ani(node, name, id);
+            node = Module1.ConstructUserDefinedNode(node, name, id);
           }
           else
           {
@@ -1272,7 +1272,7 @@ partial class NbsWrapperRead
         }
         if (node != null)
         {
-          if (Module1.ann(nem_nodes, (NbsNode*) node) == 0)
+          if (Module1.AddNode(nem_nodes, (NbsNode*) node) == 0)
           {
             NBS_StoreyPartNodes item = val.Item;
             readNbsNodeProperties((NbsNode *) node, val);
@@ -1281,13 +1281,13 @@ partial class NbsWrapperRead
               foreach (NBS_StoreyPartChildNode node2 in item.StoreyPartChildNode)
               {
                 NBS_StoreyPartChildNode child = node2;
-                readXmlNode(Module1.amm((NbsNode *) node), child.Item);
+                readXmlNode(Module1.GetChildNodes((NbsNode *) node), child.Item);
               }
             }
           }
           else
           {
-            Module1.ana(node);
+            Module1.DestructUserDefinedNode(node);
             Module1.delete(node);
             this.m_error = 0x4b3;
           }
@@ -1299,12 +1299,12 @@ partial class NbsWrapperRead
       }
       if (name != null)
       {
-        Module1.anh(name);
+        Module1.DestructNbsString(name);
         Module1.delete(name);
       }
       if (id != null)
       {
-        Module1.anh(id);
+        Module1.DestructNbsString(id);
         Module1.delete(id);
       }
       return 0;
@@ -1334,7 +1334,7 @@ partial class NbsWrapperRead
       {
         if (name != null) 
         {
-          name = Module1.anp(name);
+          name = Module1.ConstructNbsString(name);
         }
         else
         {
@@ -1352,7 +1352,7 @@ partial class NbsWrapperRead
       {
         if (id != null) 
         {
-          id = Module1.anp(id);
+          id = Module1.ConstructNbsString(id);
         }
         else
         {
@@ -1374,7 +1374,7 @@ partial class NbsWrapperRead
         {
           if (node != null)
           {
-            node = Module1.ani(node, name, id);
+            node = Module1.ConstructUserDefinedNode(node, name, id);
           }
           else
           {
@@ -1388,7 +1388,7 @@ partial class NbsWrapperRead
         }
         if (node != null)
         {
-          if (Module1.ann(nem_nodes, (NbsNode*) node) == 0)
+          if (Module1.AddNode(nem_nodes, (NbsNode*) node) == 0)
           {
             NBS_BuildingStructureNodes item = val.Item;
             readNbsNodeProperties((NbsNode *) node, val);
@@ -1397,13 +1397,13 @@ partial class NbsWrapperRead
               foreach (NBS_BuildingStructureChildNode node2 in item.BuildingStructureChildNode)
               {
                 NBS_BuildingStructureChildNode child = node2;
-                readXmlNode(Module1.amm((NbsNode *) node), child.Item);
+                readXmlNode(Module1.GetChildNodes((NbsNode *) node), child.Item);
               }
             }
           }
           else
           {
-            Module1.ana(node);
+            Module1.DestructUserDefinedNode(node);
             Module1.delete(node);
             this.m_error = 0x4b3;
           }
@@ -1415,12 +1415,12 @@ partial class NbsWrapperRead
       }
       if (name != null)
       {
-        Module1.anh(name);
+        Module1.DestructNbsString(name);
         Module1.delete(name);
       }
       if (id != null)
       {
-        Module1.anh(id);
+        Module1.DestructNbsString(id);
         Module1.delete(id);
       }
       return 0;
@@ -1437,10 +1437,10 @@ partial class NbsWrapperRead
   unsafe void readNbsNodeProperties(NbsNode *nemNode, NBS_Node bimNode)
   {
 	if((nemNode != null) && (bimNode != null)){
-	  wrFiles.readFiles( Module1.ama(nemNode), bimNode.Files);
-	  wrFiles.readDocuments( Module1.amb(nemNode), bimNode.Files);
+	  wrFiles.readFiles( Module1.GetNodeFiles(nemNode), bimNode.Files);
+	  wrFiles.readDocuments( Module1.GetNodeDocuments(nemNode), bimNode.Files);
 	  if(bimNode.Attributes != null){
-		wrAttributes.readAttributes(Module1.amd(nemNode), Module1.amc(nemNode), Module1.ame(nemNode), bimNode.Attributes);
+		wrAttributes.readAttributes(Module1.GetNodeDormerioAttributes(nemNode), Module1.GetNodeUserDefinedAttributes(nemNode), Module1.GetNodeInternalAttributes(nemNode), bimNode.Attributes);
 	  }
 	  readNodeAvailability(nemNode, bimNode.Availability);
 	}
