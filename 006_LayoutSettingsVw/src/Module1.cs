@@ -1389,7 +1389,7 @@ internal unsafe partial class Module1
 	[return: MarshalAs(UnmanagedType.U1)]
 	internal static bool NeedsInitialization()
 	{
-		return (aas() && !kl) || (aat() && !kn && __native_startup_state == __enative_startup_state.__uninitialized);
+		return (HasPerProcess() && !kl) || (HasNative() && !kn && __native_startup_state == __enative_startup_state.__uninitialized);
 	}
 
 	[return: MarshalAs(UnmanagedType.U1)]
@@ -1436,7 +1436,7 @@ internal unsafe partial class Module1
 	internal unsafe static void InitializeDefaultAppDomain(LanguageSupport* args)
 	{
 		SetStringRoot((StringRoot*)args, "The C++ module failed to load while attempting to initialize the default appdomain.\n");
-		aaw();
+		InitializeDefaultDomain();
 	}
 
 	[DebuggerStepThrough]
@@ -1485,7 +1485,7 @@ internal unsafe partial class Module1
 			_app_exit_callback();
 			if (lastDomain)
 			{
-				abn();
+				UninitializeDefaultDomain();
 			}
 		}
 	}
@@ -1504,7 +1504,7 @@ internal unsafe partial class Module1
 			UninitializeAppDomain();
 			if (num)
 			{
-				abn();
+				UninitializeDefaultDomain();
 			}
 		}
 		catch (Exception e)
@@ -1542,7 +1542,7 @@ internal unsafe partial class Module1
 				Interlocked.Increment(ref ko);
 				flag = true;
 			}
-			abk(args);
+			_Initialize(args);
 		}
 		catch (Exception innerException)
 		{
@@ -1628,11 +1628,11 @@ internal unsafe partial class Module1
 	[return: MarshalAs(UnmanagedType.U1)]
 	internal unsafe static bool IsAppDomainReady()
 	{
-		if (!abz())
+		if (!IsDomainReady())
 		{
-			aby();
+			PrepareDomain();
 		}
-		return abz();
+		return IsDomainReady();
 	}
 
 	/// <summary>
@@ -1679,7 +1679,7 @@ internal unsafe partial class Module1
 	internal unsafe static void ConstructRoot(ObjectRoot* nativeData, object value)
 	{
 		*(int*)nativeData = 0;
-		acl(nativeData, value);
+		SetRootValue(nativeData, value);
 	}
 
 	[DebuggerStepThrough]

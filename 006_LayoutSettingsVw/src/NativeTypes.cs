@@ -200,25 +200,25 @@ namespace LayoutSettingsVw
 		internal static extern void _atexit_m_appdomain(delegate*<void> func);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		[return: MarshalAs(UnmanagedType.U1)]
-		internal static extern bool aas();
+		internal static extern bool HasPerProcess();
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		[return: MarshalAs(UnmanagedType.U1)]
-		internal static extern bool aat();
+		internal static extern bool HasNative();
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern void aaw();
+		internal static extern void InitializeDefaultDomain();
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern void abk(LanguageSupport* args);
+		internal static extern void _Initialize(LanguageSupport* args);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern void abn();
+		internal static extern void UninitializeDefaultDomain();
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern void aby();
+		internal static extern void PrepareDomain();
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		[return: MarshalAs(UnmanagedType.U1)]
-		internal static extern bool abz();
+		internal static extern bool IsDomainReady();
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern void acd();
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern void acl(ObjectRoot* nativeData, object value);
+		internal static extern void SetRootValue(ObjectRoot* nativeData, object value);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern void aqn(CFileEntryContainerInfo* self, int nNewSize, int nGrowBy);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
