@@ -2464,7 +2464,7 @@ internal unsafe partial class Module1
 		{
 			AfxThrowInvalidArgException();
 		}
-		aqn(self, num + 1, -1);
+		SetFileEntryContainerSize(self, num + 1, -1);
 		AssignFileEntryItem((CFileEntryItem*)(num * 12 + *(int*)((nint)self + 4)), newElement);
 		return num;
 	}
@@ -2485,7 +2485,7 @@ internal unsafe partial class Module1
 			uint nNewSize = ReadCount(ar);
 			// The resize happens before the element read, so the read always has room for exactly
 			// the stored number of items.
-			aqn(self, (int)nNewSize, -1);
+			SetFileEntryContainerSize(self, (int)nNewSize, -1);
 		}
 		SerializeElements(ar, (CFileEntryItem*)(*(int*)((nint)self + 4)), *(int*)((nint)self + 8));
 	}
@@ -2502,7 +2502,7 @@ internal unsafe partial class Module1
 		}
 		if (nIndex >= *(int*)((nint)self + 8))
 		{
-			aqn(self, nIndex + 1, -1);
+			SetFileEntryContainerSize(self, nIndex + 1, -1);
 		}
 		AssignFileEntryItem((CFileEntryItem*)(nIndex * 12 + *(int*)((nint)self + 4)), newElement);
 	}
@@ -2774,7 +2774,7 @@ internal unsafe partial class Module1
 	/// </summary>
 	internal unsafe static void* DeleteSectionCellEntry(CSectionCellEntry* self, uint l)
 	{
-		arr(self);
+		DestructSectionCellEntry(self);
 		if ((l & 1) != 0)
 		{
 			delete(self);
@@ -2810,7 +2810,7 @@ internal unsafe partial class Module1
 			// check the result.
 			if (ptr != null)
 			{
-				result = asq(ptr);
+				result = ConstructSettingsEditorView(ptr);
 			}
 			else
 			{
@@ -2847,7 +2847,7 @@ internal unsafe partial class Module1
 		// Control ID 3000 and the dialog window taken from the data-exchange object decide where
 		// the editor is created. A zero result from creation is turned into a not-supported
 		// exception, so a failed creation never goes unnoticed.
-		if (*(int*)((nint)ptr + 32) == 0 && GetControlUnknown((CWnd*)ptr) == null && ato(ptr, 0u, 3000, *(CWnd**)((nint)pDX + 4)) == 0)
+		if (*(int*)((nint)ptr + 32) == 0 && GetControlUnknown((CWnd*)ptr) == null && CreateManagedControl(ptr, 0u, 3000, *(CWnd**)((nint)pDX + 4)) == 0)
 		{
 			AfxThrowNotSupportedException();
 		}
@@ -2855,7 +2855,7 @@ internal unsafe partial class Module1
 
 	internal unsafe static AFX_MSGMAP* GetMessageMap(CSettingsEditorView* self)
 	{
-		return asw();
+		return GetSettingsEditorViewMessageMap();
 	}
 
 	/// <summary>
@@ -2964,7 +2964,7 @@ internal unsafe partial class Module1
 	{
 		// This does the same create-once check as DoDataExchange but takes the control ID from the
 		// caller. A failed creation throws instead of returning a status.
-		if (*(int*)((nint)control + 32) == 0 && GetControlUnknown((CWnd*)control) == null && ato(control, 0u, nIDC, *(CWnd**)((nint)pDX + 4)) == 0)
+		if (*(int*)((nint)control + 32) == 0 && GetControlUnknown((CWnd*)control) == null && CreateManagedControl(control, 0u, nIDC, *(CWnd**)((nint)pDX + 4)) == 0)
 		{
 			AfxThrowNotSupportedException();
 		}
@@ -3001,7 +3001,7 @@ internal unsafe partial class Module1
 
 	internal unsafe static int CreateSettingsEditor(Microsoft.VisualC.MFC.CWinFormsSettingsEditorControl* self, uint dwStyle, tagRECT* rect, CWnd* pParentWnd, int nID)
 	{
-		return ato(self, typeof(Dormebex.PrecastUnits.Catalog.Layout.SettingsEditor), dwStyle, rect, pParentWnd, nID);
+		return CreateManagedControl(self, typeof(Dormebex.PrecastUnits.Catalog.Layout.SettingsEditor), dwStyle, rect, pParentWnd, nID);
 	}
 
 	internal unsafe static void EnableWnd(CWnd* self)
@@ -3263,7 +3263,7 @@ internal unsafe partial class Module1
 	/// </summary>
 	internal unsafe static void* DeleteViewCellEntry(CViewCellEntry* self, uint l)
 	{
-		bbk(self);
+		DestructViewCellEntry(self);
 		if ((l & 1) != 0)
 		{
 			delete(self);

@@ -220,18 +220,18 @@ namespace LayoutSettingsVw
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 		internal static extern void SetRootValue(ObjectRoot* nativeData, object value);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern void aqn(CFileEntryContainerInfo* self, int nNewSize, int nGrowBy);
+		internal static extern void SetFileEntryContainerSize(CFileEntryContainerInfo* self, int nNewSize, int nGrowBy);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern void arr(CSectionCellEntry* self);
+		internal static extern void DestructSectionCellEntry(CSectionCellEntry* self);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern CSettingsEditorView* asq(CSettingsEditorView* self);
+		internal static extern CSettingsEditorView* ConstructSettingsEditorView(CSettingsEditorView* self);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern AFX_MSGMAP* asw();
+		internal static extern AFX_MSGMAP* GetSettingsEditorViewMessageMap();
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern int ato(Microsoft.VisualC.MFC.CWinFormsSettingsEditorControl* self, uint dwStyle, int nID, CWnd* pParentWnd);
+		internal static extern int CreateManagedControl(Microsoft.VisualC.MFC.CWinFormsSettingsEditorControl* self, uint dwStyle, int nID, CWnd* pParentWnd);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern int ato(Microsoft.VisualC.MFC.CWinFormsSettingsEditorControl* self, Type type, uint dwStyle, tagRECT* rect, CWnd* pParentWnd, int nID);
+		internal static extern int CreateManagedControl(Microsoft.VisualC.MFC.CWinFormsSettingsEditorControl* self, Type type, uint dwStyle, tagRECT* rect, CWnd* pParentWnd, int nID);
 		[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-		internal static extern void bbk(CViewCellEntry* self);
+		internal static extern void DestructViewCellEntry(CViewCellEntry* self);
 	}
 }
