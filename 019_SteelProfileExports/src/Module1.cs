@@ -634,7 +634,7 @@ internal partial class Module1
     [return: MarshalAs(UnmanagedType.U1)]
     internal static bool NeedsInitialization()
     {
-        return (qw() && !jp) || (qx() && !jr && __native_startup_state == __enative_startup_state._Uninitialized);
+        return (HasPerProcess() && !jp) || (HasNative() && !jr && __native_startup_state == __enative_startup_state._Uninitialized);
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
@@ -685,7 +685,7 @@ internal partial class Module1
     internal unsafe static void InitializeDefaultDomain(b.LanguageSupport* p)
     {
         SetHandleMessage((e*)p, "The C++ module failed to load while attempting to initialize the default appdomain.\n");
-        ra();
+        InitializeDefaultAppDomain();
     }
 
     [DebuggerStepThrough]
@@ -733,7 +733,7 @@ internal partial class Module1
             _app_exit_callback();
             if (num == 0)
             {
-                rr();
+                CleanupDefaultDomain();
             }
         }
     }
@@ -752,7 +752,7 @@ internal partial class Module1
             InvokeAppExitCallback();
             if (num == 0)
             {
-                rr();
+                CleanupDefaultDomain();
             }
         }
         catch (Exception ex)
@@ -788,7 +788,7 @@ internal partial class Module1
                 Interlocked.Increment(ref js);
                 flag = true;
             }
-            ro(p);
+            _Initialize(p);
         }
         catch (Exception ex)
         {
@@ -871,11 +871,11 @@ internal partial class Module1
     [return: MarshalAs(UnmanagedType.U1)]
     internal static bool EnsureModuleReady()
     {
-        if (!sc())
+        if (!IsModuleReady())
         {
-            sb();
+            PrepareModule();
         }
-        return sc();
+        return IsModuleReady();
     }
 
     /// <summary>
@@ -919,7 +919,7 @@ internal partial class Module1
     internal unsafe static void InitializeHandleSlot(b.i* p, object value)
     {
         *(int*)p = 0;
-        so(p, value);
+        SetHandleSlot(p, value);
     }
 
     /// <summary>
@@ -2163,7 +2163,7 @@ internal partial class Module1
 
     internal unsafe static void SetMapValue(hx* p, int key, NmBtString* newValue)
     {
-        StringAssign(wx(p, key), newValue);
+        StringAssign(GetMapValueSlot(p, key), newValue);
     }
 
     /// <summary>
