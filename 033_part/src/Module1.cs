@@ -21,7 +21,7 @@ internal partial class Module1
 	/// release check below finds nothing to release, and the source object gains one reference.
 	/// </summary>
 	[SpecialName]
-	internal unsafe static mp* BarsLinearPlacementPtr_CopyConstruct(mp* b, mp* other)
+	internal unsafe static BarsLinearPlacementPtr* BarsLinearPlacementPtr_CopyConstruct(BarsLinearPlacementPtr* b, BarsLinearPlacementPtr* other)
 	{
 		*(int*)b = 0;
 		CNOI_ENG_BarsLinearPlacement* ptr = (CNOI_ENG_BarsLinearPlacement*)*(int*)other;
@@ -39,7 +39,7 @@ internal partial class Module1
 	}
 
 	[SpecialName]
-	internal unsafe static mm* DBObjectPtr_CopyConstruct(mm* b, mm* other)
+	internal unsafe static DBObjectPtr* DBObjectPtr_CopyConstruct(DBObjectPtr* b, DBObjectPtr* other)
 	{
 		*(int*)b = 0;
 		CNOI_DBObject* ptr = (CNOI_DBObject*)*(int*)other;
@@ -61,7 +61,7 @@ internal partial class Module1
 	/// one is released, so assigning a handle to itself never drops the count to zero in between.
 	/// Null is allowed and just releases the old object.
 	/// </summary>
-	internal unsafe static void BarsLinearPlacementPtr_Assign(mp* b, CNOI_ENG_BarsLinearPlacement* other_pRep)
+	internal unsafe static void BarsLinearPlacementPtr_Assign(BarsLinearPlacementPtr* b, CNOI_ENG_BarsLinearPlacement* other_pRep)
 	{
 		if (other_pRep != null)
 		{
@@ -75,7 +75,7 @@ internal partial class Module1
 		*(int*)b = (int)other_pRep;
 	}
 
-	internal unsafe static void DBObjectPtr_Assign(mm* b, CNOI_DBObject* other_pRep)
+	internal unsafe static void DBObjectPtr_Assign(DBObjectPtr* b, CNOI_DBObject* other_pRep)
 	{
 		if (other_pRep != null)
 		{
@@ -306,19 +306,19 @@ internal partial class Module1
 		return ((RVerl_Modif_Dlg_Data)((Palette_UserControl)(NP_RVerlegungUC)control).DLG_Ctrl.DataClass).Data_ModifRotation.Length;
 	}
 
-	internal unsafe static ml* CNP_RVerlegung_Doc_GetSelectedObjects(CNP_RVerlegung_Doc* b)
+	internal unsafe static DBObjectPtrVector* CNP_RVerlegung_Doc_GetSelectedObjects(CNP_RVerlegung_Doc* b)
 	{
-		return (ml*)((byte*)b + 628);
+		return (DBObjectPtrVector*)((byte*)b + 628);
 	}
 
-	internal unsafe static ml* btl(CNP_RVerlegung_Doc* b)
+	internal unsafe static DBObjectPtrVector* btl(CNP_RVerlegung_Doc* b)
 	{
-		return (ml*)((byte*)b + 644);
+		return (DBObjectPtrVector*)((byte*)b + 644);
 	}
 
 	internal unsafe static void btm(CNP_RVerlegung_Doc* b)
 	{
-		bwq((ml*)((byte*)b + 644));
+		bwq((DBObjectPtrVector*)((byte*)b + 644));
 	}
 
 	internal unsafe static mr* bto(CNP_RVerlegung_Doc* b)
@@ -545,7 +545,7 @@ internal partial class Module1
 		NP_RVerlegungUC np_RVerlegungUC = (NP_RVerlegungUC)control;
 		if (init == 1 || init == 3)
 		{
-			ml* ptr3 = (ml*)((byte*)ptr + 628);
+			DBObjectPtrVector* ptr3 = (DBObjectPtrVector*)((byte*)ptr + 628);
 			uint num = (uint)(*(int*)((byte*)ptr3 + 4));
 			if (num != 0U)
 			{
@@ -554,7 +554,7 @@ internal partial class Module1
 				int num2 = *(int*)((byte*)ptr3 + 8) - (int)num >> 2;
 				if ((uint)num2 > 0U)
 				{
-					if (CNOI_Object_IsKindOf((CNOI_Object*)DBObjectPtr_Get((mm*)*(int*)((byte*)ptr3 + 4)), dju()))
+					if (CNOI_Object_IsKindOf((CNOI_Object*)DBObjectPtr_Get((DBObjectPtr*)*(int*)((byte*)ptr3 + 4)), dju()))
 					{
 						((Palette_UserControl)np_RVerlegungUC).selectionUC_DoubleClick_event("modify");
 					}
@@ -833,12 +833,12 @@ internal partial class Module1
 		((Palette_UserControl)(NP_RVerlegungUC)control).Palette_Ctrl.PGTab_Panel.SelectedPGCtrl().PropGrid.Refresh();
 	}
 
-	internal unsafe static CWinFormsEventsHelper CNP__View_GetEventsHelper(ma* b)
+	internal unsafe static CWinFormsEventsHelper CNP__View_GetEventsHelper(EventsHelperHandle* b)
 	{
 		return (CWinFormsEventsHelper)((GCHandle)new IntPtr(*(int*)b)).Target;
 	}
 
-	internal unsafe static CWinFormsEventsHelper CNP_RVerlegung_View_GetEventsHelper(ma* b)
+	internal unsafe static CWinFormsEventsHelper CNP_RVerlegung_View_GetEventsHelper(EventsHelperHandle* b)
 	{
 		return (CWinFormsEventsHelper)((GCHandle)new IntPtr(*(int*)b)).Target;
 	}
@@ -847,14 +847,14 @@ internal partial class Module1
 	/// Allocates a normal GC handle that keeps the type alive. It must be paired with TypeHandle_Destruct, which
 	/// frees the handle and sets the slot to 0.
 	/// </summary>
-	internal unsafe static mb* TypeHandle_Construct(mb* b, Type t)
+	internal unsafe static TypeHandle* TypeHandle_Construct(TypeHandle* b, Type t)
 	{
 		*(int*)b = (int)(IntPtr)GCHandle.Alloc(t);
 		return b;
 	}
 
 	[DebuggerStepThrough]
-	internal unsafe static void TypeHandle_Destruct(mb* b)
+	internal unsafe static void TypeHandle_Destruct(TypeHandle* b)
 	{
 		GCHandle gchandle = (GCHandle)new IntPtr(*(int*)b);
 		gchandle.Free();
@@ -862,14 +862,14 @@ internal partial class Module1
 	}
 
 	[DebuggerStepThrough]
-	internal unsafe static mb* TypeHandle_Assign(mb* b, Type t)
+	internal unsafe static TypeHandle* TypeHandle_Assign(TypeHandle* b, Type t)
 	{
 		GCHandle gchandle = (GCHandle)new IntPtr(*(int*)b);
 		gchandle.Target = t;
 		return b;
 	}
 
-	internal unsafe static Type TypeHandle_GetTarget(mb* b)
+	internal unsafe static Type TypeHandle_GetTarget(TypeHandle* b)
 	{
 		GCHandle gchandle = (GCHandle)new IntPtr(*(int*)b);
 		return (Type)gchandle.Target;
@@ -879,14 +879,14 @@ internal partial class Module1
 	/// Allocates an empty handle whose target is filled in later.
 	/// </summary>
 	[DebuggerStepThrough]
-	internal unsafe static lh* DelegateHandle_Construct(lh* b)
+	internal unsafe static DelegateHandle* DelegateHandle_Construct(DelegateHandle* b)
 	{
 		*(int*)b = (int)(IntPtr)GCHandle.Alloc(null);
 		return b;
 	}
 
 	[DebuggerStepThrough]
-	internal unsafe static void DelegateHandle_Destruct(lh* b)
+	internal unsafe static void DelegateHandle_Destruct(DelegateHandle* b)
 	{
 		GCHandle gchandle = (GCHandle)new IntPtr(*(int*)b);
 		gchandle.Free();
@@ -897,7 +897,7 @@ internal partial class Module1
 	/// Creates the delegate proxy lazily on first use and stores it in the existing handle. Later
 	/// calls return the same proxy.
 	/// </summary>
-	internal unsafe static CNP__View.delegate_proxy_type CNP__View_GetDelegateProxy(mc* b, CNP__View* pNativeTarget)
+	internal unsafe static CNP__View.delegate_proxy_type CNP__View_GetDelegateProxy(DelegateProxyFactory* b, CNP__View* pNativeTarget)
 	{
 		if (((GCHandle)new IntPtr(*(int*)((byte*)b + 4))).Target == null)
 		{
@@ -912,7 +912,7 @@ internal partial class Module1
 	/// Number of 4-byte entries in the vector. It returns 0 when the begin pointer is null, so an
 	/// unallocated vector counts as empty.
 	/// </summary>
-	internal unsafe static uint DBObjectPtrVector_Size(ml* b)
+	internal unsafe static uint DBObjectPtrVector_Size(DBObjectPtrVector* b)
 	{
 		uint num = (uint)(*(int*)((byte*)b + 4));
 		int result;
@@ -931,7 +931,7 @@ internal partial class Module1
 	/// Returns the address of entry _Pos. An index at or past the count, or any index on an empty
 	/// vector, goes to the invalid-parameter handler before the address is formed.
 	/// </summary>
-	internal unsafe static mm* DBObjectPtrVector_At(ml* b, uint _Pos)
+	internal unsafe static DBObjectPtr* DBObjectPtrVector_At(DBObjectPtrVector* b, uint _Pos)
 	{
 		uint num = (uint)(*(int*)((byte*)b + 4));
 		bool inRange = false;
@@ -944,14 +944,14 @@ internal partial class Module1
 		{
 			_invalid_parameter_noinfo();
 		}
-		return (mm*)((int)(_Pos * 4U) + *(int*)((byte*)b + 4));
+		return (DBObjectPtr*)((int)(_Pos * 4U) + *(int*)((byte*)b + 4));
 	}
 
 	/// <summary>
 	/// Releases the held object, if any. The stored pointer is not cleared, so this must run only
 	/// once per handle.
 	/// </summary>
-	internal unsafe static void GeometryPtr_Destruct(pr* b)
+	internal unsafe static void GeometryPtr_Destruct(GeometryPtr* b)
 	{
 		uint num = (uint)(*(int*)b);
 		if (num != 0U)
@@ -961,7 +961,7 @@ internal partial class Module1
 	}
 
 	[SpecialName]
-	internal unsafe static pr* GeometryPtr_CopyConstruct(pr* b, pr* other)
+	internal unsafe static GeometryPtr* GeometryPtr_CopyConstruct(GeometryPtr* b, GeometryPtr* other)
 	{
 		*(int*)b = 0;
 		CNOI_Geometry* ptr = (CNOI_Geometry*)*(int*)other;
@@ -987,7 +987,7 @@ internal partial class Module1
 		}
 	}
 
-	internal unsafe static void BarsRotationalPlacementStylePtr_Destruct(pq* b)
+	internal unsafe static void BarsRotationalPlacementStylePtr_Destruct(BarsRotationalPlacementStylePtr* b)
 	{
 		uint num = (uint)(*(int*)b);
 		if (num != 0U)
@@ -997,7 +997,7 @@ internal partial class Module1
 	}
 
 	[SpecialName]
-	internal unsafe static pq* BarsRotationalPlacementStylePtr_CopyConstruct(pq* b, pq* other)
+	internal unsafe static BarsRotationalPlacementStylePtr* BarsRotationalPlacementStylePtr_CopyConstruct(BarsRotationalPlacementStylePtr* b, BarsRotationalPlacementStylePtr* other)
 	{
 		*(int*)b = 0;
 		CNOI_ENG_BarsRotationalPlacementStyle* ptr = (CNOI_ENG_BarsRotationalPlacementStyle*)*(int*)other;
@@ -1026,7 +1026,7 @@ internal partial class Module1
 	/// <summary>
 	/// Takes the raw pointer and adds one reference to it unless it is null.
 	/// </summary>
-	internal unsafe static pt* GeoMatrixPtr_Construct(pt* b, CNOI_GeoMatrix_4x4* p)
+	internal unsafe static GeoMatrixPtr* GeoMatrixPtr_Construct(GeoMatrixPtr* b, CNOI_GeoMatrix_4x4* p)
 	{
 		*(int*)b = (int)p;
 		if (p != null)
@@ -1036,7 +1036,7 @@ internal partial class Module1
 		return b;
 	}
 
-	internal unsafe static void GeoMatrixPtr_Destruct(pt* b)
+	internal unsafe static void GeoMatrixPtr_Destruct(GeoMatrixPtr* b)
 	{
 		uint num = (uint)(*(int*)b);
 		if (num != 0U)
@@ -1049,7 +1049,7 @@ internal partial class Module1
 	/// Same order as the other assignments: add a reference to the new object first, then release
 	/// the old one.
 	/// </summary>
-	internal unsafe static pt* GeoMatrixPtr_Assign(pt* b, pt* other)
+	internal unsafe static GeoMatrixPtr* GeoMatrixPtr_Assign(GeoMatrixPtr* b, GeoMatrixPtr* other)
 	{
 		CNOI_GeoMatrix_4x4* ptr = (CNOI_GeoMatrix_4x4*)*(int*)other;
 		if (ptr != null)

@@ -31,23 +31,23 @@ internal enum NP_TempPlacementView { }
 internal enum NP_PlacementDefinitionTyp { }
 internal enum NP_InputPointPosition { }
 internal enum NP_Doc_InputActual { }
-// The host's short-named helpers: GCHandle slots, reference-counted pointers, pointer vectors.
+// The host's helpers: GCHandle slots, reference-counted pointers, pointer vectors.
 internal unsafe struct lg { }
-internal unsafe struct lh { }
-internal unsafe struct ma { }
-internal unsafe struct mb { }
-internal unsafe struct mc { }
-internal unsafe struct ml { }
-internal unsafe struct mm { }
-internal unsafe struct mp { }
+internal unsafe struct DelegateHandle { }
+internal unsafe struct EventsHelperHandle { }
+internal unsafe struct TypeHandle { }
+internal unsafe struct DelegateProxyFactory { }
+internal unsafe struct DBObjectPtrVector { }
+internal unsafe struct DBObjectPtr { }
+internal unsafe struct BarsLinearPlacementPtr { }
 internal unsafe struct mr { }
 internal unsafe struct ms { }
 internal unsafe struct pm { }
 internal unsafe struct pn { }
-internal unsafe struct pq { }
-internal unsafe struct pr { }
+internal unsafe struct BarsRotationalPlacementStylePtr { }
+internal unsafe struct GeometryPtr { }
 internal unsafe struct ps { }
-internal unsafe struct pt { }
+internal unsafe struct GeoMatrixPtr { }
 internal unsafe struct pv { }
 internal unsafe struct pw { }
 
@@ -78,7 +78,7 @@ internal partial class Module1
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	internal static extern unsafe void CNOI_BaseRefCount_Release(uint b);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe CNOI_DBObject* DBObjectPtr_Get(mm* b);
+	internal static extern unsafe CNOI_DBObject* DBObjectPtr_Get(DBObjectPtr* b);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
 	[return: MarshalAs(UnmanagedType.U1)]
 	internal static extern unsafe bool CNOI_Object_IsKindOf(CNOI_Object* b, CNOI_RuntimeClass* pRuntimeClass);
@@ -110,7 +110,7 @@ internal partial class Module1
 	[return: MarshalAs(UnmanagedType.U1)]
 	internal static extern unsafe bool CNP_RVerlegung_Doc_IsModelBewehrenActiv(CNP_RVerlegung_Doc* b);
 	[MethodImpl(MethodImplOptions.Unmanaged | MethodImplOptions.PreserveSig), SuppressUnmanagedCodeSecurity]
-	internal static extern unsafe void bwq(ml* b);
+	internal static extern unsafe void bwq(DBObjectPtrVector* b);
 }
 
 namespace std
