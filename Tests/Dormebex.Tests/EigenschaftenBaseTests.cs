@@ -44,46 +44,24 @@ namespace Dormebex.Tests
         [Fact]
         public void TableIsLoadedWithStoredValuesAndSavedBack()
         {
+            // Anzahl is a count kept in halves: the stored 4 is shown and saved unscaled.
+            string config = Config.Replace("</Balken>", "<add key=\"Anzahl\" typ=\"int\" nvalue=\"Balken;Anzahl\" multip=\"0.5\" /></Balken>");
             DatenListBG daten = new DatenListBG();
             XmlDocument attrs = new XmlDocument();
             attrs.LoadXml("<Laenge/>");
             daten.NeueData(new EinzelneDatenDefinitionBG("2.5", "Dokument;Balken;Laenge;", 0, attrs.DocumentElement.Attributes, "Laenge"));
-
-            EigenschaftenBase eb = new EigenschaftenBase();
-            ParameterTableIOVariable table = Table(Config, daten);
-            eb.LoadPropertyGridInhaltAusXML(table);
-
-            EigenschaftenBase.DynamicProperty laenge = (EigenschaftenBase.DynamicProperty)eb.GetAllPropertiesBase()["Laenge"];
-            Assert.Equal(2500.0, laenge.GetValue(null));
-            Assert.Equal("B1", eb.GetAllPropertiesBase()["Name"].GetValue(null));
-
-            laenge.SetValue(null, 3000.0);
-            string configFile = Path.Combine(m_Dir, "Balken.xml");
-            File.WriteAllText(configFile, Config);
-            string dataFile = Path.Combine(m_Dir, "Position.xml");
-            eb.SaveInhaltInXMLDatei(table, null, dataFile, configFile, 0);
-
-            XmlDocument saved = new XmlDocument();
-            saved.Load(dataFile);
-            Assert.Equal("3", saved.SelectSingleNode("Dokument/Balken/Laenge").InnerText);
-            Assert.Equal("B1", saved.SelectSingleNode("Dokument/Balken/Name").InnerText);
-        }
-
-        [Fact]
-        public void IntWithFractionalMultiplierIsLoadedAndSavedBack()
-        {
-            // A count kept in halves: the stored 4 is shown and saved unscaled.
-            string config = Config.Replace("</Balken>", "<add key=\"Anzahl\" typ=\"int\" nvalue=\"Balken;Anzahl\" multip=\"0.5\" /></Balken>");
-            DatenListBG daten = new DatenListBG();
-            XmlDocument attrs = new XmlDocument();
-            attrs.LoadXml("<Anzahl/>");
             daten.NeueData(new EinzelneDatenDefinitionBG("4", "Dokument;Balken;Anzahl;", 0, attrs.DocumentElement.Attributes, "Anzahl"));
 
             EigenschaftenBase eb = new EigenschaftenBase();
             ParameterTableIOVariable table = Table(config, daten);
             eb.LoadPropertyGridInhaltAusXML(table);
+
+            EigenschaftenBase.DynamicProperty laenge = (EigenschaftenBase.DynamicProperty)eb.GetAllPropertiesBase()["Laenge"];
+            Assert.Equal(2500.0, laenge.GetValue(null));
+            Assert.Equal("B1", eb.GetAllPropertiesBase()["Name"].GetValue(null));
             Assert.Equal(4, eb.GetAllPropertiesBase()["Anzahl"].GetValue(null));
 
+            laenge.SetValue(null, 3000.0);
             string configFile = Path.Combine(m_Dir, "Balken.xml");
             File.WriteAllText(configFile, config);
             string dataFile = Path.Combine(m_Dir, "Position.xml");
@@ -91,6 +69,8 @@ namespace Dormebex.Tests
 
             XmlDocument saved = new XmlDocument();
             saved.Load(dataFile);
+            Assert.Equal("3", saved.SelectSingleNode("Dokument/Balken/Laenge").InnerText);
+            Assert.Equal("B1", saved.SelectSingleNode("Dokument/Balken/Name").InnerText);
             Assert.Equal("4", saved.SelectSingleNode("Dokument/Balken/Anzahl").InnerText);
         }
 
