@@ -10,12 +10,12 @@ Partial Public Class Fassadenmodellierer
 
     ''' <summary>
     ''' Returns True when the file is missing or the code is not in the list, and False only when
-    ''' the file is found. The file is chosen by the class field language.
+    ''' the file is found. The file is chosen by the parameter languasge.
     ''' </summary>
     Public Function checkResxFile(ByVal languasge As String) As Boolean
         Dim strNachschlagedatei As String
         Dim directoryResult As String
-        Select Case language
+        Select Case languasge
             Case "deu"
                 strNachschlagedatei = RESXdeu
             Case "eng"
@@ -116,7 +116,11 @@ Partial Public Class Fassadenmodellierer
         Catch e As Exception
             ' Any failure is shown to the user as the exception text.
             MsgBox(e.Message)
-            Return CType(tmpLCID = -1, Integer)
+            Return -1
+        Finally
+            If aStreamReader IsNot Nothing Then
+                aStreamReader.Close()
+            End If
         End Try
 
     End Function
