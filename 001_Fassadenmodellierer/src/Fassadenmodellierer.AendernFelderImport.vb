@@ -308,7 +308,7 @@ Partial Public Class Fassadenmodellierer
     End Sub
 
     ''' <summary>
-    ''' Any read or parse error is swallowed. Since the assignment never runs in that case,
+    ''' Any read or parse error goes to the caller. Since the assignment never runs in that case,
     ''' FassadeDB keeps its previous contents.
     ''' </summary>
     Sub importDBasXML(ByVal xmlFileName As String)
@@ -320,13 +320,12 @@ Partial Public Class Fassadenmodellierer
 
             ' Call the Deserialize method.
             FassadeDB = CType(mySerializer.Deserialize(myStreamReader), Fassade)
-        Catch e As Exception
         Finally
             If Not myStreamReader Is Nothing Then myStreamReader.Close()
         End Try
     End Sub
     ''' <summary>
-    ''' Errors are swallowed. The file is opened for overwrite first, so a failed serialization can
+    ''' Errors go to the caller. The file is opened for overwrite first, so a failed serialization can
     ''' leave it truncated.
     ''' </summary>
     Sub exportDBasXML(ByVal xmlFileName As String)
@@ -336,7 +335,6 @@ Partial Public Class Fassadenmodellierer
             myStreamWriter = New StreamWriter(xmlFileName)
             Dim mySerializer As XmlSerializer = New XmlSerializer(GetType(Fassade))
             mySerializer.Serialize(myStreamWriter, FassadeDB)
-        Catch e As Exception
         Finally
             If Not myStreamWriter Is Nothing Then myStreamWriter.Close()
         End Try

@@ -465,6 +465,7 @@ Partial Public Class Fassadenmodellierer
             exportDBasXML(FFileName)
         Catch ex As Exception
             MessageBox.Show(ex.Message, strMsgBoxError, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
         End Try
         Dateiname = System.IO.Path.GetFileName(FFileName)
         DateiPath = System.IO.Path.GetDirectoryName(FFileName)
@@ -479,6 +480,7 @@ Partial Public Class Fassadenmodellierer
             importDBasXML(FFileName)
         Catch ex As Exception
             MessageBox.Show(ex.Message, strMsgBoxError, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
         End Try
         Dateiname = System.IO.Path.GetFileName(FFileName)
         DateiPath = System.IO.Path.GetDirectoryName(FFileName)
