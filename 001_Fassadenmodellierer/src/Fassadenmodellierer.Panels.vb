@@ -60,12 +60,12 @@ Partial Public Class Fassadenmodellierer
             resx.AddResource("offsetx", offsetx)
             resx.AddResource("offsety", offsety)
 
-            ' The writer is closed here and again in Finally. Any exception inside Try is caught
-            ' here and does not reach the caller.
+            ' The writer is closed here and again in Finally. Any exception inside Try is passed
+            ' on to the caller.
             resx.Close()
 
         Catch e As Exception
-
+            Throw
         Finally
 
             If Not resx Is Nothing Then
@@ -350,10 +350,10 @@ Partial Public Class Fassadenmodellierer
         NumericUpDownEPositionH.Maximum = 99
         NumericUpDownEPositionV.Minimum = 0
         NumericUpDownEPositionV.Maximum = 99
-        NumericUpDownEPositionH.Value = FPositionH
-        NumericUpDownEPositionV.Value = FPositionV
         FPositionH = FassadeDB.f.PositionH
         FPositionV = FassadeDB.f.PositionV
+        NumericUpDownEPositionH.Value = FPositionH
+        NumericUpDownEPositionV.Value = FPositionV
         FGroesseH = FassadeDB.f.GroesseH
         FGroesseV = FassadeDB.f.GroesseV
 
@@ -474,7 +474,7 @@ Partial Public Class Fassadenmodellierer
         NumericUpDownEPositionV.Minimum = 0
         NumericUpDownEPositionV.Maximum = FassadeDB.Z.Count - 1    'Z enthält auch das Feld Fassade
         NumericUpDownEPositionH.Minimum = 0
-        NumericUpDownEPositionH.Maximum = FassadeDB.S.Count
+        NumericUpDownEPositionH.Maximum = FassadeDB.S.Count - 1
         ' Both Maximum values are set above, before these Values are assigned.
         NumericUpDownEPositionH.Value = f.PositionH
         NumericUpDownEPositionV.Value = f.PositionV
