@@ -483,7 +483,7 @@ Label3:
 
 
         ausgabestr = ausgabestr + tmpstr + CType(y, String) + Chr(13) + Chr(10)
-        ausgabestr = ausgabestr + strTxtListBoxPositionV + " : " + tempFld.PositionV.ToString("0") + "  " + strTxtListBoxPositionV + " : " + tempFld.PositionH.ToString("0") + Chr(13) + Chr(10)
+        ausgabestr = ausgabestr + strTxtListBoxPositionV + " : " + tempFld.PositionV.ToString("0") + "  " + strTxtListBoxPositionH + " : " + tempFld.PositionH.ToString("0") + Chr(13) + Chr(10)
         ausgabestr = ausgabestr + strTxtListBoxGroesseV + ": " + tempFld.GroesseV.ToString("00.000") + "  " + strTxtListBoxGroesseH + ": " + tempFld.GroesseH.ToString("00.000") + Chr(13) + Chr(10)
         ausgabestr = ausgabestr + strTxtListBoxTeilungV + ": " + tempFld.TeilungV.ToString("0") + "  " + strTxtListBoxTeilungH + ": " + tempFld.TeilungH.ToString("0") + Chr(13) + Chr(10)
         ausgabestr = ausgabestr + strTxtListBoxElementTyp + ": " + tempFld.ElementTyp + Chr(13) + Chr(10)
