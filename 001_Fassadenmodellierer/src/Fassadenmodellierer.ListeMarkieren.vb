@@ -373,6 +373,9 @@ Partial Public Class Fassadenmodellierer
             End If
         Next
 
+        fontgreySolidBr.Dispose()
+        format.Dispose()
+
     End Sub
 
     Private Sub zeichneZeilenNr()
@@ -424,6 +427,9 @@ Partial Public Class Fassadenmodellierer
             End If
 
         Next
+
+        fontgreySolidBr.Dispose()
+        format.Dispose()
 
     End Sub
 
