@@ -203,9 +203,9 @@ Partial Public Class Fassadenmodellierer
 
 
             ' Circular search starting just after t: with Count 5 and t = 3, idx runs 4, 0, 1, 2,
-            ' 3. The first field whose lower-left corner lies on this field's upper-left corner
-            ' decides the outcome. If its lower-right corner is not on this field's upper-right
-            ' corner, the widths differ and the search ends without a hit.
+            ' 3. The first field of nonzero size whose lower-left corner lies on this field's
+            ' upper-left corner decides the outcome. If its lower-right corner is not on this
+            ' field's upper-right corner, the widths differ and the search ends without a hit.
             For i = 0 To temp1.E.Count - 1
 
                 'suche von aktuellem index aus nach oben sonst vom anfang an
@@ -215,7 +215,7 @@ Partial Public Class Fassadenmodellierer
 
                 ' Corners are compared with exact Double equality, so shared edges must carry
                 ' identical coordinates.
-                If temp1.E(idx).pkt(0).x = tmpF.Pkt(3).x And temp1.E(idx).pkt(0).y = tmpF.Pkt(3).y Then
+                If temp1.E(idx).GroesseV <> 0 And temp1.E(idx).GroesseH <> 0 And temp1.E(idx).pkt(0).x = tmpF.Pkt(3).x And temp1.E(idx).pkt(0).y = tmpF.Pkt(3).y Then
                     'PKt 3 des aktuellen Feldes liegt im Bereich des untersuchten FEldes. Gefahr des gegenseitigen "Auffressens" besteht
                     If temp1.E(idx).pkt(1).x = tmpF.Pkt(2).x And temp1.E(idx).pkt(1).y = tmpF.Pkt(2).y Then
 
