@@ -215,21 +215,21 @@ Partial Public Class Fassadenmodellierer
                 'frage welches das Größte 
                 ' dann das für sp nehmen
 
-                If se.Laenge > oe.Laenge Or se.Laenge > ce.Laenge Then
+                If se.Laenge >= oe.Laenge AndAlso se.Laenge >= ce.Laenge AndAlso se.Laenge > 0 Then
 
                     ' verwende se für sp
                     sp.pkt(0) = se.pkt(0)
                     sp.pkt(1) = se.pkt(1)
                     sp.Laenge = se.Laenge
 
-                ElseIf oe.Laenge > se.Laenge Or oe.Laenge > ce.Laenge Then
+                ElseIf oe.Laenge > se.Laenge AndAlso oe.Laenge >= ce.Laenge Then
 
                     ' verwende oe für sp
                     sp.pkt(0) = oe.pkt(0)
                     sp.pkt(1) = oe.pkt(1)
                     sp.Laenge = oe.Laenge
 
-                ElseIf ce.Laenge > se.Laenge Or ce.Laenge > oe.Laenge Then
+                ElseIf ce.Laenge > se.Laenge AndAlso ce.Laenge > oe.Laenge Then
 
                     ' verwende ce für sp
                     sp.pkt(0) = ce.pkt(0)
@@ -251,7 +251,7 @@ Partial Public Class Fassadenmodellierer
 
             ce.Laenge = 0
             ' This runs for every f, including panels that were skipped, so lengths from an
-            ' earlier row never take part in a later comparison. If all three lengths are equal,
+            ' earlier row never take part in a later comparison. If all three lengths are 0,
             ' as after this reset when nothing matched, no branch above applies and sp keeps panel
             ' f's own span.
             oe.Laenge = 0
@@ -291,7 +291,7 @@ Partial Public Class Fassadenmodellierer
 
                             ce.pkt(0) = sp.pkt(0)
                             ce.pkt(1) = temp1.E(i).pkt(1)
-                            ce.Laenge = temp1.E(i).pkt(2).x - sp.pkt(0).x
+                            ce.Laenge = temp1.E(i).pkt(1).x - sp.pkt(0).x
                             temp1.E(i).Elementu = ep
 
                             p1 = temp1.E(i).pkt(1)
@@ -350,11 +350,11 @@ Partial Public Class Fassadenmodellierer
                         If temp1.E(i).pkt(3).x = p1.x And temp1.E(i).pkt(3).y = p1.y AndAlso temp1.E(i).Elemento = -1 Then
 
 
-                            se = New Element
+                            oe = New Element
 
-                            se.pkt(0) = sp.pkt(0)
-                            se.pkt(1) = temp1.E(i).pkt(2)
-                            se.Laenge = temp1.E(i).pkt(2).x - sp.pkt(0).x
+                            oe.pkt(0) = sp.pkt(0)
+                            oe.pkt(1) = temp1.E(i).pkt(2)
+                            oe.Laenge = temp1.E(i).pkt(2).x - sp.pkt(0).x
                             temp1.E(i).Elemento = ep
 
                             p1 = temp1.E(i).pkt(2)
@@ -373,21 +373,21 @@ Partial Public Class Fassadenmodellierer
                 'frage welches das Größte 
                 ' dann das für sp nehmen
 
-                If se.Laenge > oe.Laenge Or se.Laenge > ce.Laenge Then
+                If se.Laenge >= oe.Laenge AndAlso se.Laenge >= ce.Laenge AndAlso se.Laenge > 0 Then
 
                     ' verwende se für sp
                     sp.pkt(0) = se.pkt(0)
                     sp.pkt(1) = se.pkt(1)
                     sp.Laenge = se.Laenge
 
-                ElseIf oe.Laenge > se.Laenge Or oe.Laenge > ce.Laenge Then
+                ElseIf oe.Laenge > se.Laenge AndAlso oe.Laenge >= ce.Laenge Then
 
                     ' verwende oe für sp
                     sp.pkt(0) = oe.pkt(0)
                     sp.pkt(1) = oe.pkt(1)
                     sp.Laenge = oe.Laenge
 
-                ElseIf ce.Laenge > se.Laenge Or ce.Laenge > oe.Laenge Then
+                ElseIf ce.Laenge > se.Laenge AndAlso ce.Laenge > oe.Laenge Then
 
                     ' verwende ce für sp
                     sp.pkt(0) = ce.pkt(0)
