@@ -197,13 +197,13 @@ Partial Public Class Fassadenmodellierer : Inherits System.Windows.Forms.Form
             ' Each chain can only produce a candidate longer than zero, because the lengths are
             ' reset to 0 at the end of every pass. If no comparison holds, temp3 keeps the panel's
             ' own edge from above.
-            If c2.Laenge > d2.Laenge Or c2.Laenge > e2.Laenge Then
+            If c2.Laenge >= d2.Laenge And c2.Laenge >= e2.Laenge And c2.Laenge > 0 Then
 
                 temp3.Pkt(0) = c2.Pkt(0)
                 temp3.Pkt(1) = c2.Pkt(1)
                 temp3.Laenge = c2.Laenge
 
-            ElseIf d2.Laenge > c2.Laenge Or d2.Laenge > e2.Laenge Then
+            ElseIf d2.Laenge > c2.Laenge And d2.Laenge >= e2.Laenge Then
 
                 temp3.Pkt(0) = d2.Pkt(0)
                 temp3.Pkt(1) = d2.Pkt(1)
@@ -380,13 +380,13 @@ NextW2:
 
             End If
 
-            If c2.Laenge > d2.Laenge Or c2.Laenge > e2.Laenge Then
+            If c2.Laenge >= d2.Laenge And c2.Laenge >= e2.Laenge And c2.Laenge > 0 Then
 
                 temp3.Pkt(0) = c2.Pkt(0)
                 temp3.Pkt(1) = c2.Pkt(1)
                 temp3.Laenge = c2.Laenge
 
-            ElseIf d2.Laenge > c2.Laenge Or d2.Laenge > e2.Laenge Then
+            ElseIf d2.Laenge > c2.Laenge And d2.Laenge >= e2.Laenge Then
 
                 temp3.Pkt(0) = d2.Pkt(0)
                 temp3.Pkt(1) = d2.Pkt(1)
