@@ -97,11 +97,11 @@ L4:
 
                 ' Candidates that found nothing keep length 0. If none is longer than another, EL
                 ' keeps the panel's own left edge.
-                If versatzLinks.Laenge > versatzMitte.Laenge Or versatzLinks.Laenge > versatzRechts.Laenge Then
+                If versatzLinks.Laenge >= versatzMitte.Laenge And versatzLinks.Laenge >= versatzRechts.Laenge And (versatzLinks.Laenge > versatzMitte.Laenge Or versatzLinks.Laenge > versatzRechts.Laenge) Then
                     EL.pkt(0) = versatzLinks.pkt(0)
                     EL.pkt(1) = versatzLinks.pkt(1)
                     EL.Laenge = versatzLinks.Laenge
-                ElseIf versatzMitte.Laenge > versatzLinks.Laenge Or versatzMitte.Laenge > versatzRechts.Laenge Then
+                ElseIf versatzMitte.Laenge >= versatzLinks.Laenge And versatzMitte.Laenge >= versatzRechts.Laenge And (versatzMitte.Laenge > versatzLinks.Laenge Or versatzMitte.Laenge > versatzRechts.Laenge) Then
                     EL.pkt(0) = versatzMitte.pkt(0)
                     EL.pkt(1) = versatzMitte.pkt(1)
                     EL.Laenge = versatzMitte.Laenge
@@ -143,7 +143,7 @@ L5:
                         If temp1.E(j).Elementl = -1 Then
                             versatzRechts = New Element
                             versatzRechts.pkt(0) = EL.pkt(0)
-                            versatzRechts.pkt(1) = temp1.E(j).pkt(2)
+                            versatzRechts.pkt(1) = temp1.E(j).pkt(3)
                             versatzRechts.Laenge = temp1.E(j).pkt(3).y - EL.pkt(0).y
                             versatzRechts.Typ = Vtyp
                             temp1.E(j).Elementl = z
@@ -189,11 +189,11 @@ L7:
                     End If
                 Next
 
-                If versatzLinks.Laenge > versatzMitte.Laenge Or versatzLinks.Laenge > versatzRechts.Laenge Then
+                If versatzLinks.Laenge >= versatzMitte.Laenge And versatzLinks.Laenge >= versatzRechts.Laenge And (versatzLinks.Laenge > versatzMitte.Laenge Or versatzLinks.Laenge > versatzRechts.Laenge) Then
                     EL.pkt(0) = versatzLinks.pkt(0)
                     EL.pkt(1) = versatzLinks.pkt(1)
                     EL.Laenge = versatzLinks.Laenge
-                ElseIf versatzMitte.Laenge > versatzLinks.Laenge Or versatzMitte.Laenge > versatzRechts.Laenge Then
+                ElseIf versatzMitte.Laenge >= versatzLinks.Laenge And versatzMitte.Laenge >= versatzRechts.Laenge And (versatzMitte.Laenge > versatzLinks.Laenge Or versatzMitte.Laenge > versatzRechts.Laenge) Then
                     EL.pkt(0) = versatzMitte.pkt(0)
                     EL.pkt(1) = versatzMitte.pkt(1)
                     EL.Laenge = versatzMitte.Laenge
