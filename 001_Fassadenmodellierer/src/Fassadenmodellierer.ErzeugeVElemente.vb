@@ -261,7 +261,7 @@ nochmall4:
                             If (temp1.E(c3).Elementl = -1) Then
                                 q1 = New Element
                                 q1.pkt(0) = a.pkt(0)
-                                q1.pkt(1) = temp1.E(c3).pkt(2)
+                                q1.pkt(1) = temp1.E(c3).pkt(3)
                                 q1.Laenge = (temp1.E(c3).pkt(3).y - a.pkt(0).y)
                                 q1.Typ = VTyp
                                 temp1.E(c3).Elementl = zaeler
