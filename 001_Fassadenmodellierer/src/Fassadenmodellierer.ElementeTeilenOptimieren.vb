@@ -106,7 +106,7 @@ Partial Public Class Fassadenmodellierer
                 End If
             Next
 
-            [Element] = New Element
+            [Element] = CType(temp1.H.Item([j]), Element)
             'Start und Ende Punkt des anliegenden Feldes
 
             For [dummy1] = 0 To temp1.E.Count - 1
