@@ -33,6 +33,7 @@ Partial Public Class Fassadenmodellierer
         Dim PosV As Integer = FeldTemp.PositionV
         If FassadeDB.Z.Count - 1 < FeldTemp.PositionV Then
             FeldTemp.PositionV = FassadeDB.Z.Count - 1
+            PosV = FeldTemp.PositionV
         End If
 
         If ETypgeaendert Then
