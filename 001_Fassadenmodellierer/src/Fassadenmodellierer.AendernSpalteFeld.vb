@@ -26,7 +26,7 @@ Partial Public Class Fassadenmodellierer
         Pkt1.y = 0
         sFeld = lesePanelSpalte()
         FeldPosH = sFeld.PositionH
-        If FeldPosH > (FassadeDB.S.Count - 1) Then sFeld.PositionH = FassadeDB.S.Count - 1
+        If FeldPosH > (FassadeDB.S.Count - 1) Then sFeld.PositionH = FassadeDB.S.Count - 1 : FeldPosH = sFeld.PositionH
         Dim SFix As Fix
         '        'Ändern der  Feldeinstellungen
         If ETypgeaendert Then
@@ -129,8 +129,8 @@ Partial Public Class Fassadenmodellierer
             Machbar = True
             ' Any member with a left or right border value of -2 blocks the vertical
             ' re-subdivision.
-            For element = 0 To (FassadeDB.Z.Item(FeldPosV).member.count - 1)
-                Groesseh = FassadeDB.Z.Item(FeldPosV).member(element)
+            For element = 0 To (FassadeDB.S.Item(FeldPosH).member.count - 1)
+                Groesseh = FassadeDB.S.Item(FeldPosH).member(element)
                 If FassadeDB.E.Item(Groesseh).elementl = -2 Then
                     Machbar = False
                     Exit For
