@@ -142,8 +142,9 @@ Partial Public Class Fassadenmodellierer
 
         Vo_VP_anz = 0
 
-        ' Maximum is assigned outright only here. When fields are excluded, the profile counts
-        ' below add to whatever Maximum already holds.
+        ' Maximum starts from 0 on every run. The field count is assigned here and the profile
+        ' counts below are added to it.
+        ProgressBar1.Maximum = 0
         If CheckBoxEGL.Checked = True Then
             gesamt = FassadeDB.E.Count
             ProgressBar1.Maximum = FassadeDB.E.Count
