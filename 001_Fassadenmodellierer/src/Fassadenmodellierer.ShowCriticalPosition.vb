@@ -251,7 +251,7 @@ Partial Public Class Fassadenmodellierer
             drwAktElements.Clear()
             If ChkFassade Then
                 FPositionH = NumericUpDownEPositionH.Value
-                FPositionV = NumericUpDownEPositionH.Value
+                FPositionV = NumericUpDownEPositionV.Value
             End If
             If ChkSpalte Then
                 pos = NumericUpDownEPositionH.Value
@@ -321,7 +321,7 @@ Partial Public Class Fassadenmodellierer
             drwAktElements.Clear()
             If ChkFassade Then
                 FPositionH = NumericUpDownEPositionH.Value
-                FPositionV = NumericUpDownEPositionH.Value
+                FPositionV = NumericUpDownEPositionV.Value
             End If
             If ChkZeile Then
                 a = NumericUpDownEPositionV.Value
