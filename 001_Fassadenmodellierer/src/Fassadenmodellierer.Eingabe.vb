@@ -28,7 +28,7 @@ Partial Public Class Fassadenmodellierer
                     ' Rewrites the count display from the stored FTeilungV; with UserCall False
                     ' this cannot trigger the count handler.
                     NumericUpDownETeilungV.Text = FTeilungV
-                    FTlgGroesseV = (FGroesseV - FTlgGroesseRestV) / FTeilungV
+                    If RadioButtonVTeilungM.Checked = True Then FTlgGroesseV = (FGroesseV - 2 * FTlgGroesseRestV) / FTeilungV Else FTlgGroesseV = (FGroesseV - FTlgGroesseRestV) / FTeilungV
                     TextBoxTeilungsGroesseV.Text = FTlgGroesseV
                 End If
             End If
