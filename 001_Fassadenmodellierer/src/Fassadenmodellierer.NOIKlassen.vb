@@ -514,7 +514,8 @@ Partial Public Class Fassadenmodellierer
     End Class
     Public Class NOI_GEO_POINT_LIST_2D
 
-        Public NOI_GEO_POINT As New NOI_GEO_POINT
+        <XmlElementAttribute("NOI_GEO_POINT")> _
+        Public NOI_GEO_POINT() As NOI_GEO_POINT = {New NOI_GEO_POINT}
 
     End Class
 
