@@ -411,6 +411,7 @@ Partial Public Class Fassadenmodellierer
             If dictionary.Key.ToString = key Then
                 ' ToString accepts any stored value type, whereas ReadResX and ReadResLnk cast
                 ' with CType to String.
+                ResX.Close()
                 Return dictionary.Value.ToString
             End If
 
@@ -432,6 +433,7 @@ Partial Public Class Fassadenmodellierer
         Do While enum2.MoveNext
             dictionary = CType(enum2.Current, DictionaryEntry)
             If dictionary.Key.ToString = key Then
+                ResX.Close()
                 Return CType(dictionary.Value, String)
             End If
         Loop
@@ -453,6 +455,7 @@ Partial Public Class Fassadenmodellierer
         Do While enum2.MoveNext
             dictionary = CType(enum2.Current, DictionaryEntry)
             If dictionary.Key.ToString = key Then
+                ResX.Close()
                 Return CType(dictionary.Value, String)
             End If
 
