@@ -138,6 +138,7 @@ Partial Public Class Fassadenmodellierer
                 ' The default "" makes a missing value come back as "" rather than Nothing.
                 ' setzeLanguage relies on this to fall back to LocalMachine.
                 relValue = regkey.GetValue(strValue, "")
+                regkey.Close()
 
                 finalValue = CType(relValue, String)
                 If b_additionalRegMessagesIsEnabled Then MsgBox("CurrentUser !" & finalValue & "!  found")
@@ -156,11 +157,14 @@ ende:
                 regkey = Registry.LocalMachine.OpenSubKey(strSubKey)
                 If b_additionalRegMessagesIsEnabled Then MsgBox("LocalMachine " & strSubKey & "   " & strValue & "  search")
                 relValue = regkey.GetValue(strValue, "")
+                regkey.Close()
 
                 finalValue = CType(relValue, String)
                 If b_additionalRegMessagesIsEnabled Then MsgBox("LocalMachine !" & finalValue & "!  found")
             Catch ex As Exception
                 MsgBox(strMsgRegReadError, MsgBoxStyle.Critical, strMsgBoxError)
+                RegReadError = True
+                finalValue = ""
             End Try
             Return finalValue
         End If
@@ -207,7 +211,7 @@ ende:
         ' Nur Zeigen
         MsgBox(extFil)
         ' Program ausführen
-        ret = Shell(extFil, AppWinStyle.MaximizedFocus, True, -1)
+        ret = Shell("""" & AllPath & """", AppWinStyle.MaximizedFocus, True, -1)
 
     End Sub
 
@@ -238,6 +242,7 @@ ende:
         Select Case MsgBox(strMsgBoxSave, MsgBoxStyle.YesNoCancel, Me.Text)
             Case MsgBoxResult.Yes
                 MenuItemSave1_Click(Nothing, Nothing)
+                ButtonResetFassade_Click(Nothing, Nothing)
             Case MsgBoxResult.No
                 ButtonResetFassade_Click(Nothing, Nothing)
             Case MsgBoxResult.Cancel
@@ -392,12 +397,17 @@ ende:
                         If pkt2.x >= e.X Then
                             If pkt2.y <= e.Y Then
                                 index = i
+                                gefunden = True
                                 Exit For
                             End If
                         End If
                     End If
                 End If
             Next
+            If Not gefunden Then
+                Me.UserCall = True
+                Exit Sub
+            End If
             'Hole Element nummer vom Feld
             j = CInt(drwDB.Item(index).el)
             If ChkFassade Then
