@@ -259,7 +259,7 @@ Partial Public Class Fassadenmodellierer
 
                 'untere punkte des aktuellen element mit oberen Punkten untersuchter FEldfer abgleichen. Gefahr des "Auffressens"
 
-                If temp1.E(idx).pkt(3).x = tmpF.Pkt(0).x And temp1.E(idx).pkt(3).y = tmpF.Pkt(0).y Then
+                If temp1.E(idx).GroesseV <> 0 And temp1.E(idx).GroesseH <> 0 And temp1.E(idx).pkt(3).x = tmpF.Pkt(0).x And temp1.E(idx).pkt(3).y = tmpF.Pkt(0).y Then
                     'punkt 3 des untersuchten Feldes liegt auf dem aktuellen Feld
 
                     If temp1.E(idx).pkt(2).x = tmpF.Pkt(1).x And temp1.E(idx).pkt(2).y = tmpF.Pkt(1).y Then
@@ -293,7 +293,7 @@ Partial Public Class Fassadenmodellierer
                 If idx > temp1.E.Count - 1 Then idx = idx - temp1.E.Count
 
 
-                If temp1.E(idx).pkt(0).x = tmpF.Pkt(1).x And temp1.E(idx).pkt(0).y = tmpF.Pkt(1).y Then
+                If temp1.E(idx).GroesseV <> 0 And temp1.E(idx).GroesseH <> 0 And temp1.E(idx).pkt(0).x = tmpF.Pkt(1).x And temp1.E(idx).pkt(0).y = tmpF.Pkt(1).y Then
                     If temp1.E(idx).pkt(3).x = tmpF.Pkt(2).x And temp1.E(idx).pkt(3).y = tmpF.Pkt(2).y Then
 
                         treffer = True
@@ -323,7 +323,7 @@ Partial Public Class Fassadenmodellierer
                 idx = t - i - 1
                 If idx < 0 Then idx = idx + temp1.E.Count
 
-                If temp1.E(idx).pkt(2).x = tmpF.Pkt(3).x And temp1.E(idx).pkt(2).y = tmpF.Pkt(3).y Then
+                If temp1.E(idx).GroesseV <> 0 And temp1.E(idx).GroesseH <> 0 And temp1.E(idx).pkt(2).x = tmpF.Pkt(3).x And temp1.E(idx).pkt(2).y = tmpF.Pkt(3).y Then
                     If temp1.E(idx).pkt(1).x = tmpF.Pkt(0).x And temp1.E(idx).pkt(1).y = tmpF.Pkt(0).y Then
                         treffer = True
                         j = idx
