@@ -103,6 +103,7 @@ Public Class JobTests
             Dim placements = Zeichnung().Descendants().Where(Function(e) e.Name.LocalName = "BASIS_MACROPLACEMENT_STYLE").Select(Function(e) e.Attribute("name").Value).ToList()
             Assert.Equal("F_GL", placements.Last())
             Assert.Equal(12, placements.Where(Function(n) n = "E_GL").Count())
+            Assert.Equal(16, placements.Where(Function(n) n = "H_PR").Count())
             Dim attr611 As String = String.Concat(Zeichnung().Descendants().Where(Function(e) e.Name.LocalName = "STRING").Select(Function(e) e.Attribute("value").Value))
             Assert.Contains("<Fassade", attr611)
             Assert.True(f.IsDisposed)
@@ -176,6 +177,26 @@ Public Class JobTests
             Dim test As String = File.ReadAllText(Pfad(f.TMPFolder & "xml\test.xml"))
             Assert.Contains("<noi:BASIS_MACROPLACEMENT_STYLE name=""F_GL""", test)
             Assert.Contains("name=""H_DS""", test)
+        End Using
+    End Sub
+
+    ''' <summary>A field grown over its neighbour and merged the same way in one apply.</summary>
+    Private Sub WachseUndVerbinde(ByVal f As FM, ByVal feld As Integer, ByVal richtung As String)
+        f.drwAktElements.Clear()
+        f.drwAktElements.Add(feld)
+        CType(Wert(f, "RadioButtonFeld"), RadioButton).Checked = True
+        Klicke(f, "RadioButtonFeld_Click")
+        f.TextBoxEGroesseV.Text = "2"
+        CType(Wert(f, richtung), RadioButton).Checked = True
+        Klicke(f, "ButtonApply_Click")
+    End Sub
+
+    <Fact>
+    Public Sub GrowOverNeighbourAndMerge()
+        Using f As FM = Start.Starte()
+            WachseUndVerbinde(f, 1, "RadioButtonEVerbV1")
+            WachseUndVerbinde(f, 9, "RadioButtonEVerbV2")
+            Assert.Equal("0/0:1x1E_GL;1/0:1x3E_GL;2/0:1x1E_GL;3/0:1x3E_GL;0/1:1x1E_GL;2/1:1x1E_GL;0/2:1x1E_GL;2/2:1x1E_GL", Felder(f))
         End Using
     End Sub
 End Class
