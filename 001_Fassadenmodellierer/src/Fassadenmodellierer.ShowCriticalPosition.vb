@@ -383,7 +383,7 @@ Partial Public Class Fassadenmodellierer
                     NumericUpDownETeilungH.Text = FTeilungH
                     ' The remainder is taken off first, then the rest is split evenly. For
                     ' example, 5000 with a remainder of 200 and 4 divisions gives 1200 each.
-                    FTlgGroesseH = (FGroesseH - FTlgGroesseRestH) / FTeilungH
+                    If RadioButtonHTeilungM.Checked = True Then FTlgGroesseH = (FGroesseH - 2 * FTlgGroesseRestH) / FTeilungH Else FTlgGroesseH = (FGroesseH - FTlgGroesseRestH) / FTeilungH
                     TextBoxTeilungsGroesseH.Text = FTlgGroesseH
                 End If
             End If
