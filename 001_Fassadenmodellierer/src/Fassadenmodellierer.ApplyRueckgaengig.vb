@@ -225,6 +225,7 @@ Partial Public Class Fassadenmodellierer
             chkSumme = False
             CheckBoxSumme.Checked = False
             zeile = ZPositionV
+            If zeile > FassadeDB.Z.Count - 1 Then zeile = FassadeDB.Z.Count - 1
             ' This needs at least one member in the row at ZPositionV, just as the column branch
             ' below needs one in the column at SPositionH.
             element = FassadeDB.Z(zeile).member(0)
@@ -236,6 +237,7 @@ Partial Public Class Fassadenmodellierer
             chkSumme = False
             CheckBoxSumme.Checked = False
             spalte = SPositionH
+            If spalte > FassadeDB.S.Count - 1 Then spalte = FassadeDB.S.Count - 1
             element = FassadeDB.S(spalte).member(0)
             dummy = element
             aktDrwKat(dummy)
@@ -423,6 +425,7 @@ Partial Public Class Fassadenmodellierer
                     chkSumme = False
                     CheckBoxSumme.Checked = False
                     zeile = ZPositionV
+                    If zeile > FassadeDB.Z.Count - 1 Then zeile = FassadeDB.Z.Count - 1
                     ' This uses the first member of the row, so the row at ZPositionV must have at
                     ' least one member.
                     i = FassadeDB.Z(zeile).member(0)
@@ -433,6 +436,7 @@ Partial Public Class Fassadenmodellierer
                     chkSumme = False
                     CheckBoxSumme.Checked = False
                     spalte = SPositionH
+                    If spalte > FassadeDB.S.Count - 1 Then spalte = FassadeDB.S.Count - 1
                     i = FassadeDB.S(spalte).member(0)
                     element = i
                     aktDrwKat(element)
