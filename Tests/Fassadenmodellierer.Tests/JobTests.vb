@@ -59,6 +59,7 @@ Public Class JobTests
             Assert.Equal(4, f.drwAktElements.Count)
             Klicke(f, "ButtonTextAnzeige_Click")
             Assert.Contains("E_GL", f.RichTextBox1.Text)
+            Assert.Contains("PositionH : ", f.RichTextBox1.Text)
             Assert.True(f.ListViewFelder.Items.Count > 0)
         End Using
     End Sub
@@ -197,6 +198,59 @@ Public Class JobTests
             WachseUndVerbinde(f, 1, "RadioButtonEVerbV1")
             WachseUndVerbinde(f, 9, "RadioButtonEVerbV2")
             Assert.Equal("0/0:1x1E_GL;1/0:1x3E_GL;2/0:1x1E_GL;3/0:1x3E_GL;0/1:1x1E_GL;2/1:1x1E_GL;0/2:1x1E_GL;2/2:1x1E_GL", Felder(f))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FacadePositionAndMiddleDivision()
+        Using f As FM = Start.Starte()
+            f.NumericUpDownEPositionV.Value = 2
+            f.NumericUpDownETeilungV.Value = 4
+            Klicke(f, "ButtonApply_Click")
+            Assert.Equal(2, f.FassadeDB.f.PositionV)
+            ' M: the rest (0.6, halved to 0.3) stands at both edges.
+            f.TextBoxTeilungRestV.Text = "0.6"
+            f.RadioButtonVTeilungM.Checked = True
+            f.TextBoxEGroesseV.Text = "6"
+            Assert.Equal(1.35, CDbl(f.TextBoxTeilungsGroesseV.Text), 6)
+            f.TextBoxTeilungRestH.Text = "0.6"
+            f.RadioButtonHTeilungM.Checked = True
+            f.TextBoxEGroesseH.Text = "6"
+            Assert.Equal(1.35, CDbl(f.TextBoxTeilungsGroesseH.Text), 6)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ColumnDivisionKeptByOpenBorder()
+        Using f As FM = Start.Starte()
+            f.RadioButtonFeld.Checked = True
+            Klicke(f, "RadioButtonFeld_Click")
+            f.NumericUpDownEPositionV.Value = 1
+            f.CheckBoxER.Checked = False
+            Klicke(f, "ButtonApply_Click")
+            CType(Wert(f, "RadioButtonSpalte"), RadioButton).Checked = True
+            Klicke(f, "RadioButtonSpalte_Click")
+            f.NumericUpDownETeilungV.Value = 5
+            Klicke(f, "ButtonApply_Click")
+            Assert.Equal(12, f.FassadeDB.E.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RowGoneOnUndoOrApply()
+        Using f As FM = Start.Starte()
+            f.NumericUpDownETeilungV.Value = 4
+            Klicke(f, "ButtonApply_Click")
+            CType(Wert(f, "RadioButtonZeile"), RadioButton).Checked = True
+            Klicke(f, "RadioButtonZeile_Click")
+            f.NumericUpDownEPositionV.Value = 3
+            Klicke(f, "ButtonRueckgaengig_Click")
+            Assert.Equal(3, f.FassadeDB.Z.Count)
+            ' The top row grows over the whole row below it, which is removed.
+            f.TextBoxEGroesseV.Text = "2"
+            Klicke(f, "ButtonApply_Click")
+            Assert.Equal(2, f.FassadeDB.Z.Count)
+            Assert.Equal(4, f.drwAktElements.Count)
         End Using
     End Sub
 End Class
