@@ -29,6 +29,7 @@ Partial Public Class Fassadenmodellierer
         FEK.Alignment = StringAlignment.Center
         FEK.LineAlignment = StringAlignment.Center
         Me.oGrafik.DrawString(CStr(y + 1), Me.Font, br, xkoord, ykoord, FEK)
+        FEK.Dispose()
     End Sub
 
     Public Sub zeichneVDim(ByVal y As Integer, ByVal br As SolidBrush)
@@ -56,6 +57,7 @@ Partial Public Class Fassadenmodellierer
             ' gap and 3 px more.
             Me.oGrafik.DrawString(f.GroesseV.ToString("##0.00"), Me.font1, br, x(0) + Me.drwaktoffsetfeld + 3, ykoord, FEK)
         End If
+        FEK.Dispose()
     End Sub
 
     Public Sub zeichneVNr(ByVal v As Integer, ByVal br As SolidBrush)
@@ -78,6 +80,7 @@ Partial Public Class Fassadenmodellierer
             End If
         Next yy
         Me.oGrafik.DrawString(PositionsText, Me.font1, br, pos.x - Me.drwaktoffsetfeld + fugeV - 1, pos.y, V_Nr)
+        V_Nr.Dispose()
 
     End Sub
 
@@ -100,6 +103,7 @@ Partial Public Class Fassadenmodellierer
             End If
         Next xx
         Me.oGrafik.DrawString(PositionsText, Me.font1, br, pos.x, pos.y + Me.drwaktoffsetfeld - fugeV + 1, HNr)
+        HNr.Dispose()
 
     End Sub
 
@@ -127,6 +131,7 @@ Partial Public Class Fassadenmodellierer
             ' profile.
             Me.oGrafik.DrawString(f.GroesseH.ToString("##0.00"), Me.font1, br, xkoord, ya(1) - (Me.drwaktoffsetfeld - 2), FEK)
         End If
+        FEK.Dispose()
     End Sub
 
     ''' <summary>
