@@ -42,8 +42,26 @@ Public Class JobTests
             Dim bild As PictureBox = Wert(f, "PictureBox1")
             bild.Image.Save(Path.Combine(ordner, "a.png"), Drawing.Imaging.ImageFormat.Png)
             Assert.True(New FileInfo(Path.Combine(ordner, "a.png")).Length > 0)
+            Dim fremd As String = Path.Combine(ordner, "b.fas")
+            File.WriteAllText(fremd, "keine Fassade")
+            Using Antworte(DialogResult.OK)
+                f.ladeFassade(fremd)
+            End Using
+            Klicke(f, "MenuItemSave1_Click")
+            Assert.Equal("keine Fassade", File.ReadAllText(fremd))
+            Using Antworte(DialogResult.Yes)
+                Klicke(f, "MenuItemNeu_Click")
+            End Using
+            Assert.Equal(4.0, f.FassadeDB.f.GroesseH)
         End Using
     End Sub
+
+    ''' <summary>Answers the message box that the next step shows.</summary>
+    Private Function Antworte(ByVal antwort As DialogResult) As Timer
+        Dim t As New Timer With {.Interval = 50, .Enabled = True}
+        AddHandler t.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(b) TypeOf b IsNot FM).ToList().ForEach(Sub(b) b.DialogResult = antwort)
+        Return t
+    End Function
 
     <Fact>
     Public Sub EditApplyUndoCriticalAndStatistics()
@@ -57,6 +75,11 @@ Public Class JobTests
             CType(Wert(f, "RadioButtonZeile"), RadioButton).Checked = True
             Klicke(f, "RadioButtonZeile_Click")
             Assert.Equal(4, f.drwAktElements.Count)
+            Dim oben = f.drwDB(f.drwDB.Count - 1)
+            Rufe(f, "PictureBox1_MouseDown", Nothing, New MouseEventArgs(MouseButtons.Left, 1, (oben.Pkt(0).x + oben.Pkt(2).x) \ 2, (oben.Pkt(0).y + oben.Pkt(2).y) \ 2, 0))
+            Dim zeile As String = String.Join(",", f.drwAktElements.Cast(Of Object))
+            Rufe(f, "PictureBox1_MouseDown", Nothing, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+            Assert.Equal(zeile, String.Join(",", f.drwAktElements.Cast(Of Object)))
             Klicke(f, "ButtonTextAnzeige_Click")
             Assert.Contains("E_GL", f.RichTextBox1.Text)
             Assert.Contains("PositionH : ", f.RichTextBox1.Text)
@@ -72,7 +95,8 @@ Public Class JobTests
             Assert.True(f.CheckBoxVDS.Checked)
             Assert.False(f.CheckBoxHFU.Enabled)
             Dim xml As String = Pfad(f.RESFolder & "ftp\" & f.TextBoxVorlage.Text & ".xml")
-            File.Copy(Pfad(f.RESFolder & "ftp\deu\Pfosten-Riegel.ftp"), xml, True)
+            ' each macro draws a polyline of two points
+            File.WriteAllText(xml, File.ReadAllText(Pfad(f.RESFolder & "ftp\deu\Pfosten-Riegel.ftp")).Replace("</noi:BASIS_MACRO_STYLE>", "</noi:BASIS_MACRO_STYLE><noi:BASIS_OWNED_MACRO_SLIDES><noi:BASIS_MACROSLIDE><noi:OBJECTS><noi:BASIS_POLYLINE2D><noi:GEOMETRY><noi:GEO_POLYLINE2D><noi:GEO_POINT_LIST_2D><noi:GEO_POINT x=""0"" y=""0"" /><noi:GEO_POINT x=""50"" y=""0"" /></noi:GEO_POINT_LIST_2D></noi:GEO_POLYLINE2D></noi:GEOMETRY></noi:BASIS_POLYLINE2D></noi:OBJECTS></noi:BASIS_MACROSLIDE></noi:BASIS_OWNED_MACRO_SLIDES>"))
             Try
                 Klicke(f, "ButtonreadNOIXML_Click")
             Finally
@@ -80,6 +104,8 @@ Public Class JobTests
             End Try
             Assert.True(f.CheckBoxHDS.Checked)
             Assert.Equal("F_GL", f.NOI_DB.NOI_MODEL_SECTION.NOI_BASIS_MACROPLACEMENT(0).NOI_BASIS_MACROPLACEMENT_STYLE.name)
+            Rufe(f, "schreibeNOIXML", "p.xml", ordner & Path.DirectorySeparatorChar)
+            Assert.Equal(6, XDocument.Load(Path.Combine(ordner, "p.xml")).Descendants().Where(Function(p) p.Name.LocalName = "NOI_GEO_POINT" AndAlso p.Attribute("x").Value = "50").Count())
         End Using
     End Sub
 
