@@ -279,7 +279,7 @@ namespace Dormebex.NemAll_FemPlatte
             }
             set
             {
-                // Bug 85201: activate the special loads if the selected loadcase is not visible
+                // activate the special loads if the selected loadcase is not visible
 
                 int fc = (int)Dormebex.Interfaces.Allg2000FC.Aktion.SETPARAMETER;        //	Funktionscode an Dormerio
                 int Mess = (int)Dormebex.Interfaces.Allg2000FC.Mess.PALETTE_MESS + (int)Palette_Mess_Enum.Palette_Mess_IDList_Update;
@@ -295,7 +295,7 @@ namespace Dormebex.NemAll_FemPlatte
                 // keeps the given name.
                 Lastfalls.Lastfall_Selected = Lastfalls.GetLastfallIndex(value);
                 m_name = value;
-                if (Lastfalls.Lastfall_Selected == -1) // for the bug 9116
+                if (Lastfalls.Lastfall_Selected == -1)
                 {
                     Lastfalls.Lastfall_Selected = 0;
                 }
