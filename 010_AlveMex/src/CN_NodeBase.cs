@@ -48,9 +48,9 @@ namespace AlveMex
         /// Only the disposing path reaches the empty try; base cleanup runs in the finally either
         /// way.
         /// </summary>
-        protected override void Dispose([MarshalAs(UnmanagedType.U1)] bool A_0)
+        protected override void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (!A_0)
+            if (!disposing)
             {
                 base.Dispose(false);
                 return;

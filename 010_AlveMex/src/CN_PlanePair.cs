@@ -109,9 +109,9 @@ namespace AlveMex
         /// <summary>
         /// Planes and the roof or terrain reference are not disposed here, only the base part.
         /// </summary>
-        protected override void Dispose([MarshalAs(UnmanagedType.U1)] bool A_0)
+        protected override void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (!A_0)
+            if (!disposing)
             {
                 base.Dispose(false);
                 return;
