@@ -508,15 +508,15 @@ Partial Public Class Fassadenmodellierer
                 tempElement = New Element
 
                 tempElement = FassadeDB.V.Item(i)
-                ' Vertical elements scale only by the height factor, so a width change alone
-                ' leaves them as they are.
+                ' The length of a vertical element scales only by the height factor; its points
+                ' move with both factors, so it stays on the field edges.
                 tempElement.Laenge = tempElement.Laenge * GroesseV
 
 
                 'Element ist mit den 2 Eckpunkten gespeichert
 
-                'die  äußeren Elementpunkte befinden sich bei 0,1(oben) sodass hier nur die Höhe von Interesse ist
                 For l As Integer = 0 To 1
+                    tempElement.Pkt(l).x = tempElement.Pkt(l).x * GroesseH
                     tempElement.Pkt(l).y = tempElement.Pkt(l).y * GroesseV
 
                 Next l
@@ -531,13 +531,13 @@ Partial Public Class Fassadenmodellierer
                 tempElement = New Element
 
                 tempElement = FassadeDB.H.Item(i)
-                ' Horizontal elements scale only by the width factor.
+                ' The length of a horizontal element scales only by the width factor.
                 tempElement.Laenge = tempElement.Laenge * GroesseH
 
 
-                'die äußeren Elementpunkte befinden sich  bei 0,1 (links) sodass hier nur die Breite von Interesse ist
                 For l As Integer = 0 To 1
                     tempElement.Pkt(l).x = tempElement.Pkt(l).x * GroesseH
+                    tempElement.Pkt(l).y = tempElement.Pkt(l).y * GroesseV
 
                 Next l
 
