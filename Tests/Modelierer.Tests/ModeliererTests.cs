@@ -104,6 +104,11 @@ namespace Modelierer.Tests
             ArrayList points = column.GetGeometryPoints();
             Assert.Equal(new[] { new Point(-250, -250), new Point(250, -250), new Point(250, 250), new Point(-250, 250),
                 new Point(-150, 400), new Point(50, 400), new Point(50, 250), new Point(-150, 250) }, (Point[])points.ToArray(typeof(Point)));
+
+            column.Stuetzenkopf.Stuetzenkopf_adbc.Kopf = new Dormebex.Stuetzenkopf.Kopf_1 { Position = Positions.Right };
+            ColumnBauteil copy = new ColumnBauteil(column);
+            Assert.Equal((Point[])points.ToArray(typeof(Point)), (Point[])copy.GetGeometryPoints().ToArray(typeof(Point)));
+            Assert.Equal(column.Stuetzenkopf, copy.Stuetzenkopf);
         }
 
         [Fact]

@@ -76,25 +76,10 @@ namespace Dormebex.Modelierer.PG_Data
 			// independent of the original.
 			this.m_cs = new CrossSection_Column(orig.m_cs.m_cc_width, orig.m_cs.m_cc_height);
 			
-			// Corbel and column head data are built fresh here, in the same way as in the default
-			// constructor.
-			m_cons = new Console_Data	(
-										typeof(Dormebex.Konsole.Console), 
-										"Config.Net\\NPModelierer", 
-										"\\Konsole_Config.xml", 
-										"NPModelierer\\Console",
-										Dormebex.Modelierer.StringTables.ModeliererStringTbl.GetString("IDS_KONSOLE_KOLLEKT_EDIT"),
-										Dormebex.Modelierer.StringTables.ModeliererStringTbl.Modelierer_StrTable,
-										true
-										);
-			m_kopf =  new Stuetzenkopf_Data	(
-										typeof(Dormebex.Stuetzenkopf.Stuetzenkopf_adbc), 
-										"Config.Net\\NPModelierer", 
-										"\\Stuetzenkopf_Config.xml", 
-										"NPModelierer\\Stuetzenkopf",
-										Dormebex.Modelierer.StringTables.ModeliererStringTbl.GetString("IDS_STUETZENKOPF"),
-										Dormebex.Modelierer.StringTables.ModeliererStringTbl.Modelierer_StrTable
-										);
+			// Corbel and column head data are copied from the original, with their items, head
+			// and configuration.
+			m_cons = new Console_Data(orig.m_cons);
+			m_kopf = new Stuetzenkopf_Data(orig.m_kopf);
 			
 			AddBtnForProperty();
 		}
