@@ -102,6 +102,18 @@ namespace QualeTraDlg.Tests
             rand.tb_eisen.BetDeckungen[4] = 50.0;
             rand.ReplaceDataByGlobalData(new PG_GlobalErsetzen_Data { BetondeckungAlt = 35, BetondeckungNeu = 40 });
             Assert.Equal("40 / 40 / 40 / 40 / 50", rand.tb_eisen.ToString());
+
+            // A copy set, replaced and edited on its own leaves the original's covers and lengths as they were.
+            double length = rand.B1_schenkellaenge_L1.lb_value;
+            var copy = new PG_BewRandEinf_Data(rand);
+            copy.SetDataByGlobalData(new PG_GlobalSetzen_Data { Betondeckung = 20, Schenkellange = 700 });
+            copy.ReplaceDataByGlobalData(new PG_GlobalErsetzen_Data { BetondeckungAlt = 20, BetondeckungNeu = 25 });
+            copy.B3_schenkellaenge_H4.lb_value = 900;
+            Assert.Equal("25 / 25 / 25 / 25 / 25", copy.tb_eisen.ToString());
+            Assert.Equal("40 / 40 / 40", rand.tb_buegel.ToString());
+            Assert.Equal("40 / 40 / 40 / 40 / 50", rand.tb_eisen.ToString());
+            Assert.Equal(length, rand.B1_schenkellaenge_L1.lb_value);
+            Assert.NotEqual(900, rand.B3_schenkellaenge_H4.lb_value);
         }
 
         /// <summary>The column's palette in a form, as 026's view picks its item, on tab Längsbewehrung and back on tab Betondeckung.</summary>

@@ -550,25 +550,25 @@ namespace Dormebex.QualeTraDlg.BewRandEinf
             m_SteelGradeCatAddress = orig.SteelGradeCatAddress;
             m_B1_form = orig.B1_form;
             m_B1_durchmesser = orig.B1_durchmesser;
-            m_B1_schenkellaenge_L1 = orig.B1_schenkellaenge_L1;
-            m_B1_schenkellaenge_L2 = orig.B1_schenkellaenge_L2;
-            m_B1_schenkellaenge_H1 = orig.B1_schenkellaenge_H1;
-            m_B1_schenkellaenge_H2 = orig.B1_schenkellaenge_H2;
+            m_B1_schenkellaenge_L1 = new PG_Data.PG_VerAnkLanR_Data(orig.B1_schenkellaenge_L1);
+            m_B1_schenkellaenge_L2 = new PG_Data.PG_VerAnkLanR_Data(orig.B1_schenkellaenge_L2);
+            m_B1_schenkellaenge_H1 = new PG_Data.PG_VerAnkLanR_Data(orig.B1_schenkellaenge_H1);
+            m_B1_schenkellaenge_H2 = new PG_Data.PG_VerAnkLanR_Data(orig.B1_schenkellaenge_H2);
             m_B1_anzahl = orig.B1_anzahl;
             m_B2_herstellen = orig.B2_herstellen;
             m_B2_typ = orig.B2_typ;
             m_B2_durchmesser = orig.B2_durchmesser;
             m_B2_abstand = orig.B2_abstand;
-            m_B2_schenkellaenge_H = orig.B2_schenkellaenge_H;
+            m_B2_schenkellaenge_H = new PG_Data.PG_VerAnkLanR_Data(orig.B2_schenkellaenge_H);
             m_B3_form = orig.B3_form;
             m_B3_durchmesser = orig.B3_durchmesser;
-            m_B3_schenkellaenge_L3 = orig.B3_schenkellaenge_L3;
-            m_B3_schenkellaenge_L4 = orig.B3_schenkellaenge_L4;
-            m_B3_schenkellaenge_H3 = orig.B3_schenkellaenge_H3;
-            m_B3_schenkellaenge_H4 = orig.B3_schenkellaenge_H4;
+            m_B3_schenkellaenge_L3 = new PG_Data.PG_VerAnkLanR_Data(orig.B3_schenkellaenge_L3);
+            m_B3_schenkellaenge_L4 = new PG_Data.PG_VerAnkLanR_Data(orig.B3_schenkellaenge_L4);
+            m_B3_schenkellaenge_H3 = new PG_Data.PG_VerAnkLanR_Data(orig.B3_schenkellaenge_H3);
+            m_B3_schenkellaenge_H4 = new PG_Data.PG_VerAnkLanR_Data(orig.B3_schenkellaenge_H4);
             m_B3_anzahl = orig.B3_anzahl;
-            m_tb_buegel = orig.tb_buegel;
-            m_tb_eisen = orig.tb_eisen;
+            m_tb_buegel = orig.tb_buegel.Clone();
+            m_tb_eisen = orig.tb_eisen.Clone();
 
 
             AddPropertyCommands();
