@@ -354,7 +354,7 @@ namespace Dormebex.QualeTraDlg.Bt_Stuetze3
 			SameDisplayName = 3)]
 		[Editor(typeof(Editor_PaintBitmap),typeof(System.Drawing.Design.UITypeEditor))]
 
-		[PropertyWinAPICtrlID(229)] 
+		[PropertyWinAPICtrlID(230)] 
 		[PropertyOrderAttribute(14)]
 		[PropertySvgAttribute(ActiveSvgFile = "BT_STUETZE3_QUERBEWEHRUNG_3",SvgId="QB03_03", SvgEditable = true)]
 		[PropertyDecPlaces(DecimalPlaces = 3)]
