@@ -106,6 +106,16 @@ namespace DorteTo.Tests
             EditNumber(Floor("1. OG"), 2, 200, true);
             // Begin above end: the end is rebuilt from the step and the floors below follow.
             Assert.Equal("1. OG=200-209 EG=210-219 Fundament=220-229", string.Join(" ", Ranges().Split(' ').Skip(5)));
+
+            // A step typed and discarded with Escape changes no value, so the edited range stays.
+            NumericUpDown step = (NumericUpDown)Find("numericUpDownPlanesDefaaultFilesCount");
+            step.Focus();
+            step.Controls.OfType<TextBox>().Single().Text = "5";
+            Message escape = Message.Create(step.Handle, 256, (IntPtr)Keys.Escape, IntPtr.Zero);
+            typeof(CMNemNumericUpDown).GetMethod("ProcessCmdKey", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic)
+                .Invoke(step, new object[] { escape, Keys.Escape });
+            Assert.Equal(10, step.Value);
+            Assert.Equal("1. OG=200-209 EG=210-219 Fundament=220-229", string.Join(" ", Ranges().Split(' ').Skip(5)));
         }
 
         [Fact]

@@ -62,13 +62,13 @@ namespace DorteTo
 				if (k == Keys.Escape)
 				{
 					// Reading Value with UserEdit cleared gives the committed value without
-					// parsing the typed text. The flag is restored afterwards so the text can be
-					// rebuilt from that value.
+					// parsing the typed text. The text is rebuilt from that value before the flag
+					// is restored, so the typed text is not parsed and committed either.
 					bool userEdit = base.UserEdit;
 					base.UserEdit = false;
 					decimal value = base.Value;
-					base.UserEdit = userEdit;
 					this.UpdateEditText();
+					base.UserEdit = userEdit;
 					base.Value = value;
 					base.ChangingText = true;
 					((NumericUpDown)this).Text = value.ToString();
