@@ -281,7 +281,7 @@ namespace Dormebex.TypeConverters.FertCatalog
 		/// <summary>
 		/// Reloads the entries for the given embedded-part file and returns the first key, which is
 		/// the "not selected" key 0 when entries exist. If the load fails, the previous arrays stay
-		/// in place.
+		/// in place; a first call has none and returns 0.
 		/// </summary>
 		public uint Refresh(uint uiEinbauteilDatei)
 		{
@@ -290,7 +290,7 @@ namespace Dormebex.TypeConverters.FertCatalog
 				InitComboValues(true);
 
 			NemAll_Fertigteile.FreeComboData();
-			return m_comboData[0];
+			return m_comboData != null ? m_comboData[0] : 0;
 		}
 	}
 
