@@ -85,6 +85,19 @@ namespace DordaVik.Tests
         }
 
         [Fact]
+        public void TheTreeMovesToTheFirstEntryWhenNoneIsSelected()
+        {
+            BaseTree_Ctrl tree = new BaseTree_Ctrl();
+            tree.AddItem("Ansicht");
+            tree.AddItem("Schnitt");
+
+            Assert.True(tree.SelectNextItem());
+            Assert.Equal(0, tree.SelectedItem());
+            Assert.True(tree.SelectNextItem());
+            Assert.Equal(1, tree.SelectedItem());
+        }
+
+        [Fact]
         public void ClosingKeepsTheSelectedEntryForTheNextOpening()
         {
             WandDlg dlg = Open(new WandDaten());

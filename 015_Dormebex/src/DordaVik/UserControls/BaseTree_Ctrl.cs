@@ -126,12 +126,16 @@ namespace Dormebex.DordaVik.UserControls
 		{
 			bool bSelect = false;
 
-			// With a single root nothing moves. SelectedNode must be non-null here or pNode.Parent
-			// throws.
+			// With a single root nothing moves. Without a selection it moves to the first root.
 			if(baseTreeView.Nodes.Count > 1)
 			{
 				TreeNode pNode = baseTreeView.SelectedNode;
-				if(pNode.Parent != null)
+				if(pNode == null)
+				{
+					baseTreeView.SelectedNode = baseTreeView.Nodes[0];
+					bSelect = true;
+				}
+				else if(pNode.Parent != null)
 				{
 					if(pNode.NextNode != null)
 					{
