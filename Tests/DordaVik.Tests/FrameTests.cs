@@ -44,6 +44,27 @@ namespace DordaVik.Tests
             return (Button)found[0];
         }
 
+        static void SelectRow(System.Windows.Forms.PropertyGrid grid, string label)
+        {
+            GridItem root = grid.SelectedGridItem;
+            while (root.Parent != null)
+                root = root.Parent;
+            FindRow(root, label).Select();
+        }
+
+        static GridItem FindRow(GridItem item, string label)
+        {
+            if (item.Label == label)
+                return item;
+            foreach (GridItem child in item.GridItems)
+            {
+                GridItem found = FindRow(child, label);
+                if (found != null)
+                    return found;
+            }
+            return null;
+        }
+
         [Fact]
         public void OkHandsTheEditedDataClassBack()
         {
@@ -53,12 +74,18 @@ namespace DordaVik.Tests
             System.Windows.Forms.PropertyGrid grid = dlg.Frame.PGTab_Panel.SelectedPGCtrl().PropGrid;
             Assert.Same(data.Masse, grid.SelectedObject);
             TypeDescriptor.GetProperties(grid.SelectedObject)["Breite"].SetValue(grid.SelectedObject, 2500.0);
+            // The name, a text of the graphic, is left while it is empty.
+            data.Masse.Name = null;
+            grid.Refresh();
+            SelectRow(grid, "Name");
+            SelectRow(grid, "Breite");
 
             FindButton(dlg.Frame, "btnOK").PerformClick();
 
             Assert.Equal(DialogResult.OK, dlg.DialogResult);
             Assert.Same(data, dlg.Taken);
             Assert.Equal(2500.0, ((WandDaten)dlg.m_Data).Masse.Breite);
+            Assert.Null(((WandDaten)dlg.m_Data).Masse.Name);
         }
 
         [Fact]

@@ -18,7 +18,7 @@ namespace DordaVik.Tests
         [Browsable(true), PropertyOrder(1)]
         public double Breite { get; set; } = 2400;
 
-        [Browsable(true), PropertyOrder(2)]
+        [Browsable(true), PropertyOrder(2), PropertyTextActive(SvgFileID = "Wand", ActiveTextID = "T_Name")]
         public string Name { get; set; } = "W1";
     }
 }

@@ -296,7 +296,7 @@ namespace Dormebex.DordaVik.UserControls
                     DynamicPropertyDescriptor pd = (DynamicPropertyDescriptor)changeignoreitem.PropertyDescriptor;
                     if (pd.TextActiv_svgID != string.Empty && PGUpdateTextInActiveGraphic != null)
                     {
-                        string text = changeignoreitem.Value.ToString();
+                        string text = (changeignoreitem.Value == null) ? String.Empty : changeignoreitem.Value.ToString();
                         if (changeignoreitem.PropertyDescriptor.Converter is Converter_Dimension)
                         {
                             double value = 0.0;
