@@ -29,7 +29,7 @@ namespace DordaVik.Tests
             Registry.CurrentUser.DeleteSubKeyTree(NemAll_Reg.NSYST_GetResRegBaseStr() + "\\DordaVikTests", false);
         }
 
-        static WandDlg Open(WandDaten data)
+        static WandDlg Open(AllDataBaseClass data)
         {
             BaseFormDlg.SetDormerioRect(0, 400, 0, 600);
             WandDlg dlg = new WandDlg(data);
@@ -101,13 +101,35 @@ namespace DordaVik.Tests
         public void AGridDroppedWhileEditingNoLongerActsOnAPress()
         {
             WandDlg dlg = Open(new WandDaten());
-            Dormebex.UserControl.NemPropertyPage.NemPG_PropertyGrid grid = dlg.Frame.PGTab_Panel.SelectedPGCtrl().PropGrid;
+            BasePG_Ctrl dropped = dlg.Frame.PGTab_Panel.SelectedPGCtrl();
+            Dormebex.UserControl.NemPropertyPage.NemPG_PropertyGrid grid = dropped.PropGrid;
             grid.GridViewEdit.Focus();
             // The program shows the entry anew while the edit box has the focus: the frame drops this grid.
             dlg.Frame.ItemIndex = 0;
+            Assert.True(dropped.IsDisposed);
             Message press = Message.Create(dlg.Handle, 0x201, IntPtr.Zero, IntPtr.Zero);
 
             Assert.False(Application.FilterMessage(ref press));
+            dlg.Close();
+        }
+
+        [Fact]
+        public void TabPagesShownAnewAreDisposedButNotThePalettesToolbar()
+        {
+            WandDlg dlg = Open(new WandSeiten());
+            ToolBar tools = new ToolBar();
+            dlg.Frame.AddToolbarInAllPGTabs(tools, true);
+            TabPage page = dlg.Frame.PGTab_Panel.Tab_Control().TabPages[0];
+            BasePG_Ctrl dropped = dlg.Frame.PGTab_Panel.SelectedPGCtrl();
+            Assert.Same(dropped.TableLPanel, tools.Parent);
+
+            dlg.Frame.ItemIndex = 0;
+
+            Assert.True(page.IsDisposed);
+            Assert.True(dropped.IsDisposed);
+            Assert.Equal(2, dlg.Frame.PGTab_Panel.Tab_Control().TabPages.Count);
+            Assert.False(tools.IsDisposed);
+            Assert.Same(dlg.Frame.PGTab_Panel.SelectedPGCtrl().TableLPanel, tools.Parent);
             dlg.Close();
         }
 

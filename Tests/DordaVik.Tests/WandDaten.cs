@@ -21,4 +21,24 @@ namespace DordaVik.Tests
         [Browsable(true), PropertyOrder(2), PropertyTextActive(SvgFileID = "Wand", ActiveTextID = "T_Name")]
         public string Name { get; set; } = "W1";
     }
+
+    /// <summary>A data class whose one entry has two tab pages.</summary>
+    public class WandSeiten : AllDataBaseClass
+    {
+        public WandSeiten() { Seiten = new WandSeitenTabs(); }
+
+        [Browsable(true), PropertyOrder(1)]
+        public WandSeitenTabs Seiten { get; set; }
+    }
+
+    public class WandSeitenTabs : PropertyTabPagesBaseClass
+    {
+        public WandSeitenTabs() { Innen = new WandMasse(); Aussen = new WandMasse(); }
+
+        [Browsable(true), PropertyOrder(1)]
+        public WandMasse Innen { get; set; }
+
+        [Browsable(true), PropertyOrder(2)]
+        public WandMasse Aussen { get; set; }
+    }
 }

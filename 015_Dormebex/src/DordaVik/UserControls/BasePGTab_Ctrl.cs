@@ -399,7 +399,8 @@ namespace Dormebex.DordaVik.UserControls
 				if (panel1.Controls.Count ==1 && panel1.Controls[0].GetType() == typeof(BasePG_Ctrl))
 				{
 					((BasePG_Ctrl)panel1.Controls[0]).PropGrid.NemPG_SelectedObject = null;
-					((BasePG_Ctrl)panel1.Controls[0]).PropGrid.Dispose();
+					((BasePG_Ctrl)panel1.Controls[0]).TableLPanel.Controls.Clear();
+					((BasePG_Ctrl)panel1.Controls[0]).Dispose();
 					panel1.Controls.Clear();
 				}
 				
@@ -423,7 +424,10 @@ namespace Dormebex.DordaVik.UserControls
 				// In single mode the panel holds exactly one grid, so any earlier grid (disposed) or
 				// the TabControl is removed without clearing its selected object.
 				if (panel1.Controls.Count == 1 && panel1.Controls[0] is BasePG_Ctrl)
-					((BasePG_Ctrl)panel1.Controls[0]).PropGrid.Dispose();
+				{
+					((BasePG_Ctrl)panel1.Controls[0]).TableLPanel.Controls.Clear();
+					((BasePG_Ctrl)panel1.Controls[0]).Dispose();
+				}
 				panel1.Controls.Clear();
 				TabPagesCreated = false;
 				panel1.Controls.Add(pgNeu);
@@ -585,6 +589,8 @@ namespace Dormebex.DordaVik.UserControls
 
 				// Selected objects are released, and the grids disposed, before any page is cleared,
 				// so no grid keeps a data object (or on Mono its message filter) once its page is gone.
+				// The function toolbar is the palette's: it is taken out first, for AddToolbarInPGTab
+				// puts it into the new grid. The pages are disposed once they are out of the control.
 				for (int i = 0; i <tab_PGControl.TabPages.Count; i++)
 				{
 					if (tab_PGControl.TabPages[i].Controls.Count >0)
@@ -592,7 +598,8 @@ namespace Dormebex.DordaVik.UserControls
 						if (tab_PGControl.TabPages[i].Controls[0].GetType() == typeof(BasePG_Ctrl))
 						{
 							((BasePG_Ctrl)(tab_PGControl.TabPages[i].Controls[0])).PropGrid.NemPG_SelectedObject = null;
-							((BasePG_Ctrl)(tab_PGControl.TabPages[i].Controls[0])).PropGrid.Dispose();
+							((BasePG_Ctrl)(tab_PGControl.TabPages[i].Controls[0])).TableLPanel.Controls.Clear();
+							((BasePG_Ctrl)(tab_PGControl.TabPages[i].Controls[0])).Dispose();
 						}
 					}
 				}
@@ -604,7 +611,11 @@ namespace Dormebex.DordaVik.UserControls
 						tab_PGControl.TabPages[i].Controls.Clear();
 					}
 				}
+				System.Windows.Forms.TabPage[] pages = new System.Windows.Forms.TabPage[tab_PGControl.TabPages.Count];
+				((System.Collections.ICollection)tab_PGControl.TabPages).CopyTo(pages, 0);
 				tab_PGControl.TabPages.Clear();
+				foreach (System.Windows.Forms.TabPage page in pages)
+					page.Dispose();
 			}
 			else
 			{
