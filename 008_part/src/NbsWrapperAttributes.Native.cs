@@ -202,7 +202,7 @@ partial class NbsWrapperAttributes : NbsModule
 	private unsafe static extern int NbsDormerioAttribute_addDuplVal(NbsAttribute* p0, int p1);
 
 	[DllImport("DorteTo", SetLastError = true, CallingConvention = CallingConvention.Cdecl), MethodImpl(MethodImplOptions.Unmanaged), SuppressUnmanagedCodeSecurity]
-	private unsafe static extern int NbsDormerioAttribute_addDecimalArrayVal(NbsAttribute* p0, int p1);
+	private unsafe static extern int NbsDormerioAttribute_addDecimalArrayVal(NbsAttribute* p0, double p1);
 
 	/// <summary>
 	/// Adds an attribute; the list takes it over.

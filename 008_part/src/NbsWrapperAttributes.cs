@@ -71,9 +71,7 @@ partial class NbsWrapperAttributes
 		{
 			pAttrib = new_NbsDormerioAttribute(aAttrib.ID);
 			arrayDecimal = (Dormebex.BIMTypes.NBS_DecimalArray)aAttrib.Item;
-			// Each double is cast to int before it is added. The cast truncates toward zero, so
-			// 2.7 becomes 2 and -2.7 becomes -2.
-			if (arrayDecimal.Value.Length > 0) foreach (System.Double duplValue in arrayDecimal.Value) NbsDormerioAttribute_addDecimalArrayVal((NbsAttribute*)pAttrib, (int)(duplValue));
+			if (arrayDecimal.Value.Length > 0) foreach (System.Double duplValue in arrayDecimal.Value) NbsDormerioAttribute_addDecimalArrayVal((NbsAttribute*)pAttrib, duplValue);
 		}
 		else if (dateval.GetType() == aAttrib.Item.GetType())
 		{
@@ -175,8 +173,7 @@ partial class NbsWrapperAttributes
 			{
 				pAttrib = new_NbsUserDefinedAttribute(pTempName, pTempID);
 				decimalArrayVal = (Dormebex.BIMTypes.NBS_DecimalArray)uAttrib.Item;
-				// Each decimal is truncated to int, so 3.9 is stored as 3.
-				if (decimalArrayVal.Value.Length > 0) foreach (System.Double duplValue in decimalArrayVal.Value) NbsDormerioAttribute_addDecimalArrayVal((NbsAttribute*)pAttrib, (int)(duplValue));
+				if (decimalArrayVal.Value.Length > 0) foreach (System.Double duplValue in decimalArrayVal.Value) NbsDormerioAttribute_addDecimalArrayVal((NbsAttribute*)pAttrib, duplValue);
 			}
 			else if (dateval.GetType() == uAttrib.Item.GetType())
 			{
