@@ -476,7 +476,7 @@ Partial Public Class Fassadenmodellierer
     End Sub
 
     ''' <summary>
-    ''' Read errors propagate. Write errors are only reported when extra messages are enabled.
+    ''' Read errors propagate. A write error is shown when extra messages are enabled and passed on too.
     ''' </summary>
     Sub ersetzeTextOutput(ByVal DateiNameE As String, ByVal DateiNameA As String, ByVal VerzeichnisE As String, ByVal VerzeichnisA As String, ByVal oldText As String, ByVal newText As String)
         Dim sFileText As String
@@ -498,6 +498,7 @@ Partial Public Class Fassadenmodellierer
             If b_additionalMessagesIsEnabled Then
                 MsgBox("ersetzeTextOutput" & vbCr & "write XML failed " & VerzeichnisA & DateiNameA)
             End If
+            Throw
         Finally
             fileWriter1.Close()
         End Try
@@ -525,8 +526,8 @@ Partial Public Class Fassadenmodellierer
     End Sub
 
     ''' <summary>
-    ''' Write errors are only reported when extra messages are enabled. An existing file is
-    ''' overwritten.
+    ''' A write error is shown when extra messages are enabled and passed on to the caller. An
+    ''' existing file is overwritten.
     ''' </summary>
     Sub schreibeNOIXML(ByVal DName As String, ByVal VerzeichnisA As String)
 
@@ -545,6 +546,7 @@ Partial Public Class Fassadenmodellierer
             If b_additionalMessagesIsEnabled Then
                 MsgBox("ersetzeTextOutput " & vbCr & "write XML failed " & VerzeichnisA & DName)
             End If
+            Throw
         Finally
             If Not myStreamWriter Is Nothing Then myStreamWriter.Close()
         End Try
